@@ -1,0 +1,52 @@
+Partial Class frmAsientoImpuestos
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lbTiempoBusqueda As System.Windows.Forms.Label
+    Friend WithEvents lbsujerenciaSubcuenta As System.Windows.Forms.Label
+    Friend WithEvents btnBuscarSubcuenta As System.Windows.Forms.Button
+    Friend WithEvents lbConceptoCuenta As System.Windows.Forms.Label
+    Friend WithEvents lbIdSubcuenta As System.Windows.Forms.Label
+    Friend WithEvents txtConceptoSubcuenta As System.Windows.Forms.TextBox
+    Friend WithEvents lbConcepto As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txtSubcuenta As System.Windows.Forms.TextBox
+    Friend WithEvents btnAceptar As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lbidAsiento As System.Windows.Forms.Label
+    Friend WithEvents lbejercicio As System.Windows.Forms.Label
+    Friend WithEvents txtFecha As System.Windows.Forms.TextBox
+    Friend WithEvents tmBusquedaConceptoSubcuenta As Timer
+    Friend WithEvents lbIdSujeto As Label
+    Friend WithEvents txtCuotaIva3 As TextBox
+    Friend WithEvents txtCuotaRe3 As TextBox
+    Friend WithEvents txtBase4 As TextBox
+    Friend WithEvents txtCuotaRet3 As TextBox
+    Friend WithEvents txtTipoRe2 As TextBox
+    Friend WithEvents txtTipoRe3 As TextBox
+    Friend WithEvents txtCuotaRet2 As TextBox
+    Friend WithEvents txtCuotaIva4 As TextBox
+    Friend WithEvents txtCuotaRe2 As TextBox
+    Friend WithEvents txtCuotaRe4 As TextBox
+    Friend WithEvents txtCuotaIva2 As TextBox
+    Friend WithEvents txtCuotaRet4 As TextBox
+    Friend WithEvents txtBase3 As TextBox
+    Friend WithEvents txtCuotaRet1 As TextBox
+    Friend WithEvents txtModelos1 As TextBox
+    Friend WithEvents txtModelosTotal As TextBox
+    Friend WithEvents txtModelos3 As TextBox
+    Friend WithEvents txtModelos2 As TextBox
+    Friend WithEvents txtModelos4 As TextBox
+    Friend WithEvents txtTipoRe4 As TextBox
+    Friend WithEvents txtCuotaRe1 As TextBox
+    Friend WithEvents txtCuotaIva1 As TextBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents txtBase2 As TextBox
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label13 As Label
+    Friend WithEvents txtTipoRe1 As TextBox
+    Friend WithEvents Label7 As Label
+End Class

@@ -1,0 +1,3 @@
+Public Class frmContruccion
+
+End Class

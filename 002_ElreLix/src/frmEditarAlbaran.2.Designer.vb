@@ -1,0 +1,56 @@
+Partial Class frmEditarAlbaran
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents chBloqueo As System.Windows.Forms.CheckBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents gb3 As System.Windows.Forms.GroupBox
+    Friend WithEvents pnEditarPartida As System.Windows.Forms.GroupBox
+    Friend WithEvents btnBuscarPartida As System.Windows.Forms.Button
+    Friend WithEvents lbTipoRetencionPartida As System.Windows.Forms.Label
+    Friend WithEvents lbidpartida As System.Windows.Forms.Label
+    Friend WithEvents lbtipoIvaPartida As System.Windows.Forms.Label
+    Friend WithEvents btnCancelarPartida As System.Windows.Forms.Button
+    Friend WithEvents btnAceptarPartida As System.Windows.Forms.Button
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents txtRetPartida As System.Windows.Forms.ComboBox
+    Friend WithEvents txtIvaPartida As System.Windows.Forms.ComboBox
+    Friend WithEvents txtTotalPartida As System.Windows.Forms.TextBox
+    Friend WithEvents txtDtoPartida As System.Windows.Forms.TextBox
+    Friend WithEvents txtSubTotalPartida As System.Windows.Forms.TextBox
+    Friend WithEvents txtPrecioPartida As System.Windows.Forms.TextBox
+    Friend WithEvents txtReferenciaPartida As System.Windows.Forms.TextBox
+    Friend WithEvents txtCantidadPartida As System.Windows.Forms.TextBox
+    Friend WithEvents txtConceptoPartida As System.Windows.Forms.TextBox
+    Friend WithEvents btnEliminarPartida As System.Windows.Forms.Button
+    Friend WithEvents btnModificarPartida As System.Windows.Forms.Button
+    Friend WithEvents btnAñadirPartida As System.Windows.Forms.Button
+    Friend WithEvents lvTotales As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader21 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader22 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader23 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader24 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader25 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader26 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader27 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader28 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader29 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lvListado As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader8 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader9 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader10 As System.Windows.Forms.ColumnHeader
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmEditarAlbaranMecanica
+    Inherits System.Windows.Forms.Form
+
+End Class

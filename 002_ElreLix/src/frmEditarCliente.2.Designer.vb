@@ -1,0 +1,52 @@
+Partial Class frmEditarCliente
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnAceptar As Button
+    Friend WithEvents chRecargo As CheckBox
+    Friend WithEvents gb1 As GroupBox
+    Friend WithEvents lbid As Label
+    Friend WithEvents txtTelefono2 As TextBox
+    Friend WithEvents Label16 As Label
+    Friend WithEvents txtFax As TextBox
+    Friend WithEvents Label15 As Label
+    Friend WithEvents txtEmail As TextBox
+    Friend WithEvents Label14 As Label
+    Friend WithEvents txtTelefono As TextBox
+    Friend WithEvents Label13 As Label
+    Friend WithEvents txtPuerta As TextBox
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents txtProvincia As TextBox
+    Friend WithEvents Label10 As Label
+    Friend WithEvents txtMunicipio As TextBox
+    Friend WithEvents Label9 As Label
+    Friend WithEvents txtCp As TextBox
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents txtPiso As TextBox
+    Friend WithEvents Label6 As Label
+    Friend WithEvents txtEsc As TextBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents txtNumero As TextBox
+    Friend WithEvents Label4 As Label
+    Friend WithEvents txtDireccion As TextBox
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label1 As Label
+    Friend WithEvents txtCif As TextBox
+    Friend WithEvents Label18 As Label
+    Friend WithEvents txtFormaPago As ComboBox
+    Friend WithEvents pnPlazos As Panel
+    Friend WithEvents txtPlazos As NumericUpDown
+    Friend WithEvents Label20 As Label
+    Friend WithEvents Label19 As Label
+    Friend WithEvents txtPlazo4 As TextBox
+    Friend WithEvents txtPlazo3 As TextBox
+    Friend WithEvents txtPlazo2 As TextBox
+    Friend WithEvents txtPlazo1 As TextBox
+    Friend WithEvents pnIbam As Panel
+    Friend WithEvents txtNombreBanco As TextBox
+    Friend WithEvents Label17 As Label
+    Friend WithEvents txtCcc6 As TextBox
+    Friend WithEvents txtCcc1 As TextBox
+    Friend WithEvents txtCcc5 As TextBox
+End Class

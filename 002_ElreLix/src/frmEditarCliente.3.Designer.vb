@@ -1,0 +1,57 @@
+Partial Class frmEditarCliente
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtCcc2 As System.Windows.Forms.TextBox
+    Friend WithEvents txtCcc4 As System.Windows.Forms.TextBox
+    Friend WithEvents txtCcc3 As System.Windows.Forms.TextBox
+    Friend WithEvents chImprIbam As System.Windows.Forms.CheckBox
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents txtNombreComercial As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents txtApellido2 As System.Windows.Forms.TextBox
+    Friend WithEvents txtApellido1 As System.Windows.Forms.TextBox
+    Friend WithEvents txtNombre As System.Windows.Forms.TextBox
+    Friend WithEvents tpLocales As System.Windows.Forms.TabPage
+    Friend WithEvents btnEliminarReparto As System.Windows.Forms.Button
+    Friend WithEvents lvReparto As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader8 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader9 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader10 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader11 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader12 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader13 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader14 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader15 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader16 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader17 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader18 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents btnAñadirReparto As System.Windows.Forms.Button
+    Friend WithEvents btnModificarReparto As System.Windows.Forms.Button
+    Friend WithEvents tcCliente As System.Windows.Forms.TabControl
+    Friend WithEvents txtVia As System.Windows.Forms.TextBox
+    Friend WithEvents btnBuscarDato As System.Windows.Forms.Button
+    Friend WithEvents txtRuta As System.Windows.Forms.TextBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents tnCuotas As System.Windows.Forms.TabPage
+    Friend WithEvents btnEliminarCuota As System.Windows.Forms.Button
+    Friend WithEvents btnAñadirCuota As System.Windows.Forms.Button
+    Friend WithEvents btnModificarCuota As System.Windows.Forms.Button
+    Friend WithEvents lvCuotas As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader19 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader20 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader21 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader22 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader23 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader24 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader25 As System.Windows.Forms.ColumnHeader
+End Class

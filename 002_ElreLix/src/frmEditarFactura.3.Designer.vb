@@ -1,0 +1,53 @@
+Partial Class frmEditarFactura
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtTotalFactura As System.Windows.Forms.TextBox
+    Friend WithEvents gb2 As System.Windows.Forms.GroupBox
+    Friend WithEvents GroupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents chImprIbam As System.Windows.Forms.CheckBox
+    Friend WithEvents txtFormaPago As System.Windows.Forms.ComboBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents pnIbam As System.Windows.Forms.Panel
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents txtCcc6 As System.Windows.Forms.TextBox
+    Friend WithEvents txtCcc1 As System.Windows.Forms.TextBox
+    Friend WithEvents txtCcc5 As System.Windows.Forms.TextBox
+    Friend WithEvents txtCcc2 As System.Windows.Forms.TextBox
+    Friend WithEvents txtCcc4 As System.Windows.Forms.TextBox
+    Friend WithEvents txtCcc3 As System.Windows.Forms.TextBox
+    Friend WithEvents pnPlazos As System.Windows.Forms.Panel
+    Friend WithEvents txtPlazos As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label20 As System.Windows.Forms.Label
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents txtPlazo4 As System.Windows.Forms.TextBox
+    Friend WithEvents txtPlazo3 As System.Windows.Forms.TextBox
+    Friend WithEvents txtPlazo2 As System.Windows.Forms.TextBox
+    Friend WithEvents txtPlazo1 As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents lbidcliente As System.Windows.Forms.Label
+    Friend WithEvents lbCif As System.Windows.Forms.Label
+    Friend WithEvents lbPoblacion As System.Windows.Forms.Label
+    Friend WithEvents lbdireccion As System.Windows.Forms.Label
+    Friend WithEvents lbCliente As System.Windows.Forms.Label
+    Friend WithEvents chRecargo As System.Windows.Forms.CheckBox
+    Friend WithEvents btnBuscarCliente As System.Windows.Forms.Button
+    Friend WithEvents txtNombreCliente As System.Windows.Forms.TextBox
+    Friend WithEvents txtCif As System.Windows.Forms.TextBox
+    Friend WithEvents gb1 As System.Windows.Forms.GroupBox
+    Friend WithEvents lbidfactura As System.Windows.Forms.Label
+    Friend WithEvents txtSerie As System.Windows.Forms.ComboBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents txtNumero As System.Windows.Forms.TextBox
+    Friend WithEvents txtFecha As System.Windows.Forms.TextBox
+    Friend WithEvents lbejercicio As System.Windows.Forms.Label
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents btnAñadir As System.Windows.Forms.ToolStripButton
+    Friend WithEvents btnEliminar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnGuardarPdf As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents txtReferenciaPartida As System.Windows.Forms.TextBox
+    Friend WithEvents btnBuscarPartida As System.Windows.Forms.Button
+End Class

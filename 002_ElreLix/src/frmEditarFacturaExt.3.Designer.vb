@@ -1,0 +1,4 @@
+Partial Class frmEditarFacturaExt
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmEditarFacturaPiezas
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtFormaPago As ComboBox
+    Friend WithEvents Label18 As Label
+    Friend WithEvents pnIbam As Panel
+    Friend WithEvents Label17 As Label
+    Friend WithEvents txtCcc6 As TextBox
+    Friend WithEvents txtCcc1 As TextBox
+    Friend WithEvents txtCcc5 As TextBox
+    Friend WithEvents txtCcc2 As TextBox
+    Friend WithEvents txtCcc4 As TextBox
+    Friend WithEvents txtCcc3 As TextBox
+    Friend WithEvents pnPlazos As Panel
+    Friend WithEvents txtPlazos As NumericUpDown
+    Friend WithEvents Label20 As Label
+    Friend WithEvents Label19 As Label
+    Friend WithEvents txtPlazo4 As TextBox
+    Friend WithEvents txtPlazo3 As TextBox
+    Friend WithEvents txtPlazo2 As TextBox
+    Friend WithEvents txtPlazo1 As TextBox
+    Friend WithEvents btnBuscarCliente As Button
+    Friend WithEvents txtNombreCliente As TextBox
+    Friend WithEvents txtCif As TextBox
+    Friend WithEvents gb1 As GroupBox
+    Friend WithEvents txtActividad As ComboBox
+    Friend WithEvents Label15 As Label
+    Friend WithEvents lbidfactura As Label
+    Friend WithEvents txtSerie As ComboBox
+    Friend WithEvents Label1 As Label
+    Friend WithEvents Label3 As Label
+    Friend WithEvents txtNumero As TextBox
+    Friend WithEvents txtFecha As TextBox
+    Friend WithEvents lbejercicio As Label
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents btnAñadir As ToolStripButton
+    Friend WithEvents btnEliminar As ToolStripButton
+    Friend WithEvents btnFacturaAbono As ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents btnImprimir As ToolStripButton
+    Friend WithEvents btnGuardarPdf As ToolStripButton
+    Friend WithEvents sfdPdf As SaveFileDialog
+    Friend WithEvents lvListado As ListView
+    Friend WithEvents ColumnHeader1 As ColumnHeader
+    Friend WithEvents ColumnHeader3 As ColumnHeader
+    Friend WithEvents ColumnHeader4 As ColumnHeader
+    Friend WithEvents ColumnHeader5 As ColumnHeader
+    Friend WithEvents ColumnHeader6 As ColumnHeader
+    Friend WithEvents ColumnHeader7 As ColumnHeader
+    Friend WithEvents ColumnHeader8 As ColumnHeader
+    Friend WithEvents ColumnHeader9 As ColumnHeader
+    Friend WithEvents ColumnHeader10 As ColumnHeader
+    Friend WithEvents lbidcliente As Label
+End Class

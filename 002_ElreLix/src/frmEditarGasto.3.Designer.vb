@@ -1,0 +1,4 @@
+Partial Class frmEditarGasto
+    Inherits System.Windows.Forms.Form
+
+End Class

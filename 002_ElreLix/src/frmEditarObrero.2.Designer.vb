@@ -1,0 +1,55 @@
+Partial Class frmEditarObrero
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtCcc4 As TextBox
+    Friend WithEvents txtCcc3 As TextBox
+    Friend WithEvents pnPlazos As Panel
+    Friend WithEvents txtPlazos As NumericUpDown
+    Friend WithEvents Label20 As Label
+    Friend WithEvents Label19 As Label
+    Friend WithEvents txtPlazo4 As TextBox
+    Friend WithEvents txtPlazo3 As TextBox
+    Friend WithEvents txtPlazo2 As TextBox
+    Friend WithEvents txtPlazo1 As TextBox
+    Friend WithEvents txtFormaPago As ComboBox
+    Friend WithEvents Label18 As Label
+    Friend WithEvents gb3 As GroupBox
+    Friend WithEvents chUsuario As CheckBox
+    Friend WithEvents chVerNominasApp As CheckBox
+    Friend WithEvents txtNacimiento As TextBox
+    Friend WithEvents Label21 As Label
+    Friend WithEvents tpEspecialidades As TabPage
+    Friend WithEvents btnModificarEspecialidad As Button
+    Friend WithEvents lvEspecialidades As ListView
+    Friend WithEvents id As ColumnHeader
+    Friend WithEvents ColumnHeader1 As ColumnHeader
+    Friend WithEvents tbObrero As TabControl
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents btnRegistroJornada As ToolStripButton
+    Friend WithEvents Label51 As Label
+    Friend WithEvents txtNss As TextBox
+    Friend WithEvents Label22 As Label
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents tpJornada As TabPage
+    Friend WithEvents GroupBox3 As GroupBox
+    Friend WithEvents txtCosteServicio As TextBox
+    Friend WithEvents txtPrecioServicio As TextBox
+    Friend WithEvents Label27 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents txtCosteMensual As TextBox
+    Friend WithEvents Label30 As Label
+    Friend WithEvents GroupBox4 As GroupBox
+    Friend WithEvents btnLocalizacion As Button
+    Friend WithEvents txtCoordenadas As TextBox
+    Friend WithEvents Label69 As Label
+    Friend WithEvents chRegistroJornada As CheckBox
+    Friend WithEvents lbIdUsuario As Label
+    Friend WithEvents lvJornadas As ListView
+    Friend WithEvents ColumnHeader3 As ColumnHeader
+    Friend WithEvents ColumnHeader4 As ColumnHeader
+    Friend WithEvents ColumnHeader5 As ColumnHeader
+    Friend WithEvents ColumnHeader6 As ColumnHeader
+    Friend WithEvents pnEditarJornada As GroupBox
+    Friend WithEvents txtJornada3 As TextBox
+End Class

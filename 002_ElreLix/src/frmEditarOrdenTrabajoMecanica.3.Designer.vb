@@ -1,0 +1,56 @@
+Partial Class frmEditarOrdenTrabajoMecanica
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnCancelarOrden As Button
+    Friend WithEvents btnAceptarOrden As Button
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents txtIvaOrden As ComboBox
+    Friend WithEvents lbtipoIvaOrden As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents ColumnHeader13 As ColumnHeader
+    Friend WithEvents chBloqueo As CheckBox
+    Friend WithEvents pnEditarMaterial As GroupBox
+    Friend WithEvents txtIvaMaterial As ComboBox
+    Friend WithEvents lbTipoIvaMaterial As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents txtCantidadMaterial As TextBox
+    Friend WithEvents Label9 As Label
+    Friend WithEvents btnBuscarmaterial As Button
+    Friend WithEvents txtTotalMaterial As TextBox
+    Friend WithEvents txtPrecioMaterial As TextBox
+    Friend WithEvents txtConceptoMaterial As TextBox
+    Friend WithEvents txtReferenciaMaterial As TextBox
+    Friend WithEvents lbFilaMaterial As Label
+    Friend WithEvents btnCancelarMaterial As Button
+    Friend WithEvents btnAceptarMaterial As Button
+    Friend WithEvents Label16 As Label
+    Friend WithEvents Label17 As Label
+    Friend WithEvents Label18 As Label
+    Friend WithEvents Label19 As Label
+    Friend WithEvents btnEliminarMaterial As Button
+    Friend WithEvents btnModificarMaterial As Button
+    Friend WithEvents btnAñadirMaterial As Button
+    Friend WithEvents ColumnHeader14 As ColumnHeader
+    Friend WithEvents tmBuscarProducto As Timer
+    Friend WithEvents tmBuscarServicio As Timer
+    Friend WithEvents lvTotalesOrden As ListView
+    Friend WithEvents ColumnHeader21 As ColumnHeader
+    Friend WithEvents ColumnHeader22 As ColumnHeader
+    Friend WithEvents ColumnHeader23 As ColumnHeader
+    Friend WithEvents ColumnHeader24 As ColumnHeader
+    Friend WithEvents ColumnHeader29 As ColumnHeader
+    Friend WithEvents Label6 As Label
+    Friend WithEvents txtTotalOrdenes As TextBox
+    Friend WithEvents lvTotalesMateriales As ListView
+    Friend WithEvents ColumnHeader15 As ColumnHeader
+    Friend WithEvents ColumnHeader16 As ColumnHeader
+    Friend WithEvents ColumnHeader17 As ColumnHeader
+    Friend WithEvents ColumnHeader18 As ColumnHeader
+    Friend WithEvents ColumnHeader19 As ColumnHeader
+    Friend WithEvents Label11 As Label
+    Friend WithEvents txtTotalMateriales As TextBox
+    Friend WithEvents Panel2 As Panel
+End Class

@@ -1,0 +1,4 @@
+Partial Class frmEditarPartidasPresupuestoEx
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,57 @@
+Partial Class frmEditarProforma
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ColumnHeader27 As ColumnHeader
+    Friend WithEvents ColumnHeader28 As ColumnHeader
+    Friend WithEvents ColumnHeader29 As ColumnHeader
+    Friend WithEvents lvListado As ListView
+    Friend WithEvents ColumnHeader1 As ColumnHeader
+    Friend WithEvents ColumnHeader3 As ColumnHeader
+    Friend WithEvents ColumnHeader4 As ColumnHeader
+    Friend WithEvents ColumnHeader5 As ColumnHeader
+    Friend WithEvents ColumnHeader6 As ColumnHeader
+    Friend WithEvents ColumnHeader7 As ColumnHeader
+    Friend WithEvents ColumnHeader8 As ColumnHeader
+    Friend WithEvents ColumnHeader9 As ColumnHeader
+    Friend WithEvents ColumnHeader10 As ColumnHeader
+    Friend WithEvents gb2 As GroupBox
+    Friend WithEvents GroupBox6 As GroupBox
+    Friend WithEvents chImprIbam As CheckBox
+    Friend WithEvents txtFormaPago As ComboBox
+    Friend WithEvents Label18 As Label
+    Friend WithEvents pnIbam As Panel
+    Friend WithEvents Label17 As Label
+    Friend WithEvents txtCcc6 As TextBox
+    Friend WithEvents txtCcc1 As TextBox
+    Friend WithEvents txtCcc5 As TextBox
+    Friend WithEvents txtCcc2 As TextBox
+    Friend WithEvents txtCcc4 As TextBox
+    Friend WithEvents txtCcc3 As TextBox
+    Friend WithEvents pnPlazos As Panel
+    Friend WithEvents txtPlazos As NumericUpDown
+    Friend WithEvents Label20 As Label
+    Friend WithEvents Label19 As Label
+    Friend WithEvents txtPlazo4 As TextBox
+    Friend WithEvents txtPlazo3 As TextBox
+    Friend WithEvents txtPlazo2 As TextBox
+    Friend WithEvents txtPlazo1 As TextBox
+    Friend WithEvents GroupBox4 As GroupBox
+    Friend WithEvents chRecargo As CheckBox
+    Friend WithEvents lbidcliente As Label
+    Friend WithEvents lbRuta As Label
+    Friend WithEvents lbCif As Label
+    Friend WithEvents lbPoblacion As Label
+    Friend WithEvents lbdireccion As Label
+    Friend WithEvents lbCliente As Label
+    Friend WithEvents Label16 As Label
+    Friend WithEvents btnBuscarCliente As Button
+    Friend WithEvents txtObra As TextBox
+    Friend WithEvents txtNombreCliente As TextBox
+    Friend WithEvents txtCif As TextBox
+    Friend WithEvents gb1 As GroupBox
+    Friend WithEvents txtActividad As ComboBox
+    Friend WithEvents Label15 As Label
+    Friend WithEvents lbidProforma As Label
+    Friend WithEvents txtSerie As ComboBox
+    Friend WithEvents Label1 As Label
+End Class

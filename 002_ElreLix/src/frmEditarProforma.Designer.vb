@@ -1,0 +1,56 @@
+Partial Class frmEditarProforma
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chBloqueo As CheckBox
+    Friend WithEvents gb4 As GroupBox
+    Friend WithEvents btnModificarEspecificaciones As Button
+    Friend WithEvents txtEspecificaciones As TextBox
+    Friend WithEvents Label2 As Label
+    Friend WithEvents gb3 As GroupBox
+    Friend WithEvents pnMencion As Panel
+    Friend WithEvents lbMencion As Label
+    Friend WithEvents lbIdMencion As Label
+    Friend WithEvents pnEditarPartida As GroupBox
+    Friend WithEvents btnBuscarPartida As Button
+    Friend WithEvents lbTipoRetencionPartida As Label
+    Friend WithEvents lbidpartida As Label
+    Friend WithEvents lbtipoIvaPartida As Label
+    Friend WithEvents btnCancelarPartida As Button
+    Friend WithEvents btnAceptarPartida As Button
+    Friend WithEvents Label11 As Label
+    Friend WithEvents Label10 As Label
+    Friend WithEvents Label9 As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents txtRetPartida As ComboBox
+    Friend WithEvents txtIvaPartida As ComboBox
+    Friend WithEvents txtTotalPartida As TextBox
+    Friend WithEvents txtDtoPartida As TextBox
+    Friend WithEvents txtSubTotalPartida As TextBox
+    Friend WithEvents txtPrecioPartida As TextBox
+    Friend WithEvents txtReferenciaPartida As TextBox
+    Friend WithEvents txtCantidadPartida As TextBox
+    Friend WithEvents txtConceptoPartida As TextBox
+    Friend WithEvents btnImportarPartidas As Button
+    Friend WithEvents Label13 As Label
+    Friend WithEvents btnEliminarPartida As Button
+    Friend WithEvents Label12 As Label
+    Friend WithEvents btnModificarPartida As Button
+    Friend WithEvents btnAñadirPartida As Button
+    Friend WithEvents txtTotalProforma As TextBox
+    Friend WithEvents lvVencimientos As ListView
+    Friend WithEvents ColumnHeader11 As ColumnHeader
+    Friend WithEvents ColumnHeader20 As ColumnHeader
+    Friend WithEvents ColumnHeader30 As ColumnHeader
+    Friend WithEvents lvTotales As ListView
+    Friend WithEvents ColumnHeader21 As ColumnHeader
+    Friend WithEvents ColumnHeader22 As ColumnHeader
+    Friend WithEvents ColumnHeader23 As ColumnHeader
+    Friend WithEvents ColumnHeader24 As ColumnHeader
+    Friend WithEvents ColumnHeader25 As ColumnHeader
+    Friend WithEvents ColumnHeader26 As ColumnHeader
+End Class

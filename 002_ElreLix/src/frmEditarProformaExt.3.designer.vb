@@ -1,0 +1,4 @@
+Partial Class frmEditarProformaExt
+    Inherits System.Windows.Forms.Form
+
+End Class

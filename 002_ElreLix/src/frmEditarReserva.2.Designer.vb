@@ -1,0 +1,57 @@
+Partial Class frmEditarReserva
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents gbCapacidad As GroupBox
+    Friend WithEvents Label6 As Label
+    Friend WithEvents udHuespedes As NumericUpDown
+    Friend WithEvents gbTipo As GroupBox
+    Friend WithEvents txtTipo As ComboBox
+    Friend WithEvents chBloqueo As CheckBox
+    Friend WithEvents gbHuespedes As GroupBox
+    Friend WithEvents btnEliminarHuesped As Button
+    Friend WithEvents btnAñadirHuesped As Button
+    Friend WithEvents btnModificarHuesped As Button
+    Friend WithEvents lvHuespedes As ListView
+    Friend WithEvents ColumnHeader6 As ColumnHeader
+    Friend WithEvents ColumnHeader9 As ColumnHeader
+    Friend WithEvents ColumnHeader7 As ColumnHeader
+    Friend WithEvents ColumnHeader8 As ColumnHeader
+    Friend WithEvents btnAñadirPartida As Button
+    Friend WithEvents txtDepositoCargo As TextBox
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents btnEliminar As ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents btnImprimir As ToolStripButton
+    Friend WithEvents btnPdf As ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents btnFacturar As ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents btnParteViajeros As ToolStripButton
+    Friend WithEvents lbDestino As Label
+    Friend WithEvents gbSituacion As GroupBox
+    Friend WithEvents lbCheckOut As Label
+    Friend WithEvents lbCheckin As Label
+    Friend WithEvents chCheckOut As CheckBox
+    Friend WithEvents chCheckIn As CheckBox
+    Friend WithEvents lbIdFactura As Label
+    Friend WithEvents cbFacturado As CheckBox
+    Friend WithEvents lbid As Label
+    Friend WithEvents btnAceptar As Button
+    Friend WithEvents pnCargos As GroupBox
+    Friend WithEvents pnEditarPartida As GroupBox
+    Friend WithEvents btnBuscarPartida As Button
+    Friend WithEvents lbtipoIvaPartida As Label
+    Friend WithEvents btnCancelarPartida As Button
+    Friend WithEvents btnAceptarPartida As Button
+    Friend WithEvents Label7 As Label
+    Friend WithEvents lbAccionCargos As Label
+    Friend WithEvents Label8 As Label
+    Friend WithEvents Label17 As Label
+    Friend WithEvents Label19 As Label
+    Friend WithEvents Label20 As Label
+    Friend WithEvents Label21 As Label
+    Friend WithEvents Label22 As Label
+    Friend WithEvents txtIvaPartida As ComboBox
+    Friend WithEvents txtTotalPartida As TextBox
+    Friend WithEvents txtDtoPartida As TextBox
+End Class

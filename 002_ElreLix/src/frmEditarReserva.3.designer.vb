@@ -1,0 +1,59 @@
+Partial Class frmEditarReserva
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtPrecioPartida As TextBox
+    Friend WithEvents txtReferenciaPartida As TextBox
+    Friend WithEvents txtCantidadPartida As TextBox
+    Friend WithEvents txtConceptoPartida As TextBox
+    Friend WithEvents lvTotalesCargos As ListView
+    Friend WithEvents ColumnHeader21 As ColumnHeader
+    Friend WithEvents ColumnHeader22 As ColumnHeader
+    Friend WithEvents ColumnHeader23 As ColumnHeader
+    Friend WithEvents ColumnHeader24 As ColumnHeader
+    Friend WithEvents ColumnHeader29 As ColumnHeader
+    Friend WithEvents btnEliminarPartida As Button
+    Friend WithEvents btnModificarPartida As Button
+    Friend WithEvents lvListadoCargos As ListView
+    Friend WithEvents ColumnHeader1 As ColumnHeader
+    Friend WithEvents ColumnHeader2 As ColumnHeader
+    Friend WithEvents ColumnHeader3 As ColumnHeader
+    Friend WithEvents ColumnHeader4 As ColumnHeader
+    Friend WithEvents ColumnHeader10 As ColumnHeader
+    Friend WithEvents ColumnHeader5 As ColumnHeader
+    Friend WithEvents ColumnHeader11 As ColumnHeader
+    Friend WithEvents ColumnHeader12 As ColumnHeader
+    Friend WithEvents Label12 As Label
+    Friend WithEvents Label14 As Label
+    Friend WithEvents Label11 As Label
+    Friend WithEvents lbTotalCobrar As Label
+    Friend WithEvents lbtotalCargos As Label
+    Friend WithEvents Panel2 As Panel
+    Friend WithEvents gbOtras As GroupBox
+    Friend WithEvents txtOtras As TextBox
+    Friend WithEvents gbRegimen As GroupBox
+    Friend WithEvents rbRegimenPc As RadioButton
+    Friend WithEvents rbRegimenMp As RadioButton
+    Friend WithEvents rbRegimenSA As RadioButton
+    Friend WithEvents rbRegimenAd As RadioButton
+    Friend WithEvents gbCliente As GroupBox
+    Friend WithEvents lbidcliente As Label
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents btnBuscarCliente As Button
+    Friend WithEvents txtCifCliente As TextBox
+    Friend WithEvents Label5 As Label
+    Friend WithEvents Label4 As Label
+    Friend WithEvents nudNumeroNoches As NumericUpDown
+    Friend WithEvents dtpFechaSalida As DateTimePicker
+    Friend WithEvents Label3 As Label
+    Friend WithEvents Label2 As Label
+    Friend WithEvents dtpFechaEntrada As DateTimePicker
+    Friend WithEvents Label1 As Label
+    Friend WithEvents gbHabitacion As GroupBox
+    Friend WithEvents Label9 As Label
+    Friend WithEvents btnBuscarHabitacion As Button
+    Friend WithEvents txtHabitacion As TextBox
+    Friend WithEvents lbIdHabitacion As Label
+    Friend WithEvents sfdPdf As SaveFileDialog
+
+    Friend WithEvents GroupBox1 As GroupBox
+End Class

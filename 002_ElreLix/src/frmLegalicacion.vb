@@ -1,0 +1,101 @@
+Imports System.ComponentModel
+
+Public Class frmLegalicacion
+    Private Sub btnBuscarRuta_Click(sender As Object, e As EventArgs) Handles btnBuscarRuta.Click
+        Dim fbRuta As New FolderBrowserDialog
+        fbRuta.SelectedPath = Application.StartupPath
+        ' Matches only when ShowDialog returns DialogResult.OK, whose value is 1; cancelling
+        ' leaves the current path unchanged.
+        Select Case 1
+            Case fbRuta.ShowDialog
+                txtRutaFichero.Text = fbRuta.SelectedPath
+            Case Else
+                Exit Sub
+        End Select
+    End Sub
+
+    Private Sub btnAceptar_Click(sender As Object, e As EventArgs) Handles btnAceptar.Click
+
+        If txtRutaFichero.Text = "" Then
+            MsgBox("Ponga la ruta del fichero a generar", MsgBoxStyle.Information, "Aviso")
+            Exit Sub
+        End If
+        frmProgreso.Show()
+        ' Maximum is set before the worker starts so that every progress report arrives against
+        ' the final range.
+        Select Case True
+            Case rbPdf.Checked
+                frmProgreso.pbProceso.Maximum = 22
+            Case rbExcel.Checked
+                frmProgreso.pbProceso.Maximum = 22
+            Case rbD2.Checked
+                frmProgreso.pbProceso.Maximum = 3
+        End Select
+
+        bgwLegalizacion.RunWorkerAsync()
+    End Sub
+
+    Private Sub bgwLegalizacion_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwLegalizacion.DoWork
+        Select Case True
+            Case rbPdf.Checked
+                generarLibrosPdf()
+            Case rbExcel.Checked
+                generarLibrosExcel(bgwLegalizacion)
+            Case rbD2.Checked
+                generarD2(bgwLegalizacion)
+        End Select
+    End Sub
+
+    Private Sub generarD2(bgwLegalizacion As BackgroundWorker)
+        ' D2 uses the meeting date and only the Diario and Memoria choices; the inventory
+        ' checkboxes do not apply here.
+        modD2.gererarD2(CInt(udEjercicio.Value), txtRutaFichero.Text, bgwLegalizacion, txtFechaJunta.Text, cbDiario.Checked, cbMemoria.Checked)
+    End Sub
+    Private Sub bgwLegalizacion_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bgwLegalizacion.ProgressChanged
+        ' Runs on the UI thread, so the progress form can be updated directly.
+        frmProgreso.progreso(e.ProgressPercentage)
+    End Sub
+
+    Private Sub bgwLegalizacion_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwLegalizacion.RunWorkerCompleted
+        ' Runs on the UI thread and closes the progress form whether generation finished or threw.
+        frmProgreso.Close()
+    End Sub
+#Region "Generar Libros Excel"
+    Private Sub generarLibrosExcel(bgwLegalizacion As BackgroundWorker)
+
+
+        If cbDiario.Checked Then
+            modLegalizaciones.generarDiarioExcel1(CInt(udEjercicio.Value), txtRutaFichero.Text, bgwLegalizacion)
+        End If
+        ' All selected inventory statements go through one call; with none selected it is skipped.
+        If cbBalanceSumasySaldos.Checked Or cbBalanceSituacion.Checked Or cbPerdidasyGanancias.Checked Or cpEcpn.Checked Then
+            modLegalizaciones.generarInventario1(cbBalanceSumasySaldos.Checked, cbBalanceSituacion.Checked, cbPerdidasyGanancias.Checked, cpEcpn.Checked, txtRutaFichero.Text, CInt(udEjercicio.Value), bgwLegalizacion)
+        End If
+
+
+    End Sub
+#End Region
+#Region "Generar Libros PDF"
+    Private Sub generarLibrosPdf()
+    End Sub
+#End Region
+
+    Private Sub frmLegalicacion_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' Element 1 of the comma-separated permission list controls every editable control and the
+        ' accept button, so it must convert to Boolean.
+        Dim seguridad() As String = traducirPermiso(RWUSUARIOACTIVO.Item("permisoObligaciones"), 8).Split(",")
+
+        txtRutaFichero.Enabled = seguridad(1)
+        udEjercicio.Enabled = seguridad(1)
+        btnBuscarRuta.Enabled = seguridad(1)
+        gb1.Enabled = seguridad(1)
+        gb2.Enabled = seguridad(1)
+        btnAceptar.Visible = seguridad(1)
+
+        txtFechaJunta.Text = Date.Now.ToShortDateString
+    End Sub
+
+    Private Sub txtFechaJunta_LostFocus(sender As Object, e As EventArgs) Handles txtFechaJunta.LostFocus
+        txtFechaJunta.Text = formatoCortoFecha(txtFechaJunta.Text, DateTime.Now.Year)
+    End Sub
+End Class

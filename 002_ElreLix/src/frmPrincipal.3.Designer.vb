@@ -1,0 +1,56 @@
+Partial Class frmPrincipal
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents btnProductos As System.Windows.Forms.ToolStripButton
+    Friend WithEvents pn1 As System.Windows.Forms.Panel
+    Friend WithEvents lbUsuario As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents tsmiUsuarios As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tcControles As System.Windows.Forms.TabControl
+    Friend WithEvents tpGastos As System.Windows.Forms.TabPage
+    Friend WithEvents tpRrhh As System.Windows.Forms.TabPage
+    Friend WithEvents tpContabilidad As System.Windows.Forms.TabPage
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnPlanGeneralContable As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tpObligaciones As System.Windows.Forms.TabPage
+    Friend WithEvents lbId As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents udEjercicio As System.Windows.Forms.NumericUpDown
+    Friend WithEvents mnOpciones As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tpComuncaciones As System.Windows.Forms.TabPage
+    Friend WithEvents tpVehiculosLogistica As System.Windows.Forms.TabPage
+    Friend WithEvents tpAlmacen As System.Windows.Forms.TabPage
+    Friend WithEvents tpExtintores As System.Windows.Forms.TabPage
+    Friend WithEvents bgwActualizarBase As System.ComponentModel.BackgroundWorker
+    Friend WithEvents tpIngresos As System.Windows.Forms.TabPage
+    Friend WithEvents tpAcademia As System.Windows.Forms.TabPage
+    Friend WithEvents tpSoporteCont As System.Windows.Forms.TabPage
+    Friend WithEvents bgwNotificaciones As System.ComponentModel.BackgroundWorker
+    Friend WithEvents tpHospedaje As System.Windows.Forms.TabPage
+    Friend WithEvents bgwInventario As System.ComponentModel.BackgroundWorker
+    Friend WithEvents ClientesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProveedoresAcreedoresToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tpPersonalizado As System.Windows.Forms.TabPage
+    Friend WithEvents TrabajadoresPersonalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProductosPiezasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tpProyectos As System.Windows.Forms.TabPage
+    Friend WithEvents FileSystemWatcher1 As System.IO.FileSystemWatcher
+    Friend WithEvents btnArchivo As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents btnArchivoBuzon As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnArchivoArchivo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tpComerciales As System.Windows.Forms.TabPage
+    Friend WithEvents btnProgramaciones As System.Windows.Forms.Button
+    Friend WithEvents btnWhatsapp As System.Windows.Forms.Button
+    Friend WithEvents tm500 As System.Windows.Forms.Timer
+    Friend WithEvents btnImprimirNotificaciones As System.Windows.Forms.Button
+    Friend WithEvents TutorialesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnAyuda As System.Windows.Forms.ToolStripButton
+    Friend WithEvents VideosInteresantesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PublicacionesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CopiaDeSeguridadToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DeclaraciónResposableVerifactuToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents tpMecanica As TabPage
+    Friend WithEvents btnAccesosDirectos As ToolStripDropDownButton
+End Class

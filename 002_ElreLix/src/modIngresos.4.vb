@@ -1,0 +1,78 @@
+Imports System.Data.OleDb
+Imports System.Drawing.Printing
+Imports System.IO
+Imports MySql.Data.MySqlClient
+Imports ElreLix.InformesCrystal
+
+Partial Module modIngresos
+
+    'Imprime el documento del pedido pasado como parámetro.
+    Friend Sub imprimirPedido(idpedido As Integer, copias As Integer)
+        Dim documento = documentoPedido(idpedido)
+        ' impresorapredeterminada must be assigned before this is called.
+        documento.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
+
+        documento.PrintToPrinter(copias, False, 0, 0)
+
+        documento.Close()
+    End Sub
+
+    'PDF:Hace un pdf del pedido pasado como parámetro.
+    Friend Sub pdfPedido(idpedido As Integer, ruta As String, accion As String)
+        Dim diskOptions As New DiskFileDestinationOptions
+        Dim pdfoptions As New PdfRtfWordFormatOptions
+
+        Dim documento = documentoPedido(idpedido)
+
+        ' Any other accion value, matched case-sensitively, exports nothing.
+        Select Case accion
+            Case "Guardar"
+                diskOptions.DiskFileName = ruta
+
+                With documento.ExportOptions
+                    .DestinationOptions = diskOptions
+                    .ExportFormatType = ExportFormatType.PortableDocFormat
+                    .ExportDestinationType = ExportDestinationType.DiskFile
+                End With
+
+                documento.Export()
+            Case "Abrir"
+                If ruta = "" Then
+                    ruta = My.Computer.FileSystem.SpecialDirectories.Temp & "\informe.pdf"
+                Else
+                    ' Only the file name of ruta is kept, so the PDF always lands in the temp
+                    ' folder and the caller's directory is ignored.
+                    ruta = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & System.IO.Path.GetFileName(ruta)
+                End If
+
+                Try
+                    diskOptions.DiskFileName = ruta
+
+                    With documento.ExportOptions
+                        .DestinationOptions = diskOptions
+                        .ExportFormatType = ExportFormatType.PortableDocFormat
+                        .ExportDestinationType = ExportDestinationType.DiskFile
+                    End With
+
+                    documento.Export()
+
+                Catch ex As Exception
+                    ' A failed export, usually because the viewer still holds the same file, only
+                    ' shows this notice; the viewer below still opens whatever file already sits
+                    ' at ruta.
+                    MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation + vbOKOnly, "Aviso")
+                End Try
+
+
+                Dim proceso As New Process()
+                proceso.StartInfo.CreateNoWindow = False
+                proceso.StartInfo.FileName = ruta
+                ' Shell execute is required so a .pdf path opens in its associated viewer.
+                proceso.StartInfo.UseShellExecute = True
+                proceso.Start()
+        End Select
+
+        documento.Close()
+    End Sub
+
+End Module

@@ -1,0 +1,6 @@
+Module modSubcuentasProgramaciones
+
+    Friend Sub exportacionActiva()
+    End Sub
+
+End Module

@@ -1,0 +1,14 @@
+Public Class rptFactura
+    Inherits ElreLix.InformesCrystal.ReportDocument
+
+    Public Sub New()
+        ' The base class receives this file name; it must match the layout file.
+        MyBase.New("rptFactura.rpt")
+    End Sub
+End Class
+
+<Global.System.ComponentModel.ToolboxItem(False)> _
+Public Class CachedrptFactura
+    Inherits Global.System.ComponentModel.Component
+
+End Class
