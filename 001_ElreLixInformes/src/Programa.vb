@@ -111,7 +111,10 @@ Module Programa
     Private Sub VigilarProcesoPadre(pid As Integer)
         Try
             Using p As Process = Process.GetProcessById(pid)
-                p.WaitForExit()
+                ' Polled: under Mono, WaitForExit returns at once for a process that isn't a child.
+                Do Until p.HasExited
+                    Thread.Sleep(500)
+                Loop
             End Using
         Catch
         End Try

@@ -289,7 +289,7 @@ Partial Public Class frmAsientoImpuestos
         If txtSubcuentaContrapartida1.Text.Length = modContabilidad.DIGITOSCUENTACONTABLE Then
 
 
-            Dim SC As SubCuenta = cargarSubcuenta(txtSubcuentaContrapartida1.Text)
+            Dim SC As SubCuenta = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida1.Text)
             If Not IsNothing(SC) Then
                 lbIdSubcuentaContrapartida1.Text = SC.Id
                 txtConceptoCuentaContrapartida1.Text = SC.ConceptoSubcuenta
@@ -303,7 +303,7 @@ Partial Public Class frmAsientoImpuestos
                         .ShowDialog()
                     End With
 
-                    SC = cargarSubcuenta(txtSubcuentaContrapartida1.Text)
+                    SC = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida1.Text)
                 End If
 
 
@@ -320,7 +320,7 @@ Partial Public Class frmAsientoImpuestos
         If txtSubcuentaContrapartida2.Text.Length = modContabilidad.DIGITOSCUENTACONTABLE Then
 
 
-            Dim SC As SubCuenta = cargarSubcuenta(txtSubcuentaContrapartida2.Text)
+            Dim SC As SubCuenta = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida2.Text)
             If Not IsNothing(SC) Then
                 lbIdSubcuentaContrapartida2.Text = SC.Id
                 txtConceptoCuentaContrapartida2.Text = SC.ConceptoSubcuenta
@@ -332,7 +332,7 @@ Partial Public Class frmAsientoImpuestos
                         .ShowDialog()
                     End With
 
-                    SC = cargarSubcuenta(txtSubcuentaContrapartida2.Text)
+                    SC = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida2.Text)
                 End If
 
                 ' On this path only the concept is refreshed. The Id label is set only when the
@@ -351,7 +351,7 @@ Partial Public Class frmAsientoImpuestos
         If txtSubcuentaContrapartida3.Text.Length = modContabilidad.DIGITOSCUENTACONTABLE Then
 
 
-            Dim SC As SubCuenta = cargarSubcuenta(txtSubcuentaContrapartida3.Text)
+            Dim SC As SubCuenta = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida3.Text)
             If Not IsNothing(SC) Then
                 lbIdSubcuentaContrapartida3.Text = SC.Id
                 txtConceptoCuentaContrapartida3.Text = SC.ConceptoSubcuenta
@@ -363,7 +363,7 @@ Partial Public Class frmAsientoImpuestos
                         .ShowDialog()
                     End With
 
-                    SC = cargarSubcuenta(txtSubcuentaContrapartida3.Text)
+                    SC = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida3.Text)
                 End If
 
                 If Not IsNothing(SC) Then txtConceptoCuentaContrapartida3.Text = SC.ConceptoSubcuenta
@@ -380,7 +380,7 @@ Partial Public Class frmAsientoImpuestos
         If txtSubcuentaContrapartida4.Text.Length = modContabilidad.DIGITOSCUENTACONTABLE Then
 
 
-            Dim SC As SubCuenta = cargarSubcuenta(txtSubcuentaContrapartida4.Text)
+            Dim SC As SubCuenta = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida4.Text)
             If Not IsNothing(SC) Then
                 lbIdSubcuentaContrapartida4.Text = SC.Id
                 txtConceptoCuentaContrapartida4.Text = SC.ConceptoSubcuenta
@@ -392,7 +392,7 @@ Partial Public Class frmAsientoImpuestos
                         .ShowDialog()
                     End With
 
-                    SC = cargarSubcuenta(txtSubcuentaContrapartida4.Text)
+                    SC = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida4.Text)
                 End If
 
                 If Not IsNothing(SC) Then txtConceptoCuentaContrapartida4.Text = SC.ConceptoSubcuenta

@@ -1155,7 +1155,7 @@ Comenzar:
         btnContinuarImportacion.Enabled = False
         pnImportacion.Visible = False
         Try
-            xlWorkSheet.close()
+            CObj(xlWorkSheet).Parent.Close(False)
         Catch ex As Exception
             Exit Sub
         End Try

@@ -530,7 +530,7 @@ Public Class frmAutoFacturacion
                 If chImprimirFactura.Checked = True Then
                     ' Printing runs for each invoice as soon as it is complete, with the number of
                     ' copies from udCopias (1 to 9).
-                    imprimirFactura(idFactura, udCopias.Value, False, RWEMPRESA)
+                    modIngresos.imprimirFactura(idFactura, udCopias.Value, False, RWEMPRESA)
                 End If
 
                 ' Electronic submission happens only when fechaVerifactu is set and not in the

@@ -443,7 +443,7 @@ Public Class frmCobrarTpv
         i += 1
         bgwFacturar.ReportProgress(i)
         If impresion = "factura" Then
-            imprimirFactura(maxId, 1, False, rwEmpresa)
+            modIngresos.imprimirFactura(maxId, 1, False, rwEmpresa)
         ElseIf impresion = "simplificada" Then
             imprimirTiketFactura(maxId, rwEmpresa)
         End If

@@ -505,7 +505,7 @@ ORDER BY empresas.nombre, empresas.apellido1, empresas.apellido2
         Dim numFilas As Integer = datos.GetUpperBound(0)
         Dim numColumnas As Integer = datos.GetUpperBound(1)
 
-        For x = 1 To numFilas
+        For x As Integer = 1 To numFilas
 
             Dim titular As String = ""
             Dim modeloTexto As String = ""

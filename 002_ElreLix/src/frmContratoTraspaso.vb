@@ -73,6 +73,31 @@ Public Class frmContratoTraspaso
         lbCif.Text = dtaCliente.Rows(0).Item("cif")
     End Sub
 
+    ''' <summary>
+    ''' Redacta el contrato de traspaso entre la empresa (vendedor) y el cliente elegido (comprador)
+    ''' con el precio, las fechas y los plazos del formulario, y lo abre.
+    ''' </summary>
+    Private Sub generarContrato()
+        If lbidcliente.Text = "" Then
+            MsgBox("Seleccione el cliente comprador", MsgBoxStyle.Information, "Aviso")
+            Exit Sub
+        End If
+        Dim vendedor As DataRow = modConexionServer.consultar("SELECT * FROM empresas WHERE id=@p0", bdComunServer, lbIdEmpresa.Text).Rows(0)
+        Dim ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "Contrato de traspaso " & lbCif.Text & ".rtf")
+        guardarRtf(ruta, "#CONTRATO DE TRASPASO",
+            "En " & vendedor("poblacion") & ", a " & txtFechaContrato.Text & ".",
+            "De una parte, como VENDEDOR, " & nombreCompleto(vendedor) & ", con NIF " & vendedor("cif") & " y domicilio en " & direccionCompleta(vendedor) & ".",
+            "De otra parte, como COMPRADOR, " & lbCliente.Text.Trim & ", con NIF " & lbCif.Text & " y domicilio en " & (lbdireccion.Text & ", " & lbPoblacion.Text).Trim(" "c, ","c) & ".",
+            "#CLÁUSULAS",
+            "PRIMERA. El vendedor traspasa al comprador el negocio, con su clientela, por un precio total de " & txtPrecio.Text & " euros.",
+            "SEGUNDA. El vendedor comunicará a los clientes el cambio de titularidad no más tarde del " & txtFechaComunicacionClientes.Text & ".",
+            "TERCERA. Las deudas anteriores al traspaso son del vendedor, que responderá a las reclamaciones en un plazo de " & udPlazoDeudasVendedor.Value & " días. Se le comunicarán en " & txtEmailDeudas.Text & ".",
+            "CUARTA. Durante " & udPlazoCompetencia.Value & " meses el vendedor no ejercerá actividad que haga competencia al comprador.",
+            "Y en prueba de conformidad, ambas partes firman el presente contrato en el lugar y la fecha indicados.",
+            "EL VENDEDOR" & vbTab & vbTab & vbTab & vbTab & "EL COMPRADOR")
+        modDocumentosLaborales.AbrirPdf(ruta)
+    End Sub
+
     Private Sub txtPrecio_TextChanged(sender As Object, e As EventArgs) Handles txtPrecio.TextChanged
 
     End Sub

@@ -761,7 +761,7 @@ Public Class frmEditarAlbaranExt
 
                 ' Runs for every line on every save, with the fixed type "Servicio" and unit
                 ' "Uds.".
-                guardarProducto(referencia, concepto, detalle, formatoDecimalDb(precio), ivapartida, retApartida, CDate(txtFecha.Text + lbejercicio.Text), "Servicio", "Uds.")
+                modAlmacen.guardarProducto(referencia, concepto, detalle, formatoDecimalDb(precio), ivapartida, retApartida, CDate(txtFecha.Text + lbejercicio.Text), "Servicio", "Uds.")
             Next
 
             ' The specifications text belongs to the company record, not to this note, so saving

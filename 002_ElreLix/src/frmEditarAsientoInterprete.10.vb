@@ -16,7 +16,7 @@ Partial Public Class frmEditarAsientoInterprete
         If gbInterprete.Text = "" Then
             gbInterprete.Text = "Subcuenta"
         End If
-        Dim encontrado As String = interpretarFagmentos()
+        Dim encontrado As String = modAsientosInterprete1.interpretarFagmentos()
 
         lbInterprete.Refresh()
         Select Case gbInterprete.Text

@@ -87,7 +87,7 @@ Partial Public Class frmEditarAsientoInterprete
                     pnMarcadorSeleccionado.Left += 1
                 Case Is = Keys.Left
                     pnMarcadorSeleccionado.Left -= 1
-                Case Is = Keys.Del
+                Case Is = Keys.Delete
 
                     pbInterprete.Controls.Remove(pnMarcadorSeleccionado)
 
@@ -118,7 +118,7 @@ Partial Public Class frmEditarAsientoInterprete
             '////////////////////////////////////////////////////////////////////////
             '//Interpretamos tras mover el marcador
             '////////////////////////////////////////////////////////////////////////
-            Dim interpretacion As String = interpretarFagmentos()
+            Dim interpretacion As String = modAsientosInterprete1.interpretarFagmentos()
             lbInterprete.Text = interpretacion
             guardarInterpretacionOcr(interpretacion, Me)
         End If

@@ -401,7 +401,7 @@ ORDER BY cont_asientos.fecha ASC, cont_asientos.documento ASC", bdEmpresaServer)
         ' For an Integer, comparing with Nothing means comparing with 0. A nonzero interpretacionY
         ' fixes the vertical position of the click; 0 leaves it free.
         If interpretacionY <> Nothing Then mouseY = interpretacionY
-        NuevaInterpretacion(Me, mouseX, mouseY)
+        modAsientosInterprete1.NuevaInterpretacion(Me, mouseX, mouseY)
     End Sub
     ''' <summary>
     ''' Stores the pointer for the crosshair, and Invalidate triggers Paint. Dragging with the left
@@ -412,7 +412,7 @@ ORDER BY cont_asientos.fecha ASC, cont_asientos.documento ASC", bdEmpresaServer)
         mouseY = e.Y
         pbInterprete.Invalidate()
         If e.Button = Windows.Forms.MouseButtons.Left Then
-            tamañoReferencia(mouseX, mouseY)
+            modAsientosInterprete1.tamañoReferencia(mouseX, mouseY)
         End If
     End Sub
 

@@ -673,7 +673,7 @@ Public Class frmEditarCompraMecanica
 
                 execSql("INSERT INTO gast_compras_productos (orden, idcompra, idproducto, cantidad, precio, subtotal, dto, total, iva, cuotaiva) VALUES (" & fila & ", " & lbId.Text & ", " & idProducto & ", '" & formatoDecimalDb(cantidad) & "', '" & formatoDecimalDb(precio) & "', '" & formatoDecimalDb(subtotal) & "', '" & formatoDecimalDb(dto) & "', '" & formatoDecimalDb(total_) & "', '" & formatoDecimalDb(iva_) & "', '" & formatoDecimalDb(cuotaiva) & "')", bdEmpresaServer)
                 ' Called for every line on every save, unchanged lines included.
-                guardarProducto(idProveedor, idProducto, precio, dto)
+                modProveedores.guardarProducto(idProveedor, idProducto, precio, dto)
                 If actualizarTarifa Then _
                     actualizarPreciosVenta(idProducto, precio)
 

@@ -90,7 +90,7 @@ Public Class frmEditarCompraProductos
         buscarListaProveedor()
     End Sub
     Friend Sub cargarBuzon()
-        tbSujetos = cargarSujetos()
+        tbSujetos = modInterpreteCompraNeo.cargarSujetos()
         Dim jA As JArray = listaBuzon()
         Dim id As Integer = 0
         For Each jO As Object In jA
@@ -197,7 +197,7 @@ Public Class frmEditarCompraProductos
         ' supplier. The scan is re-read only when one is shown.
         cargarProveedor()
         If Not IsNothing(pbInterprete.Image) Then
-            interpretarFactura(Me, False, False)
+            interpretarCompra()
         End If
 
     End Sub
@@ -874,7 +874,7 @@ Public Class frmEditarCompraProductos
 
                 ' Every line updates the supplier's price and discount for the product. Sale
                 ' prices change only when the company setting comprasActualizarTarifa is on.
-                guardarProducto(idProveedor, idproducto, precio, dto)
+                modProveedores.guardarProducto(idProveedor, idproducto, precio, dto)
 
                 If actualizarTarifa Then actualizarPreciosVenta(idproducto, precio)
 
@@ -1015,7 +1015,7 @@ Public Class frmEditarCompraProductos
         ' Needs a selected inbox row; its index is passed to interpretar.
         If lvBuzon.SelectedItems.Count = 0 Then Exit Sub
         Dim fila As Integer = lvBuzon.SelectedIndices(0)
-        interpretar(tbSujetos, PBORIGEN_H, PBORIGEN_W, pbInterprete, fila)
+        modInterpreteCompraNeo.interpretar(tbSujetos, PBORIGEN_H, PBORIGEN_W, pbInterprete, fila)
     End Sub
     Private Sub lvInterprete_DoubleClick(sender As Object, e As EventArgs) Handles lvBuzon.DoubleClick
         If lvBuzon.SelectedItems.Count = 0 Then Exit Sub
@@ -1164,6 +1164,27 @@ Public Class frmEditarCompraProductos
             mapearImagenInterprete(lbFoco.Text)
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Marca en el documento la zona guardada del proveedor para el campo (Fecha o Numero) y deja en
+    ''' lbInterprete el texto leído. Sin proveedor interpretado o sin zona guardada no hace nada.
+    ''' </summary>
+    Private Sub mapearImagenInterprete(campo As String)
+        If rwSujetoEncontrado Is Nothing OrElse Not rwSujetoEncontrado.Table.Columns.Contains(campo) OrElse IsDBNull(rwSujetoEncontrado(campo)) Then Exit Sub
+        lbInterprete.Text = modInterpreteCompraNeo.mapearImagen(rwSujetoEncontrado(campo), "", 0, False, PBORIGEN_H, PBORIGEN_W)
+    End Sub
+
+    ''' <summary>
+    ''' Guarda la referencia con la que el proveedor nombra el producto en su documento, con su
+    ''' conversión de unidades.
+    ''' </summary>
+    Private Sub guardarReferenciaPartida(idProveedor As Integer, idProducto As Integer, referencia As String, udsConversion As Double)
+        If modConexionServer.consultar("SELECT id FROM gast_proveedores_productos WHERE idproveedor=@p0 AND idproducto=@p1", bdEmpresaServer, idProveedor, idProducto).Rows.Count = 0 Then
+            modConexionServer.execSql("INSERT INTO gast_proveedores_productos (idproveedor, idproducto, referencia, uds_conversion) VALUES (@p0, @p1, @p2, @p3)", bdEmpresaServer, idProveedor, idProducto, referencia, udsConversion)
+        Else
+            modConexionServer.execSql("UPDATE gast_proveedores_productos SET referencia=@p2, uds_conversion=@p3 WHERE idproveedor=@p0 AND idproducto=@p1", bdEmpresaServer, idProveedor, idProducto, referencia, udsConversion)
+        End If
     End Sub
 
     Private Sub btnEliminarDocumento_Click(sender As Object, e As EventArgs) Handles btnEliminarDocumento.Click

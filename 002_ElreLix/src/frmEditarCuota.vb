@@ -158,7 +158,7 @@ Public Class frmEditarCuota
         End If
 
         'guardar en base de datos 
-        guardarProducto(txtReferencia.Text, txtConcepto.Text, "", txtPrecio.Text, lbtipoIva.Text, lbTipoRetencion.Text, Date.Now, "Servicio", "Uds.")
+        modAlmacen.guardarProducto(txtReferencia.Text, txtConcepto.Text, "", txtPrecio.Text, lbtipoIva.Text, lbTipoRetencion.Text, Date.Now, "Servicio", "Uds.")
 
         ' The dialog closes only after the line is written and the product is saved.
         Dispose()

@@ -62,7 +62,7 @@ Partial Public Class frmEditarFactura
                 "VALUES(" & lbidfactura.Text & ", " & orden & ", '" & referencia.Replace("'", "''") & "', '" &
                 concepto.Replace("'", "''") & "', '" & formatoDecimalDb(cantidad) & "', '" & formatoDecimalDb(precio) & "', '" & formatoDecimalDb(subtotal) & "', '" & formatoDecimalDb(dto) & "', '" & formatoDecimalDb(total) & "', '" & formatoDecimalDb(iva) & "', '" & formatoDecimalDb(total * iva / 100) & "', '" & formatoDecimalDb(ret) & "', '" & formatoDecimalDb(-total * ret / 100) & "')", bdEmpresaServer)
 
-            guardarProducto(referencia, concepto, "", formatoDecimalDb(precio), lbtipoIvaPartida.Text, lbTipoRetencionPartida.Text, txtFecha.Text & lbejercicio.Text, "Material", "Uds.")
+            modAlmacen.guardarProducto(referencia, concepto, "", formatoDecimalDb(precio), lbtipoIvaPartida.Text, lbTipoRetencionPartida.Text, txtFecha.Text & lbejercicio.Text, "Material", "Uds.")
             cargarListaPartidas(lvListado.Items.Count - 1)
         Else
             execSql("UPDATE ing_facturaspartidas SET referencia='" & referencia.Replace("'", "''") & "', concepto='" & concepto.Replace("'", "''") & "', cantidad='" & formatoDecimalDb(cantidad) & "', precio='" & formatoDecimalDb(precio) & "', subtotal='" & formatoDecimalDb(subtotal) & "', dto='" & formatoDecimalDb(dto) & "', total='" & formatoDecimalDb(total) & "', iva='" & formatoDecimalDb(iva) & "', cuotaiva='" & formatoDecimalDb(total * iva / 100) & "', retencion='" & formatoDecimalDb(ret) & "', cuotaretencion='" & formatoDecimalDb(-total * ret / 100) & "' WHERE id=" & lbidpartida.Text, bdEmpresaServer)

@@ -51,7 +51,7 @@ Partial Public Class frmEditarFactura
                 generarRecibos()
             End If
         End If
-        imprimirFactura(lbidfactura.Text, 1, titulares, RWEMPRESA)
+        modIngresos.imprimirFactura(lbidfactura.Text, 1, titulares, RWEMPRESA)
     End Sub
     Private Sub txtRetPartida_SelectedIndexChanged(sender As Object, e As EventArgs) Handles txtRetPartida.SelectedIndexChanged
         ' The retention type is resolved for the invoice date, not today's date.
@@ -212,7 +212,7 @@ Partial Public Class frmEditarFactura
         End If
 
         ' The ".pdf" extension is always appended here, so archivo is built without it.
-        facturaPdf(lbidfactura.Text, archivo & ".pdf", destino, titulares, RWEMPRESA)
+        modIngresos.facturaPdf(lbidfactura.Text, archivo & ".pdf", destino, titulares, RWEMPRESA)
 
     End Sub
 
@@ -447,7 +447,7 @@ Partial Public Class frmEditarFactura
 
                 frmProgreso.progreso(10)
                 Threading.Thread.Sleep(100)
-                facturaPdf(lbidfactura.Text, carpeta & archivo, "Guardar", False, RWEMPRESA)
+                modIngresos.facturaPdf(lbidfactura.Text, carpeta & archivo, "Guardar", False, RWEMPRESA)
 
                 frmProgreso.progreso(60)
 

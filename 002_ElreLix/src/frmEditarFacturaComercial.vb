@@ -703,7 +703,7 @@ Public Class frmEditarFacturaComercial
             .Title = "Impresion de factura en PDF"
             .FileName = "Factura Num. " & numFactura & " - " & txtNombreComercial.Text & ".pdf"
             If .ShowDialog() = DialogResult.OK AndAlso .FileName <> "" Then
-                Call facturaPdf(CInt(lbidfactura.Text), .FileName)
+                Call modComerciales.facturaPdf(CInt(lbidfactura.Text), .FileName)
             End If
         End With
     End Sub
@@ -715,6 +715,6 @@ Public Class frmEditarFacturaComercial
         If chBloqueo.Checked = False Then
             gravarFactura()
         End If
-        imprimirFactura(CInt(lbidfactura.Text))
+        modComerciales.imprimirFactura(CInt(lbidfactura.Text))
     End Sub
 End Class

@@ -119,7 +119,7 @@ Partial Public Class frmEditarFacturaExt
 
                 execSql("INSERT INTO ing_facturaspartidas (orden, idfactura, referencia, concepto, detalle, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (" & i & ", " & lbId.Text & ", '" & referencia & "', '" & concepto & "', '" & detalle & "', '" & formatoDecimalDb(cantidad) & "', '" & formatoDecimalDb(precio) & "', '" & formatoDecimalDb(subtotal) & "', '" & formatoDecimalDb(dto) & "', '" & formatoDecimalDb(neto) & "', '" & formatoDecimalDb(ivap) & "', '" & formatoDecimalDb(cuotaiva) & "', '" & formatoDecimalDb(rentenciop) & "', '" & formatoDecimalDb(cuotaretencion) & "')", bdEmpresaServer)
 
-                guardarProducto(referencia, concepto, detalle, formatoDecimalDb(precio), ivap, rentenciop, CDate(txtFecha.Text & lbejercicio.Text), "Servicio", "Uds.")
+                modAlmacen.guardarProducto(referencia, concepto, detalle, formatoDecimalDb(precio), ivap, rentenciop, CDate(txtFecha.Text & lbejercicio.Text), "Servicio", "Uds.")
 
 
             Next

@@ -330,7 +330,7 @@ Partial Public Class frmEditarFacturaPiezas
                 gravarFactura()
             End If
         End If
-        imprimirFactura(lbidfactura.Text, 1, titulares)
+        modDrarinor.imprimirFactura(lbidfactura.Text, 1, titulares)
     End Sub
 
     Private Sub txtRetPartida_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles txtRetPartida.SelectedIndexChanged

@@ -25,7 +25,7 @@ Partial Public Class frmEditarFacturaPiezas
         Else
             nombaux = "Factura Num. " & numSerieDoc & " - " & nombreCliente.Trim
         End If
-        facturaPdf(CInt(lbidfactura.Text), nombaux & ".pdf", imprimir, titulares)
+        modDrarinor.facturaPdf(CInt(lbidfactura.Text), nombaux & ".pdf", imprimir, titulares)
     End Sub
 
     Private Sub btnModificarEspecificaciones_Click(sender As System.Object, e As System.EventArgs) Handles btnModificarEspecificaciones.Click

@@ -2,6 +2,13 @@ Imports System.Text.RegularExpressions
 Imports MySql.Data.MySqlClient
 Public Class frmEditarIncidenciaResuelta
     Dim permisoEscrituraContabilidad() As String
+    ' Sección (dígito) y posición (ver, añadir, borrar) que leen traducirPermiso y su Split.
+    Private Enum Permiso
+        Administracion = 1
+    End Enum
+    Private Enum Tipo
+        EscrituraRegistros = 1
+    End Enum
     Friend Sub cargarIncidencia()
         ' lbIdApunte.Text must already hold the entry id. If no entry has that id, Rows(0) throws.
         ' The grid must start empty, because the note loop below writes to rows by index i.

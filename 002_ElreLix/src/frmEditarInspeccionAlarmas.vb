@@ -224,7 +224,7 @@ Public Class frmEditarInspeccionAlarmas
 
     Private Sub btmImprimir_Click(sender As Object, e As EventArgs) Handles btmImprimir.Click
         gravar()
-        imprimirInforme(lbid.Text)
+        modInspeccionAlarmas.imprimirInforme(lbid.Text)
     End Sub
     Private Sub btnGuardarPdf_Click(sender As Object, e As EventArgs) Handles btnGuardarPdf.Click
         gravar()
@@ -238,7 +238,7 @@ Public Class frmEditarInspeccionAlarmas
                 nombreArchivo = sfdPdf.FileName
             End If
         End With
-        imprimirInformePdf(lbid.Text, nombreArchivo & ".pdf")
+        modInspeccionAlarmas.imprimirInformePdf(lbid.Text, nombreArchivo & ".pdf")
     End Sub
 
     Friend Sub cargarActividades(actividad As Integer)

@@ -221,7 +221,7 @@ Public Class frmEditarInspeccionBies
 
     Private Sub btmImprimir_Click(sender As Object, e As EventArgs) Handles btmImprimir.Click
         gravar()
-        imprimirInforme(lbid.Text)
+        modInspeccionBies.imprimirInforme(lbid.Text)
     End Sub
     Private Sub btnGuardarPdf_Click(sender As Object, e As EventArgs) Handles btnGuardarPdf.Click
         gravar()
@@ -238,7 +238,7 @@ Public Class frmEditarInspeccionBies
         End With
 
 
-        imprimirInformePdf(lbid.Text, Destino & ".pdf")
+        modInspeccionBies.imprimirInformePdf(lbid.Text, Destino & ".pdf")
     End Sub
 
     Private Sub chBloqueo_CheckedChanged(sender As Object, e As EventArgs) Handles chBloqueo.CheckedChanged

@@ -212,7 +212,7 @@ Public Class frmEditarInspeccionExtintores
 
     Private Sub btmImprimir_Click(sender As Object, e As EventArgs) Handles btmImprimir.Click
         gravar()
-        imprimirInforme(lbid.Text)
+        modInspeccionExtintores.imprimirInforme(lbid.Text)
     End Sub
 
     Private Sub btnGuardarPdf_Click(sender As Object, e As EventArgs) Handles btnGuardarPdf.Click
@@ -229,7 +229,7 @@ Public Class frmEditarInspeccionExtintores
                 rutaGuardarPdf = sfdPdf.FileName
             End If
         End With
-        imprimirInformePdf(lbid.Text, rutaGuardarPdf & ".pdf")
+        modInspeccionExtintores.imprimirInformePdf(lbid.Text, rutaGuardarPdf & ".pdf")
     End Sub
 
     Friend Sub cargarActividades(ByVal actividad As Integer)

@@ -300,7 +300,7 @@ Public Class frmEditarInspeccionSeñalizacion
     ''' </summary>
     Private Sub btmImprimir_Click(sender As Object, e As EventArgs) Handles btmImprimir.Click
         gravar()
-        imprimirInforme(CInt(lbid.Text))
+        modInspeccionSeñalizacion.imprimirInforme(CInt(lbid.Text))
     End Sub
 
     Private Sub btnGuardarPdf_Click(sender As Object, e As EventArgs) Handles btnGuardarPdf.Click
@@ -318,7 +318,7 @@ Public Class frmEditarInspeccionSeñalizacion
                 rutaPdf = sfdPdf.FileName
             End If
             ' ".pdf" is appended here to the name chosen in the dialog.
-            imprimirInformePdf(lbid.Text, rutaPdf & ".pdf")
+            modInspeccionSeñalizacion.imprimirInformePdf(lbid.Text, rutaPdf & ".pdf")
         End With
     End Sub
     Friend Sub cargarActividades(actividad As Integer)

@@ -9,7 +9,7 @@ Public Class frmEditarMediador
     Private Sub txtCif_LostFocus(sender As Object, e As EventArgs) Handles txtCif.LostFocus
 
         Dim regEx As String = "[^a-zA-Z0-9]"
-        Dim inputCif As String = Regex.Replace(txtCif.Text, regEx, "")
+        Dim inputCif As String = System.Text.RegularExpressions.Regex.Replace(txtCif.Text, regEx, "")
         txtCif.Text = letraCif(inputCif)
 
         buscarDato()

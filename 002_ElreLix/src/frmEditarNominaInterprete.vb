@@ -248,7 +248,7 @@ WHERE s.origen = 'personal'", bdEmpresaServer)
     Private Sub inciarInterpretacion()
         limpiar()
         lbPatron.Text = "Subcuenta"
-        interpretar(Me, tbSujetos)
+        modNominaInterprete.interpretar(Me, tbSujetos)
         activarRecorte = False
         txtFecha.Select()
     End Sub
@@ -850,7 +850,7 @@ WHERE s.origen = 'personal'", bdEmpresaServer)
             If interpretacionY <> 0 Then
                 y = interpretacionY
             End If
-            NuevaInterpretacion(Me, x, y)
+            modNominaInterprete.NuevaInterpretacion(Me, x, y)
         End If
     End Sub
     Private Sub pbInterprete_MouseMove(sender As Object, e As MouseEventArgs) Handles pbInterprete.MouseMove
@@ -865,7 +865,7 @@ WHERE s.origen = 'personal'", bdEmpresaServer)
             pbInterprete.Invalidate()
 
             If e.Button = MouseButtons.Left Then
-                tamañoReferencia(mouseX, mouseY)
+                modNominaInterprete.tamañoReferencia(mouseX, mouseY)
             End If
         End If
     End Sub
@@ -908,7 +908,7 @@ WHERE s.origen = 'personal'", bdEmpresaServer)
             End If
         Else
 
-            Dim textoInterpretado As String = interpretarFagmentos(Me)
+            Dim textoInterpretado As String = modNominaInterprete.interpretarFagmentos(Me)
             lbInterprete.Refresh()
 
             lvAsiento.SelectedItems.Clear()
@@ -1328,7 +1328,7 @@ WHERE cont_asientos.origen='Nomina' AND cont_asientos.idsujeto=" & idsujeto & " 
                 Exit Sub
         End Select
 
-        Dim imagen As String = interpretarFagmentos(Me)
+        Dim imagen As String = modNominaInterprete.interpretarFagmentos(Me)
         lbInterprete.Text = imagen
     End Sub
 

@@ -98,7 +98,7 @@ Partial Public Class frmEditarOrdenTrabajoMecanica
 
 
                 ' grabar artículo si no està en almacen 
-                Call guardarProducto(referencia, concepto_2, detalle, formatoDecimalDb(precio), tipoiva, "", txtFecha.Text + lbejercicio.Text, "Servicio", "Uds.")
+                Call modAlmacen.guardarProducto(referencia, concepto_2, detalle, formatoDecimalDb(precio), tipoiva, "", txtFecha.Text + lbejercicio.Text, "Servicio", "Uds.")
 
             Next
 

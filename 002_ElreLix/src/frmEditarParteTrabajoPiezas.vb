@@ -124,7 +124,7 @@ Public Class frmEditarParteTrabajoPiezas
         If chBloqueo.Checked = False Then
             gravarParte()
         End If
-        imprimirParteTrabajo(lbid.Text, 1)
+        modIngresos.imprimirParteTrabajo(lbid.Text, 1)
     End Sub
 
     Private Sub btnGuardarPdf_Click(sender As Object, e As EventArgs) Handles btnGuardarPdf.Click

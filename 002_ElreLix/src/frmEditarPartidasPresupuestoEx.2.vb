@@ -305,7 +305,7 @@ Partial Public Class frmEditarPartidasPresupuestoEx
 
         ' The product is saved before the line goes to the estimate, so a failure here stops the
         ' line from being sent.
-        guardarProducto(referencia, concepto, detalle, formatoDecimalDb(CStr(precio)), CStr(iva), CStr(ret), CDate(lbFecha.Text), "Servicio", "Uds.")
+        modAlmacen.guardarProducto(referencia, concepto, detalle, formatoDecimalDb(CStr(precio)), CStr(iva), CStr(ret), CDate(lbFecha.Text), "Servicio", "Uds.")
 
         ' Encodes the attached services and materials as one string. Records are separated by "$",
         ' fields by "#", and the service block is divided from the material block by a single "@".

@@ -337,7 +337,7 @@ Public Class frmEditarPedido
                     "'" & formatoDecimalDb(-(ptotal * pretencion / 100)) & "')", bdEmpresaServer)
 
             'ALMACEN
-            guardarProducto(preferencia, pconcepto, "", formatoDecimalDb(pprecio), lbtipoIvaPartida.Text,
+            modAlmacen.guardarProducto(preferencia, pconcepto, "", formatoDecimalDb(pprecio), lbtipoIvaPartida.Text,
                             lbTipoRetencionPartida.Text, (txtFecha.Text & lbejercicio.Text), "Material", "Uds.")
 
         Else

@@ -116,7 +116,7 @@ Partial Public Class frmEditarProforma
 
             ' The date is built by appending lbejercicio to the txtFecha text. The two together
             ' must parse as a date, or CDate throws.
-            guardarProducto(referencia, concepto, "", formatoDecimalDb(precio), lbtipoIvaPartida.Text, lbTipoRetencionPartida.Text, CDate(txtFecha.Text & lbejercicio.Text), "Servicio", "Uds.")
+            modAlmacen.guardarProducto(referencia, concepto, "", formatoDecimalDb(precio), lbtipoIvaPartida.Text, lbTipoRetencionPartida.Text, CDate(txtFecha.Text & lbejercicio.Text), "Servicio", "Uds.")
 
             ' The new line is the last row after the reload, so that row gets selected.
             cargarListaPartidas(lvListado.Items.Count - 1)

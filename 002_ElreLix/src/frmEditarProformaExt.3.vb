@@ -434,7 +434,7 @@ Partial Public Class frmEditarProformaExt
 
                 ' ALMACENAR PRODUCTO
 
-                guardarProducto(pReferencia, pconcepto, pdetalle, formatoDecimalDb(pprecio), piva, prec, txtFecha.Text & lbejercicio.Text, "Servicio", "Uds.")
+                modAlmacen.guardarProducto(pReferencia, pconcepto, pdetalle, formatoDecimalDb(pprecio), piva, prec, txtFecha.Text & lbejercicio.Text, "Servicio", "Uds.")
 
             Next
 

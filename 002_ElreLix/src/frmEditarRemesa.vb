@@ -292,7 +292,7 @@ Public Class frmEditarRemesa
     End Sub
 
     Private Sub btmImpListado_Click(sender As Object, e As EventArgs) Handles btmImpListado.Click
-        imprimir(lbId.Text)
+        modRemesas.imprimir(lbId.Text)
     End Sub
 
     Private Sub btnEliminar_Click(sender As Object, e As EventArgs)

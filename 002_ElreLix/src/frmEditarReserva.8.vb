@@ -213,7 +213,7 @@ Partial Public Class frmEditarReserva
         ' A line with a reference is also written to the product catalogue, always as a "Servicio"
         ' in "Uds.", with the price and VAT type just entered.
         If txtReferenciaPartida.Text <> "" Then
-            guardarProducto(txtReferenciaPartida.Text, txtConceptoPartida.Text, "", FormatoDecimalDb(txtPrecioPartida.Text), lbtipoIvaPartida.Text, "", Date.Now, "Servicio", "Uds.")
+            modAlmacen.guardarProducto(txtReferenciaPartida.Text, txtConceptoPartida.Text, "", FormatoDecimalDb(txtPrecioPartida.Text), lbtipoIvaPartida.Text, "", Date.Now, "Servicio", "Uds.")
         End If
 
         Call cargarTotales()

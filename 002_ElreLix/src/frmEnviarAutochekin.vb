@@ -14,9 +14,9 @@ Public Class frmEnviarAutochekin
         lbCliente.Text = RWReserva("cliente")
 
 
-        Dim reservaEnc As String = EncryptString(idReserva)
-        Dim empresaEnc As String = EncryptString(idReserva_)
-        Dim actividadEnc As String = EncryptString(idActividad)
+        Dim reservaEnc As String = modFunciones_comunes.EncryptString(idReserva)
+        Dim empresaEnc As String = modFunciones_comunes.EncryptString(idReserva_)
+        Dim actividadEnc As String = modFunciones_comunes.EncryptString(idActividad)
 
 
         ' Each encrypted value is URL-encoded so characters in it cannot split or change the query

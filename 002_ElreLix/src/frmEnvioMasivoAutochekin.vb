@@ -3,10 +3,10 @@ Imports System.Text
 Public Class frmEnvioMasivoAutochekin
     Friend Sub cargaDatos()
         Dim _idEmpresa As Integer = CInt(frmPrincipal.lbId.Text) ' Obtener el ID de la empresa
-        Dim empresaEncriptado = EncryptString(CStr(_idEmpresa)) 'Obtenemos la empresa encriptado
+        Dim empresaEncriptado = modFunciones_comunes.EncryptString(CStr(_idEmpresa)) 'Obtenemos la empresa encriptado
         Dim actividad = actividadPredefinida(_idEmpresa) 'Obtenemos la actividad de la empresa
         Dim idActividad = CInt(actividad("id"))
-        Dim idActividadEncriptada = EncryptString(CStr(idActividad))
+        Dim idActividadEncriptada = modFunciones_comunes.EncryptString(CStr(idActividad))
 
         Dim limite As Integer = CInt(RWEMPRESA("hpd_diasPrechekin")) 'cogemos el max de dias para realizar el checkin
         Dim fechaMaxPrecheckin As String = formatoFechaDb(Date.Now.AddDays(limite))
@@ -24,7 +24,7 @@ FROM hpd_reservas WHERE hpd_reservas.entrada <='" & fechaMaxPrecheckin & "' AND 
         ' Items are added in row order after clearing, so Items(i) matches Rows(i).
         lvListado.Items.Clear()
         For i = 0 To lista.Rows.Count - 1
-            Dim idReserva = EncryptString(CStr(lista.Rows(i).Item("id")))
+            Dim idReserva = modFunciones_comunes.EncryptString(CStr(lista.Rows(i).Item("id")))
             Dim urlActivacion = URIWS & "&idReserva=" & WebUtility.UrlEncode(idReserva)
 
 

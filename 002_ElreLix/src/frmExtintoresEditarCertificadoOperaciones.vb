@@ -455,7 +455,7 @@ Public Class frmExtintoresEditarCertificadoOperaciones
     End Sub
     Private Sub btmImpListado_Click(sender As Object, e As EventArgs) Handles btmImprimir.Click
         If chBloqueo.Checked = False Then gravarRegistro()
-        imprimirInforme(lbid.Text)
+        modCertificadoOperaciones.imprimirInforme(lbid.Text)
     End Sub
 
     Private Sub btnGuardarPdf_Click(sender As Object, e As EventArgs) Handles btnGuardarPdf.Click
@@ -468,7 +468,7 @@ Public Class frmExtintoresEditarCertificadoOperaciones
             If .ShowDialog() <> DialogResult.OK Then Exit Sub
             If .FileName <> "" Then rutaPdfFactura = sfdPdf.FileName
         End With
-        imprimirInformePdf(lbid.Text, rutaPdfFactura & ".pdf")
+        modCertificadoOperaciones.imprimirInformePdf(lbid.Text, rutaPdfFactura & ".pdf")
     End Sub
 
     Private Sub txtReferenciaPartida_KeyDown(sender As Object, e As KeyEventArgs) Handles txtReferenciaPartida.KeyDown

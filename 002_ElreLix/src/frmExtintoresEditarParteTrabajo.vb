@@ -183,7 +183,7 @@ Public Class frmExtintoresEditarParteTrabajo
         If chBloqueo.Checked = False Then
             gravarParte()
         End If
-        imprimirParteTrabajo(lbid.Text, 1)
+        modExtintores.imprimirParteTrabajo(lbid.Text, 1)
     End Sub
 
     Private Sub btnGuardarPdf_Click(sender As Object, e As EventArgs) Handles btnGuardarPdf.Click
@@ -203,7 +203,7 @@ Public Class frmExtintoresEditarParteTrabajo
 
         ' ".pdf" is always appended. For example, "Parte de trabajo Num. 12" becomes "Parte de
         ' trabajo Num. 12.pdf".
-        imprimirParteTrabajoPdf(lbid.Text, rutafichero + ".pdf")
+        modExtintores.imprimirParteTrabajoPdf(lbid.Text, rutafichero + ".pdf")
 
     End Sub
 

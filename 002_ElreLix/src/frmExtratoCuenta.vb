@@ -1231,7 +1231,7 @@ Public Class frmExtratoCuenta
             End With
             Dim desdeFecha As String = txtDesdeFecha.Text
             Dim hastaFecha As String = txtHastaFecha.Text
-            exportarExcel(dt, txtActividad.Text, lbTitulo.Text, desdeFecha, hastaFecha)
+            modExtrato.exportarExcel(dt, txtActividad.Text, lbTitulo.Text, desdeFecha, hastaFecha)
 
             frmProgreso.Close()
 

@@ -407,7 +407,7 @@ Public Class frmFacturarAlbaranes
                 If chImprimirFactura.Checked = True Then
                     ' Printing happens inside the worker, once per invoice, after its receipts are
                     ' written.
-                    Call imprimirFactura(idFactura, udCopias.Value, False, RWEMPRESA)
+                    Call modIngresos.imprimirFactura(idFactura, udCopias.Value, False, RWEMPRESA)
                 End If
             End If
             ' Progress is reported for every list item, checked or not, so the bar reaches its

@@ -46,7 +46,7 @@ Public Class frmInterpreteAsientoNeo
     End Sub
 
     Friend Sub cargarBuzon()
-        tbSujetos = cargarSujetos(txtTipoDocumento.Text)
+        tbSujetos = modInterpreteNeo.cargarSujetos(txtTipoDocumento.Text)
         modInterpreteNeo.cargarBuzon(txtTipoDocumento.Text, lvBuzon)
         If lvBuzon.Items.Count > 0 Then
             lvBuzon.Items(0).Selected = True
@@ -65,7 +65,7 @@ Public Class frmInterpreteAsientoNeo
     Private Sub btnInterpretar_Click(sender As Object, e As EventArgs) Handles btnInterpretar.Click
         If lvBuzon.SelectedItems.Count Then
             Dim idx As Integer = lvBuzon.SelectedIndices(0)
-            interpretar(tbSujetos, PBORIGEN_H, PBORIGEN_W, pbInterprete, idx)
+            modInterpreteNeo.interpretar(tbSujetos, PBORIGEN_H, PBORIGEN_W, pbInterprete, idx)
         End If
     End Sub
 

@@ -552,7 +552,7 @@ Public Class frmLibroFacturasEmitidas
                 If dtComun.Item("modIngFacturaExt") Then
                     pdfFacturaExt(idCliente, descarga & ".pdf", "Abrir")
                 Else
-                    facturaPdf(idCliente, descarga & ".pdf", "Abrir", True, dtComun)
+                    modIngresos.facturaPdf(idCliente, descarga & ".pdf", "Abrir", True, dtComun)
                 End If
             End If
         End If

@@ -576,7 +576,7 @@ Public Class frmLibroFacturasRecibidas
         Using documentoResultante = New iText.Kernel.Pdf.PdfDocument(New iText.Kernel.Pdf.PdfWriter(archivoResultante))
             Dim pdfMerge = New iText.Kernel.Utils.PdfMerger(documentoResultante)
 
-            For Each pdf In archivosPdf
+            For Each pdf As String In archivosPdf
                 Try
                     If IO.File.Exists(pdf) AndAlso IO.Path.GetExtension(pdf).Equals(".pdf", StringComparison.OrdinalIgnoreCase) AndAlso Not pdf.Equals(archivoResultante, StringComparison.OrdinalIgnoreCase) Then
                         Using documentoTemporal As New iText.Kernel.Pdf.PdfDocument(New iText.Kernel.Pdf.PdfReader(pdf))

@@ -327,7 +327,7 @@ Public Class frmListaProductos
         If sfdPdf.FileName <> "" Then
             ubicacion = sfdPdf.FileName
         End If
-        listadoProductosPdf(filtradoServicios, ubicacion)
+        modAlmacen.listadoProductosPdf(filtradoServicios, ubicacion)
     End Sub
 
     Private Sub frmListaProductos_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing

@@ -631,7 +631,7 @@ Public Class frmListadoAsientos
         Me.bgwExportarExcel.RunWorkerAsync()
     End Sub
     Private Sub bgwExportarExcel_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwExportarExcel.DoWork
-        ExportarExcel(Me.bgwExportarExcel, Me.lvListado, Me.txtDesdeFecha.Text & Me.lbDesdeEjercicio.Text, Me.txtHastaFecha.Text & Me.lbHastaEjercicio.Text)
+        modAsientos.ExportarExcel(Me.bgwExportarExcel, Me.lvListado, Me.txtDesdeFecha.Text & Me.lbDesdeEjercicio.Text, Me.txtHastaFecha.Text & Me.lbHastaEjercicio.Text)
     End Sub
     Private Sub bgwExportarExcel_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bgwExportarExcel.ProgressChanged
         frmProgreso.progreso(e.ProgressPercentage)

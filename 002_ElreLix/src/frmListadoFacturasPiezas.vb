@@ -264,7 +264,7 @@ Public Class frmListadoFacturasPiezas
         frmProgreso.pbProceso.Maximum = lvListado.Items.Count - 1
         For i As Integer = 0 To lvListado.Items.Count - 1
             If lvListado.Items(i).Checked Then
-                facturaPdf(lvListado.Items(i).SubItems(0).Text, res & "\Fact. " & lvListado.Items(i).SubItems(2).Text & " - " & lvListado.Items(i).SubItems(3).Text & ".pdf", "Guardar", False, RWEMPRESA)
+                modIngresos.facturaPdf(lvListado.Items(i).SubItems(0).Text, res & "\Fact. " & lvListado.Items(i).SubItems(2).Text & " - " & lvListado.Items(i).SubItems(3).Text & ".pdf", "Guardar", False, RWEMPRESA)
                 frmProgreso.progreso(i)
             End If
         Next

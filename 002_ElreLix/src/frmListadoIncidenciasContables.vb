@@ -279,7 +279,7 @@ Public Class frmListadoIncidenciasContables
             Next
         End With
 
-        imprimir(tbIncidencias)
+        modIncidencias.imprimir(tbIncidencias)
 
         frmProgreso.Close()
     End Sub
@@ -343,7 +343,7 @@ Public Class frmListadoIncidenciasContables
             Next
         End With
 
-        pdf(tbIncidencias, documento)
+        modIncidencias.pdf(tbIncidencias, documento)
 
         frmProgreso.Close()
 
@@ -361,7 +361,7 @@ Public Class frmListadoIncidenciasContables
     Private Sub btnExportarExcel_Click(sender As Object, e As EventArgs) Handles btnExportarExcel.Click
         ' This exports the table from the last query, not the list. Its columns, signs and full
         ' notes therefore differ from the print and PDF output.
-        exportarExcel(tbIncidencias)
+        modIncidencias.exportarExcel(tbIncidencias)
     End Sub
 
     Private Sub frmListadoIncidenciasContables_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing

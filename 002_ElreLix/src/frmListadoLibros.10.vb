@@ -421,7 +421,7 @@ Partial Public Class frmListadoLibros
                     Next
                 End With
 
-                modLibros.ExportarFacturasRecibidasExcelGestorsol(tabla, control.txtDesdeFecha.Text & control.lbDesdeEjercicio.Text, control.txtHastaFecha.Text & control.lbHastaEjercicio.Text, Me.txtActividad.Text, CDbl(control.txtTotalBases.Text), CDbl(control.txtTotalIvas.Text), CDbl(control.txtTotalRecargos.Text), CDbl(control.txtTotalretenciones.Text), CDbl(control.txtTotalTotales.Text), frmProgreso)
+                modLibros.ExportarFacturasRecibidasExcelContaplus(tabla, control.txtDesdeFecha.Text & control.lbDesdeEjercicio.Text, control.txtHastaFecha.Text & control.lbHastaEjercicio.Text, Me.txtActividad.Text, CDbl(control.txtTotalBases.Text), CDbl(control.txtTotalIvas.Text), CDbl(control.txtTotalRecargos.Text), CDbl(control.txtTotalretenciones.Text), CDbl(control.txtTotalTotales.Text), frmProgreso)
 
                 frmProgreso.Close()
 

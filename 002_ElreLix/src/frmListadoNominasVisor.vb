@@ -524,7 +524,6 @@ GROUP BY cont_asientos.id, cont_asientos.fecha", bdEmpresaServer)
         Using frm As New FolderBrowserDialog
             With frm
                 .Description = "Carpeta donde guardar las " & marcadas.Count & " nóminas"
-                .UseDescriptionForTitle = True
                 If .ShowDialog(Me) <> DialogResult.OK Then Exit Sub
             End With
             carpeta = frm.SelectedPath

@@ -149,7 +149,7 @@ Public Class frmListadoParteTrabajoPiezas
     End Sub
 
     Private Sub btmImpListado_Click(sender As System.Object, e As System.EventArgs) Handles btmImpListado.Click
-        listadopartestrabajo(filtrado, txtDesdeFecha.Text & lbDesdeEjercicio.Text, txtHastaFecha.Text & lbHastaEjercicio.Text)
+        modPartesPiezas.listadopartestrabajo(filtrado, txtDesdeFecha.Text & lbDesdeEjercicio.Text, txtHastaFecha.Text & lbHastaEjercicio.Text)
     End Sub
 
     Private Sub lvListado_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles lvListado.KeyDown
@@ -175,7 +175,7 @@ Public Class frmListadoParteTrabajoPiezas
             End With
         End If
         ' ".pdf" is always appended. If no name was chosen, the path is just ".pdf".
-        listadopartestrabajoPdf(filtrado, txtDesdeFecha.Text & lbDesdeEjercicio.Text, txtHastaFecha.Text & lbHastaEjercicio.Text, archivo & ".pdf", opcionespdf)
+        modPartesPiezas.listadopartestrabajoPdf(filtrado, txtDesdeFecha.Text & lbDesdeEjercicio.Text, txtHastaFecha.Text & lbHastaEjercicio.Text, archivo & ".pdf", opcionespdf)
     End Sub
 
     Private Sub txtBuscar_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs)

@@ -243,7 +243,7 @@ Public Class frmListadoPartesTrabajo
 
     Private Sub btmImpListado_Click(sender As Object, e As EventArgs) Handles btmImpListado.Click
 
-        listadopartestrabajo(filtrado, txtDesdeFecha.Text & lbDesdeEjercicio.Text, txtHastaFecha.Text & lbHastaEjercicio.Text)
+        modIngresos.listadopartestrabajo(filtrado, txtDesdeFecha.Text & lbDesdeEjercicio.Text, txtHastaFecha.Text & lbHastaEjercicio.Text)
 
     End Sub
 
@@ -276,7 +276,7 @@ Public Class frmListadoPartesTrabajo
             End With
         End If
 
-        listadopartestrabajoPdf(filtrado, txtDesdeFecha.Text & lbDesdeEjercicio.Text, txtHastaFecha.Text & lbHastaEjercicio.Text, rutaSave & ".pdf", opcionespdf)
+        modIngresos.listadopartestrabajoPdf(filtrado, txtDesdeFecha.Text & lbDesdeEjercicio.Text, txtHastaFecha.Text & lbHastaEjercicio.Text, rutaSave & ".pdf", opcionespdf)
 
 
     End Sub

@@ -138,7 +138,7 @@ Public Class frmListadoPendientes
             .lbidpartida.Text = lbId.Text
             .modificar()
 
-            Dim permisos() As String = traducirPermiso(RWUSUARIOACTIVO("permisoIngresos"), 7).Split(",", System.StringSplitOptions.None)
+            Dim permisos() As String = traducirPermiso(RWUSUARIOACTIVO("permisoIngresos"), 7).Split({","}, System.StringSplitOptions.None)
 
             ' The second flag in the permission list turns the editor into a read-only view when
             ' false.
@@ -187,7 +187,7 @@ Public Class frmListadoPendientes
     Private Sub frmListadoPendientes_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
 
 
-        Dim permisos() As String = traducirPermiso(RWUSUARIOACTIVO("permisoIngresos"), 7).Split(",", System.StringSplitOptions.None)
+        Dim permisos() As String = traducirPermiso(RWUSUARIOACTIVO("permisoIngresos"), 7).Split({","}, System.StringSplitOptions.None)
 
         btnAñadirPartida.Visible = permisos(1)
         btnEliminarPartida.Visible = permisos(1)

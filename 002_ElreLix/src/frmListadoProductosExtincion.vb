@@ -221,7 +221,7 @@ Public Class frmListadoProductosExtincion
 
             End With
         End If
-        listadoProductosPdf(filtrado, direccion, opcionespdf)
+        modIngresos.listadoProductosPdf(filtrado, direccion, opcionespdf)
     End Sub
 
     Private Sub frmListaProductos_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing

@@ -320,7 +320,7 @@ Public Class frmListadoRecibos
     End Sub
 
     Private Sub btmImpListado_Click(sender As Object, e As EventArgs) Handles btmImpListado.Click
-        listadoRecibos(tbRecibos, txtDesdeFecha.Text, txtHastaFecha.Text)
+        modIngresos.listadoRecibos(tbRecibos, txtDesdeFecha.Text, txtHastaFecha.Text)
     End Sub
 
     Private Sub frmListadoRecibos_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
@@ -341,7 +341,7 @@ Public Class frmListadoRecibos
             If fichsfd.FileName <> "" Then archivo = sfdPdf.FileName
 
         End If
-        listadoRecibosPdf(tbRecibos, txtDesdeFecha.Text, txtHastaFecha.Text, archivo, opcionesPdf)
+        modIngresos.listadoRecibosPdf(tbRecibos, txtDesdeFecha.Text, txtHastaFecha.Text, archivo, opcionesPdf)
     End Sub
 
     Private Sub txtActividad_SelectedIndexChanged(sender As Object, e As EventArgs) Handles txtActividad.SelectedIndexChanged

@@ -249,7 +249,7 @@ Public Class frmListadoRecibosCompra
     End Sub
 
     Private Sub btmImpListado_Click(sender As System.Object, e As System.EventArgs) Handles btmImpListado.Click
-        listadoRecibos(Me.filtrado, txtDesdeFecha.Text + lbDesdeEjercicio.Text, txtHastaFecha.Text + lbHastaEjercicio.Text)
+        modGastos.listadoRecibos(Me.filtrado, txtDesdeFecha.Text + lbDesdeEjercicio.Text, txtHastaFecha.Text + lbHastaEjercicio.Text)
     End Sub
 
 

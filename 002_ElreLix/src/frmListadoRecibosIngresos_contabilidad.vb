@@ -249,7 +249,7 @@ Public Class frmListadoRecibosIngresos_contabilidad
     End Sub
 
     Private Sub btmImpListado_Click(sender As System.Object, e As System.EventArgs) Handles btmImpListado.Click
-        listadoRecibos(filtrado, (txtDesdeFecha.Text & lbDesdeEjercicio.Text), txtHastaFecha.Text & lbHastaEjercicio.Text)
+        modIngresos.listadoRecibos(filtrado, (txtDesdeFecha.Text & lbDesdeEjercicio.Text), txtHastaFecha.Text & lbHastaEjercicio.Text)
     End Sub
 
     Private Sub frmListadoRecibos_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -272,7 +272,7 @@ Public Class frmListadoRecibosIngresos_contabilidad
                 End If
             End With
         End If
-        listadoRecibosPdf(filtrado, (txtDesdeFecha.Text & lbDesdeEjercicio.Text), txtHastaFecha.Text & lbHastaEjercicio.Text, destino, opcionesPDF)
+        modIngresos.listadoRecibosPdf(filtrado, (txtDesdeFecha.Text & lbDesdeEjercicio.Text), txtHastaFecha.Text & lbHastaEjercicio.Text, destino, opcionesPDF)
     End Sub
 
     Private Sub txtActividad_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles txtActividad.SelectedIndexChanged

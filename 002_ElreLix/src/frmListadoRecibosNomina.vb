@@ -217,7 +217,7 @@ Public Class frmListadoRecibosNomina
             End If
         End With
 
-        listadoRecibosPdf(filtrado, txtDesdeFecha.Text & lbDesdeEjercicio.Text, txtHastaFecha.Text & lbHastaEjercicio.Text, archivo)
+        modRrhh.listadoRecibosPdf(filtrado, txtDesdeFecha.Text & lbDesdeEjercicio.Text, txtHastaFecha.Text & lbHastaEjercicio.Text, archivo)
     End Sub
 
     Private Sub txtActividad_SelectedIndexChanged(sender As Object, e As EventArgs) Handles txtActividad.SelectedIndexChanged

@@ -108,7 +108,7 @@ Public Class frmMod115_180
     End Sub
 
     Private Sub modeloPresentado()
-        If pnModelo.Controls(0).Name = "frmModelo180" Then
+        If pnModelo.Controls(0).Name = "frmMod180" Then
             Dim frmMod As frmMod180 = pnModelo.Controls(0)
             frmMod.presentado()
         Else

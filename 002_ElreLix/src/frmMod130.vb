@@ -568,7 +568,7 @@ Public Class frmMod130
         If Not Directory.Exists(folder) Then
             Directory.CreateDirectory(folder)
         End If
-        If presentacionTelematica(folder & "\" & file, Me) Then
+        If modModelo130.presentacionTelematica(folder & "\" & file, Me) Then
             AbrirConShell("https://www.agenciatributaria.gob.es/AEAT.sede/procedimientoini/G601.shtml")
             chModeloPresentado.Checked = True
             modeloPresentado()

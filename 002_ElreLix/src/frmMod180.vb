@@ -100,6 +100,10 @@ Public Class frmMod180
         Me.txtCasilla03.Text = FormatNumber(dcRetenciones)
     End Sub
 
+    Friend Sub presentado()
+        presentadoAnual("180", frmMod115_180.chModeloPresentado, CInt(txtEjercicio.Text), txtCasilla01, txtCasilla02, txtCasilla03)
+    End Sub
+
     Private Sub frmMod180_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
     End Sub

@@ -149,6 +149,10 @@ Public Class frmMod190
 
 	End Sub
 
+	Friend Sub presentado()
+		presentadoAnual("190", frmMod111_190.chModeloPresentado, CInt(txtEjercicio.Text), txtCasilla01, txtCasilla02, txtCasilla03)
+	End Sub
+
 	Private Sub lvListado_DoubleClick(sender As Object, e As EventArgs) Handles lvListado.DoubleClick
 		If lvListado.SelectedItems.Count = 0 Then
 			Exit Sub

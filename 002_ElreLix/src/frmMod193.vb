@@ -224,7 +224,7 @@ Public Class frmMod193
             Dim fichero As String = Path.Combine(carpeta, txtNif.Text.Trim & "_" & Ejercicio & ".193")
             ' Latin-1 keeps accented Spanish letters at one byte each. Characters outside it are
             ' written as "?".
-            File.WriteAllText(fichero, Fichero193.Generar(declarante, perceptores), System.Text.Encoding.Latin1)
+            File.WriteAllText(fichero, Fichero193.Generar(declarante, perceptores), System.Text.Encoding.GetEncoding(28591))
             Try
                 ' The NIF is copied so it can be pasted on the tax agency's site.
                 My.Computer.Clipboard.SetText(txtNif.Text.Trim)

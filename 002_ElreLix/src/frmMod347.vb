@@ -274,7 +274,7 @@ ORDER BY clave, sujeto"
 
     Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click
         ' tbModelo is Nothing until cargarDatos has run.
-        imprimir(tbModelo, udEjercicio.Value)
+        modModelo347.imprimir(tbModelo, udEjercicio.Value)
     End Sub
 
     Private Sub btnPdf_Click(sender As Object, e As EventArgs) Handles btnPdf.Click
@@ -287,7 +287,7 @@ ORDER BY clave, sujeto"
                 archivo = sfdPdf.FileName
             End If
         End With
-        pdf(tbModelo, udEjercicio.Value, archivo)
+        modModelo347.pdf(tbModelo, udEjercicio.Value, archivo)
 
     End Sub
 
@@ -302,7 +302,7 @@ ORDER BY clave, sujeto"
         End If
         ' The filing page opens, and the trimmed CIF goes to the clipboard, only when
         ' presentacionTelematica returns True; the year is part of the page address.
-        If presentacionTelematica(rwEmpresa, ejercicio, tbModelo, carpeta & "\" & nombreArchivo) Then
+        If modModelo347.presentacionTelematica(rwEmpresa, ejercicio, tbModelo, carpeta & "\" & nombreArchivo) Then
             AbrirConShell("https://www1.agenciatributaria.gob.es/wlpl/PAIN-M347/E" & ejercicio & "/index.zul")
             My.Computer.Clipboard.SetText(txtCifEmpresa.Text.Trim)
         End If

@@ -68,6 +68,26 @@ Partial Public Class frmModelo390
 
         End If
     End Sub
+    ''' <summary>
+    ''' Declarante: NIF y nombre como "Apellido1 Apellido2, Nombre" (la razón social si no hay
+    ''' apellidos).
+    ''' </summary>
+    Private Sub cargarDatosEmpresa(rwEmpresa As DataRow)
+        txtCifEmpresa.Text = rwEmpresa("cif")
+        Dim apellidos As String = (rwEmpresa("apellido1") & " " & rwEmpresa("apellido2")).ToString.Trim
+        txtNombreEmpresa.Text = If(apellidos = "", rwEmpresa("nombre").ToString, apellidos & ", " & rwEmpresa("nombre")).Trim
+    End Sub
+
+    ''' <summary>
+    ''' Muestra cada casilla, calculada o presentada, en su caja: el campo casillaNN en txtCasillaNN.
+    ''' </summary>
+    Private Sub cargarModelo()
+        For Each campo In Me.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic)
+            If campo.FieldType IsNot GetType(Double) OrElse Not campo.Name.StartsWith("casilla", StringComparison.OrdinalIgnoreCase) Then Continue For
+            Dim caja() As Control = Controls.Find("txt" & campo.Name, True)
+            If caja.Length > 0 Then caja(0).Text = FormatNumber(campo.GetValue(Me))
+        Next
+    End Sub
     Private Sub limpiar()
 
     End Sub

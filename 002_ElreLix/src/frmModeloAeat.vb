@@ -68,7 +68,7 @@ Public Class frmModeloAeat
 
     Private ReadOnly Property Def As DefinicionModelo
         Get
-            Return Definicion(Modelo)
+            Return modModelosAeat.Definicion(Modelo)
         End Get
     End Property
 
@@ -543,17 +543,17 @@ Public Class frmModeloAeat
         ' Reading through Declaracion saves the combo and IBAN state before validating.
         Dim datos As DeclaracionModelo = Me.Declaracion
         If datos Is Nothing Then Return False
-        Dim errores As List(Of String) = Validar(datos)
+        Dim errores As List(Of String) = modModelosAeat.Validar(datos)
         If errores.Count > 0 Then
             MsgBox("No se puede generar el fichero del " & Titulo.ToLower() & ":" & vbCrLf & vbCrLf & String.Join(vbCrLf, errores),
                    MsgBoxStyle.Exclamation, Titulo)
             Return False
         End If
         Try
-            Dim contenido As String = GenerarFichero(datos, txtCifEmpresa.Text, _nombreFichero, _apellidosFichero, _nombrePilaFichero)
+            Dim contenido As String = modModelosAeat.GenerarFichero(datos, txtCifEmpresa.Text, _nombreFichero, _apellidosFichero, _nombrePilaFichero)
             ' The file is written as Latin1, so characters such as ñ take one byte. Characters
             ' outside Latin1 are replaced.
-            IO.File.WriteAllText(rutaFichero, contenido, System.Text.Encoding.Latin1)
+            IO.File.WriteAllText(rutaFichero, contenido, System.Text.Encoding.GetEncoding(28591))
             Return True
         Catch ex As Exception
             MsgBox("No se ha podido generar el fichero del " & Titulo.ToLower() & ":" & vbCrLf & ex.Message, MsgBoxStyle.Exclamation, Titulo)

@@ -163,10 +163,8 @@ Public Class frmNuevaSolicitudContrato
         Select Case cbTipo.SelectedIndex
             Case 2
                 lbCausa.Text = "Causa del contrato temporal *"
-                txtCausa.PlaceholderText = "Ej.: aumento imprevisto de pedidos de noviembre a enero / campaña de Navidad"
             Case 3
                 lbCausa.Text = "Persona a la que sustituye y motivo *"
-                txtCausa.PlaceholderText = "Ej.: sustituye a María López Pérez durante su baja por incapacidad temporal"
         End Select
         Dim porCausa As Boolean = (cbTipo.SelectedIndex = 2 OrElse cbTipo.SelectedIndex = 3)
         lbCausa.Visible = porCausa

@@ -41,6 +41,14 @@ Partial Public Class frmPrincipal
         PintarFondoPrincipal(e.Graphics, ClientRectangle, Nothing)
     End Sub
 
+    ''' <summary>
+    ''' Repaints the painted background, and the transparent panels over it, after the window or
+    ''' pn1 and GB4 change size, place or visibility.
+    ''' </summary>
+    Private Sub reajustarFondoMDI()
+        Invalidate(True)
+    End Sub
+
     Private Sub frmPrincipal_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         prepararFondo()
         pnActualizacion.Visible = False
@@ -218,7 +226,7 @@ Partial Public Class frmPrincipal
             btnIngresosPartesTrabajo.Location = New Point(Y, 2)
             btnIngresosPartesTrabajo.BackColor = SystemColors.Control
             btnIngresosPartesTrabajo.Image = My.Resources.partes_trabajo_64
-            AddHandler btnIngresosPartesTrabajo.Click, AddressOf clicbtnIngresosParteTrabajo
+            AddHandler btnIngresosPartesTrabajo.Click, AddressOf clicbtnIngresosListadoPartesTrabajo
             tpIngresos.Controls.Add(btnIngresosPartesTrabajo)
             Y = Y + 75
         End If
@@ -294,6 +302,14 @@ Partial Public Class frmPrincipal
         End If
 
     End Sub
+    ''' <summary>
+    ''' Work reports; the listing itself checks slot 2 of permisoIngresos, the slot of this button.
+    ''' The parts reports of the custom tab keep their own listing.
+    ''' </summary>
+    Private Sub clicbtnIngresosListadoPartesTrabajo(sender As Object, e As EventArgs)
+        frmListadoPartesTrabajo.ShowDialog()
+        cargarNotificaciones()
+    End Sub
     Private Sub clicbtnIngresosTpv(sender As Object, e As EventArgs)
         frmEditarTpv.ShowDialog()
         ' ShowDialog blocks, so notifications refresh only after the dialog closes.
@@ -336,5 +352,208 @@ Partial Public Class frmPrincipal
         frmListadoRemesas.ShowDialog()
         cargarNotificaciones()
     End Sub
+
+#Region "Menus y barra de herramientas"
+
+    Private Sub SalirDeLaAplicaciónToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SalirDeLaAplicaciónToolStripMenuItem.Click
+        Me.Close()
+    End Sub
+
+    Private Sub frmPrincipal_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        ' The tray icon stays in the notification area until it is disposed.
+        tmSolicitudesContrato.Stop()
+        quitarAvisoWindows()
+    End Sub
+
+    Private Sub DatosComunesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DatosComunesToolStripMenuItem.Click, btnDatos.Click
+        With frmListadoDatos
+            ' An empty destination opens the listing on its own, so a double-click edits the row.
+            .lbDestino.Text = ""
+            .ShowDialog()
+        End With
+    End Sub
+
+    Private Sub ClientesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ClientesToolStripMenuItem.Click
+        clicbtnIngresosClientes()
+    End Sub
+
+    Private Sub ProveedoresAcreedoresToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProveedoresAcreedoresToolStripMenuItem.Click
+        listadoProveedores()
+    End Sub
+
+    Private Sub EmpresasToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EmpresasToolStripMenuItem.Click, btnCambiarEmpresa.Click
+        With frmListadoEmpresas
+            .lbdestino.Text = "principal"
+            .txtEstado.Text = "Activas"
+            .ShowDialog()
+        End With
+        ' The listing may have changed the company in control, so it is read again.
+        RWCONTROL = consultar("SELECT * FROM control").Rows(0)
+        cargarEmpresa()
+    End Sub
+
+    Private Sub btnEmpresas_Click(sender As Object, e As EventArgs) Handles btnEmpresas.Click
+        With frmEditarEmpresa
+            .cargarVias()
+            .cargarPaises()
+            .lbid.Text = lbId.Text
+            .cargardatos()
+            .Text = "Modificar Empresa"
+            .ShowDialog()
+        End With
+        cargarEmpresa()
+    End Sub
+
+    Private Sub btnProductos_Click(sender As Object, e As EventArgs) Handles btnProductos.Click
+        With frmListaProductos
+            .lbDestino.Text = "principal"
+            ' Only the catalogue tabs the company uses are shown, for example "tpServicios,tpMateriales".
+            Dim tabs As New List(Of String)
+            If RWEMPRESA("almServicios") Then tabs.Add("tpServicios")
+            If RWEMPRESA("almMateriales") Then tabs.Add("tpMateriales")
+            If RWEMPRESA("almMaquinaria") Then tabs.Add("tpMaquinaria")
+            .tabActivos(String.Join(",", tabs))
+            .cargarListado()
+            .ShowDialog()
+        End With
+    End Sub
+
+    Private Sub btnPlanGeneralContable_Click(sender As Object, e As EventArgs) Handles btnPlanGeneralContable.Click
+        With frmListadoPlanGeneralContable
+            .lbdestino.Text = "principal"
+            .ShowDialog()
+        End With
+    End Sub
+
+    Private Sub ImformesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImformesToolStripMenuItem.Click
+        With frmListadoLibros
+            .udEjercicio.Value = udEjercicio.Value
+            .ShowDialog()
+        End With
+    End Sub
+
+    Private Sub tsmiUsuarios_Click(sender As Object, e As EventArgs) Handles tsmiUsuarios.Click
+        With frmListaUsuarios
+            .lbDestino.Text = "principal"
+            .ShowDialog()
+        End With
+        cargarEmpresa()
+    End Sub
+
+    Private Sub VideosInteresantesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles VideosInteresantesToolStripMenuItem.Click
+        With frmVideosInteresantes
+            .cargarDatos()
+            .ShowDialog()
+        End With
+    End Sub
+
+    Private Sub PublicacionesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PublicacionesToolStripMenuItem.Click
+        frmPublicaciones.ShowDialog()
+    End Sub
+
+    Private Sub CopiaDeSeguridadToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopiaDeSeguridadToolStripMenuItem.Click
+        frmCopiaSeguridad.ShowDialog()
+    End Sub
+
+    Private Sub btnComprobarImpuestos_Click(sender As Object, e As EventArgs) Handles btnComprobarImpuestos.Click
+        frmComprobarImpuestos.ShowDialog()
+        cargarNotificaciones()
+    End Sub
+
+    Private Sub IVAToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles IVAToolStripMenuItem.Click
+        frmListadoIvas.ShowDialog()
+    End Sub
+
+    Private Sub mnConexiones_Click(sender As Object, e As EventArgs) Handles mnConexiones.Click
+        frmEditarConexion.ShowDialog()
+    End Sub
+
+    Private Sub mnOpciones_Click(sender As Object, e As EventArgs) Handles mnOpciones.Click
+        frmOpciones.ShowDialog()
+    End Sub
+
+    Private Sub TutorialesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TutorialesToolStripMenuItem.Click, btnAyuda.Click
+        With frmTutoriales
+            .cargarDatos()
+            .ShowDialog()
+        End With
+    End Sub
+
+    Private Sub LicenciaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles LicenciaToolStripMenuItem.Click
+        frmLicencia.ShowDialog()
+    End Sub
+
+    Private Sub btnArchivo_ButtonClick(sender As Object, e As EventArgs) Handles btnArchivo.ButtonClick, btnArchivoArchivo.Click, btnArchivoBuzon.Click
+        With frmArchivo
+            ' Choosing the folder in the combo loads its files through cargarBuzon.
+            .txtOrigen.Text = If(sender Is btnArchivoBuzon, "Buzón", "Archivo")
+            .ShowDialog()
+        End With
+    End Sub
+
+    Private Sub btnWhatsapp_Click(sender As Object, e As EventArgs) Handles btnWhatsapp.Click
+        frmWhatsapp.ShowDialog()
+    End Sub
+
+    Private Sub btnAñadirCita_Click(sender As Object, e As EventArgs) Handles btnAñadirCita.Click
+        With frmEditarTarea
+            .Text = "Nueva tarea"
+            .chRealizada.Visible = False
+            .ShowDialog()
+        End With
+        cargarNotificaciones()
+    End Sub
+
+    ''' <summary>
+    ''' The notification list as shown, one column per list column, for the notifications report.
+    ''' </summary>
+    Private Function tablaNotificaciones() As DataTable
+        Dim tabla As New DataTable("notificaciones")
+        For Each columna As ColumnHeader In lvNotificaciones.Columns
+            tabla.Columns.Add(columna.Text)
+        Next
+        For Each item As ListViewItem In lvNotificaciones.Items
+            tabla.Rows.Add(item.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Take(tabla.Columns.Count).Select(Function(s) CObj(s.Text)).ToArray())
+        Next
+        Return tabla
+    End Function
+
+    Private Sub btnImprimirNotificaciones_Click(sender As Object, e As EventArgs) Handles btnImprimirNotificaciones.Click
+        imprimirNotificaciones(tablaNotificaciones(), fecha)
+    End Sub
+
+    Private Sub btnPdfNotificaciones_Click(sender As Object, e As EventArgs) Handles btnPdfNotificaciones.Click
+        If sfdPdf.ShowDialog() = DialogResult.OK Then
+            pdfNotificaciones(tablaNotificaciones(), fecha, sfdPdf.FileName)
+        End If
+    End Sub
+
+    Private Sub udAntelacionNotificaciones_ValueChanged(sender As Object, e As EventArgs) Handles udAntelacionNotificaciones.ValueChanged
+        ' cargarEmpresa reads the lead days back from control.
+        execSql("UPDATE control SET antelacionnotificaciones=" & CInt(udAntelacionNotificaciones.Value))
+        cargarNotificaciones()
+    End Sub
+
+    Private Sub udEjercicio_ValueChanged(sender As Object, e As EventArgs) Handles udEjercicio.ValueChanged
+        ' Load starts on the exercise stored in control.
+        execSql("UPDATE control SET ejercicio=" & CInt(udEjercicio.Value))
+    End Sub
+
+    ''' <summary>
+    ''' Shortcuts to the electronic offices of the tax agency and the social security.
+    ''' </summary>
+    Private Sub accesoDirecto_Click(sender As Object, e As EventArgs) Handles SolicitudDeCertificadoDeEstarElCorrienteConAEATToolStripMenuItem.Click, CertificadosTributariosIAEToolStripMenuItem.Click, CertificadosTributariosContratistasYSubcontratistasToolStripMenuItem.Click, RegistroDeApoderamientosToolStripMenuItem.Click, SolicitudDeCertificadosEInformesDeEstarAlCorrienteEnLasObligacionesDeLaSeguridadSocialToolStripMenuItem.Click
+        Select Case True
+            Case sender Is RegistroDeApoderamientosToolStripMenuItem
+                AbrirConShell("https://sede.agenciatributaria.gob.es/Sede/procedimientoini/GC03.shtml")
+            Case sender Is SolicitudDeCertificadosEInformesDeEstarAlCorrienteEnLasObligacionesDeLaSeguridadSocialToolStripMenuItem
+                AbrirConShell("https://portal.seg-social.gob.es/wps/portal/importass/importass/tramites/certificadoCorrienteObligaciones")
+            Case Else
+                ' The three tax certificates are requested from the same service, which asks for the kind.
+                AbrirConShell("https://www1.agenciatributaria.gob.es/wlpl/EMCE-JDIT/ECOTInternetCiudadanosServlet")
+        End Select
+    End Sub
+
+#End Region
 
 End Class

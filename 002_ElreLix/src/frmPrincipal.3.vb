@@ -1,8 +1,6 @@
 Partial Public Class frmPrincipal
     Inherits System.Windows.Forms.Form
 
-    Private Declare Function FlashWindowEx Lib "user32" (ByRef pwfi As FLASHWINFO) As Boolean
-
     Private Sub controlesGastos()
         tpGastos.Controls.Clear()
         ' The page is emptied and then appended, so tabs appear in the order these builders are
@@ -52,7 +50,7 @@ Partial Public Class frmPrincipal
             btnSoporteContGastosRecibos.Location = New Point(posicionBoton, 2)
             btnSoporteContGastosRecibos.BackColor = SystemColors.Control
             btnSoporteContGastosRecibos.Image = My.Resources.recibo_gastos_64
-            AddHandler btnSoporteContGastosRecibos.Click, AddressOf clicbtnSoporteContGastosRecibos
+            AddHandler btnSoporteContGastosRecibos.Click, AddressOf clicbtnGastosRecibos
             tpGastos.Controls.Add(btnSoporteContGastosRecibos)
         End If
     End Sub
@@ -64,6 +62,14 @@ Partial Public Class frmPrincipal
             .udEjercicio.Value = udEjercicio.Value
             .ShowDialog()
         End With
+        cargarNotificaciones()
+    End Sub
+
+    ''' <summary>
+    ''' Purchase receipts; the listing itself checks slot 2 of permisoGastos, the slot of this button.
+    ''' </summary>
+    Private Sub clicbtnGastosRecibos(sender As Object, e As EventArgs)
+        frmListadoRecibosCompra.ShowDialog()
         cargarNotificaciones()
     End Sub
 
@@ -89,6 +95,16 @@ Partial Public Class frmPrincipal
             AddHandler btnRrhhJornadaTrajadores.Click, AddressOf clicbtnRrhhJornadaTrajadores
             tpRrhh.Controls.Add(btnRrhhJornadaTrajadores)
         End If
+        If traducirPermiso(CStr(RWUSUARIOACTIVO!permisoRrhh), 3).Split(",")(0) Then
+            posicionBoton += 75
+            Dim btnRrhhJornada As New Button
+            btnRrhhJornada.Size = New Size(72, 72)
+            btnRrhhJornada.Location = New Point(posicionBoton, 2)
+            btnRrhhJornada.BackColor = SystemColors.Control
+            btnRrhhJornada.Image = My.Resources.jornada_64
+            AddHandler btnRrhhJornada.Click, AddressOf clicbtnRrhhJornada
+            tpRrhh.Controls.Add(btnRrhhJornada)
+        End If
         ' This gap is added even without the shifts button. Payroll then lands at 3+15+15+75 = 108
         ' instead of 183.
         posicionBoton += 15
@@ -103,6 +119,14 @@ Partial Public Class frmPrincipal
             btnRrhhNominasVisor.Image = My.Resources.nominas64
             AddHandler btnRrhhNominasVisor.Click, AddressOf clicbtnRrhhNominasVisor
             tpRrhh.Controls.Add(btnRrhhNominasVisor)
+            posicionBoton += 75
+            Dim btnRrhhNominas As New Button
+            btnRrhhNominas.Size = New Size(72, 72)
+            btnRrhhNominas.Location = New Point(posicionBoton, 2)
+            btnRrhhNominas.BackColor = SystemColors.Control
+            btnRrhhNominas.Image = My.Resources.nominas64
+            AddHandler btnRrhhNominas.Click, AddressOf clicbtnRrhhNominas
+            tpRrhh.Controls.Add(btnRrhhNominas)
         End If
 
 
@@ -223,6 +247,27 @@ Partial Public Class frmPrincipal
 
     Private Sub tmSolicitudesContrato_Tick(sender As Object, e As EventArgs) Handles tmSolicitudesContrato.Tick
         actualizarCampanaSolicitudes()
+    End Sub
+
+    ''' <summary>
+    ''' Puts the pending count on the bell and announces the newest pending request once, when its
+    ''' id is above the last one announced.
+    ''' </summary>
+    Private Sub actualizarCampanaSolicitudes()
+        If campanaSolicitudes Is Nothing OrElse consultandoCampana Then Exit Sub
+        consultandoCampana = True
+        Try
+            campanaSolicitudes.Pendientes = contarPendientesAsesoria()
+            Dim ultima As DataRow = ultimaPendienteAsesoria()
+            If ultima IsNot Nothing AndAlso CInt(ultima("id")) > ultimaSolicitudAvisada Then
+                ultimaSolicitudAvisada = CInt(ultima("id"))
+                avisarSolicitudes("Nueva solicitud de contrato", ultima("empresa") & ": " & DescripcionCorta(ultima))
+            End If
+        Catch ex As Exception
+            ' A failed query leaves the bell as it was until the next tick.
+        Finally
+            consultandoCampana = False
+        End Try
     End Sub
 
     ''' <summary>

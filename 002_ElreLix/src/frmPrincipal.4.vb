@@ -280,7 +280,7 @@ Partial Public Class frmPrincipal
         cargarNotificaciones()
     End Sub
 
-    Private Sub clicbtnRrhhObreros(sender As Object, e As EventArgs)
+    Private Sub clicbtnRrhhObreros(sender As Object, e As EventArgs) Handles TrabajadoresPersonalToolStripMenuItem.Click
         With frmListadoObreros
             .destino.Text = "principal"
             .ShowDialog()

@@ -170,6 +170,145 @@ Partial Public Class frmPrincipal
     End Sub
 
     ''' <summary>
+    ''' Adds one 72 px button per entry whose permission slot is granted, 75 px apart from x = 3.
+    ''' Each entry holds the slot of the permission field, the image and the click handler.
+    ''' </summary>
+    Private Sub añadirBotonesPermiso(pagina As TabPage, permiso As String, botones As (Integer, Image, EventHandler)())
+        Dim posicionBoton As Integer = 3
+        For Each boton In botones
+            If traducirPermiso(permiso, boton.Item1).Split(",")(0) Then
+                Dim btn As New Button
+                btn.Size = New Size(72, 72)
+                btn.Location = New Point(posicionBoton, 2)
+                btn.BackColor = SystemColors.Control
+                btn.Image = boton.Item2
+                AddHandler btn.Click, boton.Item3
+                pagina.Controls.Add(btn)
+                posicionBoton += 75
+            End If
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Slots of permisoContabilidad: 0 accounts, 1 entries, 2 PyG, 3 SS, 4 BS.
+    ''' </summary>
+    Private Sub controlesContabilidad()
+        tpContabilidad.Controls.Clear()
+        tcControles.TabPages.Add(tpContabilidad)
+        Dim botones As (Integer, Image, EventHandler)() = {
+            (0, My.Resources.cuentas_64, AddressOf clicbtnContabilidadCuentas),
+            (1, My.Resources.apuntes_64, AddressOf clicbtnContabilidadApuntes),
+            (1, My.Resources.recibos64, AddressOf clicbtnIngresosRecibosContabilidad),
+            (2, My.Resources.pyg_64, AddressOf clicbtnContabilidadPyg),
+            (3, My.Resources.ss_64, AddressOf clicbtnContabilidadSs),
+            (4, My.Resources.bs_64, AddressOf clicbtnContabilidadBs)
+        }
+        añadirBotonesPermiso(tpContabilidad, CStr(RWUSUARIOACTIVO!permisoContabilidad), botones)
+    End Sub
+
+    ''' <summary>
+    ''' Slots of permisoObligaciones: 0 models 111 and 123, 1 115, 2 130, 3 131, 4 303, 5 309, 6 349,
+    ''' 7 347 and 8 the legalisation of books.
+    ''' </summary>
+    Private Sub controlesObligaciones()
+        tpObligaciones.Controls.Clear()
+        tcControles.TabPages.Add(tpObligaciones)
+        ' The 303 opens monthly or quarterly, as the company files it in empresa_obligaciones.
+        Dim obligaciones() As DataRow = consultar("SELECT idempresa, mod_303 FROM empresa_obligaciones", bdComunServer).Select("idempresa=" & IDEMPRESAACTIVA)
+        Dim periodicidad303 As String = If(obligaciones.Length > 0, obligaciones(0)("mod_303").ToString(), "")
+        Dim botones As (Integer, Image, EventHandler)() = {
+            (0, My.Resources.mod111_190_64, AddressOf clicbtnObligaciones111),
+            (0, My.Resources.mod123_64, AddressOf clicbtnObligaciones123),
+            (1, My.Resources.mod115_180_64, AddressOf clicbtnObligaciones115),
+            (2, My.Resources.mod130_64, AddressOf clicbtnObligaciones130),
+            (3, My.Resources.mod131_64, AddressOf clicbtnObligaciones131),
+            (4, My.Resources.mod303_390_64, Sub(sender As Object, e As EventArgs) clicbtnObligaciones303(sender, e, periodicidad303)),
+            (5, My.Resources.mod309_64, AddressOf clicbtnObligaciones309),
+            (6, My.Resources.mod349_64, AddressOf clicbtnObligaciones349),
+            (7, My.Resources.mod347_64, AddressOf clicbtnObligaciones347),
+            (8, My.Resources.registroMercantil_64, AddressOf clicbtnObligacionesLegalizacion)
+        }
+        añadirBotonesPermiso(tpObligaciones, CStr(RWUSUARIOACTIVO!permisoObligaciones), botones)
+    End Sub
+
+    Private Sub clicbtnObligaciones123(sender As Object, e As EventArgs)
+        Using formulario123 As New frmMod123_193
+            formulario123.udEjercicio.Value = udEjercicio.Value
+            formulario123.ShowDialog()
+        End Using
+        cargarNotificaciones()
+    End Sub
+
+    ''' <summary>
+    ''' Slot 0 of permisoComunicaciones: loading documents, and the chat.
+    ''' </summary>
+    Private Sub controlesComunicaciones()
+        tpComuncaciones.Controls.Clear()
+        tcControles.TabPages.Add(tpComuncaciones)
+        Dim botones As (Integer, Image, EventHandler)() = {
+            (0, My.Resources.cargardocumentos_64, AddressOf clicbtnComunicacionesDocumento),
+            (0, My.Resources.chatGpt_64, AddressOf clicbtnComunicacionesChat)
+        }
+        añadirBotonesPermiso(tpComuncaciones, CStr(RWUSUARIOACTIVO!permisoComunicaciones), botones)
+    End Sub
+
+    Private Sub clicbtnComunicacionesChat(sender As Object, e As EventArgs)
+        frmChatGpt.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Slots of permisoVehiculosLogistica: 0 routes, 1 planning.
+    ''' </summary>
+    Private Sub controlesVehiculosLogistica()
+        tpVehiculosLogistica.Controls.Clear()
+        tcControles.TabPages.Add(tpVehiculosLogistica)
+        Dim botones As (Integer, Image, EventHandler)() = {
+            (0, My.Resources.rutas_64, AddressOf clicbtnVehiculosRutas),
+            (1, My.Resources.planificacion_64, AddressOf clicbtnVehiculosPlanificacion)
+        }
+        añadirBotonesPermiso(tpVehiculosLogistica, CStr(RWUSUARIOACTIVO!permisoVehiculosLogistica), botones)
+    End Sub
+
+    Private Sub clicbtnVehiculosRutas(sender As Object, e As EventArgs)
+        With frmListadoRutas
+            ' An empty destination makes a double-click edit the route.
+            .lbDestino.Text = ""
+            .ShowDialog()
+        End With
+    End Sub
+
+    Private Sub clicbtnVehiculosPlanificacion(sender As Object, e As EventArgs)
+        With frmEditarPlanificacion
+            .cargarDias()
+            .ShowDialog()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Opens the warehouse stock. origen ("" from the warehouse tab, "mecanica" from the workshop
+    ''' tab) becomes the listing's destination.
+    ''' </summary>
+    Private Sub clicbtnAlmacenStock(sender As Object, e As EventArgs, origen As String)
+        With frmListadoAlmacen
+            .lbDestino.Text = origen
+            .txtEscasos.Text = "Todos"
+            cargarComboAlmacenes(.txtAlmacen)
+            If traducirPermiso(RWUSUARIOACTIVO.Item("permisoIngresos"), 10).Split(",")(0) Then
+                .txtbusca.Width = 442
+                .pnGrupo.Visible = True
+                .lvListado.Columns(2).Width = 200
+                .lvListado.Columns(3).Width = 300
+            Else
+                .lvListado.Columns(2).Width = 0
+                .lvListado.Columns(3).Width = 500
+            End If
+            .cargarGrupos()
+            .cargarListado()
+            .ShowDialog()
+        End With
+    End Sub
+
+    ''' <summary>
     ''' Builds the workshop tab with a left group of purchase and stock buttons and a right-aligned
     ''' group of sales documents.
     ''' </summary>
@@ -631,7 +770,7 @@ Partial Public Class frmPrincipal
 
         End With
     End Sub
-    Private Sub clicbtnPersonalizadoPiezas(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub clicbtnPersonalizadoPiezas(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProductosPiezasToolStripMenuItem.Click
         With frmListadoPiezas
 
             .lbDestino.Text = "principal"

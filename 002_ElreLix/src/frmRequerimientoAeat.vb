@@ -89,7 +89,7 @@ Public Class frmRequerimientoAeat
         bgwRequerimiento.ReportProgress(1)
 
         'genero el requerimiento
-        generar(bgwRequerimiento, librosFacturasEmitidas, chSoporteEmitidas.Checked, librosFacturasRecibidas, chSoporteRecibidas.Checked, librosBienesInversion, chSoporteBienesInversion.Checked, rwEmpresa, CInt(udEjercicio.Value), ruta, erroresRequerimiento)
+        modRequerimientoAeat.generar(bgwRequerimiento, librosFacturasEmitidas, chSoporteEmitidas.Checked, librosFacturasRecibidas, chSoporteRecibidas.Checked, librosBienesInversion, chSoporteBienesInversion.Checked, rwEmpresa, CInt(udEjercicio.Value), ruta, erroresRequerimiento)
 
 
     End Sub

@@ -5,7 +5,8 @@ Public Class frmSolicitudContrato
         estiloAsesoria(Me)
     End Sub
 
-    Friend Sub mostrarMisSolicitudes()
+    Friend Sub consultarSolicitudes()
+        cargarMias()
     End Sub
 
     Private Sub frmSolicitudContrato_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load

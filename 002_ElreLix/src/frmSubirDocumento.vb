@@ -214,7 +214,6 @@ Public Class frmSubirDocumento
     Private Function ConvertirCsvXlsx(rutaCSV As String) As String
         Dim rutaXLSX As String = Path.Combine(Path.GetDirectoryName(rutaCSV), Path.GetFileNameWithoutExtension(rutaCSV) & ".xlsx")
 
-        ExcelPackage.License.SetNonCommercialPersonal("valdenor")
         ' Leer y escribir con lectura de archivo CSV completo
         Dim lineas = System.IO.File.ReadAllLines(rutaCSV)
         If lineas.Length = 0 Then

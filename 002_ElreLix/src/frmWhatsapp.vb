@@ -419,6 +419,26 @@ Public Class frmWhatsapp
     End Function
 
     ''' <summary>
+    ''' Pide a shell32 el icono de la ruta (o de la extensión, con SHGFI_USEFILEATTRIBUTES) y lo
+    ''' devuelve como Bitmap. Nothing si no hay icono o shell32 no está disponible.
+    ''' </summary>
+    Private Function GetShellIconCore(ruta As String, large As Boolean, soloExtension As Boolean) As Image
+        Try
+            Dim info As New SHFILEINFO()
+            Dim flags As Integer = &H100 Or If(large, 0, 1) Or If(soloExtension, &H10, 0)
+            SHGetFileInfo(ruta, If(soloExtension, &H80, 0), info, Marshal.SizeOf(info), flags)
+            If info.hIcon = IntPtr.Zero Then Return Nothing
+            Try
+                Return Icon.FromHandle(info.hIcon).ToBitmap()
+            Finally
+                DestroyIcon(info.hIcon)
+            End Try
+        Catch ex As Exception
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>
     ''' Devuelve un ícono de Shell adecuado para adjuntos de WhatsApp. Si el archivo local existe,
     ''' usa su ícono real. Si no existe, genera un ícono “pseudo-archivo” por extensión derivada
     ''' de filename, path_local o mime_type. Finalmente recae en un ícono genérico.

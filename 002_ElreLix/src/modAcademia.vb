@@ -152,6 +152,25 @@ Module modAcademia
     End Sub
 
 
+    ''' <summary>
+    ''' Rellena la plantilla del diploma con los datos de la formación (fila de acd_gruposAlumnos):
+    ''' cada marca «CAMPO» del documento se sustituye por su valor.
+    ''' </summary>
+    Private Sub generarDiploma(idFormacion As Integer, doc As Document)
+        Dim f As DataRow = modConexionServer.consultar("SELECT ing_clientes.*, acd_cursos.nombre curso, (acd_cursos.horasTeoria+acd_cursos.horasPractica) horas, acd_cursos.modalidad, acd_grupos.fechaInicio, acd_grupos.fechaFin FROM acd_gruposAlumnos JOIN ing_clientes ON acd_gruposAlumnos.idAlumno=ing_clientes.id JOIN acd_grupos ON acd_gruposAlumnos.idgrupo=acd_grupos.id JOIN acd_cursos ON acd_grupos.idcurso=acd_cursos.id WHERE acd_gruposAlumnos.id=@p0", bdEmpresaServer, idFormacion).Rows(0)
+        Dim empresa As DataRow = modConexionServer.consultar("SELECT * FROM empresas WHERE id=@p0", bdComunServer, IDEMPRESAACTIVA).Rows(0)
+        Dim campos As New Dictionary(Of String, String) From {
+            {"«ALUMNO»", nombreCompleto(f)}, {"«DNI»", f("cif").ToString}, {"«CURSO»", f("curso").ToString},
+            {"«HORAS»", f("horas").ToString}, {"«MODALIDAD»", f("modalidad").ToString},
+            {"«FECHA_INICIO»", If(IsDBNull(f("fechaInicio")), "", CDate(f("fechaInicio")).ToShortDateString)},
+            {"«FECHA_FIN»", If(IsDBNull(f("fechaFin")), "", CDate(f("fechaFin")).ToShortDateString)},
+            {"«EMPRESA»", nombreCompleto(empresa)}, {"«CIF_EMPRESA»", empresa("cif").ToString},
+            {"«FECHA»", Date.Today.ToShortDateString}}
+        For Each campo In campos
+            doc.Content.Find.Execute(FindText:=campo.Key, ReplaceWith:=campo.Value, Replace:=WdReplace.wdReplaceAll)
+        Next
+    End Sub
+
     Private Sub imprimirPdf(rutaPdf As String)
         Dim Proced As New Process()
         With Proced

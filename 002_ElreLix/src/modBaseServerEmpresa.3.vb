@@ -2260,47 +2260,39 @@ Partial Module modBaseServerEmpresa
     Private Sub actualizarTablasComunesEmpresa()
         Dim tabla As String
 
-        indice += 1
         tabla = "bancos"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN cuentabanco VARCHAR(150) DEFAULT ''")
 
-        indice += 1
         tabla = "codigoprovincias"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN codigo VARCHAR(150) DEFAULT ''")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN pais VARCHAR(150) DEFAULT ''")
 
-        indice += 1
         tabla = "empresa_actividades"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN idactividad INT(11) DEFAULT 0")
 
-        indice += 1
         tabla = "empresa_obligaciones"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN mod_200 VARCHAR(150) DEFAULT ''")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN mod_202 VARCHAR(150) DEFAULT ''")
 
-        indice += 1
         tabla = "licencias"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN serial VARCHAR(150) DEFAULT ''")
 
-        indice += 1
         tabla = "mensajes_whatsapp"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN empresa VARCHAR(150) DEFAULT ''")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN sin_leer VARCHAR(150) DEFAULT ''")
 
-        indice += 1
         tabla = "rrhh_convenio_categorias"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN categoria VARCHAR(150) DEFAULT ''")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN idcategoria INT(11) DEFAULT 0")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN idconvenio INT(11) DEFAULT 0")
 
-        indice += 1
         tabla = "rrhh_convenio_tablas"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN codigoconcepto TEXT")
@@ -2311,7 +2303,6 @@ Partial Module modBaseServerEmpresa
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN importe DECIMAL(15,4) DEFAULT 0")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN periodicidad VARCHAR(150) DEFAULT ''")
 
-        indice += 1
         tabla = "rrhh_convenios"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN codigo VARCHAR(150) DEFAULT ''")
@@ -2321,7 +2312,6 @@ Partial Module modBaseServerEmpresa
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN nombre VARCHAR(150) DEFAULT ''")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN url VARCHAR(150) DEFAULT ''")
 
-        indice += 1
         tabla = "rrhh_convenios_boe"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN departamento VARCHAR(150) DEFAULT ''")
@@ -2333,7 +2323,6 @@ Partial Module modBaseServerEmpresa
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN urlhtml TEXT")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN urlpdf VARCHAR(150) DEFAULT ''")
 
-        indice += 1
         tabla = "rrhh_param_escala_irpf"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN cuotadesde DECIMAL(15,4) DEFAULT 0")
@@ -2341,7 +2330,6 @@ Partial Module modBaseServerEmpresa
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN ejercicio INT(11) DEFAULT 0")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN tipo VARCHAR(150) DEFAULT ''")
 
-        indice += 1
         tabla = "rrhh_param_grupos"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN basemaxima DECIMAL(15,4) DEFAULT 0")
@@ -2351,7 +2339,6 @@ Partial Module modBaseServerEmpresa
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN ejercicio INT(11) DEFAULT 0")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN grupo VARCHAR(150) DEFAULT ''")
 
-        indice += 1
         tabla = "rrhh_parametros"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN clave VARCHAR(150) DEFAULT ''")
@@ -2359,18 +2346,15 @@ Partial Module modBaseServerEmpresa
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN ejercicio INT(11) DEFAULT 0")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN valor VARCHAR(150) DEFAULT ''")
 
-        indice += 1
         tabla = "rrhh_tarifa_at"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN codigo VARCHAR(150) DEFAULT ''")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN ejercicio INT(11) DEFAULT 0")
 
-        indice += 1
         tabla = "tareas"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN notificacion VARCHAR(150) DEFAULT ''")
 
-        indice += 1
         tabla = "usuarios"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN idtecnico INT(11) DEFAULT 0")

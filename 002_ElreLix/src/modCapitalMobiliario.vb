@@ -407,7 +407,7 @@ Friend Module modCapitalMobiliario
         periodos = 0
         ' A quarter that fails to load is skipped like one not presented. periodos counts only the
         ' quarters found. Box 09 holds the retention.
-        For Each periodo In {"1T", "2T", "3T", "4T"}
+        For Each periodo As String In {"1T", "2T", "3T", "4T"}
             Try
                 Dim declaracion = modModelosAeat.CargarPresentada("123", ejercicio, periodo)
                 If declaracion IsNot Nothing Then

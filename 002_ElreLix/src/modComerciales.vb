@@ -385,7 +385,7 @@ Module modComerciales
     ''' tbFacturas is used as-is as the report data. The date range only fills header parameters.
     ''' </summary>
     Private Function documentoListadoFactura(tbFacturas As DataTable, fechaDesde As DateTime, fechaHasta As DateTime)
-        Dim nombreEmpresa As String = RWEMPRESA
+        Dim nombreEmpresa As String = RWEMPRESA("nombre")
 
         Dim documento As New rptListadoFacturaComerciales
 

@@ -1,9 +1,9 @@
 Imports System.Data
 Imports System.Data.OleDb
 
-Module modConexionApp
-    Private conexion As New OleDbConnection
-    Public Sub conexionBdApp()
+Class modConexionApp
+    Private Shared conexion As New OleDbConnection
+    Public Shared Sub conexionBdApp()
         Dim connectionString As String =
                 "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & My.Application.Info.DirectoryPath & "\base_app;" _
                 & "Jet OLEDB:Database Password=<APP_DB_PASSWORD>"
@@ -22,7 +22,7 @@ Module modConexionApp
             Call conexionBdApp()
         End Try
     End Sub
-    Public Function consultar(ByVal sql As String) As DataTable
+    Public Shared Function consultar(ByVal sql As String) As DataTable
         ' Creamos un conjunto de datos.
         Dim da As OleDbDataAdapter
         ' Creamos el adaptadr.
@@ -32,7 +32,7 @@ Module modConexionApp
         da.Fill(ds)
         Return ds.Tables(0)
     End Function
-    Public Sub execSql(ByVal sql As String)
+    Public Shared Sub execSql(ByVal sql As String)
         Dim comando As OleDbCommand = New OleDbCommand(sql, conexion)
         comando.ExecuteNonQuery()
         If sql.IndexOf("control", StringComparison.OrdinalIgnoreCase) >= 0 Then
@@ -40,4 +40,4 @@ Module modConexionApp
         End If
     End Sub
 
-End Module
+End Class

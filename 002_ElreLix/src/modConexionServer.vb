@@ -134,6 +134,15 @@ Module modConexionServer
         End If
     End Sub
 
+    ' One argument names the app database (base_app), two the server.
+    Public Function consultar(ByVal sql As String) As DataTable
+        Return modConexionApp.consultar(sql)
+    End Function
+
+    Public Sub execSql(ByVal sql As String)
+        modConexionApp.execSql(sql)
+    End Sub
+
     Public Sub actualizarImagen(ByVal imagen As Image, ByVal tabla As String, ByVal columna As String, ByVal id As Integer, ByVal baseDatos As String)
         Using conexionLocal As MySqlConnection = abrirConexion(baseDatos)
             Try

@@ -28,6 +28,31 @@ Partial Module modD2
     End Sub
 
     ''' <summary>
+    ''' Escribe MEMORIA.rtf en ruta: actividad de la empresa, bases de presentación y resultado del
+    ''' ejercicio (saldo de la cuenta 129).
+    ''' </summary>
+    Private Sub generarDeposito_memoria(ejercicio As Integer, ruta As String, bgwLegalizacion As System.ComponentModel.BackgroundWorker)
+        Dim drEmpresa As DataRow = modConexionServer.consultar("SELECT * FROM empresas WHERE id=@p0", bdComunServer, IDEMPRESAACTIVA).Rows(0)
+        Dim actividades As DataTable = modConexionServer.consultar("SELECT descripcion FROM empresa_actividades WHERE idempresa=@p0 ORDER BY principal DESC", bdComunServer, IDEMPRESAACTIVA)
+        guardarRtf(ruta & "\MEMORIA.rtf", "#MEMORIA DEL EJERCICIO " & ejercicio,
+            "#1. ACTIVIDAD DE LA EMPRESA",
+            nombreCompleto(drEmpresa) & ", con NIF " & drEmpresa("cif") & " y domicilio en " & direccionCompleta(drEmpresa) & ", tiene por actividad: " &
+                If(actividades.Rows.Count = 0, "-", String.Join("; ", actividades.AsEnumerable().Select(Function(r) r("descripcion").ToString))) & ".",
+            "#2. BASES DE PRESENTACIÓN DE LAS CUENTAS ANUALES",
+            "Las cuentas anuales se han obtenido de los registros contables de la empresa y se presentan según el Plan General de Contabilidad de Pymes.",
+            "#3. RESULTADO DEL EJERCICIO",
+            "El saldo de la cuenta 129, Resultado del ejercicio, es de " & FormatNumber(saldoPyG(ejercicio)) & " euros.")
+    End Sub
+
+    ''' <summary>
+    ''' Escribe en ruta el certificado de aprobación de las cuentas del ejercicio por la junta.
+    ''' </summary>
+    Private Sub generarCertificadoDeposito(ejercicio As Integer, ruta As String, bgwLegalizacion As System.ComponentModel.BackgroundWorker, fechaJunta As String)
+        Dim drEmpresa As DataRow = modConexionServer.consultar("SELECT * FROM empresas WHERE id=@p0", bdComunServer, IDEMPRESAACTIVA).Rows(0)
+        certificadoAprobacionCuentas(drEmpresa, ejercicio, fechaJunta, ruta & "\CERTIFICADO.rtf")
+    End Sub
+
+    ''' <summary>
     ''' Sums the entries of ejercicio on accounts whose code starts with 129, leaving out entries
     ''' whose origin is 'Cierre'. Only the one calendar year is covered, unlike sqlSituacion.
     ''' </summary>

@@ -12,7 +12,7 @@ Module modEjecuciones
     <STAThread>
     Sub main()
         inicializarAplicacion()
-        conexionBdApp()
+        modConexionApp.conexionBdApp()
 
 
         ' This sits outside the Try, so an empty control table raises here. A missing or null
@@ -67,8 +67,6 @@ Module modEjecuciones
 
         ' Without this provider, .NET cannot resolve legacy Windows code pages by name or number.
         Encoding.RegisterProvider(CodePagesEncodingProvider.Instance)
-        Application.SetHighDpiMode(HighDpiMode.DpiUnaware)
-        Application.SetDefaultFont(New Font("Microsoft Sans Serif", 8.25!))
         modTema.Inicializar()
 
         AddHandler Application.ApplicationExit, Sub(s, e) InformesCrystal.ClienteInformes.Finalizar()

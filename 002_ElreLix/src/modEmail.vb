@@ -17,7 +17,7 @@ Module modEmail
             smtpServer.EnableSsl = ssl
             ' Empty entries are kept, so a trailing ";" yields an empty address, which makes
             ' To.Add throw and the send is reported as failed.
-            Dim destinatarios = emailDestinatario.Split(";", StringSplitOptions.None)
+            Dim destinatarios = emailDestinatario.Split({";"}, StringSplitOptions.None)
             For Each d In destinatarios
                 mail.To.Add(d.Trim())
             Next
@@ -30,7 +30,7 @@ Module modEmail
             mail.IsBodyHtml = True
             Dim listaAdjuntos As New List(Of String)()
             If Not String.IsNullOrWhiteSpace(rutaAdjunto) Then
-                Dim archivos = rutaAdjunto.Split(";"c, StringSplitOptions.None)
+                Dim archivos = rutaAdjunto.Split({";"c}, StringSplitOptions.None)
                 For Each archivo In archivos
                     Dim ruta As String = archivo.Trim()
                     ' Blank or missing paths are skipped without notice, and only attached paths

@@ -191,4 +191,35 @@ Module modExtintores
     End Sub
 
 
+    ''' <summary>
+    ''' Redacta el contrato de mantenimiento de equipos contra incendios guardado con ese id (empresa,
+    ''' cliente, local, equipos incluidos, duración y prórroga) y lo abre en Word.
+    ''' </summary>
+    Friend Sub imprimirContratoMantenimiento(idContrato As Integer)
+        Dim c As DataRow = modConexionServer.consultar("SELECT * FROM extintor_contratomantenimiento WHERE id=@p0", bdEmpresaServer, idContrato).Rows(0)
+        Dim cliente As DataRow = modConexionServer.consultar("SELECT * FROM ing_clientes WHERE id=@p0", bdEmpresaServer, c("idcliente")).Rows(0)
+        Dim local As DataTable = modConexionServer.consultar("SELECT * FROM ing_clientes_locales WHERE id=@p0", bdEmpresaServer, c("idclientelocal"))
+        Dim repre As DataTable = modConexionServer.consultar("SELECT * FROM ing_clientes_representante WHERE id=@p0", bdEmpresaServer, c("idrepresentante"))
+        Dim empresa As DataRow = modConexionServer.consultar("SELECT * FROM empresas WHERE id=@p0", bdComunServer, IDEMPRESAACTIVA).Rows(0)
+        Dim equipos As New List(Of String)
+        If CBool(c("extintores")) Then equipos.Add("extintores")
+        If CBool(c("bies")) Then equipos.Add("bocas de incendio equipadas (BIE)")
+        If CBool(c("senales")) Then equipos.Add("señalización")
+        If CBool(c("alarmas")) Then equipos.Add("sistemas de alarma")
+        Dim ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "Contrato mantenimiento " & idContrato & ".rtf")
+        guardarRtf(ruta, "#CONTRATO DE MANTENIMIENTO DE EQUIPOS DE PROTECCIÓN CONTRA INCENDIOS",
+            "En " & empresa("poblacion") & ", a " & CDate(c("fecha")).ToShortDateString & ".",
+            "De una parte, como EMPRESA MANTENEDORA, " & nombreCompleto(empresa) & ", con NIF " & empresa("cif") & " y domicilio en " & direccionCompleta(empresa) & ".",
+            "De otra parte, como CLIENTE, " & nombreCompleto(cliente) & ", con NIF " & cliente("cif") & " y domicilio en " & direccionCompleta(cliente) &
+                If(repre.Rows.Count > 0, ", representado por " & repre.Rows(0)("nombre"), "") & ".",
+            "#CLÁUSULAS",
+            "PRIMERA. La empresa mantenedora realizará las revisiones periódicas de los siguientes equipos del cliente" &
+                If(local.Rows.Count > 0, ", instalados en " & direccionCompleta(local.Rows(0)), "") & ": " & If(equipos.Count = 0, "ninguno", String.Join(", ", equipos)) & ".",
+            "SEGUNDA. El contrato dura " & c("duracion") & " " & c("periodo") & " desde su firma" &
+                If(Val(c("duracion_prorroga").ToString) > 0, " y se prorrogará por periodos de " & c("duracion_prorroga") & " " & c("periodo_prorroga") & " salvo aviso en contra de una de las partes", "") & ".",
+            "Y en prueba de conformidad, ambas partes firman el presente contrato en el lugar y la fecha indicados.",
+            "LA EMPRESA MANTENEDORA" & vbTab & vbTab & vbTab & "EL CLIENTE")
+        modDocumentosLaborales.AbrirPdf(ruta)
+    End Sub
+
 End Module

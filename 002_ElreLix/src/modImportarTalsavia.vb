@@ -8,7 +8,7 @@ Module modImportarTalsavia
         cn.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ruta & ""
         cn.Open()
 
-        For x = 0 To tbFacturas.Rows.Count - 1
+        For x As Integer = 0 To tbFacturas.Rows.Count - 1
             guardarFactura(tbFacturas.Rows(x), idActividad, cn)
             bgwSincronizar.ReportProgress(x)
         Next
@@ -84,7 +84,7 @@ Module modImportarTalsavia
 
             'borrarPartidas
             execSql("DELETE FROM ing_facturaspartidas WHERE idfactura=" & idFacturaGuardada & "", bdEmpresaServer)
-            For x = 0 To tbPartidas.Rows.Count - 1
+            For x As Integer = 0 To tbPartidas.Rows.Count - 1
                 Dim codigo As String = tbPartidas.Rows(x)("Articulo")
                 Dim Nombre As String = tbPartidas.Rows(x)("Descripcion")
                 Dim cantidad As Double = tbPartidas.Rows(x)("Cantidad")

@@ -10,6 +10,18 @@ Module modIncidencias
     ''' </summary>
     Private impresorapredeterminada As New System.Drawing.Printing.PrinterSettings
 
+    ''' <summary>
+    ''' Avisa al despacho, en sus notificaciones, de que la empresa activa tiene incidencias contables
+    ''' sin resolver; si ya no le queda ninguna, quita el aviso.
+    ''' </summary>
+    Friend Sub notificarIncidencias()
+        If CInt(modConexionServer.consultar("SELECT COUNT(id) FROM cont_apuntes WHERE incidencia <> '' AND solucionIncidencia IS NULL", bdEmpresaServer).Rows(0)(0)) > 0 Then
+            notificarDespacho("Incidencias contables")
+        Else
+            eliminarNotificacionDespacho("Incidencias contables")
+        End If
+    End Sub
+
     Friend Sub imprimir(tabla As DataTable)
         Dim informe As New rptIncidencias()
         informe.SetDataSource(tabla)

@@ -14,7 +14,7 @@ Module modInformesPiezas
 
         objrpt.SetDataSource(tabla)
 
-        Dim logo As Image = obtenerLogo(0)
+        Dim logo As String = obtenerLogo(0)
 
         objrpt.SetParameterValue("img", logo)
         objrpt.SetParameterValue("prmNombreEmpresa", frmPrincipal.lbNombre.Text)
@@ -31,7 +31,7 @@ Module modInformesPiezas
         Dim objrpt As New rptPiezasFabricadas
 
         objrpt.SetDataSource(tabla)
-        Dim logo As Image = obtenerLogo(0)
+        Dim logo As String = obtenerLogo(0)
 
         objrpt.SetParameterValue("img", logo)
         objrpt.SetParameterValue("prmNombreEmpresa", frmPrincipal.lbNombre.Text)

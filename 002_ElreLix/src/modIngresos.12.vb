@@ -2,8 +2,6 @@ Imports ElreLix.InformesCrystal
 
 Module modIngresos
 
-    Private impresorapredeterminada As Printing.PrinterSettings
-
     Friend Sub imprimirAlbaran(idAlbaran As Integer, copias As Integer)
         Dim informe = documentoAlbaran(idAlbaran)
         ' impresorapredeterminada must be assigned before this is called.

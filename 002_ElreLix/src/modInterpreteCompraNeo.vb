@@ -201,7 +201,7 @@ Module modInterpreteCompraNeo
     ''' Each ";"-separated section needs at least four "x"-separated parts in page units, which are
     ''' scaled to the PictureBox before cropping. An empty input returns "".
     ''' </summary>
-    Private Function mapearImagen(coordenadas As String, coordenadasComplementarias As String, desplazamientoY As Integer, limpiarControles As Boolean, PBORIGEN_H As Decimal, PBORIGEN_W As Decimal) As String
+    Friend Function mapearImagen(coordenadas As String, coordenadasComplementarias As String, desplazamientoY As Integer, limpiarControles As Boolean, PBORIGEN_H As Decimal, PBORIGEN_W As Decimal) As String
         If String.IsNullOrEmpty(coordenadas) Then
             Return ""
         End If

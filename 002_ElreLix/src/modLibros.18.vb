@@ -32,7 +32,6 @@ Module modDescargaFacturasLibros
         Dim carpetaRaiz As String
         Using dlg As New FolderBrowserDialog
             dlg.Description = "Carpeta donde guardar las " & titulo.ToLower() & " (" & facturas.Count & ")"
-            dlg.UseDescriptionForTitle = True
             Dim carpetaPrevia = GetSetting("ElreLix", "Libros", CLAVE_REGISTRO, "")
             ' The last folder is reused only if it still exists. Otherwise the dialog opens at My
             ' Documents.
@@ -100,7 +99,7 @@ Module modDescargaFacturasLibros
                         If facturasGeneradasPorPrograma Then
                             pdfFacturaExt(f.IdOrigen, rutaDestino, "Guardar")
                         Else
-                            facturaPdf(f.IdOrigen, rutaDestino, "Guardar", True, empresaFach)
+                            modIngresos.facturaPdf(f.IdOrigen, rutaDestino, "Guardar", True, empresaFach)
                         End If
                         ' The generating call can return without writing the file, so success is
                         ' judged by the file existing.

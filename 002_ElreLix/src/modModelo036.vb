@@ -292,7 +292,7 @@ Module modModelo036
         o.Lugar = Texto(d.Empresa, "poblacion")
         ' Effective date defaults to the earliest activity alta date. It stays today when no
         ' activity has one.
-        Dim fechas = (From r As DataRow In d.Actividades.Rows Select Fecha(r, "alta")).Where(Function(f) f.HasValue).Select(Function(f) f.Value).ToList()
+        Dim fechas = (From r As DataRow In d.Actividades.Rows.Cast(Of DataRow)() Select Fecha(r, "alta")).Where(Function(f) f.HasValue).Select(Function(f) f.Value).ToList()
         If fechas.Count > 0 Then o.FechaEfectos = fechas.Min()
         Dim dtO = consultar("SELECT * FROM empresa_obligaciones WHERE idempresa=" & idEmpresa, bdComunServer)
         If dtO.Rows.Count > 0 Then
@@ -411,7 +411,7 @@ Module modModelo036
         If Not IO.Directory.Exists(dir) Then IO.Directory.CreateDirectory(dir)
         Dim ruta = IO.Path.Combine(dir, d.Nif & ".036.txt")
         ' An existing file for the same NIF is overwritten.
-        IO.File.WriteAllText(ruta, Generar(d, o), System.Text.Encoding.Latin1)
+        IO.File.WriteAllText(ruta, Generar(d, o), System.Text.Encoding.GetEncoding(28591))
         Return ruta
     End Function
 
@@ -568,11 +568,11 @@ Module modModelo036
         ' effective date. M: those with an alta or a baja on or after the effective date.
         Select Case o.Tipo
             Case "A"
-                Return (From r As DataRow In d.Actividades.Rows Where Not Fecha(r, "baja").HasValue).ToList()
+                Return (From r As DataRow In d.Actividades.Rows.Cast(Of DataRow)() Where Not Fecha(r, "baja").HasValue).ToList()
             Case "B"
-                Return (From r As DataRow In d.Actividades.Rows Where Not Fecha(r, "baja").HasValue OrElse Fecha(r, "baja").Value >= o.FechaEfectos).ToList()
+                Return (From r As DataRow In d.Actividades.Rows.Cast(Of DataRow)() Where Not Fecha(r, "baja").HasValue OrElse Fecha(r, "baja").Value >= o.FechaEfectos).ToList()
             Case Else
-                Return (From r As DataRow In d.Actividades.Rows Where (Fecha(r, "alta").HasValue AndAlso Fecha(r, "alta").Value >= o.FechaEfectos) OrElse (Fecha(r, "baja").HasValue AndAlso Fecha(r, "baja").Value >= o.FechaEfectos)).ToList()
+                Return (From r As DataRow In d.Actividades.Rows.Cast(Of DataRow)() Where (Fecha(r, "alta").HasValue AndAlso Fecha(r, "alta").Value >= o.FechaEfectos) OrElse (Fecha(r, "baja").HasValue AndAlso Fecha(r, "baja").Value >= o.FechaEfectos)).ToList()
         End Select
     End Function
 
@@ -581,7 +581,7 @@ Module modModelo036
         Dim lista As New List(Of Pagina036)
         ' Only the first two premises by id are used, and the same ones are repeated on every
         ' activity page.
-        Dim locales = (From r As DataRow In d.Locales.Rows Take 2).ToList()
+        Dim locales = (From r As DataRow In d.Locales.Rows.Cast(Of DataRow)() Take 2).ToList()
         For Each ra In ActividadesDeclaradas(d, o)
             Dim p As New Pagina036("040")
             Dim clave = SoloDigitos(Texto(ra, "clave"))
@@ -642,7 +642,7 @@ Module modModelo036
     Private Function Pagina5(d As Datos036, o As Opciones036) As Pagina036
         Dim p As New Pagina036("050")
         ' Only activities without a baja are considered for VAT.
-        Dim acts = (From r As DataRow In d.Actividades.Rows Where Not Fecha(r, "baja").HasValue).ToList()
+        Dim acts = (From r As DataRow In d.Actividades.Rows.Cast(Of DataRow)() Where Not Fecha(r, "baja").HasValue).ToList()
         Dim fEfectos As Date = o.FechaEfectos
         If o.Tipo = "A" OrElse ModificaAlguna(o, "131") Then
             p.Poner(11, "S")

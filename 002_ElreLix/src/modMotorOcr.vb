@@ -208,6 +208,51 @@ Partial Module modMotorOcr
         Return palabras
     End Function
 
+    ''' <summary>
+    ''' Reconoce una imagen PGM con Tesseract en el modo de segmentación indicado y devuelve sus
+    ''' palabras. Quien llama tiene tomado _bloqueoTesseract.
+    ''' </summary>
+    Private Function ReconocerPalabras(pgm() As Byte, resolucion As Integer, modo As Integer) As List(Of PalabraTsv)
+        CargarNativas()
+        Return LeerTsv(TsvTesseract(pgm, resolucion, modo))
+    End Function
+
+    ' Aparte de ReconocerPalabras para que Mono enlace sus llamadas nativas cuando CargarNativas
+    ' ya ha indicado las librerías.
+    Private Function TsvTesseract(pgm() As Byte, resolucion As Integer, modo As Integer) As String
+        If _api = IntPtr.Zero Then
+            Dim api As IntPtr = TessBaseAPICreate()
+            ' Sin carpeta tessdata junto al programa se usan los datos instalados en el sistema.
+            Dim datos As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "tessdata")
+            If TessBaseAPIInit3(api, If(Directory.Exists(datos), datos, Nothing), "spa") <> 0 Then Throw New InvalidOperationException("No se pudo iniciar Tesseract")
+            _api = api
+        End If
+        Dim pix As IntPtr = pixReadMem(pgm, New UIntPtr(CULng(pgm.Length)))
+        If pix = IntPtr.Zero Then Throw New InvalidOperationException("Leptonica no pudo leer la imagen")
+        Try
+            TessBaseAPISetPageSegMode(_api, modo)
+            TessBaseAPISetImage2(_api, pix)
+            TessBaseAPISetSourceResolution(_api, resolucion)
+            If TessBaseAPIRecognize(_api, IntPtr.Zero) <> 0 Then Throw New InvalidOperationException("Tesseract no pudo reconocer la imagen")
+            Dim texto As IntPtr = TessBaseAPIGetTsvText(_api, 0)
+            Try
+                ' El TSV viene en UTF-8.
+                Dim largo As Integer = 0
+                Do While Marshal.ReadByte(texto, largo) <> 0
+                    largo += 1
+                Loop
+                Dim bytes(largo - 1) As Byte
+                Marshal.Copy(texto, bytes, 0, largo)
+                Return System.Text.Encoding.UTF8.GetString(bytes)
+            Finally
+                TessDeleteText(texto)
+            End Try
+        Finally
+            TessBaseAPIClear(_api)
+            pixDestroy(pix)
+        End Try
+    End Function
+
     Friend Sub PrecargarMotores()
     End Sub
 

@@ -174,7 +174,7 @@ Module modNominaInterprete
         Dim cifInterpretado = mapearImagenInterprete(yStringAltura & ";" & yString, "", 0, True, frmEditarNominaInterprete).Trim
         ' When the reading contains '#', only the first and third pieces are kept and the second
         ' is dropped.
-        Dim cifSplit = cifInterpretado.Split("#", StringSplitOptions.None)
+        Dim cifSplit = cifInterpretado.Split({"#"}, StringSplitOptions.None)
         If cifSplit.Length > 1 Then
             cifInterpretado = cifSplit(0)
             Dim densidad As String = cifSplit(1)
@@ -248,11 +248,11 @@ Module modNominaInterprete
         Catch ex As Exception
             Return resultadoListas
         End Try
-        Dim SplitPuntoYComa = coordenadas.ToString.Split(";", StringSplitOptions.None)
+        Dim SplitPuntoYComa = coordenadas.ToString.Split({";"}, StringSplitOptions.None)
 
         For cx = 0 To SplitPuntoYComa.Length - 1 Step 1
             ' Each region needs four numeric parts, or the indexing or the conversion throws.
-            Dim SplitEquix = SplitPuntoYComa(cx).Split("x", StringSplitOptions.None)
+            Dim SplitEquix = SplitPuntoYComa(cx).Split({"x"}, StringSplitOptions.None)
             pnSelector = New Panel
             ' Named by the current child count, so after a clear the first panel is "0".
             pnSelector.Name = pb.Controls.Count
@@ -383,9 +383,9 @@ Module modNominaInterprete
                         Next
                     End If
                     ' A single dot with no comma is a decimal point, so "12.50" becomes "12,50".
-                    Dim puntos = interpretacion.Split(".", StringSplitOptions.None).Length - 1
+                    Dim puntos = interpretacion.Split({"."}, StringSplitOptions.None).Length - 1
                     If puntos = 1 Then
-                        Dim comas2 = interpretacion.Split(",", StringSplitOptions.None).Length - 1
+                        Dim comas2 = interpretacion.Split({","}, StringSplitOptions.None).Length - 1
                         If comas2 = 0 Then
                             interpretacion = interpretacion.Replace(".", ",")
                         Else

@@ -345,13 +345,13 @@ Module modSolicitudesContrato
 
     Friend Function listaDocumentos(ByVal s As DataRow) As String()
         ' RemoveEmptyEntries makes an empty column give an empty array rather than one empty name.
-        Return s("documentos").ToString().Split(";"c, StringSplitOptions.RemoveEmptyEntries)
+        Return s("documentos").ToString().Split({";"c}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
     ''' <summary>Documentos enviados por la asesoria para aportar a una solicitud ya recibida.</summary>
     Friend Function listaDocumentosRespuesta(ByVal s As DataRow) As String()
         If Not s.Table.Columns.Contains("documentosRespuesta") Then Return {}
-        Return s("documentosRespuesta").ToString().Split(";"c, StringSplitOptions.RemoveEmptyEntries)
+        Return s("documentosRespuesta").ToString().Split({";"c}, StringSplitOptions.RemoveEmptyEntries)
     End Function
 
     ''' <summary>Documentos del cliente seguidos de los aportados por la asesoria.</summary>
@@ -507,7 +507,7 @@ Module modSolicitudesContrato
         ' Splitting into at most three parts keeps the whole cleaned name in the last part. For
         ' example, "sol<clave>_2_NominaEnero.pdf" shows as "2. NominaEnero.pdf",
         ' "res<clave>_1_x.pdf" shows as "Asesoría: x.pdf", and any other name is shown unchanged.
-        Dim p() As String = fichero.Split("_"c, 3)
+        Dim p() As String = fichero.Split({"_"c}, 3)
         If p.Length = 3 AndAlso p(0).StartsWith("sol") Then Return p(1) & ". " & p(2)
         If p.Length = 3 AndAlso p(0).StartsWith("res") Then Return "Asesoría: " & p(2)
         Return fichero

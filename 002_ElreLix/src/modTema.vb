@@ -676,7 +676,7 @@ Module modTema
 
             ' Un MenuStrip con Dock=Top se manda detrás para que quede por
             ' encima de la cabecera y no la tape.
-            For Each ms In f.Controls.OfType(Of MenuStrip)().Where(Function(x) x.Dock = DockStyle.Top).ToList()
+            For Each ms As MenuStrip In f.Controls.OfType(Of MenuStrip)().Where(Function(x) x.Dock = DockStyle.Top).ToList()
                 ' Sent even further back, a top-docked MenuStrip is placed before the header and
                 ' stays above it.
                 ms.SendToBack()

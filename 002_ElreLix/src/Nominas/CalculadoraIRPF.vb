@@ -279,14 +279,14 @@ Namespace Nominas
             Next
 
             ' Por ascendientes.
-            For Each asc In d.Ascendientes
+            For Each asc As Ascendiente In d.Ascendientes
                 ' The amount is split among the people living with the parent, and values below 1
                 ' count as 1.
                 Dim nConv = New Decimal(Math.Max(1, asc.Convivencia))
                 Dim edadA = d.Ejercicio - asc.AnioNacimiento
                 Dim base As Decimal = 0
                 ' A disabled parent qualifies at any age.
-                If edadA >= 65 OrElse asc.Discapacidad <> GradoDiscapacidad.NoDiscapacitado Then base += p.MinimoAscendiente65
+                If edadA >= 65 OrElse asc.Discapacidad <> GradoDiscapacidad.Ninguna Then base += p.MinimoAscendiente65
                 If edadA >= 75 Then base += p.MinimoAscendiente75
                 total += base / nConv
                 total += MinimoDiscapacidad(asc.Discapacidad, 1D / nConv)

@@ -1,0 +1,95 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class frmListadoClientesMecanica
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.Label1 = New Label()
+        Me.txtbusca = New TextBox()
+        Me.btnAñadir = New Button()
+        Me.btnModificar = New Button()
+        Me.lbDestino = New Label()
+        Me.lvListado = New ListView()
+        Me.ColumnHeader1 = New ColumnHeader()
+        Me.ColumnHeader2 = New ColumnHeader()
+        Me.ColumnHeader3 = New ColumnHeader()
+        Me.ColumnHeader4 = New ColumnHeader()
+        Me.ColumnHeader5 = New ColumnHeader()
+        Me.SuspendLayout()
+        Me.Label1.Location = New Point(8, 11)
+        Me.Label1.Size = New Size(48, 22)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Text = "Buscar"
+        Me.txtbusca.Location = New Point(62, 8)
+        Me.txtbusca.Size = New Size(300, 22)
+        Me.txtbusca.Name = "txtbusca"
+        Me.btnAñadir.Location = New Point(368, 8)
+        Me.btnAñadir.Size = New Size(90, 22)
+        Me.btnAñadir.Name = "btnAñadir"
+        Me.btnAñadir.Text = "Añadir"
+        Me.btnModificar.Location = New Point(464, 8)
+        Me.btnModificar.Size = New Size(90, 22)
+        Me.btnModificar.Name = "btnModificar"
+        Me.btnModificar.Text = "Modificar"
+        Me.lbDestino.Visible = False
+        Me.lbDestino.Location = New Point(560, 8)
+        Me.lbDestino.Size = New Size(10, 22)
+        Me.lbDestino.Name = "lbDestino"
+        Me.lvListado.Location = New Point(8, 34)
+        Me.lvListado.Size = New Size(828, 478)
+        Me.lvListado.Anchor = CType(15, AnchorStyles)
+        Me.lvListado.View = View.Details
+        Me.lvListado.FullRowSelect = True
+        Me.lvListado.HideSelection = False
+        Me.lvListado.MultiSelect = False
+        Me.lvListado.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2, Me.ColumnHeader3, Me.ColumnHeader4, Me.ColumnHeader5})
+        Me.lvListado.Name = "lvListado"
+        Me.ColumnHeader1.Text = ""
+        Me.ColumnHeader1.Width = 0
+        Me.ColumnHeader2.Text = "Nombre"
+        Me.ColumnHeader2.Width = 250
+        Me.ColumnHeader3.Text = "CIF"
+        Me.ColumnHeader3.Width = 100
+        Me.ColumnHeader4.Text = "Teléfono"
+        Me.ColumnHeader4.Width = 100
+        Me.ColumnHeader5.Text = "Vehículos"
+        Me.ColumnHeader5.Width = 330
+        Me.AutoScaleDimensions = New SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = AutoScaleMode.Font
+        Me.ClientSize = New Size(860, 560)
+        Me.Controls.Add(Me.lvListado)
+        Me.Controls.Add(Me.lbDestino)
+        Me.Controls.Add(Me.btnModificar)
+        Me.Controls.Add(Me.btnAñadir)
+        Me.Controls.Add(Me.txtbusca)
+        Me.Controls.Add(Me.Label1)
+        Me.Name = "frmListadoClientesMecanica"
+        Me.StartPosition = FormStartPosition.CenterScreen
+        Me.Text = "Clientes de taller"
+        Me.ResumeLayout(False)
+    End Sub
+
+    Friend WithEvents Label1 As Label
+    Friend WithEvents txtbusca As TextBox
+    Friend WithEvents btnAñadir As Button
+    Friend WithEvents btnModificar As Button
+    Friend WithEvents lbDestino As Label
+    Friend WithEvents lvListado As ListView
+    Friend WithEvents ColumnHeader1 As ColumnHeader
+    Friend WithEvents ColumnHeader2 As ColumnHeader
+    Friend WithEvents ColumnHeader3 As ColumnHeader
+    Friend WithEvents ColumnHeader4 As ColumnHeader
+    Friend WithEvents ColumnHeader5 As ColumnHeader
+End Class

@@ -1,0 +1,95 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
+Partial Class frmListadoTareas
+    Inherits System.Windows.Forms.Form
+
+    <System.Diagnostics.DebuggerNonUserCode()>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then components.Dispose()
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()>
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.Label1 = New Label()
+        Me.txtBuscar = New TextBox()
+        Me.chRealizadas = New CheckBox()
+        Me.btnAñadir = New Button()
+        Me.btnModificar = New Button()
+        Me.lvListado = New ListView()
+        Me.ColumnHeader1 = New ColumnHeader()
+        Me.ColumnHeader2 = New ColumnHeader()
+        Me.ColumnHeader3 = New ColumnHeader()
+        Me.ColumnHeader4 = New ColumnHeader()
+        Me.ColumnHeader5 = New ColumnHeader()
+        Me.SuspendLayout()
+        Me.Label1.Location = New Point(8, 11)
+        Me.Label1.Size = New Size(48, 22)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Text = "Buscar"
+        Me.txtBuscar.Location = New Point(62, 8)
+        Me.txtBuscar.Size = New Size(250, 22)
+        Me.txtBuscar.Name = "txtBuscar"
+        Me.chRealizadas.Location = New Point(318, 8)
+        Me.chRealizadas.Size = New Size(122, 22)
+        Me.chRealizadas.Name = "chRealizadas"
+        Me.chRealizadas.Text = "Ver realizadas"
+        Me.btnAñadir.Location = New Point(446, 8)
+        Me.btnAñadir.Size = New Size(90, 22)
+        Me.btnAñadir.Name = "btnAñadir"
+        Me.btnAñadir.Text = "Añadir"
+        Me.btnModificar.Location = New Point(542, 8)
+        Me.btnModificar.Size = New Size(90, 22)
+        Me.btnModificar.Name = "btnModificar"
+        Me.btnModificar.Text = "Modificar"
+        Me.lvListado.Location = New Point(8, 34)
+        Me.lvListado.Size = New Size(728, 418)
+        Me.lvListado.Anchor = CType(15, AnchorStyles)
+        Me.lvListado.View = View.Details
+        Me.lvListado.FullRowSelect = True
+        Me.lvListado.HideSelection = False
+        Me.lvListado.MultiSelect = False
+        Me.lvListado.Columns.AddRange(New ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2, Me.ColumnHeader3, Me.ColumnHeader4, Me.ColumnHeader5})
+        Me.lvListado.Name = "lvListado"
+        Me.ColumnHeader1.Text = ""
+        Me.ColumnHeader1.Width = 0
+        Me.ColumnHeader2.Text = "Fecha"
+        Me.ColumnHeader2.Width = 90
+        Me.ColumnHeader3.Text = "Descripción"
+        Me.ColumnHeader3.Width = 380
+        Me.ColumnHeader4.Text = "Origen"
+        Me.ColumnHeader4.Width = 120
+        Me.ColumnHeader5.Text = "Realizada"
+        Me.ColumnHeader5.Width = 80
+        Me.AutoScaleDimensions = New SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = AutoScaleMode.Font
+        Me.ClientSize = New Size(760, 500)
+        Me.Controls.Add(Me.lvListado)
+        Me.Controls.Add(Me.btnModificar)
+        Me.Controls.Add(Me.btnAñadir)
+        Me.Controls.Add(Me.chRealizadas)
+        Me.Controls.Add(Me.txtBuscar)
+        Me.Controls.Add(Me.Label1)
+        Me.Name = "frmListadoTareas"
+        Me.StartPosition = FormStartPosition.CenterScreen
+        Me.Text = "Tareas"
+        Me.ResumeLayout(False)
+    End Sub
+
+    Friend WithEvents Label1 As Label
+    Friend WithEvents txtBuscar As TextBox
+    Friend WithEvents chRealizadas As CheckBox
+    Friend WithEvents btnAñadir As Button
+    Friend WithEvents btnModificar As Button
+    Friend WithEvents lvListado As ListView
+    Friend WithEvents ColumnHeader1 As ColumnHeader
+    Friend WithEvents ColumnHeader2 As ColumnHeader
+    Friend WithEvents ColumnHeader3 As ColumnHeader
+    Friend WithEvents ColumnHeader4 As ColumnHeader
+    Friend WithEvents ColumnHeader5 As ColumnHeader
+End Class

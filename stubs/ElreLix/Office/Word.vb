@@ -1,0 +1,102 @@
+' Stand-in for Word automation (Microsoft.Office.Interop.Word): no Office can be had here.
+' A document holds its text (read from a .docx's paragraphs, or a plain file); Save and SaveAs
+' write that text. Printing has no device here: PrintOut is accepted.
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Runtime.InteropServices
+
+Namespace Global.Microsoft.Office.Interop.Word
+
+    Public Enum WdSaveFormat
+        wdFormatPDF = 1
+    End Enum
+
+    <ComVisible(True), ProgId("Word.Application")>
+    Public Class Application
+        Public ReadOnly Property Documents As New Documents
+        Public Property Visible As Boolean
+        Public ReadOnly Property WordBasic As New WordBasic
+
+        Public ReadOnly Property Application As Application
+            Get
+                Return Me
+            End Get
+        End Property
+
+        Public ReadOnly Property ActiveDocument As Document
+            Get
+                Return Documents.lista.LastOrDefault()
+            End Get
+        End Property
+
+        Public Sub PrintOut(Optional Background As Object = Nothing)
+        End Sub
+
+        Public Sub Quit(Optional SaveChanges As Object = Nothing, Optional OriginalFormat As Object = Nothing, Optional RouteDocument As Object = Nothing)
+            Documents.lista.Clear()
+        End Sub
+    End Class
+
+    ''' <summary>The old macro interface: FilePrintSetup picks the printer, of which there is none here.</summary>
+    Public Class WordBasic
+        Public Sub FilePrintSetup(Optional Order As Object = Nothing, Optional Printer As Object = Nothing, Optional DoNotSetAsSysDefault As Object = Nothing)
+        End Sub
+    End Class
+
+    Public Class Documents
+        Implements IEnumerable
+        Friend ReadOnly lista As New List(Of Document)
+
+        Public Function Open(FileName As Object, Optional ConfirmConversions As Object = Nothing, Optional [ReadOnly] As Object = Nothing, Optional AddToRecentFiles As Object = Nothing,
+                             Optional PasswordDocument As Object = Nothing, Optional PasswordTemplate As Object = Nothing, Optional Revert As Object = Nothing,
+                             Optional WritePasswordDocument As Object = Nothing, Optional WritePasswordTemplate As Object = Nothing, Optional Format As Object = Nothing,
+                             Optional Encoding As Object = Nothing, Optional Visible As Object = Nothing, Optional OpenAndRepair As Object = Nothing,
+                             Optional DocumentDirection As Object = Nothing, Optional NoEncodingDialog As Object = Nothing, Optional XMLTransform As Object = Nothing) As Document
+            Dim ruta As String = Path.GetFullPath(CStr(FileName).Replace("\"c, Path.DirectorySeparatorChar))
+            Dim doc As New Document(Me) With {.FullName = ruta}
+            If Path.GetExtension(ruta).ToLowerInvariant() = ".docx" Then
+                Using zip As ZipArchive = ZipFile.OpenRead(ruta), xml As Stream = zip.GetEntry("word/document.xml").Open()
+                    Dim w As XNamespace = "http://schemas.openxmlformats.org/wordprocessingml/2006/main"
+                    doc.texto = String.Join(vbCr, From p In XDocument.Load(xml).Descendants(w + "p") Select String.Concat(From t In p.Descendants(w + "t") Select t.Value))
+                End Using
+            Else
+                doc.texto = File.ReadAllText(ruta)
+            End If
+            lista.Add(doc)
+            Return doc
+        End Function
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return lista.ToArray().GetEnumerator()
+        End Function
+    End Class
+
+    Public Class Document
+        Private ReadOnly documentos As Documents
+        Friend texto As String = ""
+        Public Property FullName As String
+
+        Friend Sub New(documentos As Documents)
+            Me.documentos = documentos
+        End Sub
+
+        Public Sub Save()
+            File.WriteAllText(FullName, texto)
+        End Sub
+
+        Public Sub SaveAs(FileName As Object, Optional FileFormat As Object = Nothing, Optional LockComments As Object = Nothing, Optional Password As Object = Nothing,
+                          Optional AddToRecentFiles As Object = Nothing, Optional WritePassword As Object = Nothing, Optional ReadOnlyRecommended As Object = Nothing,
+                          Optional EmbedTrueTypeFonts As Object = Nothing, Optional SaveNativePictureFormat As Object = Nothing, Optional SaveFormsData As Object = Nothing,
+                          Optional SaveAsAOCELetter As Object = Nothing, Optional Encoding As Object = Nothing, Optional InsertLineBreaks As Object = Nothing,
+                          Optional AllowSubstitutions As Object = Nothing, Optional LineEnding As Object = Nothing, Optional AddBiDiMarks As Object = Nothing)
+            FullName = Path.GetFullPath(CStr(FileName).Replace("\"c, Path.DirectorySeparatorChar))
+            Save()
+        End Sub
+
+        Public Sub Close(Optional SaveChanges As Object = Nothing)
+            If TypeOf SaveChanges Is Boolean AndAlso CBool(SaveChanges) Then Save()
+            documentos.lista.Remove(Me)
+        End Sub
+    End Class
+
+End Namespace

@@ -1,0 +1,77 @@
+Imports System.Reflection
+
+' The local app database (base_app, through the Jet stand-in) and the start behind the licence check.
+' The program's modules are Friend, so they are called by name. WinForms needs a display (Xvfb).
+Public Class BaseAppTests
+    Private Shared ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
+
+    Private Shared Function Llamar(tipo As String, metodo As String, ParamArray args() As Object) As Object
+        Return Programa.GetType("ElreLix." & tipo).InvokeMember(metodo, BindingFlags.InvokeMethod Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static, Nothing, Nothing, args)
+    End Function
+
+    ' The program's folder (My.Application.Info.DirectoryPath), with the common data beside it.
+    Private Shared Function Carpeta() As String
+        Dim app As Object = Programa.GetType("ElreLix.My.MyProject").GetProperty("Application", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim dir As String = app.Info.DirectoryPath
+        For Each f In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory).Where(Function(x) x.EndsWith(".xml") OrElse x.EndsWith(".sql"))
+            If Not File.Exists(Path.Combine(dir, Path.GetFileName(f))) Then File.Copy(f, Path.Combine(dir, Path.GetFileName(f)))
+        Next
+        Return dir
+    End Function
+
+    Private Shared Function Control() As DataRow
+        Return DirectCast(Llamar("modConexionApp", "consultar", "SELECT * FROM control"), DataTable).Rows(0)
+    End Function
+
+    <Fact>
+    Public Sub CreaBaseAppConSusTablasYGuardaControlAlReabrir()
+        Dim dir = Carpeta()
+        File.Delete(Path.Combine(dir, "base_app"))
+        Llamar("modConexionApp", "conexionBdApp")
+
+        Dim fila = Control()
+        Assert.Equal(1, fila.Table.Rows.Count)
+        Assert.Equal("1.00", fila("version"))
+        Assert.Equal(Date.Today, fila("instalacion"))
+        Assert.Equal(3, fila("antelacionnotificaciones"))
+        Assert.Equal("Todas", fila("situacionplaning_hpd"))
+        Assert.Equal(4, fila("ejercicio"))
+        Assert.True(IsDBNull(fila("servidor")))
+        Dim columnas = Function(t As String) String.Join(",", DirectCast(Llamar("modConexionApp", "consultar", "SELECT * FROM " & t), DataTable).Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
+        Assert.Equal("id,año,rutabd", columnas("rutas_externas"))
+        Assert.Equal("id,serie", columnas("config_empresa"))
+
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', puertoservidor=3306")
+        ' A version upgrade runs actualizaBaseApp again over the existing file.
+        Llamar("modBaseApp", "actualizaBaseApp", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & dir & "\base_app;")
+        Llamar("modConexionApp", "conexionBdApp")
+        fila = Control()
+        Assert.Equal(1, fila.Table.Rows.Count)
+        Assert.Equal("127.0.0.1", fila("servidor"))
+        Assert.Equal(3306, fila("puertoservidor"))
+    End Sub
+
+    <Fact>
+    Public Sub ConectarYCargarLaVentanaPrincipalCreanLaBaseComun()
+        Carpeta()
+        Llamar("modConexionApp", "conexionBdApp")
+        Dim usuario = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
+        Dim clave = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
+        ' What frmEditarConexion saves.
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & usuario & "', contrasenaservidor='" & clave & "', puertoservidor=3306, version='1.00'")
+        Llamar("modConexionServer", "conectar")
+        Dim comun As String = Programa.GetType("ElreLix.modConexionServer").GetField("bdComunServer").GetValue(Nothing)
+        Assert.Equal(usuario & "_god_comun", comun)
+        Llamar("modConexionServer", "execSql", "DROP DATABASE IF EXISTS " & comun, "")
+
+        ' frmPrincipal_Load with the version stored in control.
+        Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
+
+        Dim contar = Function(sql As String) DirectCast(Llamar("modConexionServer", "consultar", sql, comun), DataTable).Rows(0)(0)
+        Assert.Equal(0L, contar("SELECT COUNT(*) FROM usuarios"))
+        Assert.Equal(21D, contar("SELECT ivanormal FROM ivas WHERE desde<=CURDATE() AND hasta>=CURDATE()"))
+        Assert.Equal("Clientes", contar("SELECT descripcion FROM pgc2008 WHERE cuenta='430'"))
+        Assert.Equal(52L, contar("SELECT COUNT(*) FROM codigospostales"))
+        Assert.NotEqual(DBNull.Value, Control()("numInstalacion"))
+    End Sub
+End Class

@@ -1,0 +1,116 @@
+Imports System.Reflection
+Imports MySql.Data.MySqlClient
+Imports OfficeOpenXml
+
+' Exportaciones a Excel desde el código de sus formularios sobre datos de MariaDB: el sustituto de
+' Office escribe el libro con EPPlus, y aquí se lee de vuelta. WinForms necesita pantalla (Xvfb).
+Public Class ExcelTests
+    Private Shared ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
+    Private Shared ReadOnly Usuario As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
+    Private Shared ReadOnly Clave As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
+    Private Const Todo As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Private Shared Function Llamar(modulo As String, metodo As String, ParamArray args() As Object) As Object
+        Return Programa.GetType("ElreLix." & modulo, True).InvokeMember(metodo, BindingFlags.InvokeMethod Or Todo, Nothing, Nothing, args)
+    End Function
+
+    ' Una empresa de prueba con las tablas de contabilidad que leen las exportaciones, y la base
+    ' común con sus actividades y operaciones fiscales.
+    Private Shared Sub Empresa(ParamArray filas() As String)
+        Dim bd = Usuario & "_god_emp_pruebas_excel", comun = Usuario & "_god_comun"
+        Llamar("modConexionApp", "conexionBdApp")
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & Usuario & "', contrasenaservidor='" & Clave & "', puertoservidor=3306")
+        Llamar("modConexionServer", "reiniciarConfiguracion")
+        Llamar("modConexionServer", "conectar")
+        Programa.GetType("ElreLix.modConexionServer").GetField("bdEmpresaServer").SetValue(Nothing, bd)
+        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave & ";Charset=utf8mb4")
+            cn.Open()
+            For Each s In {"CREATE DATABASE IF NOT EXISTS " & comun, "DROP DATABASE IF EXISTS " & bd, "CREATE DATABASE " & bd, "USE " & bd,
+                           "CREATE TABLE IF NOT EXISTS " & comun & ".empresa_actividades (id INT PRIMARY KEY, epigrafe VARCHAR(6))",
+                           "CREATE TABLE IF NOT EXISTS " & comun & ".operaciones_fiscales (id INT PRIMARY KEY, tipo VARCHAR(2))",
+                           "CREATE TABLE IF NOT EXISTS " & comun & ".empresas (id INT PRIMARY KEY, cif VARCHAR(9), nombre VARCHAR(80), apellido1 VARCHAR(50), apellido2 VARCHAR(50))",
+                           "REPLACE INTO " & comun & ".empresa_actividades (id, epigrafe) VALUES (9101, '691.2')",
+                           "REPLACE INTO " & comun & ".operaciones_fiscales (id, tipo) VALUES (9101, 'S1')",
+                           "REPLACE INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2) VALUES (9101, 'B12345678', 'Talleres Ñandú SL', '', '')",
+                           "CREATE TABLE cont_asientos (id INT PRIMARY KEY, fecha DATE, orden INT, documento VARCHAR(20), idsujeto INT, idactividad INT, origen VARCHAR(30), pdf VARCHAR(100), idorigen INT)",
+                           "CREATE TABLE cont_apuntes (id INT AUTO_INCREMENT PRIMARY KEY, idasiento INT, linea INT, concepto VARCHAR(100), importe DECIMAL(12,2), iva DECIMAL(5,2), re DECIMAL(5,2), ret DECIMAL(5,2), modelos VARCHAR(50), idsubcuenta INT, basecalculo TINYINT(1), idtipooperacion INT)",
+                           "CREATE TABLE cont_subcuentas (id INT PRIMARY KEY, subcuenta VARCHAR(10), concepto VARCHAR(100))",
+                           "CREATE TABLE ing_clientes (id INT PRIMARY KEY, cif VARCHAR(9), nombre VARCHAR(50), apellido1 VARCHAR(50), apellido2 VARCHAR(50))"}.Concat(filas)
+                Using cmd As New MySqlCommand(s, cn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+    End Sub
+
+    Private Shared Function Formulario(nombre As String, ParamArray valores() As Object) As Object
+        Dim frm As Object = Activator.CreateInstance(Programa.GetType("ElreLix." & nombre))
+        For i = 0 To valores.Length - 1 Step 2
+            Dim c = frm.GetType().GetProperty(valores(i), Todo).GetValue(frm)
+            If TypeOf c Is Windows.Forms.NumericUpDown Then c.Value = valores(i + 1) Else If TypeOf c Is Windows.Forms.TextBox Then c.Text = valores(i + 1) Else c.Checked = valores(i + 1)
+        Next
+        Return frm
+    End Function
+
+    ' Requerimiento de la AEAT (frmRequerimientoAeat): el libro de facturas emitidas del ejercicio,
+    ' una fila por factura con los importes en positivo y sus cuotas.
+    <Fact>
+    Public Sub RequerimientoAeatEscribeLasFacturasEmitidas()
+        Empresa("INSERT INTO ing_clientes VALUES (1, 'B11111111', 'Recambios', 'del Sur', ''), (2, '12345678Z', 'Ana', 'Gil', 'Sanz')",
+                "INSERT INTO cont_subcuentas VALUES (1, '7000001', 'Ventas')",
+                "INSERT INTO cont_asientos VALUES (1, '2025-02-10', 1, 'F-001', 1, 9101, 'Fact. Expedida', '', 0), (2, '2025-05-03', 2, 'F-002', 2, 9101, 'Fact. Expedida', '', 0), (3, '2024-12-30', 3, 'F-999', 1, 9101, 'Fact. Expedida', '', 0)",
+                "INSERT INTO cont_apuntes (idasiento, importe, iva, re, ret, modelos, idsubcuenta, basecalculo, idtipooperacion) VALUES (1, -100, 21, 0, 0, '303', 1, 1, 9101), (2, -250.50, 10, 0, -15, '303', 1, 1, 9101), (3, -80, 21, 0, 0, '303', 1, 1, 9101)")
+        Dim t As New DataTable
+        For Each c In {"cif", "nombre", "apellido1", "apellido2"}
+            t.Columns.Add(c)
+        Next
+        Programa.GetType("ElreLix.modComunes").GetField("RWEMPRESA").SetValue(Nothing, t.Rows.Add("B12345678", "Talleres Ñandú SL", "", ""))
+        Dim ruta = Path.Combine(Path.GetTempPath(), "requerimiento_excel")
+        If Directory.Exists(ruta) Then Directory.Delete(ruta, True)
+        Directory.CreateDirectory(ruta)
+        Dim frm = Formulario("frmRequerimientoAeat", "chLibroRecibidas", False, "chLibroBienesInversion", False, "chSoporteEmitidas", False, "udEjercicio", 2025D)
+        Try
+            frm.GetType().InvokeMember("bgwRequerimiento_DoWork", BindingFlags.InvokeMethod Or Todo, Nothing, frm, {Nothing, New ComponentModel.DoWorkEventArgs(ruta)})
+        Catch ex As TargetInvocationException When TypeOf ex.InnerException Is ComponentModel.Win32Exception
+            ' Al final abre la carpeta con explorer.exe, que aquí no existe.
+        End Try
+
+        Dim archivo = Path.Combine(ruta, Date.Now.ToString("yyyy.MM.dd") & " - Requerimiento AEAT", "emitidas.xlsx")
+        Using libro As New ExcelPackage(New FileInfo(archivo))
+            Dim hoja = libro.Workbook.Worksheets("EXPEDIDAS_INGRESOS")
+            Dim fila = Function(r As Integer) String.Join("|", From c In {"A", "I", "L", "P", "Q", "R", "U", "V", "W", "X", "AE", "AF"} Select Convert.ToString(hoja.Cells(c & r).Value, Globalization.CultureInfo.InvariantCulture))
+            Assert.Equal("LIBRO REGISTRO FACTURAS EXPEDIDAS Y LIBRO REGISTRO DE VENTAS E INGRESOS", hoja.Cells("J1").Value)
+            Assert.Null(hoja.Cells("K1").Value)
+            Assert.Equal("NIF:B12345678", hoja.Cells("I3").Value)
+            Assert.Equal("2025|" & New Date(2025, 2, 10).ToShortDateString & "|F-001|B11111111|Recambios del Sur |S1|121|100|21|21||", fila(9))
+            Assert.Equal("2025|" & New Date(2025, 5, 3).ToShortDateString & "|F-002|12345678Z|Ana Gil Sanz|S1|237.975|250.5|10|25.05|15|-37.575", fila(10))
+            Assert.Equal("|||||||||||", fila(11))
+        End Using
+    End Sub
+
+    ' Legalización de libros en Excel (frmLegalicacion): el diario, una hoja por mes con sus
+    ' apuntes al debe o al haber; la hoja inicial del libro se quita.
+    <Fact>
+    Public Sub LegalizacionEscribeElDiarioPorMeses()
+        Empresa("INSERT INTO cont_subcuentas VALUES (1, '4300001', 'Recambios del Sur'), (2, '7000001', 'Ventas')",
+                "INSERT INTO cont_asientos VALUES (1, '2025-03-04', 1, 'F-001', 1, 9101, 'Fact. Expedida', '', 0)",
+                "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Factura F-001', 121, 1), (1, 1, 'Factura F-001', -121, 2)")
+        Programa.GetType("ElreLix.modComunes").GetField("IDEMPRESAACTIVA").SetValue(Nothing, 9101)
+        Dim ruta = Path.Combine(Path.GetTempPath(), "legalizacion_excel")
+        Directory.CreateDirectory(ruta)
+        File.Delete(Path.Combine(ruta, "DIARIO_2025.xlsx"))
+        Dim frm = Formulario("frmLegalicacion", "cbDiario", True, "cbBalanceSumasySaldos", False, "cbBalanceSituacion", False, "cbPerdidasyGanancias", False, "cpEcpn", False, "udEjercicio", 2025D, "txtRutaFichero", ruta)
+        Dim bgw = frm.GetType().GetProperty("bgwLegalizacion", Todo).GetValue(frm)
+        frm.GetType().InvokeMember("generarLibrosExcel", BindingFlags.InvokeMethod Or Todo, Nothing, frm, {bgw})
+
+        Using libro As New ExcelPackage(New FileInfo(Path.Combine(ruta, "DIARIO_2025.xlsx")))
+            Dim hojas = libro.Workbook.Worksheets
+            Assert.Equal(Enumerable.Range(1, 12).Select(Function(m) MonthName(m)), hojas.Select(Function(h) h.Name))
+            Dim marzo = hojas(MonthName(3))
+            Assert.Equal("B12345678 - Talleres Ñandú SL", marzo.Cells("B2").Value)
+            Assert.Equal({New Date(2025, 3, 4), 1.0, "4300001", "Recambios del Sur", "Factura F-001", 121.0, ""}, marzo.Cells("A4:G4").Value.Cast(Of Object)())
+            Assert.Equal({"", "", "7000001", "Ventas", "Factura F-001", "", 121.0}, marzo.Cells("A5:G5").Value.Cast(Of Object)())
+            Assert.Null(hojas(MonthName(4)).Cells("A4").Value)
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,147 @@
+Imports System.Reflection
+Imports ElreLix.Nominas
+
+' Nómina, retención de IRPF y finiquito con los parámetros que el programa siembra para 2026.
+Public Class NominasTests
+    Private Shared ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
+    Private Const Todo As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    Private Shared Function Llamar(modulo As String, metodo As String, ParamArray args() As Object) As Object
+        Return Programa.GetType("ElreLix." & modulo, True).InvokeMember(metodo, BindingFlags.InvokeMethod Or Todo, Nothing, Nothing, args)
+    End Function
+
+    ' Cálculo de nóminas del mes (frmCalculoNominas) sobre una empresa de prueba con las tablas de
+    ' nóminas que crea el propio programa: un contrato temporal de 2000 al mes con dos pagas, y un
+    ' trabajador casado con dos hijos y discapacidad del 33 al 65 %.
+    <Fact>
+    Public Sub CalculoDeNominasDelMesDesdeLaBaseDeDatos()
+        PruebasBd.Empresa("nominas")
+        PruebasBd.Sql("CREATE TABLE rrhh_obreros (id INT(11) AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50), apellido1 VARCHAR(50), apellido2 VARCHAR(50), cif VARCHAR(9), fechanacimiento DATE)")
+        PruebasBd.Sql("CREATE TABLE rrhh_nominas (id INT(11) AUTO_INCREMENT PRIMARY KEY, idobrero INT(11), fecha DATE, tipoirpf DECIMAL(5,2), idactividad INT(11))")
+        Llamar("modBaseNominas", "actualizarComun", 0.0)
+        Llamar("modBaseNominas", "actualizarEmpresa", PruebasBd.Usuario & "_god_emp_pruebas_nominas", 0.0, True)
+        For Each orden In {"INSERT INTO rrhh_obreros VALUES (1, 'Ana', 'Gil', 'Sanz', '11111111H', '1990-05-01')",
+                         "INSERT INTO rrhh_contratos (id, idobrero, fechaAlta, duracion, tipoSalario, grupoCotizacion) VALUES (1, 1, '2026-01-01', 2, 1, 7)",
+                         "INSERT INTO rrhh_contrato_conceptos (idcontrato, idconcepto, importe) SELECT 1, id, 2000 FROM rrhh_conceptos WHERE codigo='001'",
+                         "INSERT INTO rrhh_contrato_pagas (idcontrato, descripcion, importe, mesPago) VALUES (1, 'Verano', 2000, 6), (1, 'Navidad', 2000, 12)",
+                         "INSERT INTO rrhh_obreros_irpf (idobrero, ejercicio, situacion, discapacidad) VALUES (1, 2026, 2, 1)",
+                         "INSERT INTO rrhh_obreros_familiares (idobrero, anioNacimiento) VALUES (1, 2020), (1, 2024)"}
+            PruebasBd.Sql(orden)
+        Next
+
+        ' El ejercicio de trabajo de la ventana principal, que el formulario toma al abrirse.
+        Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", Todo).GetValue(Nothing)
+        Dim principal = formularios.GetType().GetProperty("frmPrincipal").GetValue(formularios)
+        DirectCast(principal.GetType().GetProperty("udEjercicio", Todo).GetValue(principal), Windows.Forms.NumericUpDown).Value = 2026
+        Dim frm As Object = Activator.CreateInstance(Programa.GetType("ElreLix.frmCalculoNominas"))
+        Dim control = Function(nombre As String) frm.GetType().GetProperty(nombre, Todo).GetValue(frm)
+        DirectCast(control("cbMes"), Windows.Forms.ComboBox).SelectedIndex = 2
+        For Each paso In {"cargarTrabajadores", "calcularTiposIrpf", "calcularTodas"}
+            frm.GetType().InvokeMember(paso, BindingFlags.InvokeMethod Or Todo, Nothing, frm, Nothing)
+        Next
+        Dim fila As DataRow = DirectCast(frm.GetType().GetField("tabla", Todo).GetValue(frm), DataTable).Rows(0)
+        frm.Dispose()
+        ' Tipo: 28000 al año - 1834 de cotizaciones - 5500 de gastos = 20666; escala 4365,30 menos
+        ' 3325,50 del mínimo de 16450: 1039,80, el 3,71 %.
+        Assert.Equal(3.71D, CDec(fila("tipoIrpf")))
+        Assert.Equal(2000D, CDec(fila("devengado")))
+        ' 4,70 + 0,15 + 1,60 (temporal) + 0,10 % de 2333,33.
+        Assert.Equal(152.83D, CDec(fila("ss")))
+        Assert.Equal(74.2D, CDec(fila("irpf")))
+        Assert.Equal(1772.97D, CDec(fila("liquido")))
+    End Sub
+
+    Private Shared Function nomina(salario As Decimal, duracion As DuracionContrato) As ResultadoNomina
+        Dim d As New DatosNomina With {.Anio = 2026, .Mes = 3, .TipoIRPF = 12D}
+        d.Contrato = New DatosContrato With {.GrupoCotizacion = 7, .Duracion = duracion, .TipoAtIT = 1.5D, .TipoAtIMS = 1D, .FechaAlta = New Date(2020, 1, 1)}
+        d.Contrato.PagasExtra.Add(New PagaExtraordinaria With {.Importe = salario})
+        d.Contrato.PagasExtra.Add(New PagaExtraordinaria With {.Importe = salario})
+        d.Conceptos.Add(New LineaConcepto With {.Codigo = "001", .Descripcion = "Salario base", .Importe = salario})
+        Return New CalculadoraNomina(ParametrosCotizacion.Ejercicio2026()).Calcular(d)
+    End Function
+
+    <Fact>
+    Public Sub NominaDeUnMesCompleto()
+        Dim r = nomina(2000D, DuracionContrato.Indefinido)
+        Assert.Equal(2000D, r.TotalDevengado)
+        ' Base: 2000 más la prorrata de dos pagas de 2000 (333,33).
+        Assert.Equal(2333.33D, r.BaseCC)
+        ' 4,70 % + 0,15 % + 1,55 % + 0,10 % de 2333,33 = 109,67 + 3,50 + 36,17 + 2,33.
+        Assert.Equal(151.67D, r.TotalDeduccionesSS)
+        Assert.Equal(240D, r.RetencionIRPF)
+        Assert.Equal(1608.33D, r.LiquidoPercibir)
+    End Sub
+
+    <Fact>
+    Public Sub BaseInferiorALaMinimaSeElevaALaDelGrupo()
+        Dim r = nomina(1000D, DuracionContrato.Indefinido)
+        Assert.Equal(1424.4D, r.BaseCC)
+    End Sub
+
+    Private Shared Function irpf(retribucion As Decimal, Optional situacion As SituacionFamiliar = SituacionFamiliar.Otras,
+                                 Optional discapacidad As GradoDiscapacidad = GradoDiscapacidad.Ninguna,
+                                 Optional relacion As RelacionIrpf = RelacionIrpf.General, Optional hijos() As Integer = Nothing) As ResultadoIrpf
+        Dim d As New DatosIrpf With {.Ejercicio = 2026, .AnioNacimiento = 1990, .RetribucionAnual = retribucion, .Situacion = situacion, .Discapacidad = discapacidad, .Relacion = relacion,
+            .CotizacionesAnuales = CalculadoraIrpf.EstimarCotizacionesAnuales(retribucion, ParametrosCotizacion.Ejercicio2026(), DuracionContrato.Indefinido)}
+        For Each anio In If(hijos, {})
+            d.Descendientes.Add(New Descendiente With {.AnioNacimiento = anio})
+        Next
+        Return New CalculadoraIrpf(ParametrosIrpf.Ejercicio2026()).Calcular(d)
+    End Function
+
+    <Fact>
+    Public Sub TipoDeIrpfPorLaEscala()
+        ' 30000 - 1950 de cotizaciones - 2000 de gastos = 26050 de base; escala 5980,50 menos
+        ' 1054,50 del mínimo de 5550: 4926, el 16,42 %.
+        Dim r = irpf(30000D)
+        Assert.Equal(4926D, r.Cuota)
+        Assert.Equal(16.42D, r.TipoRetencion)
+    End Sub
+
+    <Fact>
+    Public Sub DiscapacidadAumentaGastosYMinimo()
+        ' 3500 más de gastos y 3000 más de mínimo: escala(22550) - escala(8550) = 3306.
+        Assert.Equal(11.02D, irpf(30000D, discapacidad:=GradoDiscapacidad.Entre33y65).TipoRetencion)
+    End Sub
+
+    <Fact>
+    Public Sub HijosYConyugeACargo()
+        ' Mínimo 5550 + 2400 + (2700 + 2800 por el menor de tres años) = 13450.
+        Dim r = irpf(30000D, SituacionFamiliar.ConyugeACargo, hijos:={2020, 2024})
+        Assert.Equal(19262D, r.LimiteExcluyente)
+        Assert.Equal(11.25D, r.TipoRetencion)
+    End Sub
+
+    <Fact>
+    Public Sub SinHijosLaSituacionUnoTomaElLimiteDeLaTres()
+        Dim r = irpf(15000D, SituacionFamiliar.SolteroHijosACargo)
+        Assert.Equal(15876D, r.LimiteExcluyente)
+        Assert.True(r.Exento)
+        Assert.Equal(0D, r.TipoRetencion)
+    End Sub
+
+    <Theory>
+    <InlineData(RelacionIrpf.General, 1.62)>
+    <InlineData(RelacionIrpf.InferiorAnio, 2)>
+    <InlineData(RelacionIrpf.RelacionEspecial, 15)>
+    Public Sub LimiteDel43YTiposMinimos(relacion As RelacionIrpf, tipo As Decimal)
+        Dim r = irpf(16500D, relacion:=relacion)
+        Assert.True(r.Limite43Aplicado)
+        Assert.Equal(tipo, r.TipoRetencion)
+    End Sub
+
+    <Theory>
+    <InlineData(CausaExtincion.FinContratoTemporal, "2020-03-01", "2024-02-29", 2880)>
+    <InlineData(CausaExtincion.DespidoObjetivo, "2020-03-01", "2024-02-29", 4800)>
+    <InlineData(CausaExtincion.DespidoObjetivo, "2000-01-01", "2024-12-31", 21600)>
+    <InlineData(CausaExtincion.DespidoImprocedente, "2020-03-01", "2024-02-29", 7920)>
+    <InlineData(CausaExtincion.DespidoImprocedente, "2010-02-12", "2014-02-11", 9360)>
+    <InlineData(CausaExtincion.DimisionVoluntaria, "2020-03-01", "2024-02-29", 0)>
+    Public Sub IndemnizacionSegunLaCausa(causa As CausaExtincion, antiguedad As String, baja As String, importe As Decimal)
+        ' 1825 al mes son 60 diarios: 12, 20 (tope 360 días), 33 o 45+33 días por año.
+        Dim d As New DatosFiniquito With {.Causa = causa, .FechaAntiguedad = Date.Parse(antiguedad, Globalization.CultureInfo.InvariantCulture),
+            .FechaBaja = Date.Parse(baja, Globalization.CultureInfo.InvariantCulture), .SalarioMensual = 1825D, .PagasProrrateadas = True}
+        Assert.Equal(importe, New CalculadoraFiniquito().Calcular(d).Indemnizacion)
+    End Sub
+
+End Class

@@ -1,0 +1,205 @@
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+Imports MySql.Data.MySqlClient
+
+''' <summary>
+''' The main window, behind the licence check (licence 18, remote connection), signed in through
+''' its login form as a user with every permission, on a company with every module on: each menu
+''' item, toolbar button and tab button opens the form it names.
+''' </summary>
+Public Class PrincipalTests
+    Private Const EMPRESA As Integer = 38, USUARIO As String = "pruebaH", CLAVE As String = "claveH"
+    Private Shared ReadOnly BD_USUARIO As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
+    Private Shared ReadOnly BD_CLAVE As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
+
+    ' Menu items and buttons of the window, by name, and the form each one opens.
+    Private Shared ReadOnly Elementos As String(,) = {
+        {"DatosComunesToolStripMenuItem", "frmListadoDatos"}, {"ClientesToolStripMenuItem", "frmListadoClientes"},
+        {"ProveedoresAcreedoresToolStripMenuItem", "frmListadoProveedores"}, {"TrabajadoresPersonalToolStripMenuItem", "frmListadoObreros"},
+        {"ProductosPiezasToolStripMenuItem", "frmListadoPiezas"}, {"EmpresasToolStripMenuItem", "frmListadoEmpresas"},
+        {"ImformesToolStripMenuItem", "frmListadoLibros"}, {"tsmiUsuarios", "frmListaUsuarios"},
+        {"VideosInteresantesToolStripMenuItem", "frmVideosInteresantes"}, {"PublicacionesToolStripMenuItem", "frmPublicaciones"},
+        {"CopiaDeSeguridadToolStripMenuItem", "frmCopiaSeguridad"}, {"btnComprobarImpuestos", "frmComprobarImpuestos"},
+        {"IVAToolStripMenuItem", "frmListadoIvas"}, {"mnConexiones", "frmEditarConexion"}, {"mnOpciones", "frmOpciones"},
+        {"TutorialesToolStripMenuItem", "frmTutoriales"}, {"LicenciaToolStripMenuItem", "frmLicencia"},
+        {"btnEmpresas", "frmEditarEmpresa"}, {"btnProductos", "frmListaProductos"},
+        {"btnPlanGeneralContable", "frmListadoPlanGeneralContable"}, {"btnArchivoBuzon", "frmArchivo"},
+        {"btnArchivoArchivo", "frmArchivo"}, {"btnAyuda", "frmTutoriales"}, {"btnCambiarEmpresa", "frmListadoEmpresas"},
+        {"btnAñadirCita", "frmEditarTarea"}, {"btnWhatsapp", "frmWhatsapp"}}
+
+    ' Each tab's buttons, in the order its builder adds them.
+    Private Shared ReadOnly Pestañas As New Dictionary(Of String, String()) From {
+        {"tpHospedaje", {"frmHospedajePlaning", "frmListadoPartesViajeros", "frmListadoServicios", "frmHpdConfiguracion"}},
+        {"tpProyectos", {"frmListadoProyectos", "frmListadoPresupuestos", "frmListadoEjecucionProyectos", "frmListadoFacturas", "frmInformesProyectos"}},
+        {"tpIngresos", {"frmListadoClientes", "frmListadoPresupuestos", "frmListadoPedidos", "frmListadoPartesTrabajo", "frmEditarTpv", "frmListadoAlbaranes", "frmListadoProformas", "frmListadoFacturas", "frmListadoRecibos", "frmListadoRemesas", "frmListadoPendientes"}},
+        {"tpMecanica", {"frmListadoProveedores", "frmListadoCompras", "frmListadoAlmacen", "frmListadoRemesas", "frmListadoRecibos", "frmListadoFacturas", "frmListadoAlbaranesMecanica", "frmListadoOrdenesTrabajo", "frmListadoPresupuestos", "frmListadoClientesMecanica"}},
+        {"tpVehiculosLogistica", {"frmListadoRutas", "frmEditarPlanificacion"}},
+        {"tpExtintores", {"frmListadoContratosMantenimiento", "frmListadoTareas", "frmExtintoresListadoPartesTrabajo", "frmListadoCertificadoOperaciones", "frmListadoInspeccionExtintores", "frmListadoInspeccionBies", "frmListadoInspeccionSeñalizacion", "frmListadoInspeccionAlarmas"}},
+        {"tpAcademia", {"frmListadoCursos", "frmAcademiaListadoGrupos"}},
+        {"tpGastos", {"frmListadoProveedores", "frmListadoCompras", "frmListadoGastos", "frmListadoRecibosCompra"}},
+        {"tpAlmacen", {"frmListadoAlmacen", "frmListadoCompras", "frmListadoAlbaranes"}},
+        {"tpRrhh", {"frmListadoObreros", "frmCuadranteJornadas", "frmListadoJornadasTrabajadores", "frmListadoNominasVisor", "frmListadoNominas", "frmListadoRecibosNomina", "frmListadoRemesasNominas", "frmSolicitudContrato",
+                    "frmContratosLaborales", "frmCalculoNominas", "frmProcesosIT", "frmConceptosSalariales", "frmConveniosLaborales", "frmParametrosLaborales", "frmFiniquitos", "frmAvisosLaborales", "frmResumenCotizacion", "frmVigilanciaConvenios", "frmResumenAnualLaboral"}},
+        {"tpComerciales", {"frmListadoComerciales", "frmListadoComisionesComerciales", "frmListadoFacturaComerciales"}},
+        {"tpContabilidad", {"frmListadoSubCuentas", "frmListadoAsientos", "frmListadoRecibosIngresos_contabilidad", "frmInformePyg", "frmInformeSs", "frmInformBs"}},
+        {"tpObligaciones", {"frmMod111_190", "frmMod123_193", "frmMod115_180", "frmMod130", "frmContruccion", "frmMod303_390", "frmMod309", "frmMod349", "frmMod347", "frmLegalizacionNeo"}},
+        {"tpComuncaciones", {"frmSubirDocumento", "frmChatGpt"}},
+        {"tpPersonalizado", {"frmListadoParteTrabajoPiezas", "frmListadoAlbaranesPiezas", "frmListadoFacturasPiezas", "frmPiezasFabricadas"}}}
+
+    <Fact>
+    Public Sub CadaMenuYBotonAbreSuFormulario()
+        Dim fallos As New List(Of String)
+        Dim hilo As New Thread(Sub()
+                                   Try
+                                       Recorrer(fallos)
+                                   Catch ex As Exception
+                                       fallos.Add(ex.ToString())
+                                   End Try
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.Start()
+        hilo.Join()
+        Assert.Empty(fallos)
+    End Sub
+
+    Private Shared Sub Recorrer(fallos As List(Of String))
+        Dim abiertos As New List(Of String)
+        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
+        AddHandler Application.ThreadException, Sub(s, e) abiertos.Add("! " & e.Exception.Message)
+        Dim principal = CType(Instancia("frmPrincipal"), Form)
+        PrepararDatos(principal.Controls.Find("lbVersion", True)(0).Text.Replace("Version:", "").Trim())
+
+        ' Every other window is noted and closed as it appears; the login form is answered.
+        Dim vigilante As New Windows.Forms.Timer With {.Interval = 50}
+        AddHandler vigilante.Tick, Sub()
+                                       For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+                                           If f Is principal OrElse Not f.Visible Then Continue For
+                                           If f.GetType().Name = "frmlogin" Then
+                                               f.Controls.Find("txtClave", True)(0).Text = CLAVE
+                                               CType(f.Controls.Find("btnAceptar", True)(0), Button).PerformClick()
+                                           Else
+                                               abiertos.Add(f.GetType().Name)
+                                               f.Close()
+                                           End If
+                                       Next
+                                   End Sub
+        vigilante.Start()
+        principal.Show()
+        Application.DoEvents()
+
+        Dim pulsar = Sub(nombre As String, clic As Action, esperado As String)
+                         abiertos.Clear()
+                         clic()
+                         Application.DoEvents()
+                         If Not abiertos.Contains(esperado) Then fallos.Add(nombre & ": " & esperado & " no se abrió (" & String.Join(", ", abiertos) & ")")
+                     End Sub
+        Dim barras = principal.Controls.OfType(Of ToolStrip)().ToList()
+        For i = 0 To Elementos.GetLength(0) - 1
+            Dim nombre = Elementos(i, 0)
+            Dim item = barras.SelectMany(Function(b) b.Items.Find(nombre, True)).FirstOrDefault()
+            If item IsNot Nothing Then
+                pulsar(nombre, AddressOf item.PerformClick, Elementos(i, 1))
+            Else
+                Dim boton = CType(principal.Controls.Find(nombre, True)(0), Button)
+                pulsar(nombre, AddressOf boton.PerformClick, Elementos(i, 1))
+            End If
+        Next
+
+        Dim tc = CType(principal.Controls.Find("tcControles", True)(0), TabControl)
+        For Each pestaña In Pestañas
+            Dim tp = tc.TabPages(pestaña.Key)
+            If tp Is Nothing Then fallos.Add(pestaña.Key & " no se muestra") : Continue For
+            tc.SelectedTab = tp
+            Application.DoEvents()
+            Dim botones = tp.Controls.OfType(Of Button)().ToList()
+            If botones.Count <> pestaña.Value.Length Then fallos.Add(pestaña.Key & ": " & botones.Count & " botones")
+            For i = 0 To Math.Min(botones.Count, pestaña.Value.Length) - 1
+                pulsar(pestaña.Key & "(" & i & ")", AddressOf botones(i).PerformClick, pestaña.Value(i))
+            Next
+        Next
+
+        barras.SelectMany(Function(b) b.Items.Find("SalirDeLaAplicaciónToolStripMenuItem", True)).First().PerformClick()
+        Application.DoEvents()
+        vigilante.Stop()
+        If principal.Visible Then fallos.Add("Salir no cerró la ventana")
+    End Sub
+
+    ''' <summary>
+    ''' Leaves the program where its licence check leaves it, with base_app pointing at MariaDB, the
+    ''' common database upgraded, and the test company and user in it.
+    ''' </summary>
+    Private Shared Sub PrepararDatos(version As String)
+        Fijar("modLicencia", "IDLICENCIA", 18)
+        Fijar("modLicencia", "PERMISO_CONEXION_REMOTA", True)
+        Fijar("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
+        Fijar("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
+        Llamar("modConexionApp", "conexionBdApp")
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & BD_USUARIO & "', contrasenaservidor='" & BD_CLAVE & "', puertoservidor=3306, idempresa=" & EMPRESA & ", version='" & version & "'")
+        Llamar("modConexionServer", "reiniciarConfiguracion")
+        Llamar("modConexionServer", "conectar")
+        Llamar("modBaseServerComun", "actualizaBaseComunServer", 0.0)
+
+        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & BD_USUARIO & ";Pwd=" & BD_CLAVE & ";Database=" & BD_USUARIO & "_god_comun;Charset=utf8mb4")
+            cn.Open()
+            Dim ejecutar = Function(sql As String) As Object
+                               Using cmd As New MySqlCommand(sql, cn)
+                                   cmd.Parameters.AddWithValue("@e", EMPRESA)
+                                   cmd.Parameters.AddWithValue("@u", USUARIO)
+                                   cmd.Parameters.AddWithValue("@c", CLAVE)
+                                   Return cmd.ExecuteScalar()
+                               End Using
+                           End Function
+            ejecutar("DELETE FROM usuarios WHERE nombre=@u")
+            ejecutar("DELETE FROM empresas WHERE id=@e")
+            ejecutar("DELETE FROM empresa_obligaciones WHERE idempresa=@e")
+            ejecutar("INSERT INTO usuarios (idlicencia, nombre, clave) VALUES (18, @u, @c)")
+            Dim idUsuario = ejecutar("SELECT id FROM usuarios WHERE nombre=@u")
+            ejecutar("INSERT INTO empresas (id, idlicencia, nombre, cif) VALUES (@e, 18, 'Empresa de prueba', 'B00000038')")
+            ejecutar("INSERT INTO empresa_obligaciones (idempresa, mod_303) VALUES (@e, 'Trimestral')")
+            ' Every permission slot at 7 (read and write), every module and store on, no other null.
+            For Each tabla In {"usuarios", "empresas"}
+                Dim columnas As New List(Of String)
+                Using cmd As New MySqlCommand("SELECT COLUMN_NAME, DATA_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=DATABASE() AND TABLE_NAME=@t AND COLUMN_NAME<>'id'", cn)
+                    cmd.Parameters.AddWithValue("@t", tabla)
+                    Using lector = cmd.ExecuteReader()
+                        While lector.Read()
+                            Dim c = lector.GetString(0), tipo = lector.GetString(1)
+                            If c.StartsWith("permiso") Then
+                                columnas.Add("`" & c & "`=REPEAT('7', 25)")
+                            ElseIf (c.StartsWith("mod") OrElse c.StartsWith("alm")) AndAlso tipo = "tinyint" Then
+                                columnas.Add("`" & c & "`=1")
+                            ElseIf tipo.Contains("char") OrElse tipo.Contains("text") Then
+                                columnas.Add("`" & c & "`=COALESCE(`" & c & "`, '')")
+                            ElseIf tipo.Contains("int") OrElse tipo = "decimal" OrElse tipo = "double" Then
+                                columnas.Add("`" & c & "`=COALESCE(`" & c & "`, 0)")
+                            End If
+                        End While
+                    End Using
+                End Using
+                ejecutar("UPDATE " & tabla & " SET " & String.Join(", ", columnas) & " WHERE " & If(tabla = "usuarios", "nombre=@u", "id=@e"))
+            Next
+            Llamar("modConexionApp", "execSql", "UPDATE control SET idusuario=" & CInt(idUsuario))
+        End Using
+    End Sub
+
+    Private Shared Function Modulo(nombre As String) As Type
+        Return GetType(Global.ElreLix.frmPrincipal).Assembly.GetType("ElreLix." & nombre, True)
+    End Function
+
+    Private Shared Function Llamar(nombre As String, metodo As String, ParamArray argumentos() As Object) As Object
+        Return Modulo(nombre).InvokeMember(metodo, BindingFlags.InvokeMethod Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, Nothing, argumentos)
+    End Function
+
+    Private Shared Sub Fijar(nombre As String, campo As String, valor As Object)
+        Modulo(nombre).InvokeMember(campo, BindingFlags.SetField Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, Nothing, {valor})
+    End Sub
+
+    ''' <summary>
+    ''' The form's default instance (My.Forms), the one the program's own code refers to.
+    ''' </summary>
+    Private Shared Function Instancia(formulario As String) As Object
+        Dim formularios = Modulo("My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Nothing)
+        Return formularios.GetType().GetProperty(formulario).GetValue(formularios)
+    End Function
+End Class
