@@ -6,18 +6,14 @@ set -u
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 fallos=0
-dotnet build 001_ElreLixInformes/src/ElreLixInformes.vbproj -v q -nologo || fallos=1
-sin002=""
-if ! dotnet build 002_ElreLix/src/ElreLix.vbproj -v q -nologo > /tmp/elrelix-002.log 2>&1; then
-    grep -E " error " /tmp/elrelix-002.log | sed 's/ \[.*//' | sort -u | head -40
-    echo "002_ElreLix does not compile whole yet: only the tests of 001 run."
-    sin002="-p:SinElreLix=true"
-fi
-dotnet build tests/ElreLix.Tests/ElreLix.Tests.vbproj -v q -nologo $sin002 -o tests/ElreLix.Tests/out || fallos=1
+dotnet build 001_ElreLixInformes/src/ElreLixInformes.vbproj -v q -nologo -clp:ErrorsOnly || fallos=1
+dotnet build 002_ElreLix/src/ElreLix.vbproj -v q -nologo -clp:ErrorsOnly || fallos=1
+dotnet build tests/ElreLix.Tests/ElreLix.Tests.vbproj -v q -nologo -clp:ErrorsOnly -o tests/ElreLix.Tests/out || fallos=1
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 envolver=""
 [ -n "${DISPLAY:-}" ] || envolver="xvfb-run -a"
-$envolver mono "$runner" tests/ElreLix.Tests/out/ElreLix.Tests.dll -noshadow 2>&1 | tee /tmp/elrelix-tests.log
+# The program is Spanish: dates and amounts are read and written in the es-ES culture.
+LANG=es_ES.UTF-8 $envolver mono "$runner" tests/ElreLix.Tests/out/ElreLix.Tests.dll -noshadow 2>&1 | tee /tmp/elrelix-tests.log
 total=$(grep -oE "Total: [0-9]+" /tmp/elrelix-tests.log | tail -1 | grep -oE "[0-9]+")
 fallidos=$(( $(grep -oE "Failed: [0-9]+" /tmp/elrelix-tests.log | tail -1 | grep -oE "[0-9]+" || echo 1) + $(grep -oE "Errors: [0-9]+" /tmp/elrelix-tests.log | tail -1 | grep -oE "[0-9]+" || echo 0) ))
 [ -n "$total" ] || { total=0; fallidos=1; }
