@@ -529,13 +529,17 @@ Partial Public Class frmPrincipal
     End Sub
 
     Private Sub udAntelacionNotificaciones_ValueChanged(sender As Object, e As EventArgs) Handles udAntelacionNotificaciones.ValueChanged
-        ' cargarEmpresa reads the lead days back from control.
+        ' Only user edits are stored: the values set while building the window and loading the
+        ' company come from control already. cargarEmpresa reads the lead days back from there.
+        If Not udAntelacionNotificaciones.Focused Then Exit Sub
         execSql("UPDATE control SET antelacionnotificaciones=" & CInt(udAntelacionNotificaciones.Value))
         cargarNotificaciones()
     End Sub
 
     Private Sub udEjercicio_ValueChanged(sender As Object, e As EventArgs) Handles udEjercicio.ValueChanged
-        ' Load starts on the exercise stored in control.
+        ' Load starts on the exercise stored in control. The designer's and Load's own values are
+        ' not stored, or the designer's would overwrite the stored one before Load reads it.
+        If Not udEjercicio.Focused Then Exit Sub
         execSql("UPDATE control SET ejercicio=" & CInt(udEjercicio.Value))
     End Sub
 

@@ -121,6 +121,7 @@ Namespace Global.System.Data.OleDb
                     If m.Groups(4).Success Then c.MaxLength = CInt(m.Groups(4).Value)
                     If m.Groups(3).Value.ToLower = "counter" Then c.AutoIncrement = True : c.AutoIncrementSeed = 1
                     If c.DataType Is GetType(Boolean) Then c.DefaultValue = False
+                    If c.DataType Is GetType(Date) Then c.DateTimeMode = DataSetDateTime.Unspecified
                     Dim d = Regex.Match(atributos, "\bDEFAULT\s+('(?:[^']|'')*'|\S+)", RegexOptions.IgnoreCase)
                     If d.Success Then c.DefaultValue = valor(d.Groups(1).Value, c)
                     If Regex.IsMatch(atributos, "\bNOT\s+NULL\b", RegexOptions.IgnoreCase) Then c.AllowDBNull = False

@@ -68,10 +68,10 @@ Public Class BaseAppTests
         Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
 
         Dim contar = Function(sql As String) DirectCast(Llamar("modConexionServer", "consultar", sql, comun), DataTable).Rows(0)(0)
-        Assert.Equal(0L, contar("SELECT COUNT(*) FROM usuarios"))
-        Assert.Equal(21D, contar("SELECT ivanormal FROM ivas WHERE desde<=CURDATE() AND hasta>=CURDATE()"))
-        Assert.Equal("Clientes", contar("SELECT descripcion FROM pgc2008 WHERE cuenta='430'"))
-        Assert.Equal(52L, contar("SELECT COUNT(*) FROM codigospostales"))
+        Assert.Equal(0L, CLng(contar("SELECT COUNT(*) FROM usuarios")))
+        Assert.Equal(21D, CDec(contar("SELECT ivanormal FROM ivas WHERE desde<=CURDATE() AND hasta>=CURDATE()")))
+        Assert.Equal("Clientes", CStr(contar("SELECT descripcion FROM pgc2008 WHERE cuenta='430'")))
+        Assert.Equal(52L, CLng(contar("SELECT COUNT(*) FROM codigospostales")))
         Assert.NotEqual(DBNull.Value, Control()("numInstalacion"))
     End Sub
 End Class

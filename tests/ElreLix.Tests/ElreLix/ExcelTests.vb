@@ -5,10 +5,22 @@ Imports OfficeOpenXml
 ' Exportaciones a Excel desde el código de sus formularios sobre datos de MariaDB: el sustituto de
 ' Office escribe el libro con EPPlus, y aquí se lee de vuelta. WinForms necesita pantalla (Xvfb).
 Public Class ExcelTests
+    Implements IDisposable
     Private Shared ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
     Private Shared ReadOnly Usuario As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
     Private Shared ReadOnly Clave As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
     Private Const Todo As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    ' El programa trabaja con la cultura del equipo, que es la española (el diario calcula así el fin de mes).
+    Private ReadOnly cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+
+    Public Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Threading.Thread.CurrentThread.CurrentCulture = cultura
+    End Sub
 
     Private Shared Function Llamar(modulo As String, metodo As String, ParamArray args() As Object) As Object
         Return Programa.GetType("ElreLix." & modulo, True).InvokeMember(metodo, BindingFlags.InvokeMethod Or Todo, Nothing, Nothing, args)
@@ -26,16 +38,20 @@ Public Class ExcelTests
         Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave & ";Charset=utf8mb4")
             cn.Open()
             For Each s In {"CREATE DATABASE IF NOT EXISTS " & comun, "DROP DATABASE IF EXISTS " & bd, "CREATE DATABASE " & bd, "USE " & bd,
-                           "CREATE TABLE IF NOT EXISTS " & comun & ".empresa_actividades (id INT PRIMARY KEY, epigrafe VARCHAR(6))",
-                           "CREATE TABLE IF NOT EXISTS " & comun & ".operaciones_fiscales (id INT PRIMARY KEY, tipo VARCHAR(2))",
-                           "CREATE TABLE IF NOT EXISTS " & comun & ".empresas (id INT PRIMARY KEY, cif VARCHAR(9), nombre VARCHAR(80), apellido1 VARCHAR(50), apellido2 VARCHAR(50))",
+                           "CREATE TABLE IF NOT EXISTS " & comun & ".empresa_actividades (id INT PRIMARY KEY)",
+                           "ALTER TABLE " & comun & ".empresa_actividades ADD COLUMN IF NOT EXISTS epigrafe VARCHAR(6)",
+                           "CREATE TABLE IF NOT EXISTS " & comun & ".operaciones_fiscales (id INT PRIMARY KEY)",
+                           "ALTER TABLE " & comun & ".operaciones_fiscales ADD COLUMN IF NOT EXISTS tipo VARCHAR(2)",
+                           "CREATE TABLE IF NOT EXISTS " & comun & ".empresas (id INT PRIMARY KEY)",
+                           "ALTER TABLE " & comun & ".empresas ADD COLUMN IF NOT EXISTS cif VARCHAR(9), ADD COLUMN IF NOT EXISTS nombre VARCHAR(80), ADD COLUMN IF NOT EXISTS apellido1 VARCHAR(50), ADD COLUMN IF NOT EXISTS apellido2 VARCHAR(50)",
                            "REPLACE INTO " & comun & ".empresa_actividades (id, epigrafe) VALUES (9101, '691.2')",
                            "REPLACE INTO " & comun & ".operaciones_fiscales (id, tipo) VALUES (9101, 'S1')",
                            "REPLACE INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2) VALUES (9101, 'B12345678', 'Talleres Ñandú SL', '', '')",
                            "CREATE TABLE cont_asientos (id INT PRIMARY KEY, fecha DATE, orden INT, documento VARCHAR(20), idsujeto INT, idactividad INT, origen VARCHAR(30), pdf VARCHAR(100), idorigen INT)",
                            "CREATE TABLE cont_apuntes (id INT AUTO_INCREMENT PRIMARY KEY, idasiento INT, linea INT, concepto VARCHAR(100), importe DECIMAL(12,2), iva DECIMAL(5,2), re DECIMAL(5,2), ret DECIMAL(5,2), modelos VARCHAR(50), idsubcuenta INT, basecalculo TINYINT(1), idtipooperacion INT)",
                            "CREATE TABLE cont_subcuentas (id INT PRIMARY KEY, subcuenta VARCHAR(10), concepto VARCHAR(100))",
-                           "CREATE TABLE ing_clientes (id INT PRIMARY KEY, cif VARCHAR(9), nombre VARCHAR(50), apellido1 VARCHAR(50), apellido2 VARCHAR(50))"}.Concat(filas)
+                           "CREATE TABLE ing_clientes (id INT PRIMARY KEY, cif VARCHAR(9), nombre VARCHAR(50), apellido1 VARCHAR(50), apellido2 VARCHAR(50), telefono VARCHAR(15), email VARCHAR(50), papelera TINYINT(1) DEFAULT 0)",
+                           "CREATE TABLE ing_clientes_locales (id INT PRIMARY KEY, idcliente INT, nombrecomercial VARCHAR(80), via VARCHAR(10), direccion VARCHAR(80), numero VARCHAR(5), escalera VARCHAR(5), piso VARCHAR(5), puerta VARCHAR(5), codigopostal VARCHAR(5), poblacion VARCHAR(50), provincia VARCHAR(50), pais VARCHAR(50))"}.Concat(filas)
                 Using cmd As New MySqlCommand(s, cn)
                     cmd.ExecuteNonQuery()
                 End Using
@@ -56,7 +72,7 @@ Public Class ExcelTests
     ' una fila por factura con los importes en positivo y sus cuotas.
     <Fact>
     Public Sub RequerimientoAeatEscribeLasFacturasEmitidas()
-        Empresa("INSERT INTO ing_clientes VALUES (1, 'B11111111', 'Recambios', 'del Sur', ''), (2, '12345678Z', 'Ana', 'Gil', 'Sanz')",
+        Empresa("INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2) VALUES (1, 'B11111111', 'Recambios', 'del Sur', ''), (2, '12345678Z', 'Ana', 'Gil', 'Sanz')",
                 "INSERT INTO cont_subcuentas VALUES (1, '7000001', 'Ventas')",
                 "INSERT INTO cont_asientos VALUES (1, '2025-02-10', 1, 'F-001', 1, 9101, 'Fact. Expedida', '', 0), (2, '2025-05-03', 2, 'F-002', 2, 9101, 'Fact. Expedida', '', 0), (3, '2024-12-30', 3, 'F-999', 1, 9101, 'Fact. Expedida', '', 0)",
                 "INSERT INTO cont_apuntes (idasiento, importe, iva, re, ret, modelos, idsubcuenta, basecalculo, idtipooperacion) VALUES (1, -100, 21, 0, 0, '303', 1, 1, 9101), (2, -250.50, 10, 0, -15, '303', 1, 1, 9101), (3, -80, 21, 0, 0, '303', 1, 1, 9101)")
@@ -108,9 +124,31 @@ Public Class ExcelTests
             Assert.Equal(Enumerable.Range(1, 12).Select(Function(m) MonthName(m)), hojas.Select(Function(h) h.Name))
             Dim marzo = hojas(MonthName(3))
             Assert.Equal("B12345678 - Talleres Ñandú SL", marzo.Cells("B2").Value)
-            Assert.Equal({New Date(2025, 3, 4), 1.0, "4300001", "Recambios del Sur", "Factura F-001", 121.0, ""}, marzo.Cells("A4:G4").Value.Cast(Of Object)())
-            Assert.Equal({"", "", "7000001", "Ventas", "Factura F-001", "", 121.0}, marzo.Cells("A5:G5").Value.Cast(Of Object)())
+            Assert.Equal({New Date(2025, 3, 4).ToOADate(), 1.0, "4300001", "Recambios del Sur", "Factura F-001", 121.0, ""}, DirectCast(marzo.Cells("A4:G4").Value, Object(,)).Cast(Of Object)())
+            Assert.Equal({"", "", "7000001", "Ventas", "Factura F-001", "", 121.0}, DirectCast(marzo.Cells("A5:G5").Value, Object(,)).Cast(Of Object)())
             Assert.Null(hojas(MonthName(4)).Cells("A4").Value)
+        End Using
+    End Sub
+
+    ' Listado de clientes (frmListadoClientes): el libro no se guarda, se muestra; al mostrarse queda
+    ' en la carpeta temporal con una fila por cliente.
+    <Fact>
+    Public Sub ListadoDeClientesMostradoEnExcel()
+        Empresa("INSERT INTO ing_clientes VALUES (1, 'B11111111', 'Recambios', 'del Sur', '', '955000111', '', 0), (2, '12345678Z', 'Ana', 'Gil', 'Sanz', '600222333', '', 0)",
+                "INSERT INTO ing_clientes_locales VALUES (1, 1, 'Recambios Sur', 'C/', 'Feria', '12', '', '1', 'B', '41003', 'Sevilla', 'Sevilla', 'España'), (2, 2, 'Academia Ana', '', '', '', '', '', '', '', '', '', '')")
+        Dim archivo = Path.Combine(Path.GetTempPath(), "Libro1.xlsx")
+        File.Delete(archivo)
+        Dim frm = Formulario("frmListadoClientes")
+        frm.cargarListado(0)
+        frm.GetType().InvokeMember("bgwExportacion_DoWork", BindingFlags.InvokeMethod Or Todo, Nothing, frm, {Nothing, Nothing})
+
+        Using libro As New ExcelPackage(New FileInfo(archivo))
+            Dim hoja = libro.Workbook.Worksheets(1)
+            Dim fila = Function(r As Integer) String.Join("|", From c In hoja.Cells("A" & r & ":N" & r) Select Convert.ToString(c.Value))
+            Assert.Equal("Listado de clientes", hoja.Cells("A1").Value)
+            Assert.Equal("B11111111|Recambios del Sur|Recambios Sur|C/|Feria|12||1|B|41003|Sevilla|Sevilla|España|955000111", fila(4))
+            Assert.Equal("12345678Z|Ana Gil Sanz|Academia Ana|||||||||||600222333", fila(5))
+            Assert.Null(hoja.Cells("A6").Value)
         End Using
     End Sub
 End Class

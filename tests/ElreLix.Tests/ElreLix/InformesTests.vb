@@ -10,6 +10,7 @@ Public Class InformesTests
         t.Columns.Add("precio", GetType(Decimal))
         t.Rows.Add("T-1 Tornillo", 0.25D)
         t.Rows.Add("T-2 Tuerca", 1.5D)
+        modConexionApp.conexionBdApp()
         ElreLix.My.MyProject.Forms.frmPrincipal.lbNombre.Text = "Ferretería Ñandú"
         Dim ruta = Path.Combine(Path.GetTempPath(), "ElreLix.Tests." & Guid.NewGuid().ToString("N"), "productos.pdf")
         Directory.CreateDirectory(Path.GetDirectoryName(ruta))
@@ -25,7 +26,7 @@ Public Class InformesTests
     <Fact>
     Public Sub PlantillaDesconocidaLlegaComoExcepcion()
         Dim informe As New InformesCrystal.ReportDocument("rptNoExiste.rpt")
-        informe.ExportOptions.DestinationOptions = New InformesCrystal.DiskFileDestinationOptions With {.DiskFileName = Path.GetTempFileName()}
+        informe.ExportOptions.DestinationOptions = New InformesCrystal.DiskFileDestinationOptions With {.DiskFileName = Path.Combine(Path.GetTempPath(), "rptNoExiste.pdf")}
         Dim ex = Assert.ThrowsAny(Of Exception)(Sub() informe.Export())
         Assert.Contains("No se encuentra el informe rptNoExiste.rpt", ex.Message)
     End Sub

@@ -96,8 +96,42 @@ Public Class ModelosTests
         Assert.Equal("000000002" & "000000000150050" & "000000000028510" & "000000000028510", f(0).Substring(135, 54))
         Assert.Equal("2193202511111111H", f(1).Substring(0, 8) & f(1).Substring(17, 9))
         Assert.Equal("A01", f(1).Substring(91, 3))
-        Assert.Equal("0000000100000" & "000" & "0000000000000" & "0000000100000" & "1900" & "0000000019000", f(1).Substring(122, 59))
+        Assert.Equal("0000000100000" & "   " & "0000000000000" & "0000000100000" & "1900" & "0000000019000", f(1).Substring(122, 59))
         Assert.Equal("30062025", f(1).Substring(330, 8))
+    End Sub
+
+    ' Un formulario del programa con sus cuadros rellenos como los deja su propio cálculo.
+    Private Shared Function formulario(nombre As String, valores As String) As Object
+        Dim tipo = PruebasBd.Programa.GetType("ElreLix." & nombre)
+        Dim frm = Activator.CreateInstance(tipo)
+        For Each par In valores.Split("|"c)
+            Dim control = tipo.GetProperty(par.Split("="c)(0), BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(frm)
+            If TypeOf control Is Windows.Forms.RadioButton Then control.Checked = True Else control.Text = par.Split("="c)(1)
+        Next
+        Return frm
+    End Function
+
+    <Fact>
+    Public Sub Modelo115DomiciliadoConSusCasillas()
+        Dim frm = formulario("frmModelo115", "txtEjercicio=2026|txtPeriodo=2T|txtCifEmpresa=B12345678|txtNombreEmpresa=Talleres Ñandú SL|rbAdeudo|txtIban=ES91 2100 0418 4502 0005 1332|" &
+                             "txtCasilla01=2|txtCasilla02=" & FormatNumber(1000) & "|txtCasilla03=" & FormatNumber(190) & "|txtCasilla05=" & FormatNumber(190))
+        Dim f = generar(Function(r) CBool(Llamar("modModelo115", "presentacionTelematica", r, frm)))
+        frm.Dispose()
+        Assert.StartsWith("<T1150" & "20262T0000><AUX>", f)
+        Dim p = f.Substring(f.IndexOf("<T11501000>"))
+        Assert.Equal(" U" & "B12345678" & "TALLERES ÑANDÚ SL".PadRight(60) & Space(20) & "20262T" & "000000000000002" & "00000000000100000" & "00000000000019000" & New String("0"c, 17) & "00000000000019000" &
+                     Space(14) & "ES9121000418450200051332".PadRight(34), p.Substring(11, 228))
+        Assert.EndsWith("</T11501000></T115020262T0000>", f)
+    End Sub
+
+    <Fact>
+    Public Sub Modelo130NegativoSinIban()
+        Dim frm = formulario("frmMod130", "txtEjercicio=2026|txtPeriodo=1T|txtCifEmpresa=11111111H|txtApellidos=Sanz  Mora|txtNombre=Luis|txtNegativa=x|txtCasilla01=" & FormatNumber(12000) & "|txtCasilla19=" & FormatNumber(-150))
+        Dim f = generar(Function(r) CBool(Llamar("modModelo130", "presentacionTelematica", r, frm)))
+        frm.Dispose()
+        Dim p = f.Substring(f.IndexOf("<T13001000>"))
+        Assert.Equal(" N11111111H" & "SANZ MORA".PadRight(60) & "LUIS".PadRight(20) & "20261T" & "00000000001200000", p.Substring(11, 114))
+        Assert.Equal("N0000000000015000", p.Substring(11 + 97 + 18 * 17, 17))
     End Sub
 
     ' Primer trimestre de 2026: ventas al 21 % y al 10 %, una compra al 21 %, dos nóminas y la
@@ -191,6 +225,38 @@ Public Class ModelosTests
         Assert.Equal("A" & "0000000300000", f.Substring(632, 14))
         Assert.Equal("FR12345678901", f.Substring(1075, 17).Trim)
         Assert.Equal("E" & "0000000200050", f.Substring(1132, 14))
+    End Sub
+
+    ' Balance de situación de un ejercicio con caja, capital, proveedores, un gasto, un ingreso y
+    ' una cuenta que ningún apartado recoge: activo y pasivo suman lo mismo.
+    <Fact>
+    Public Sub BalanceDeSituacionCuadraConLasCuentasSinClasificar()
+        PruebasBd.Empresa("balance")
+        For Each orden In {"CREATE TABLE cont_cuentas (cuenta VARCHAR(3), descripcion VARCHAR(100))",
+                           "CREATE TABLE cont_subcuentas (id INT PRIMARY KEY, subcuenta VARCHAR(15))",
+                           "CREATE TABLE cont_asientos (id INT PRIMARY KEY, fecha DATE, origen VARCHAR(30), idactividad INT)",
+                           "CREATE TABLE cont_apuntes (idasiento INT, idsubcuenta INT, importe DECIMAL(12,2))",
+                           "INSERT INTO cont_cuentas VALUES ('572', 'Bancos'), ('100', 'Capital social'), ('400', 'Proveedores')",
+                           "INSERT INTO cont_subcuentas VALUES (1, '57200000'), (2, '99900000'), (3, '10000000'), (4, '40000001'), (5, '60000000'), (6, '70000000')",
+                           "INSERT INTO cont_asientos VALUES (1, '2026-03-01', 'Apertura', 0), (2, '2026-12-31', 'Cierre', 0)",
+                           "INSERT INTO cont_apuntes VALUES (1, 1, 1500), (1, 2, 100), (1, 3, -1000), (1, 4, -400), (1, 5, 200), (1, 6, -400), (2, 1, -1500)"}
+            PruebasBd.Sql(orden)
+        Next
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        Try
+            Dim frm = formulario("frmInformBs", "txtDesdeFecha=01/01|lbDesdeEjercicio=/2026|txtHastaFecha=31/12|lbHastaEjercicio=/2026")
+            frm.cargarListado()
+            Dim control = Function(nombre As String) frm.GetType().GetProperty(nombre, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
+            ' Activo: 1500 en bancos y 100 sin clasificar; pasivo: 1000 de capital, 400 de
+            ' proveedores y 200 de resultado (700 menos 600).
+            Assert.Equal(FormatNumber(1600), control("lbTotalActivo").Text)
+            Assert.Equal(FormatNumber(1600), control("lbTotalPasivo").Text)
+            Assert.Contains(DirectCast(control("lvListadoActivo"), Windows.Forms.ListView).Items.Cast(Of Windows.Forms.ListViewItem), Function(i) i.SubItems(1).Text.Contains("(99900000) Sin clasificar"))
+            frm.Dispose()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
     End Sub
 
 End Class

@@ -60,7 +60,7 @@ Public Class PrincipalTests
         hilo.SetApartmentState(ApartmentState.STA)
         hilo.Start()
         hilo.Join()
-        Assert.Empty(fallos)
+        Assert.True(fallos.Count = 0, String.Join(vbLf, fallos))
     End Sub
 
     Private Shared Sub Recorrer(fallos As List(Of String))
@@ -90,19 +90,35 @@ Public Class PrincipalTests
 
         Dim pulsar = Sub(nombre As String, clic As Action, esperado As String)
                          abiertos.Clear()
-                         clic()
+                         Try
+                             clic()
+                         Catch ex As Exception
+                             abiertos.Add("! " & ex.Message)
+                         End Try
                          Application.DoEvents()
                          If Not abiertos.Contains(esperado) Then fallos.Add(nombre & ": " & esperado & " no se abrió (" & String.Join(", ", abiertos) & ")")
                      End Sub
-        Dim barras = principal.Controls.OfType(Of ToolStrip)().ToList()
+        Dim elementosMenu As New List(Of ToolStripItem)
+        Dim recoger As Action(Of ToolStripItemCollection) = Sub(items)
+                                                                For Each t As ToolStripItem In items
+                                                                    elementosMenu.Add(t)
+                                                                    If TypeOf t Is ToolStripDropDownItem Then recoger(CType(t, ToolStripDropDownItem).DropDownItems)
+                                                                Next
+                                                            End Sub
+        For Each barra In principal.Controls.OfType(Of ToolStrip)()
+            recoger(barra.Items)
+        Next
+        Console.Error.WriteLine("DEBUG " & String.Join(" | ", abiertos) & " usuario=" & principal.Controls.Find("lbUsuario", True)(0).Text & " id=" & principal.Controls.Find("lbId", True)(0).Text)
         For i = 0 To Elementos.GetLength(0) - 1
             Dim nombre = Elementos(i, 0)
-            Dim item = barras.SelectMany(Function(b) b.Items.Find(nombre, True)).FirstOrDefault()
+            Dim item = elementosMenu.FirstOrDefault(Function(t) t.Name = nombre)
+            Dim boton = principal.Controls.Find(nombre, True).OfType(Of Button)().FirstOrDefault()
             If item IsNot Nothing Then
                 pulsar(nombre, AddressOf item.PerformClick, Elementos(i, 1))
-            Else
-                Dim boton = CType(principal.Controls.Find(nombre, True)(0), Button)
+            ElseIf boton IsNot Nothing Then
                 pulsar(nombre, AddressOf boton.PerformClick, Elementos(i, 1))
+            Else
+                fallos.Add(nombre & " no existe")
             End If
         Next
 
@@ -119,7 +135,7 @@ Public Class PrincipalTests
             Next
         Next
 
-        barras.SelectMany(Function(b) b.Items.Find("SalirDeLaAplicaciónToolStripMenuItem", True)).First().PerformClick()
+        elementosMenu.First(Function(t) t.Name = "SalirDeLaAplicaciónToolStripMenuItem").PerformClick()
         Application.DoEvents()
         vigilante.Stop()
         If principal.Visible Then fallos.Add("Salir no cerró la ventana")
@@ -158,10 +174,10 @@ Public Class PrincipalTests
             ejecutar("INSERT INTO empresas (id, idlicencia, nombre, cif) VALUES (@e, 18, 'Empresa de prueba', 'B00000038')")
             ejecutar("INSERT INTO empresa_obligaciones (idempresa, mod_303) VALUES (@e, 'Trimestral')")
             ' Every permission slot at 7 (read and write), every module and store on, no other null.
-            For Each tabla In {"usuarios", "empresas"}
+            For Each nombreTabla In {"usuarios", "empresas"}
                 Dim columnas As New List(Of String)
                 Using cmd As New MySqlCommand("SELECT COLUMN_NAME, DATA_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=DATABASE() AND TABLE_NAME=@t AND COLUMN_NAME<>'id'", cn)
-                    cmd.Parameters.AddWithValue("@t", tabla)
+                    cmd.Parameters.AddWithValue("@t", nombreTabla)
                     Using lector = cmd.ExecuteReader()
                         While lector.Read()
                             Dim c = lector.GetString(0), tipo = lector.GetString(1)
@@ -177,7 +193,7 @@ Public Class PrincipalTests
                         End While
                     End Using
                 End Using
-                ejecutar("UPDATE " & tabla & " SET " & String.Join(", ", columnas) & " WHERE " & If(tabla = "usuarios", "nombre=@u", "id=@e"))
+                ejecutar("UPDATE " & nombreTabla & " SET " & String.Join(", ", columnas) & " WHERE " & If(nombreTabla = "usuarios", "nombre=@u", "id=@e"))
             Next
             Llamar("modConexionApp", "execSql", "UPDATE control SET idusuario=" & CInt(idUsuario))
         End Using
