@@ -20,6 +20,8 @@ Module modFunciones_comunes
 
         Dim rutaUnsort As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall"
         Dim uninstallKey As RegistryKey = Registry.LocalMachine.OpenSubKey(rutaUnsort)
+        ' Without the Windows list of installed programs there is no installer to run either.
+        If uninstallKey Is Nothing Then Return False
 
         For Each subKeyName As String In uninstallKey.GetSubKeyNames()
 

@@ -1,0 +1,373 @@
+#!/usr/bin/env python3
+"""Derives the company database's tables and columns from the program's own SQL.
+
+Reads every .vb file of 002_ElreLix/src statement by statement (continued lines, multi-line and
+$"..." literals joined; a gap between literals becomes {expr}) and collects the tables and columns
+that SQL sent to the company database (bdEmpresaServer) names: INSERT column lists, INSERT/UPDATE
+... SET assignments, qualified table.column references, the bare columns of single-table
+statements, and the columns read back by name (dr("col"), .Item("col"), dr!col) from the rows of
+SELECT * / SELECT t.*. SQL held in a variable (set, &= or built over several statements) counts
+where the variable is sent. Tables that the common database creates, or that the SQL qualifies
+with _god_comun, are left out; so are the columns that other code of the program creates itself
+(ALTER TABLE ... ADD COLUMN), and the tables that it creates whole (CREATE TABLE with columns).
+
+  derivar.py            prints "tabla<TAB>columna<TAB>tipo" lines
+  derivar.py --comun    the same for the common database (bdComunServer, and tables qualified _god_comun)
+  derivar.py --vb       writes 002_ElreLix/src/modBaseServerEmpresa.3.vb from both lists
+  derivar.py [--comun] --comprobar USER PASS DB
+                        checks that each of those columns exists in database DB on 127.0.0.1
+"""
+import glob, os, re, subprocess, sys
+from collections import defaultdict
+
+RAIZ = os.path.join(os.path.dirname(os.path.abspath(__file__)), "..", "..", "002_ElreLix", "src")
+GENERADO = "modBaseServerEmpresa.3.vb"
+PALABRAS = set("""select from where and or not null is in like between join left right inner outer on as
+ order by group having limit desc asc distinct count sum max min avg concat if ifnull coalesce case when then
+ else end true false date year month day now curdate insert into values update set delete union all
+ round abs cast char decimal signed unsigned interval substring replace trim lower upper length date_format
+ str_to_date exists any datediff sign floor ceil greatest least lpad rpad left right mid convert using utf8
+ collate utf8mb4_unicode_ci separator group_concat div mod format date_add date_sub week quarter
+ si no na o n el que desea eliminar seguro pregunta sin concept""".split())
+LITERAL = re.compile(r'"(?:[^"]|"")*"')
+
+def literal(t, i):
+    """The literal that starts at t[i] ('"' or '$"'), with {expr} kept for interpolations, and its end."""
+    interp = t[i] == "$"
+    i += 2 if interp else 1
+    s = ""
+    while i < len(t):
+        c, doble = t[i], t[i + 1:i + 2] == t[i]
+        if c == '"' and not doble:
+            return s, i + 1
+        if interp and c == "{" and not doble:
+            j, prof = i + 1, 1
+            while j < len(t) and prof:
+                m = LITERAL.match(t, j)
+                if m:
+                    j = m.end()
+                    continue
+                prof += {"{": 1, "}": -1}.get(t[j], 0)
+                j += 1
+            s += "{" + re.sub(r"\s+", " ", LITERAL.sub('""', t[i + 1:j - 1])).split(":")[0] + "}"
+            i = j
+            continue
+        s += c
+        i += 2 if doble and (c == '"' or interp and c in "{}") else 1
+    return s, i
+
+def sentencias(t):
+    """Logical statements of a file as lists of ('c', code) and ('l', literal) pieces."""
+    piezas, codigo, i = [], "", 0
+    while i < len(t):
+        c = t[i]
+        if c == '"' or (c == "$" and t[i + 1:i + 2] == '"'):
+            s, i = literal(t, i)
+            piezas += [("c", codigo), ("l", s)]
+            codigo = ""
+        elif c == "'" or (c in "Rr" and re.match(r"(?i)rem\s", t[i:i + 4]) and not codigo.strip() and not piezas):
+            i = t.find("\n", i) if "\n" in t[i:] else len(t)
+        elif c == "\n":
+            i += 1
+            sigue = re.match(r"\s*(&|\)|\b(and|or|andalso|orelse)\b)", t[i:i + 40], re.I)
+            if re.search(r"(\b_|&|,|\(|\+|\{|=|\b(and|or|andalso|orelse))\s*$", codigo, re.I) or sigue and (piezas or codigo.strip()):
+                codigo += " "
+                continue
+            yield piezas + [("c", codigo)]
+            piezas, codigo = [], ""
+        else:
+            codigo += c
+            i += 1
+    yield piezas + [("c", codigo)]
+
+def unir(piezas, vars_):
+    """The SQL of a statement and the nesting depth of its outermost literals: those literals
+    joined, a gap between them (other literals included) as {expr}, a line break as a space, and
+    a known variable just before the first one (sql & "...") as {variable}."""
+    prof, hondo = 0, []
+    for tipo, p in piezas:
+        hondo.append(prof)
+        if tipo == "c":
+            prof += len(re.findall(r"[({]", p)) - len(re.findall(r"[)}]", p))
+    lits = [k for k, (tipo, _) in enumerate(piezas) if tipo == "l"]
+    if not lits:
+        return "", 0
+    minimo = min(hondo[k] for k in lits)
+    lits = [k for k in lits if hondo[k] == minimo]
+    sql, hueco = "", ""
+    for k, (tipo, p) in enumerate(piezas):
+        if k in lits:
+            if k > lits[0] and not re.match(r"[&+](.*[&+])?$", hueco.replace(" ", "").replace("_", "")):
+                hueco = ","
+            else:
+                hueco = re.sub(r"\b(vbCrLf|vbNewLine|vbLf|vbTab|Environment\.NewLine)\b", " ", hueco).strip(" &_")
+            sql += ("{" + hueco + "}" if hueco.strip() else " " if k > lits[0] else "") + p
+            hueco = ""
+        elif lits[0] < k < lits[-1]:
+            hueco += p if tipo == "c" else '"%s"' % p
+        elif k < lits[0] and tipo == "c":
+            m = re.search(r"\b(\w+)\s*&\s*$", p)
+            if m and m.group(1) in vars_:
+                sql += "{" + m.group(1) + "}"
+    return sql, minimo
+
+def base_de(codigo):
+    if re.search(r"bdEmpresaServer|modBaseServerEmpresa\.bdEmpresa|bdEmpresa\)|bdEmpresaActual|campoEmpresa|crearTablaEmpresa", codigo):
+        return "empresa"
+    if re.search(r"bdComunServer|campoComun|crearTablaComun", codigo):
+        return "comun"
+    return None
+
+def estados(texto):
+    """Each statement as (code, [sql...], [(base, table, column) read from rows]). Variables that hold
+    SQL, and variables that hold the rows of SELECT * / SELECT t.*, are followed within each method."""
+    vars_, usados, filas = {}, set(), {}
+    for piezas in sentencias(texto):
+        codigo = " ".join(p if t == "c" else '""' for t, p in piezas).strip()
+        crudo = "".join(p if t == "c" else '"%s"' % p for t, p in piezas)
+        if re.match(r"(?i)((private|public|friend|protected|shared|overrides|overloads|async)\s+)*(sub|function|property)\s", codigo):
+            vars_, usados, filas = {}, set(), {}
+        (sql, prof), base = unir(piezas, vars_), base_de(codigo)
+        lecturas = [(filas[v][0], filas[v][2], c) for v, a, b in re.findall(r'\b(\w+)(?:\.Rows\([^()]*\))?(?:(?:\.Item)?\(\s*"(\w+)"\s*\)|!(\w+))', crudo)
+                    for c in [a or b] if v in filas and c.lower() not in filas[v][1]]
+        asig = re.match(r"(?i)(?:dim\s+)?(\w+)(?:\(\))?(?:\s+as\s+(?:new\s+)?[\w.()]+)?\s*(&?=)\s*(""|\{|(\w+)\s*&)", codigo)
+        if asig and not re.match(r"(?i)(if|for|while|return|call|elseif|case)$", asig.group(1)) and sql and prof <= (asig.group(3) == "{"):
+            v = asig.group(1)
+            if asig.group(2) == "&=" or asig.group(4) == v:
+                vars_.setdefault(v, [""])[-1] += " " + sql.replace("{" + v + "}", "")
+            else:
+                if v in usados or v not in vars_:
+                    vars_[v] = []
+                    usados.discard(v)
+                vars_[v] += [x for x in sql.split("{,}") if x.strip()]
+            if not base:
+                yield codigo, [], lecturas
+                continue
+        m = re.match(r"(?i)for\s+each\s+(\w+)(?:\s+as\s+\w+)?\s+in\s+(\w*)", codigo)
+        if m:
+            vars_[m.group(1)] = list(vars_[m.group(2)]) if m.group(2) in vars_ else [x for x in sql.split("{,}") if x] if sql else []
+        textos = [sql]
+        for v in re.findall(r"\{(\w+)\}", sql) + re.findall(r"\((\w+)\s*,\s*[\w.]*bd\w*", codigo):
+            if v in vars_:
+                usados.add(v)
+                textos = [s.replace("{" + v + "}", x) if "{" + v + "}" in s else s + " " + x for s in textos for x in vars_[v]][:40]
+        textos = [x for s in textos for x in s.split("{,}")]
+        yield codigo, textos, lecturas
+        asig = re.match(r"(?i)(?:dim\s+|for\s+each\s+)?(\w+)(?:\s+as\s+[\w.]+)?\s*(?:=|\bin\b)\s*(.*)", codigo)
+        if asig:
+            v, resto = asig.group(1), asig.group(2)
+            m = re.match(r"(\w+)\.Rows\b", resto)
+            if m and m.group(1) in filas:
+                filas[v] = filas[m.group(1)]
+                continue
+            filas.pop(v, None)
+            for s in textos:
+                m = re.search(r"(?i)\bselect\s+(?:(\w+)\.)?\*(.*?)\bfrom\s+(\w+)(?:\s+(?:as\s+)?(\w+))?", s)
+                if base and m and m.group(1) in (None, m.group(3), m.group(4)) and (m.group(1) or not re.search(r"(?i)\bjoin\b", s)):
+                    filas[v] = (base, set(w.lower() for w in re.findall(r"\w+", m.group(2))), m.group(3).lower())
+
+def comunes():
+    t = open(os.path.join(RAIZ, "modBaseServerComun.vb"), encoding="utf-8").read()
+    return set(x.lower() for x in re.findall(r'tabla = "(\w+)"', t))
+
+def tipo(col, valores):
+    c = col.lower()
+    v = " ".join(valores)
+    if c == "sincronizado":
+        return "DATETIME DEFAULT '2020-01-01 00:00:01'"
+    if "formatoFechaHoraDb" in v or "HH:mm" in v:
+        return "DATETIME"
+    if c.startswith("id") or c.endswith("id") or c.startswith("num") and not c.startswith("numero") or c in ("orden", "ejercicio", "anio", "año", "mes", "periodo_num", "dias", "copias"):
+        return "INT(11) DEFAULT 0"
+    if "fecha" in c or "formatoFechaDb" in v or "yyyy-MM-dd" in v or c in ("desde", "hasta", "vencimiento", "alta", "baja", "nacimiento", "caducidad", "entrada", "salida"):
+        return "DATE"
+    if c.startswith("hora") and not c.startswith("horas"):
+        return "TIME"
+    if c in ("papelera", "contabilizado", "activo", "bloqueado", "cobrado", "pagado", "enviado", "facturado", "realizada", "realizado", "presentado", "predeterminado", "seleccionado", "leido", "firmado", "cerrado", "anulada", "anulado") or re.search(r"=\s*(True|False)\b", v):
+        return "BOOLEAN DEFAULT False"
+    if not c.startswith("tipo") and "exencion" not in c and (re.match(r"(importe|precio|total|base|cuota|iva|irpf|retencion|recargo|re$|dto|descuento|saldo|debe|haber|cantidad|porcentaje|coste|neto|bruto|tarifa|kms|kilometros|horas|uds|unidades|stock|pvp|margen|salario|devengo|liquido|capital|interes|amortizacion|indemnizacion|comision|subtotal|suma|casilla|cotizacion|diascotizados)", c) or "formatoDecimalDb" in v):
+        return "DECIMAL(15,4) DEFAULT 0"
+    if re.search(r"notas|observaciones|descripcion|concepto|texto|comentario|detalle|contenido|mensaje|cuerpo|xml|json|ruta|html|imagen|firma|direccion", c):
+        return "TEXT"
+    return "VARCHAR(150) DEFAULT ''"
+
+def ficheros():
+    for f in sorted(glob.glob(os.path.join(RAIZ, "**", "*.vb"), recursive=True)):
+        if os.path.basename(f) != GENERADO:
+            yield os.path.basename(f), estados(open(f, encoding="utf-8", errors="replace").read())
+
+def analizar(sql, base, cual, tablas, de_comun):
+    if not re.search(r"\b(select|insert|update|delete)\b", sql, re.I) or re.match(r"\s*(create|alter|drop)\b", sql, re.I):
+        return
+    if cual == "comun":
+        for m in re.finditer(r"_god_comun\.(\w+)(?:\.(\w+))?", sql):
+            tablas[m.group(1).lower()]
+            if m.group(2):
+                tablas[m.group(1).lower()][m.group(2).lower()]
+    if base != cual:
+        return
+    limpio = re.sub(r"\w*_god_comun\.\w+(\.\w+)?", " ", sql)
+    limpio = re.sub(r"\{[^{}]*\}_god_comun\.\w+(\.\w+)?", " ", limpio)
+    alias = {}
+    for m in re.finditer(r"\b(?:from|join|update|into)\s+`?(\w+)`?(?:\s+(?:as\s+)?(?!on\b|where\b|set\b|join\b|left\b|inner\b|group\b|order\b|limit\b|right\b|values\b)(\w+))?", limpio, re.I):
+        t = m.group(1)
+        if t.lower() in PALABRAS or t.lower() in de_comun or not re.match(r"^[a-zA-Z]", t):
+            continue
+        tablas[t.lower()]
+        alias[t.lower()] = t.lower()
+        if m.group(2):
+            alias[m.group(2).lower()] = t.lower()
+    for m in re.finditer(r"\binsert\s+into\s+(\w+)\s*\(([^)]*)\)\s*values\s*\((.*)\)", limpio, re.I):
+        cols = [c.strip(" `") for c in m.group(2).split(",")]
+        vals = re.split(r",(?![^{(]*[})])", m.group(3))
+        for i, c in enumerate(cols):
+            if re.match(r"^\w+$", c):
+                tablas[m.group(1).lower()][c.lower()].append(vals[i] if i < len(vals) else "")
+    for m in re.finditer(r"\b(?:update\s+(\w+)|insert\s+into\s+(\w+))\s+set\s+(.*?)(?:\bwhere\b|$)", limpio, re.I):
+        for a in re.finditer(r"(?:^|,)\s*(?:\w+\.)?(\w+)\s*=\s*('[^']*'|\{[^{}]*\}|[^,]*)", m.group(3)):
+            tablas[(m.group(1) or m.group(2)).lower()][a.group(1).lower()].append(a.group(2))
+    for m in re.finditer(r"\b(\w+)\.(\w+)\b", limpio):
+        t = alias.get(m.group(1).lower())
+        if t and m.group(2).lower() not in PALABRAS:
+            tablas[t][m.group(2).lower()]
+    if len(set(alias.values())) == 1 and not re.search(r"\bjoin\b|,\s*\w+\s+where", limpio, re.I):
+        t = list(alias.values())[0]
+        cuerpo = re.sub(r"'[^']*'|\{[^{}]*\}|\b\w+\.\w+\b", " ", limpio)
+        cuerpo = re.sub(r"\b(?:from|into|update)\s+\w+", " ", cuerpo, flags=re.I)
+        cuerpo = re.sub(r"\bas\s+\w+", " ", cuerpo, flags=re.I)
+        cuerpo = re.sub(r"\)\s*\w+", ")", cuerpo)
+        for c in re.findall(r"(?<![\w.@])([a-zA-Z_]\w*)\b(?!\s*\()", cuerpo):
+            if c.lower() not in PALABRAS and not c.lower().startswith("max") and c.lower() not in tablas:
+                tablas[t][c.lower()]
+
+def derivar(cual="empresa"):
+    tablas = defaultdict(lambda: defaultdict(list))
+    de_comun = comunes() if cual == "empresa" else set()
+    creadas, enteras = set(), set()
+    for nombre, sentencias_ in ficheros():
+        for codigo, textos, lecturas in sentencias_:
+            base = base_de(codigo)
+            for sql in textos:
+                analizar(sql, base, cual, tablas, de_comun)
+                # What other code of the program creates: by ALTER TABLE, or whole by CREATE TABLE.
+                if nombre.startswith("modBaseServerEmpresa"):
+                    continue
+                b = "comun" if nombre.startswith("modBaseServerComun") else base
+                creadas.update((b, t.lower(), c.lower()) for t, c in re.findall(r"(?i)\balter\s+table\s+(\w+)\s+add\s+(?:column\s+)?(\w+)", sql))
+                m = re.search(r"(?i)\bcreate\s+table\s+(?:if\s+not\s+exists\s+)?(\w+)\s*\((.*)", sql)
+                if m and re.search(r"(?i),\s*\w+\s+(int|varchar|decimal|date|text|boolean)", m.group(2)):
+                    enteras.add((b, m.group(1).lower()))
+            for b, t, c in lecturas:
+                if b == cual and t not in de_comun:
+                    tablas[t][c.lower()]
+    for t in list(tablas):
+        for c in list(tablas[t]):
+            if (cual, t, c) in creadas or c == "id":
+                del tablas[t][c]
+        if (cual, t) in enteras or t == "control" and cual == "empresa":
+            del tablas[t]
+    return tablas
+
+CABECERA = """Imports MySql.Data.MySqlClient
+
+' GENERATED by tests/esquema/derivar.py --vb from the program's own SQL: mend the derivation there.
+Partial Module modBaseServerEmpresa
+
+    ''' <summary>
+    ''' Creates the company database nombreBd, or brings it up to version. versionActual is the version
+    ''' stored in the company's own control table (0 for a new database), so every column whose
+    ''' threshold is at or above it is added; nueva forces every statement. The tables and columns are
+    ''' the ones that the program's SQL reads and writes on bdEmpresaServer (tests/esquema/derivar.py
+    ''' lists them); the payroll tables come from modBaseNominas.actualizarEmpresa. A new database gets
+    ''' the chart of accounts copied from pgc2008, and the stored version is written last, so an
+    ''' interrupted run repeats on the next start.
+    ''' </summary>
+    Friend Sub actualizaBaseEmpresaServer(nombreBd As String, version As Double, drEmpresa As DataRow, nueva As Boolean)
+        conexion = conexionServidor
+        bdEmpresa = nombreBd
+        ing_version = nueva
+        versionActual = 0
+
+        frmProgreso.Show()
+        frmProgreso.pbProceso.Maximum = %d
+        Dim indice As Integer = 0
+
+        crearBd(bdEmpresa)
+        conexion.ChangeDatabase(bdEmpresa)
+        Dim tabla = "control"
+        actualizartablas(tabla)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN version VARCHAR(25) DEFAULT '0'", version)
+        Dim rwControl As DataTable = consultarRegistros("SELECT * FROM control")
+        If rwControl.Rows.Count > 0 Then
+            Double.TryParse(Convert.ToString(rwControl.Rows(0)("version")), Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, versionActual)
+        End If
+        actualizarTablasComunesEmpresa()
+        modBaseNominas.actualizarEmpresa(bdEmpresa, versionActual, ing_version)
+"""
+PIE = """
+        indice += 1
+        frmProgreso.progreso(indice)
+        If consultarRegistros("SELECT id FROM cont_cuentas LIMIT 1").Rows.Count = 0 Then
+            cargarTablas("pgc2008")
+        End If
+        actualizarCodigosMunicipiosCliente()
+
+        Dim comando As New MySqlCommand(If(rwControl.Rows.Count = 0, "INSERT INTO control (version) VALUES (@version)", "UPDATE control SET version=@version"), conexion)
+        comando.Parameters.AddWithValue("@version", version.ToString(Globalization.CultureInfo.InvariantCulture))
+        comando.ExecuteNonQuery()
+        frmProgreso.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Tables and columns that the program's SQL reads on bdComunServer and that
+    ''' actualizaBaseComunServer does not create. Every error is swallowed, so a column that already
+    ''' exists is left as it is.
+    ''' </summary>
+    Private Sub actualizarTablasComunesEmpresa()
+        Dim tabla As String
+"""
+FINAL = """    End Sub
+
+    Private Sub actualizarCampoComun(sql As String)
+        Try
+            modConexionServer.execSql(sql, bdComunServer)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+End Module
+"""
+
+def vb():
+    emp, com = derivar("empresa"), derivar("comun")
+    out = [CABECERA % (len(emp) + 1)]
+    for t in sorted(emp):
+        out.append('\n        indice += 1\n        frmProgreso.progreso(indice)\n        tabla = "%s"\n        actualizartablas(tabla)\n' % t)
+        out += ['        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN %s %s", version)\n' % (c, tipo(c, emp[t][c])) for c in sorted(emp[t])]
+    out.append(PIE)
+    for t in sorted(com):
+        out.append('\n        tabla = "%s"\n        modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)\n' % t)
+        out += ['        actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN %s %s")\n' % (c, tipo(c, com[t][c])) for c in sorted(com[t])]
+    out.append(FINAL)
+    open(os.path.join(RAIZ, GENERADO), "w", encoding="utf-8").write("".join(out))
+
+if __name__ == "__main__":
+    cual = "comun" if "--comun" in sys.argv else "empresa"
+    args = [a for a in sys.argv[1:] if a != "--comun"]
+    if args and args[0] == "--vb":
+        sys.exit(vb())
+    tablas = derivar(cual)
+    if args and args[0] == "--comprobar":
+        usuario, clave, bd = args[1:4]
+        salida = subprocess.run(["mariadb", "-h127.0.0.1", "-u" + usuario, "-p" + clave, "-N", "-e",
+                                 "SELECT LOWER(table_name), LOWER(column_name) FROM information_schema.columns WHERE table_schema='%s'" % bd],
+                                capture_output=True, text=True, check=True).stdout
+        hay = set(tuple(l.split("\t")) for l in salida.splitlines())
+        faltan = [(t, c) for t in tablas for c in list(tablas[t]) + ["id"] if (t, c) not in hay]
+        for t, c in faltan:
+            print("falta", t, c)
+        print("%d tablas, %d columnas; faltan %d" % (len(tablas), sum(len(v) for v in tablas.values()), len(faltan)))
+        sys.exit(1 if faltan else 0)
+    for t in sorted(tablas):
+        for c in sorted(tablas[t]):
+            print("%s\t%s\t%s" % (t, c, tipo(c, tablas[t][c])))

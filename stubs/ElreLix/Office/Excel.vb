@@ -89,23 +89,11 @@ Namespace Global.Microsoft.Office.Interop.Excel
     Public Class Workbooks
         Implements IEnumerable
         Private ReadOnly app As Application
-        Private ReadOnly lista As New List(Of Workbook)
+        Friend ReadOnly lista As New List(Of Workbook)
 
         Friend Sub New(app As Application)
             Me.app = app
         End Sub
-
-        Default Public ReadOnly Property Item(Index As Object) As Workbook
-            Get
-                Return lista(CInt(Index) - 1)
-            End Get
-        End Property
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return lista.Count
-            End Get
-        End Property
 
         Public Function Add(Optional Template As Object = Nothing) As Workbook
             app.numLibros += 1
@@ -171,9 +159,15 @@ Namespace Global.Microsoft.Office.Interop.Excel
 
         Public Sub Close(Optional SaveChanges As Object = Nothing)
             If TypeOf SaveChanges Is Boolean AndAlso CBool(SaveChanges) Then Save()
+            Application.Workbooks.lista.Remove(Me)
         End Sub
 
+        ''' <summary>Writes the file with the formulas' results, as Excel keeps them.</summary>
         Friend Sub guardar(ruta As String, renombrar As Boolean)
+            Try
+                paquete.Workbook.Calculate()
+            Catch
+            End Try
             paquete.SaveAs(New FileInfo(ruta))
             FullName = Path.GetFullPath(ruta)
             If renombrar Then Name = Path.GetFileName(ruta)
@@ -430,7 +424,7 @@ Namespace Global.Microsoft.Office.Interop.Excel
         End Property
 
         ''' <summary>As Value, with dates as their serial numbers.</summary>
-        Public Property Value2 As Object
+        Public ReadOnly Property Value2 As Object
             Get
                 Dim v As Object = Value, datos As Array = TryCast(v, Array)
                 If datos Is Nothing Then Return If(TypeOf v Is Date, CDate(v).ToOADate(), v)
@@ -441,9 +435,6 @@ Namespace Global.Microsoft.Office.Interop.Excel
                 Next
                 Return datos
             End Get
-            Set(value As Object)
-                Me.Value = value
-            End Set
         End Property
 
         Public ReadOnly Property Text As Object
@@ -463,7 +454,7 @@ Namespace Global.Microsoft.Office.Interop.Excel
             Return celda.Value
         End Function
 
-        ''' <summary>Writes one cell as typed input: text that starts with "=" is a formula unless the cell is formatted as text.
+        ''' <summary>Writes one cell as typed input: text that starts with "=" is a formula unless the cell is formatted as text, and "" empties the cell.
         ''' Inside a merged block only its first cell keeps a value.</summary>
         Private Sub escribir(r As Integer, c As Integer, v As Object)
             If Not esPrimeraCombinada(r, c) Then Return
@@ -471,7 +462,7 @@ Namespace Global.Microsoft.Office.Interop.Excel
             If TypeOf v Is String AndAlso CStr(v).StartsWith("=") AndAlso celda.Style.Numberformat.Format <> "@" Then
                 celda.Formula = CStr(v).Substring(1)
             Else
-                celda.Value = If(IsDBNull(v), Nothing, v)
+                celda.Value = If(IsDBNull(v) OrElse "".Equals(v), Nothing, v)
                 If TypeOf v Is Date AndAlso celda.Style.Numberformat.NumFmtID = 0 Then celda.Style.Numberformat.Format = "dd/mm/yyyy"
             End If
         End Sub
@@ -598,7 +589,6 @@ Namespace Global.Microsoft.Office.Interop.Excel
     Public Class Border
         Public Property LineStyle As Object
         Public Property Weight As Object
-        Public Property ColorIndex As Object
     End Class
 
     Public Class PageSetup

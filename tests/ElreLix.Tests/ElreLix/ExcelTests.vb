@@ -124,8 +124,8 @@ Public Class ExcelTests
             Assert.Equal(Enumerable.Range(1, 12).Select(Function(m) MonthName(m)), hojas.Select(Function(h) h.Name))
             Dim marzo = hojas(MonthName(3))
             Assert.Equal("B12345678 - Talleres Ñandú SL", marzo.Cells("B2").Value)
-            Assert.Equal({New Date(2025, 3, 4).ToOADate(), 1.0, "4300001", "Recambios del Sur", "Factura F-001", 121.0, ""}, DirectCast(marzo.Cells("A4:G4").Value, Object(,)).Cast(Of Object)())
-            Assert.Equal({"", "", "7000001", "Ventas", "Factura F-001", "", 121.0}, DirectCast(marzo.Cells("A5:G5").Value, Object(,)).Cast(Of Object)())
+            Assert.Equal({New Date(2025, 3, 4).ToOADate(), 1.0, "4300001", "Recambios del Sur", "Factura F-001", 121.0, Nothing}, DirectCast(marzo.Cells("A4:G4").Value, Object(,)).Cast(Of Object)())
+            Assert.Equal({Nothing, Nothing, "7000001", "Ventas", "Factura F-001", Nothing, 121.0}, DirectCast(marzo.Cells("A5:G5").Value, Object(,)).Cast(Of Object)())
             Assert.Null(hojas(MonthName(4)).Cells("A4").Value)
         End Using
     End Sub
@@ -144,7 +144,7 @@ Public Class ExcelTests
 
         Using libro As New ExcelPackage(New FileInfo(archivo))
             Dim hoja = libro.Workbook.Worksheets(1)
-            Dim fila = Function(r As Integer) String.Join("|", From c In hoja.Cells("A" & r & ":N" & r) Select Convert.ToString(c.Value))
+            Dim fila = Function(r As Integer) String.Join("|", From c In "ABCDEFGHIJKLMN" Select Convert.ToString(hoja.Cells(c & r).Value))
             Assert.Equal("Listado de clientes", hoja.Cells("A1").Value)
             Assert.Equal("B11111111|Recambios del Sur|Recambios Sur|C/|Feria|12||1|B|41003|Sevilla|Sevilla|España|955000111", fila(4))
             Assert.Equal("12345678Z|Ana Gil Sanz|Academia Ana|||||||||||600222333", fila(5))

@@ -259,6 +259,45 @@ Public Class ModelosTests
         End Try
     End Sub
 
+    ' Resumen anual del IVA sobre la base común y la de empresa que crea el propio programa, con
+    ' las operaciones fiscales por las que pregunta el 390 y una venta de 1000 al 21 %.
+    <Fact>
+    Public Sub Modelo390DelEjercicioYSuFichero()
+        PruebasBd.Empresa("m390")
+        Dim comun = PruebasBd.Usuario & "_god_comun", bd = PruebasBd.Usuario & "_god_emp_pruebas_m390"
+        Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
+        Llamar("modConexionServer", "conectar")
+        Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", bd, 0.0, Nothing, True)
+        PruebasBd.Programa.GetType("ElreLix.modConexionServer").GetField("bdEmpresaServer").SetValue(Nothing, bd)
+        PruebasBd.Programa.GetType("ElreLix.modComunes").GetField("IDEMPRESAACTIVA").SetValue(Nothing, 390)
+        For Each o In {"Adquisiciones Intracomunitaria de servicios|Fact. Recibida", "Adquisiciones Intracomunitarias de bienes|Fact. Recibida", "Deducible por Inv. Sujeto Pasivo|Fact. Recibida",
+                       "Exentas con derecho a deducción|Fact. Expedida", "Exentas sin derecho a deducción|Fact. Expedida", "Interiores Exentas de I.V.A.|Fact. Recibida", "No sujetas o Inv. Sujeto Pasivo|Fact. Expedida"}
+            PruebasBd.Sql("INSERT INTO " & comun & ".operaciones_fiscales (descripcion, origen) SELECT '" & o.Replace("|", "', '") & "' FROM DUAL WHERE NOT EXISTS (SELECT id FROM " & comun & ".operaciones_fiscales WHERE descripcion='" & o.Replace("|", "' AND origen='") & "')")
+        Next
+        For Each orden In {"DELETE FROM " & comun & ".empresas WHERE id=390",
+                           "INSERT INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2) VALUES (390, 'B12345678', 'Talleres Ñandú SL', '', '')",
+                           "INSERT INTO cont_subcuentas (id, subcuenta) VALUES (1, '70000000')",
+                           "INSERT INTO cont_asientos (id, fecha, origen, idsujeto) VALUES (1, '2026-02-10', 'Fact. Expedida', 7)",
+                           "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, basecalculo, modelos, idtipooperacion) VALUES (1, 1, -1000, 21, 1, '303', 1)"}
+            PruebasBd.Sql(orden)
+        Next
+        PruebasBd.Programa.GetType("ElreLix.modComunes").GetField("RWEMPRESA").SetValue(Nothing, DirectCast(Llamar("modConexionServer", "consultar", "SELECT * FROM empresas WHERE id=390", comun), DataTable).Rows(0))
+        Dim formularios = PruebasBd.Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Dim contenedor = formularios.GetType().GetProperty("frmMod303_390").GetValue(formularios)
+        DirectCast(contenedor.GetType().GetProperty("udEjercicio", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(contenedor), Windows.Forms.NumericUpDown).Value = 2026
+        Dim tipo = PruebasBd.Programa.GetType("ElreLix.frmModelo390")
+        Dim frm = Activator.CreateInstance(tipo)
+        tipo.InvokeMember("cargarDatos", BindingFlags.InvokeMethod Or BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, frm, Nothing)
+        Assert.Equal(1000.0, tipo.GetField("casilla05", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(frm))
+        Assert.Equal(210.0, tipo.GetField("casilla06", BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(frm))
+        Dim f = generar(Function(r) CBool(Llamar("modMod390", "presentacionTelematica", r, frm, "Trimestral")))
+        frm.Dispose()
+        Assert.StartsWith("<T390020260A0000><AUX>", f)
+        Assert.Contains("<T39001000>  B12345678TALLERES ÑANDÚ SL", f)
+        ' Base y cuota del 21 % seguidas en la página 2.
+        Assert.Contains("00000000000100000" & "00000000000021000", f.Substring(f.IndexOf("<T39002000>")))
+    End Sub
+
 End Class
 
 ' Conexión del programa con MariaDB (base_app apuntando al servidor de pruebas) y una base de

@@ -10,11 +10,10 @@ Public Class NominasTests
         Return Programa.GetType("ElreLix." & modulo, True).InvokeMember(metodo, BindingFlags.InvokeMethod Or Todo, Nothing, Nothing, args)
     End Function
 
-    ' Cálculo de nóminas del mes (frmCalculoNominas) sobre una empresa de prueba con las tablas de
-    ' nóminas que crea el propio programa: un contrato temporal de 2000 al mes con dos pagas, y un
-    ' trabajador casado con dos hijos y discapacidad del 33 al 65 %.
-    <Fact>
-    Public Sub CalculoDeNominasDelMesDesdeLaBaseDeDatos()
+    ' Una empresa de prueba con las tablas de nóminas que crea el propio programa: un contrato
+    ' temporal desde el 1 de enero de 2026 de 2000 al mes con dos pagas, y una trabajadora casada con
+    ' dos hijos y discapacidad del 33 al 65 %.
+    Private Shared Sub empresaConNominas()
         PruebasBd.Empresa("nominas")
         PruebasBd.Sql("CREATE TABLE rrhh_obreros (id INT(11) AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50), apellido1 VARCHAR(50), apellido2 VARCHAR(50), cif VARCHAR(9), fechanacimiento DATE)")
         PruebasBd.Sql("CREATE TABLE rrhh_nominas (id INT(11) AUTO_INCREMENT PRIMARY KEY, idobrero INT(11), fecha DATE, tipoirpf DECIMAL(5,2), idactividad INT(11))")
@@ -28,18 +27,35 @@ Public Class NominasTests
                          "INSERT INTO rrhh_obreros_familiares (idobrero, anioNacimiento) VALUES (1, 2020), (1, 2024)"}
             PruebasBd.Sql(orden)
         Next
+    End Sub
 
+    Private Shared Function formulario(nombre As String) As Object
+        Return Activator.CreateInstance(Programa.GetType("ElreLix." & nombre))
+    End Function
+
+    Private Shared Function miembro(frm As Object, nombre As String) As Object
+        Dim p = frm.GetType().GetProperty(nombre, Todo)
+        Return If(p IsNot Nothing, p.GetValue(frm), frm.GetType().GetField(nombre, Todo).GetValue(frm))
+    End Function
+
+    Private Shared Sub ejecutar(frm As Object, ParamArray pasos() As String)
+        For Each paso In pasos
+            frm.GetType().InvokeMember(paso, BindingFlags.InvokeMethod Or Todo, Nothing, frm, Nothing)
+        Next
+    End Sub
+
+    ' Cálculo de nóminas del mes (frmCalculoNominas) de marzo.
+    <Fact>
+    Public Sub CalculoDeNominasDelMesDesdeLaBaseDeDatos()
+        empresaConNominas()
         ' El ejercicio de trabajo de la ventana principal, que el formulario toma al abrirse.
         Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", Todo).GetValue(Nothing)
         Dim principal = formularios.GetType().GetProperty("frmPrincipal").GetValue(formularios)
         DirectCast(principal.GetType().GetProperty("udEjercicio", Todo).GetValue(principal), Windows.Forms.NumericUpDown).Value = 2026
-        Dim frm As Object = Activator.CreateInstance(Programa.GetType("ElreLix.frmCalculoNominas"))
-        Dim control = Function(nombre As String) frm.GetType().GetProperty(nombre, Todo).GetValue(frm)
-        DirectCast(control("cbMes"), Windows.Forms.ComboBox).SelectedIndex = 2
-        For Each paso In {"cargarTrabajadores", "calcularTiposIrpf", "calcularTodas"}
-            frm.GetType().InvokeMember(paso, BindingFlags.InvokeMethod Or Todo, Nothing, frm, Nothing)
-        Next
-        Dim fila As DataRow = DirectCast(frm.GetType().GetField("tabla", Todo).GetValue(frm), DataTable).Rows(0)
+        Dim frm = formulario("frmCalculoNominas")
+        DirectCast(miembro(frm, "cbMes"), Windows.Forms.ComboBox).SelectedIndex = 2
+        ejecutar(frm, "cargarTrabajadores", "calcularTiposIrpf", "calcularTodas")
+        Dim fila As DataRow = DirectCast(miembro(frm, "tabla"), DataTable).Rows(0)
         frm.Dispose()
         ' Tipo: 28000 al año - 1834 de cotizaciones - 5500 de gastos = 20666; escala 4365,30 menos
         ' 3325,50 del mínimo de 16450: 1039,80, el 3,71 %.
@@ -49,6 +65,22 @@ Public Class NominasTests
         Assert.Equal(152.83D, CDec(fila("ss")))
         Assert.Equal(74.2D, CDec(fila("irpf")))
         Assert.Equal(1772.97D, CDec(fila("liquido")))
+    End Sub
+
+    ' Finiquito (frmFiniquitos) por despido objetivo a 31 de marzo: 28000 al año con las pagas son
+    ' 76,71 diarios, y tres meses de servicio dan 5 días (20 por año).
+    <Fact>
+    Public Sub FiniquitoPorDespidoObjetivo()
+        empresaConNominas()
+        Dim frm = formulario("frmFiniquitos")
+        ejecutar(frm, "cargarContratos", "cargarContrato")
+        DirectCast(miembro(frm, "dtBaja"), Windows.Forms.DateTimePicker).Value = New Date(2026, 3, 31)
+        DirectCast(miembro(frm, "cbCausa"), Windows.Forms.ComboBox).SelectedIndex = 1
+        ejecutar(frm, "calcular")
+        Dim r = DirectCast(miembro(frm, "resultado"), ResultadoFiniquito)
+        frm.Dispose()
+        Assert.Equal(76.71D, r.SalarioDiarioIndemnizacion)
+        Assert.Equal(383.55D, r.Indemnizacion)
     End Sub
 
     Private Shared Function nomina(salario As Decimal, duracion As DuracionContrato) As ResultadoNomina

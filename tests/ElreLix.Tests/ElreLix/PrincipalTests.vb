@@ -66,7 +66,7 @@ Public Class PrincipalTests
     Private Shared Sub Recorrer(fallos As List(Of String))
         Dim abiertos As New List(Of String)
         Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
-        AddHandler Application.ThreadException, Sub(s, e) abiertos.Add("! " & e.Exception.Message)
+        AddHandler Application.ThreadException, Sub(s, e) abiertos.Add("! " & e.Exception.ToString())
         Dim principal = CType(Instancia("frmPrincipal"), Form)
         PrepararDatos(principal.Controls.Find("lbVersion", True)(0).Text.Replace("Version:", "").Trim())
 
@@ -87,6 +87,7 @@ Public Class PrincipalTests
         vigilante.Start()
         principal.Show()
         Application.DoEvents()
+        Console.Error.WriteLine("DEBUG0 enabled=" & principal.Enabled)
 
         Dim pulsar = Sub(nombre As String, clic As Action, esperado As String)
                          abiertos.Clear()
@@ -96,6 +97,7 @@ Public Class PrincipalTests
                              abiertos.Add("! " & ex.Message)
                          End Try
                          Application.DoEvents()
+                         If Not principal.Enabled Then Console.Error.WriteLine("DEBUG3 disabled after " & nombre & " " & String.Join(",", abiertos))
                          If Not abiertos.Contains(esperado) Then fallos.Add(nombre & ": " & esperado & " no se abrió (" & String.Join(", ", abiertos) & ")")
                      End Sub
         Dim elementosMenu As New List(Of ToolStripItem)
@@ -123,6 +125,7 @@ Public Class PrincipalTests
         Next
 
         Dim tc = CType(principal.Controls.Find("tcControles", True)(0), TabControl)
+        Console.Error.WriteLine("DEBUG2 visible=" & principal.Visible & " enabled=" & principal.Enabled & " tc=" & tc.Visible & tc.Enabled & " canselect=" & principal.Controls.Find("btnCambiarEmpresa", True)(0).CanSelect)
         For Each pestaña In Pestañas
             Dim tp = tc.TabPages(pestaña.Key)
             If tp Is Nothing Then fallos.Add(pestaña.Key & " no se muestra") : Continue For
@@ -196,6 +199,15 @@ Public Class PrincipalTests
                 ejecutar("UPDATE " & nombreTabla & " SET " & String.Join(", ", columnas) & " WHERE " & If(nombreTabla = "usuarios", "nombre=@u", "id=@e"))
             Next
             Llamar("modConexionApp", "execSql", "UPDATE control SET idusuario=" & CInt(idUsuario))
+            ' The company's own database, as the program leaves it once the company exists.
+            Dim empresas As New DataTable
+            Using da As New MySqlDataAdapter("SELECT * FROM empresas WHERE id=@e", cn)
+                da.SelectCommand.Parameters.AddWithValue("@e", EMPRESA)
+                da.Fill(empresas)
+            End Using
+            Llamar("modConexionServer", "conectar")
+            Fijar("modConexionServer", "bdEmpresaServer", BD_USUARIO & "_god_emp" & EMPRESA)
+            Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", BD_USUARIO & "_god_emp" & EMPRESA, Double.Parse(version, Globalization.CultureInfo.InvariantCulture), empresas.Rows(0), False)
         End Using
     End Sub
 
