@@ -13,7 +13,7 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.cons
 envolver=""
 [ -n "${DISPLAY:-}" ] || envolver="xvfb-run -a"
 # The program is Spanish: dates and amounts are read and written in the es-ES culture.
-LANG=es_ES.UTF-8 $envolver mono "$runner" tests/ElreLix.Tests/out/ElreLix.Tests.dll -noshadow -parallel none 2>&1 | tee /tmp/elrelix-tests.log
+LANG=es_ES.UTF-8 timeout 2400 $envolver mono "$runner" tests/ElreLix.Tests/out/ElreLix.Tests.dll -noshadow -parallel none 2>&1 | tee /tmp/elrelix-tests.log
 total=$(grep -oE "Total: [0-9]+" /tmp/elrelix-tests.log | tail -1 | grep -oE "[0-9]+")
 fallidos=$(( $(grep -oE "Failed: [0-9]+" /tmp/elrelix-tests.log | tail -1 | grep -oE "[0-9]+" || echo 1) + $(grep -oE "Errors: [0-9]+" /tmp/elrelix-tests.log | tail -1 | grep -oE "[0-9]+" || echo 0) ))
 [ -n "$total" ] || { total=0; fallidos=1; }

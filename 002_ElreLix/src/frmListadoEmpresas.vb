@@ -28,6 +28,8 @@ Public Class frmListadoEmpresas
             Dim permisos As DataTable = consultar("SELECT e.id idempresa, CONCAT(e.nombre,' ',e.apellido1,' ',e.apellido2) nombreEmpresa, e.cif, u.* FROM empresas e, usuarios u WHERE e.id=@p0 AND u.id=@p1", bdComunServer, id, idUsuario)
             If permisos.Rows.Count > 0 Then frmEditarUsuario.añadirEmpresa(permisos.Rows(0))
         End If
+        ' "principal" (la ventana principal) hace activa la empresa elegida; la ventana la carga al cerrarse esta.
+        If lbdestino.Text = "principal" Then execSql("UPDATE control SET idempresa=" & CInt(id))
         Me.Dispose()
     End Sub
 

@@ -103,6 +103,9 @@ Partial Public Class frmPrincipal
             udEjercicio.Value = System.DateTime.Now.Year
         End Try
         frmlogin.ShowDialog()
+        ' The login form closes itself with Dispose, and Mono then leaves the windows it disabled
+        ' for the dialog disabled.
+        Me.Enabled = True
         ' An empty user name after the login dialog means no sign-in, and End stops the whole
         ' process at once.
         If lbUsuario.Text = "" Then

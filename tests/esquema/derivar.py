@@ -8,8 +8,8 @@ that SQL sent to the company database (bdEmpresaServer) names: INSERT column lis
 statements, and the columns read back by name (dr("col"), .Item("col"), dr!col) from the rows of
 SELECT * / SELECT t.*. SQL held in a variable (set, &= or built over several statements) counts
 where the variable is sent. Tables that the common database creates, or that the SQL qualifies
-with _god_comun, are left out; so are the columns that other code of the program creates itself
-(ALTER TABLE ... ADD COLUMN), and the tables that it creates whole (CREATE TABLE with columns).
+with _god_comun, are left out; so are the tables that other code of the program creates whole (CREATE TABLE with columns)
+and, except when checking, the columns that it adds itself (ALTER TABLE ... ADD COLUMN).
 
   derivar.py            prints "tabla<TAB>columna<TAB>tipo" lines
   derivar.py --comun    the same for the common database (bdComunServer, and tables qualified _god_comun)
@@ -104,7 +104,7 @@ def unir(piezas, vars_):
             sql += ("{" + hueco + "}" if hueco.strip() else " " if k > lits[0] else "") + p
             hueco = ""
         elif lits[0] < k < lits[-1]:
-            hueco += p if tipo == "c" else '"%s"' % p
+            hueco += p if tipo == "c" else '""'
         elif k < lits[0] and tipo == "c":
             m = re.search(r"\b(\w+)\s*&\s*$", p)
             if m and m.group(1) in vars_:
@@ -128,13 +128,14 @@ def estados(texto):
         if re.match(r"(?i)((private|public|friend|protected|shared|overrides|overloads|async)\s+)*(sub|function|property)\s", codigo):
             vars_, usados, filas = {}, set(), {}
         (sql, prof), base = unir(piezas, vars_), base_de(codigo)
-        lecturas = [(filas[v][0], filas[v][2], c) for v, a, b in re.findall(r'\b(\w+)(?:\.Rows\([^()]*\))?(?:(?:\.Item)?\(\s*"(\w+)"\s*\)|!(\w+))', crudo)
-                    for c in [a or b] if v in filas and c.lower() not in filas[v][1]]
+        filas[")"] = fuente(unir(piezas, vars_)[0].split("{,}")[:1], base)
+        lecturas = [(filas[v][0], filas[v][2], c) for v, a, b in re.findall(r'(\b\w+|\))(?:\.Rows\([^()]*\))?(?:(?:\.Item)?\(\s*"(\w+)"\s*\)|!(\w+))', crudo)
+                    for c in [a or b] if filas.get(v) and c.lower() not in filas[v][1]]
         asig = re.match(r"(?i)(?:dim\s+)?(\w+)(?:\(\))?(?:\s+as\s+(?:new\s+)?[\w.()]+)?\s*(&?=)\s*(""|\{|(\w+)\s*&)", codigo)
         if asig and not re.match(r"(?i)(if|for|while|return|call|elseif|case)$", asig.group(1)) and sql and prof <= (asig.group(3) == "{"):
             v = asig.group(1)
             if asig.group(2) == "&=" or asig.group(4) == v:
-                vars_.setdefault(v, [""])[-1] += " " + sql.replace("{" + v + "}", "")
+                vars_[v] = (vars_.get(v) or [""])[:-1] + [(vars_.get(v) or [""])[-1] + " " + sql.replace("{" + v + "}", "")]
             else:
                 if v in usados or v not in vars_:
                     vars_[v] = []
@@ -145,10 +146,10 @@ def estados(texto):
                 continue
         m = re.match(r"(?i)for\s+each\s+(\w+)(?:\s+as\s+\w+)?\s+in\s+(\w*)", codigo)
         if m:
-            vars_[m.group(1)] = list(vars_[m.group(2)]) if m.group(2) in vars_ else [x for x in sql.split("{,}") if x] if sql else []
+            vars_[m.group(1)] = list(vars_.get(m.group(2)) or [x for x in sql.split("{,}") if x.strip()])
         textos = [sql]
         for v in re.findall(r"\{(\w+)\}", sql) + re.findall(r"\((\w+)\s*,\s*[\w.]*bd\w*", codigo):
-            if v in vars_:
+            if vars_.get(v):
                 usados.add(v)
                 textos = [s.replace("{" + v + "}", x) if "{" + v + "}" in s else s + " " + x for s in textos for x in vars_[v]][:40]
         textos = [x for s in textos for x in s.split("{,}")]
@@ -160,11 +161,14 @@ def estados(texto):
             if m and m.group(1) in filas:
                 filas[v] = filas[m.group(1)]
                 continue
-            filas.pop(v, None)
-            for s in textos:
-                m = re.search(r"(?i)\bselect\s+(?:(\w+)\.)?\*(.*?)\bfrom\s+(\w+)(?:\s+(?:as\s+)?(\w+))?", s)
-                if base and m and m.group(1) in (None, m.group(3), m.group(4)) and (m.group(1) or not re.search(r"(?i)\bjoin\b", s)):
-                    filas[v] = (base, set(w.lower() for w in re.findall(r"\w+", m.group(2))), m.group(3).lower())
+            filas[v] = fuente(textos, base)
+
+def fuente(textos, base):
+    """(base, select-list words, table) of SELECT * / SELECT t.* rows, or None."""
+    for s in textos:
+        m = re.search(r"(?i)\bselect\s+(?:(\w+)\.)?\*(.*?)\bfrom\s+(\w+)(?:\s+(?:as\s+)?(\w+))?", s)
+        if base and m and m.group(1) in (None, m.group(3), m.group(4)) and (m.group(1) or not re.search(r"(?i)\bjoin\b", s)):
+            return base, set(w.lower() for w in re.findall(r"\w+", m.group(2))), m.group(3).lower()
 
 def comunes():
     t = open(os.path.join(RAIZ, "modBaseServerComun.vb"), encoding="utf-8").read()
@@ -240,7 +244,7 @@ def analizar(sql, base, cual, tablas, de_comun):
             if c.lower() not in PALABRAS and not c.lower().startswith("max") and c.lower() not in tablas:
                 tablas[t][c.lower()]
 
-def derivar(cual="empresa"):
+def derivar(cual="empresa", generar=True):
     tablas = defaultdict(lambda: defaultdict(list))
     de_comun = comunes() if cual == "empresa" else set()
     creadas, enteras = set(), set()
@@ -262,7 +266,7 @@ def derivar(cual="empresa"):
                     tablas[t][c.lower()]
     for t in list(tablas):
         for c in list(tablas[t]):
-            if (cual, t, c) in creadas or c == "id":
+            if (cual, t, c) in creadas and generar or c == "id":
                 del tablas[t][c]
         if (cual, t) in enteras or t == "control" and cual == "empresa":
             del tablas[t]
@@ -356,7 +360,7 @@ if __name__ == "__main__":
     args = [a for a in sys.argv[1:] if a != "--comun"]
     if args and args[0] == "--vb":
         sys.exit(vb())
-    tablas = derivar(cual)
+    tablas = derivar(cual, args[:1] != ["--comprobar"])
     if args and args[0] == "--comprobar":
         usuario, clave, bd = args[1:4]
         salida = subprocess.run(["mariadb", "-h127.0.0.1", "-u" + usuario, "-p" + clave, "-N", "-e",

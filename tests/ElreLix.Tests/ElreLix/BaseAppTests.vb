@@ -51,27 +51,55 @@ Public Class BaseAppTests
         Assert.Equal(3306, fila("puertoservidor"))
     End Sub
 
-    <Fact>
-    Public Sub ConectarYCargarLaVentanaPrincipalCreanLaBaseComun()
+    ' Behind the licence check: conectar with what frmEditarConexion saves, then frmPrincipal_Load's
+    ' upgrade of a new common database with the version stored in control.
+    Private Shared Function Conectar() As String
         Carpeta()
         Llamar("modConexionApp", "conexionBdApp")
-        Dim usuario = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
-        Dim clave = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
-        ' What frmEditarConexion saves.
-        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & usuario & "', contrasenaservidor='" & clave & "', puertoservidor=3306, version='1.00'")
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & Usuario & "', contrasenaservidor='" &
+               If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix") & "', puertoservidor=3306, version='1.00'")
         Llamar("modConexionServer", "conectar")
         Dim comun As String = Programa.GetType("ElreLix.modConexionServer").GetField("bdComunServer").GetValue(Nothing)
-        Assert.Equal(usuario & "_god_comun", comun)
         Llamar("modConexionServer", "execSql", "DROP DATABASE IF EXISTS " & comun, "")
-
-        ' frmPrincipal_Load with the version stored in control.
         Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
+        Return comun
+    End Function
 
+    Private Shared ReadOnly Usuario As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
+
+    <Fact>
+    Public Sub ConectarYCargarLaVentanaPrincipalCreanLaBaseComun()
+        Dim comun = Conectar()
+        Assert.Equal(Usuario & "_god_comun", comun)
         Dim contar = Function(sql As String) DirectCast(Llamar("modConexionServer", "consultar", sql, comun), DataTable).Rows(0)(0)
         Assert.Equal(0L, CLng(contar("SELECT COUNT(*) FROM usuarios")))
         Assert.Equal(21D, CDec(contar("SELECT ivanormal FROM ivas WHERE desde<=CURDATE() AND hasta>=CURDATE()")))
         Assert.Equal("Clientes", CStr(contar("SELECT descripcion FROM pgc2008 WHERE cuenta='430'")))
         Assert.Equal(52L, CLng(contar("SELECT COUNT(*) FROM codigospostales")))
         Assert.NotEqual(DBNull.Value, Control()("numInstalacion"))
+    End Sub
+
+    <Fact>
+    Public Sub UnUsuarioEntraPorElLoginYQuedaEnControl()
+        Dim comun = Conectar()
+        Dim licencia = Programa.GetType("ElreLix.modLicencia")
+        licencia.GetField("PERMISO_CONEXION_LOCAL").SetValue(Nothing, True)
+        licencia.GetField("IDLICENCIA").SetValue(Nothing, 7)
+        ' What frmEditarUsuario.gravar saves for a new user of licence 7.
+        Llamar("modConexionServer", "execSql", "INSERT INTO usuarios (idlicencia, nombre, clave, idusuario) VALUES (7, 'ana', 'clave1', 0)", comun)
+
+        Dim login As New ElreLix.frmlogin()
+        login.Show()
+        Dim campo = Function(nombre As String) login.GetType().GetProperty(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(login)
+        campo("txtUsuario").SelectedIndex = 0
+        Assert.Equal("ana", campo("txtUsuario").Text)
+        campo("txtClave").Text = "clave1"
+        login.aceptar()
+
+        Dim activo As DataRow = licencia.GetField("RWUSUARIOACTIVO").GetValue(Nothing)
+        Assert.Equal("ana", CStr(activo("nombre")))
+        Assert.Equal(CInt(activo("id")), CInt(Control()("idusuario")))
+        licencia.GetField("PERMISO_CONEXION_LOCAL").SetValue(Nothing, False)
+        licencia.GetField("IDLICENCIA").SetValue(Nothing, 0)
     End Sub
 End Class

@@ -10,16 +10,14 @@ Public Class NominasTests
         Return Programa.GetType("ElreLix." & modulo, True).InvokeMember(metodo, BindingFlags.InvokeMethod Or Todo, Nothing, Nothing, args)
     End Function
 
-    ' Una empresa de prueba con las tablas de nóminas que crea el propio programa: un contrato
+    ' Una empresa de prueba creada por el propio programa: un contrato
     ' temporal desde el 1 de enero de 2026 de 2000 al mes con dos pagas, y una trabajadora casada con
     ' dos hijos y discapacidad del 33 al 65 %.
     Private Shared Sub empresaConNominas()
         PruebasBd.Empresa("nominas")
-        PruebasBd.Sql("CREATE TABLE rrhh_obreros (id INT(11) AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(50), apellido1 VARCHAR(50), apellido2 VARCHAR(50), cif VARCHAR(9), fechanacimiento DATE)")
-        PruebasBd.Sql("CREATE TABLE rrhh_nominas (id INT(11) AUTO_INCREMENT PRIMARY KEY, idobrero INT(11), fecha DATE, tipoirpf DECIMAL(5,2), idactividad INT(11))")
         Llamar("modBaseNominas", "actualizarComun", 0.0)
-        Llamar("modBaseNominas", "actualizarEmpresa", PruebasBd.Usuario & "_god_emp_pruebas_nominas", 0.0, True)
-        For Each orden In {"INSERT INTO rrhh_obreros VALUES (1, 'Ana', 'Gil', 'Sanz', '11111111H', '1990-05-01')",
+        Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", PruebasBd.Usuario & "_god_emp_pruebas_nominas", 0.0, Nothing, True)
+        For Each orden In {"INSERT INTO rrhh_obreros (id, nombre, apellido1, apellido2, cif, fechanacimiento) VALUES (1, 'Ana', 'Gil', 'Sanz', '11111111H', '1990-05-01')",
                          "INSERT INTO rrhh_contratos (id, idobrero, fechaAlta, duracion, tipoSalario, grupoCotizacion) VALUES (1, 1, '2026-01-01', 2, 1, 7)",
                          "INSERT INTO rrhh_contrato_conceptos (idcontrato, idconcepto, importe) SELECT 1, id, 2000 FROM rrhh_conceptos WHERE codigo='001'",
                          "INSERT INTO rrhh_contrato_pagas (idcontrato, descripcion, importe, mesPago) VALUES (1, 'Verano', 2000, 6), (1, 'Navidad', 2000, 12)",

@@ -66,7 +66,7 @@ Public Class PrincipalTests
     Private Shared Sub Recorrer(fallos As List(Of String))
         Dim abiertos As New List(Of String)
         Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
-        AddHandler Application.ThreadException, Sub(s, e) abiertos.Add("! " & e.Exception.ToString())
+        AddHandler Application.ThreadException, Sub(s, e) abiertos.Add("! " & e.Exception.Message)
         Dim principal = CType(Instancia("frmPrincipal"), Form)
         PrepararDatos(principal.Controls.Find("lbVersion", True)(0).Text.Replace("Version:", "").Trim())
 
@@ -87,7 +87,8 @@ Public Class PrincipalTests
         vigilante.Start()
         principal.Show()
         Application.DoEvents()
-        Console.Error.WriteLine("DEBUG0 enabled=" & principal.Enabled)
+        ' The pending contract request put in for the company shows on the advisory's bell.
+        If principal.Controls.OfType(Of Global.ElreLix.BotonCampana)().Single().Pendientes = 0 Then fallos.Add("La campana no cuenta la solicitud pendiente")
 
         Dim pulsar = Sub(nombre As String, clic As Action, esperado As String)
                          abiertos.Clear()
@@ -97,7 +98,6 @@ Public Class PrincipalTests
                              abiertos.Add("! " & ex.Message)
                          End Try
                          Application.DoEvents()
-                         If Not principal.Enabled Then Console.Error.WriteLine("DEBUG3 disabled after " & nombre & " " & String.Join(",", abiertos))
                          If Not abiertos.Contains(esperado) Then fallos.Add(nombre & ": " & esperado & " no se abrió (" & String.Join(", ", abiertos) & ")")
                      End Sub
         Dim elementosMenu As New List(Of ToolStripItem)
@@ -110,7 +110,6 @@ Public Class PrincipalTests
         For Each barra In principal.Controls.OfType(Of ToolStrip)()
             recoger(barra.Items)
         Next
-        Console.Error.WriteLine("DEBUG " & String.Join(" | ", abiertos) & " usuario=" & principal.Controls.Find("lbUsuario", True)(0).Text & " id=" & principal.Controls.Find("lbId", True)(0).Text)
         For i = 0 To Elementos.GetLength(0) - 1
             Dim nombre = Elementos(i, 0)
             Dim item = elementosMenu.FirstOrDefault(Function(t) t.Name = nombre)
@@ -125,7 +124,6 @@ Public Class PrincipalTests
         Next
 
         Dim tc = CType(principal.Controls.Find("tcControles", True)(0), TabControl)
-        Console.Error.WriteLine("DEBUG2 visible=" & principal.Visible & " enabled=" & principal.Enabled & " tc=" & tc.Visible & tc.Enabled & " canselect=" & principal.Controls.Find("btnCambiarEmpresa", True)(0).CanSelect)
         For Each pestaña In Pestañas
             Dim tp = tc.TabPages(pestaña.Key)
             If tp Is Nothing Then fallos.Add(pestaña.Key & " no se muestra") : Continue For
@@ -176,6 +174,9 @@ Public Class PrincipalTests
             Dim idUsuario = ejecutar("SELECT id FROM usuarios WHERE nombre=@u")
             ejecutar("INSERT INTO empresas (id, idlicencia, nombre, cif) VALUES (@e, 18, 'Empresa de prueba', 'B00000038')")
             ejecutar("INSERT INTO empresa_obligaciones (idempresa, mod_303) VALUES (@e, 'Trimestral')")
+            Llamar("modSolicitudesContrato", "asegurarTabla")
+            ejecutar("DELETE FROM rrhh_solicitudes_contrato WHERE idempresa=@e")
+            ejecutar("INSERT INTO rrhh_solicitudes_contrato (idempresa, fechaSolicitud, trabajador, estado) VALUES (@e, NOW(), @u, 0)")
             ' Every permission slot at 7 (read and write), every module and store on, no other null.
             For Each nombreTabla In {"usuarios", "empresas"}
                 Dim columnas As New List(Of String)

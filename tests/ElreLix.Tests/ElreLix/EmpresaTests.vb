@@ -1,0 +1,165 @@
+Imports System.Reflection
+Imports System.Runtime.CompilerServices
+Imports System.Threading
+Imports System.Windows.Forms
+
+''' <summary>
+''' The company database: a company created from its card (frmEditarEmpresa) as the program does it,
+''' on MariaDB, with the server user's databases renamed «esquema_god_…» so that no other test's
+''' databases are touched. WinForms needs a display (Xvfb).
+''' </summary>
+Public Class EmpresaTests
+    Private Const TODO As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
+    Private Shared ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
+    Private Shared ReadOnly Usuario As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
+    Private Shared ReadOnly Clave As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
+
+    Private Shared Function Llamar(objeto As Object, metodo As String, ParamArray args() As Object) As Object
+        Dim tipo As Type = If(TypeOf objeto Is String, Programa.GetType("ElreLix." & objeto, True), objeto.GetType())
+        Return tipo.InvokeMember(metodo, BindingFlags.InvokeMethod Or TODO, Nothing, If(TypeOf objeto Is String, Nothing, objeto), args)
+    End Function
+
+    Private Shared Function Miembro(objeto As Object, nombre As String) As Object
+        Dim tipo As Type = If(TypeOf objeto Is String, Programa.GetType("ElreLix." & objeto, True), objeto.GetType())
+        Dim o = If(TypeOf objeto Is String, Nothing, objeto)
+        Dim p = tipo.GetProperty(nombre, TODO)
+        Return If(p IsNot Nothing, p.GetValue(o), tipo.GetField(nombre, TODO).GetValue(o))
+    End Function
+
+    Private Shared Sub Fijar(modulo As String, campo As String, valor As Object)
+        Programa.GetType("ElreLix." & modulo, True).GetField(campo, TODO).SetValue(Nothing, valor)
+    End Sub
+
+    Private Shared Function Consultar(sql As String, bd As String) As DataTable
+        Return DirectCast(Llamar("modConexionServer", "consultar", sql, bd), DataTable)
+    End Function
+
+    ' WinForms work on an STA thread, as the program runs it. A message box is a failure: its text
+    ' is kept and the box closed, so the test does not hang.
+    Private Shared Sub EnSta(prueba As Action)
+        Dim fallo As Exception = Nothing, avisos As New List(Of String)
+        Dim hilo As New Thread(Sub()
+                                   Dim vigilante As New Windows.Forms.Timer With {.Interval = 200}
+                                   AddHandler vigilante.Tick, Sub()
+                                                                  For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
+                                                                      avisos.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                                                      f.Close()
+                                                                  Next
+                                                              End Sub
+                                   vigilante.Start()
+                                   Try
+                                       prueba()
+                                   Catch ex As Exception
+                                       fallo = ex
+                                   End Try
+                                   vigilante.Stop()
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.Start()
+        hilo.Join()
+        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
+        Assert.Empty(avisos)
+    End Sub
+
+    ''' <summary>
+    ''' base_app pointing at MariaDB, the common database created as frmPrincipal does it, then a new
+    ''' company saved from its card with one activity and one premises. Returns the company's id.
+    ''' </summary>
+    Private Shared Function CrearEmpresa() As String
+        Fijar("modLicencia", "IDLICENCIA", 18)
+        Llamar("modConexionApp", "conexionBdApp")
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & Usuario & "', contrasenaservidor='" & Clave & "', puertoservidor=3306, version='9.30'")
+        Llamar("modConexionServer", "reiniciarConfiguracion")
+        Llamar("modConexionServer", "conectar")
+        Fijar("modConexionServer", "USUARIOSERVIDOR", "esquema")
+        Fijar("modConexionServer", "bdComunServer", "esquema_god_comun")
+        For Each fila As DataRow In Consultar("SHOW DATABASES LIKE 'esquema\_god\_%'", "").Rows
+            Llamar("modConexionServer", "execSql", "DROP DATABASE " & fila(0), "")
+        Next
+        Llamar("modBaseServerComun", "actualizaBaseComunServer", 0.0)
+        Fijar("modComunes", "RWCONTROL", DirectCast(Llamar("modConexionApp", "consultar", "SELECT * FROM control"), DataTable).Rows(0))
+        Dim usuarioActivo As New DataTable
+        usuarioActivo.Columns.Add("id", GetType(Integer))
+        Fijar("modLicencia", "RWUSUARIOACTIVO", usuarioActivo.Rows.Add(0))
+
+        Dim id As String = Nothing
+        EnSta(Sub()
+                  Dim ficha As New ElreLix.frmEditarEmpresa
+                  ficha.Show()
+                  CType(Miembro(ficha, "txtCif"), TextBox).Text = "B00000038"
+                  CType(Miembro(ficha, "txtNombre"), TextBox).Text = "Talleres Ñandú SL"
+                  ' The rows that frmEditarActividadEmpresa and frmEditarLocal add.
+                  CType(Miembro(ficha, "lvActividades"), ListView).Items.Add(New ListViewItem({"", "1", "1", "Reparación", "F", "21", "True", "01/01/2024", "", "", "General", "700", "600", "4520", "A", "P", "B", "4", "4", "4", "4", "PF", "4", "Servicios"}))
+                  CType(Miembro(ficha, "lvLocal"), ListView).Items.Add(New ListViewItem(Enumerable.Range(0, 25).Select(Function(i) If(i = 1, "Taller", If(i = 19, "Almacén", If(i = 20, "0", "")))).ToArray()))
+                  ' Ticking a module is what asks for the company database.
+                  Dim ingresos = CType(Miembro(ficha, "cbIngresos"), CheckBox)
+                  ingresos.Checked = True
+                  Llamar(ficha, "chModulos_Click", ingresos, EventArgs.Empty)
+                  Llamar(ficha, "gravarEmpresa")
+                  id = Consultar("SELECT MAX(id) FROM empresas", "esquema_god_comun").Rows(0)(0).ToString()
+              End Sub)
+        Assert.Equal("esquema_god_emp" & id, Miembro("modConexionServer", "bdEmpresaServer"))
+        Return id
+    End Function
+
+    <Fact>
+    Public Sub UnaEmpresaNuevaGuardaYLeeUnaFacturaConSusLineasYCargaSusListados()
+        Dim id = CrearEmpresa()
+        Dim bd As String = Miembro("modConexionServer", "bdEmpresaServer")
+        ' The chart of accounts comes from the common pgc2008.
+        Assert.Equal("Clientes", Consultar("SELECT descripcion FROM cont_cuentas WHERE cuenta='430'", bd).Rows(0)(0))
+        Fijar("modComunes", "RWEMPRESA", Consultar("SELECT * FROM empresas WHERE id=" & id, "esquema_god_comun").Rows(0))
+        Fijar("modComunes", "IDEMPRESAACTIVA", CInt(id))
+        EnSta(Sub()
+                  DirectCast(Miembro(Miembro(Miembro("My.MyProject", "Forms"), "frmPrincipal"), "lbId"), Label).Text = id
+                  Dim factura As New ElreLix.frmEditarFactura
+                  factura.Show()
+                  Llamar(factura, "cargarActividades", CInt(Consultar("SELECT id FROM empresa_actividades WHERE idempresa=" & id, "esquema_god_comun").Rows(0)(0)))
+                  For Each c In {"txtFecha|15/03", "lbejercicio|/2025", "txtNumero|7", "txtSerie|F", "lbidcliente|0", "txtCif|B11111111", "txtNombreCliente|Ana Peña", "lbIdVehiculo|0", "lbIdMencion|0",
+                                 "txtReferenciaPartida|R1", "txtConceptoPartida|Cambio de aceite", "txtCantidadPartida|2", "txtPrecioPartida|30,5", "txtSubTotalPartida|61", "txtTotalPartida|61", "txtIvaPartida|21"}
+                      CType(Miembro(factura, c.Split("|"c)(0)), Control).Text = c.Split("|"c)(1)
+                  Next
+                  Llamar(factura, "gravarPartida")
+                  Dim idFactura = CType(Miembro(factura, "lbidfactura"), Label).Text
+                  factura.Dispose()
+
+                  Dim leida As New ElreLix.frmEditarFactura
+                  leida.Show()
+                  Llamar(leida, "cargarActividades", 0)
+                  CType(Miembro(leida, "lbidfactura"), Label).Text = idFactura
+                  Llamar(leida, "cargarfactura", "")
+                  Assert.Equal("7|F|Ana Peña", String.Join("|", {"txtNumero", "txtSerie", "txtNombreCliente"}.Select(Function(n) CType(Miembro(leida, n), Control).Text)))
+                  Dim linea = CType(Miembro(leida, "lvListado"), ListView).Items.Cast(Of ListViewItem).Single()
+                  Assert.Equal({"Cambio de aceite", "2,00", "30,50", "61,00"}, linea.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(1).Take(4).Select(Function(s) s.Text).ToArray())
+                  leida.Dispose()
+                  Assert.Equal("Cambio de aceite", Consultar("SELECT concepto FROM alm_productos WHERE referencia='R1'", bd).Rows(0)(0))
+
+                  ' The main listings load on the new company's database.
+                  For Each listado In {"frmListadoClientes|cargarListado|0", "frmListadoFacturas|cargarListado", "frmListadoAlbaranes|cargarListado", "frmListadoPresupuestos|cargarListado",
+                                       "frmListadoCompras|cargarListado", "frmListadoObreros|cargarListado", "frmListadoNominas|cargarListado", "frmListadoPlanGeneralContable|cargarListado",
+                                       "frmListadoSubCuentas|cargarListado", "frmListadoAsientos|cargarListado", "frmListaProductos|cargarListado"}
+                      Dim p = listado.Split("|"c)
+                      Dim f = CType(Activator.CreateInstance(Programa.GetType("ElreLix." & p(0), True)), Form)
+                      f.Show()
+                      Llamar(f, p(1), p.Skip(2).Select(Function(a) CObj(CInt(a))).ToArray())
+                      f.Dispose()
+                  Next
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaBaseDeUnaEmpresaNuevaTieneCadaColumnaQueNombraElSql()
+        CrearEmpresa()
+        For Each args In {"--comprobar " & Usuario & " " & Clave & " " & Miembro("modConexionServer", "bdEmpresaServer"), "--comun --comprobar " & Usuario & " " & Clave & " esquema_god_comun"}
+            Using p = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("python3", """" & Derivar() & """ " & args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim salida = p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+                Assert.True(p.ExitCode = 0, salida)
+            End Using
+        Next
+    End Sub
+
+    Private Shared Function Derivar(<CallerFilePath> Optional fuente As String = "") As String
+        Return Path.GetFullPath(Path.Combine(Path.GetDirectoryName(fuente), "..", "..", "esquema", "derivar.py"))
+    End Function
+End Class
