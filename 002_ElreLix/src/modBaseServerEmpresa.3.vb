@@ -32,7 +32,6 @@ Partial Module modBaseServerEmpresa
             Double.TryParse(Convert.ToString(rwControl.Rows(0)("version")), Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, versionActual)
         End If
         actualizarTablasComunesEmpresa()
-        modBaseNominas.actualizarEmpresa(bdEmpresa, versionActual, ing_version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -2247,6 +2246,7 @@ Partial Module modBaseServerEmpresa
 
         indice += 1
         frmProgreso.progreso(indice)
+        modBaseNominas.actualizarEmpresa(bdEmpresa, versionActual, ing_version)
         If consultarRegistros("SELECT id FROM cont_cuentas LIMIT 1").Rows.Count = 0 Then
             cargarTablas("pgc2008")
         End If

@@ -34,15 +34,16 @@ Public Class EmpresaTests
         Return DirectCast(Llamar("modConexionServer", "consultar", sql, bd), DataTable)
     End Function
 
-    ' WinForms work on an STA thread, as the program runs it. A message box is a failure: its text
-    ' is kept and the box closed, so the test does not hang.
+    ' WinForms work on an STA thread, as the program runs it. A message box is a failure, but for
+    ' the one that says the maker's web service (certificates) cannot be reached: its text is kept
+    ' and the box closed, so the test does not hang.
     Private Shared Sub EnSta(prueba As Action)
         Dim fallo As Exception = Nothing, avisos As New List(Of String)
         Dim hilo As New Thread(Sub()
                                    Dim vigilante As New Windows.Forms.Timer With {.Interval = 200}
                                    AddHandler vigilante.Tick, Sub()
                                                                   For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
-                                                                      avisos.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                                                      avisos.Add(f.Text & ": " & String.Join(" ", f.GetType().GetFields(TODO).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(f))))
                                                                       f.Close()
                                                                   Next
                                                               End Sub
@@ -58,7 +59,7 @@ Public Class EmpresaTests
         hilo.Start()
         hilo.Join()
         If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
-        Assert.Empty(avisos)
+        Assert.Empty(avisos.Where(Function(a) Not a.Contains("No se ha podido conectar con el servidor")))
     End Sub
 
     ''' <summary>
@@ -78,9 +79,13 @@ Public Class EmpresaTests
         Next
         Llamar("modBaseServerComun", "actualizaBaseComunServer", 0.0)
         Fijar("modComunes", "RWCONTROL", DirectCast(Llamar("modConexionApp", "consultar", "SELECT * FROM control"), DataTable).Rows(0))
-        Dim usuarioActivo As New DataTable
-        usuarioActivo.Columns.Add("id", GetType(Integer))
-        Fijar("modLicencia", "RWUSUARIOACTIVO", usuarioActivo.Rows.Add(0))
+        ' The user who logs in: every permission at 7 (read and write).
+        Dim usuarios = Consultar("SELECT * FROM usuarios WHERE id=0", "esquema_god_comun")
+        Dim activo = usuarios.Rows.Add(0)
+        For Each c In usuarios.Columns.Cast(Of DataColumn).Where(Function(x) x.ColumnName.StartsWith("permiso"))
+            activo(c) = New String("7"c, 25)
+        Next
+        Fijar("modLicencia", "RWUSUARIOACTIVO", activo)
 
         Dim id As String = Nothing
         EnSta(Sub()
