@@ -20,6 +20,7 @@ Partial Class frmHospedajePlaning
         Me.lbFecha = New Label()
         Me.btnSiguiente = New Button()
         Me.btnFecha = New Button()
+        Me.btnBuscar = New Button()
         Me.dgPlaning = New DataGridView()
         Me.SuspendLayout()
         Me.btnAnterior.Location = New Point(8, 8)
@@ -38,6 +39,10 @@ Partial Class frmHospedajePlaning
         Me.btnFecha.Size = New Size(90, 22)
         Me.btnFecha.Name = "btnFecha"
         Me.btnFecha.Text = "Ir a fecha"
+        Me.btnBuscar.Location = New Point(462, 8)
+        Me.btnBuscar.Size = New Size(110, 22)
+        Me.btnBuscar.Name = "btnBuscar"
+        Me.btnBuscar.Text = "Buscar reserva"
         Me.dgPlaning.Location = New Point(8, 34)
         Me.dgPlaning.Size = New Size(1068, 538)
         Me.dgPlaning.Anchor = CType(15, AnchorStyles)
@@ -47,6 +52,7 @@ Partial Class frmHospedajePlaning
         Me.AutoScaleMode = AutoScaleMode.Font
         Me.ClientSize = New Size(1100, 620)
         Me.Controls.Add(Me.dgPlaning)
+        Me.Controls.Add(Me.btnBuscar)
         Me.Controls.Add(Me.btnFecha)
         Me.Controls.Add(Me.btnSiguiente)
         Me.Controls.Add(Me.lbFecha)
@@ -61,5 +67,6 @@ Partial Class frmHospedajePlaning
     Friend WithEvents lbFecha As Label
     Friend WithEvents btnSiguiente As Button
     Friend WithEvents btnFecha As Button
+    Friend WithEvents btnBuscar As Button
     Friend WithEvents dgPlaning As DataGridView
 End Class

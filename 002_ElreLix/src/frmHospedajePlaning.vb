@@ -78,11 +78,20 @@ Public Class frmHospedajePlaning
     End Sub
 
     ''' <summary>
-    ''' Sobre una reserva la abre; sobre un hueco abre una reserva nueva para esa habitación.
+    ''' Sobre una reserva la abre; sobre un bloqueo (reserva sin cliente) abre su desbloqueo; sobre
+    ''' un hueco abre una reserva nueva para esa habitación.
     ''' </summary>
     Private Sub dgPlaning_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgPlaning.CellDoubleClick
         If e.RowIndex < 0 Or e.ColumnIndex < 0 Then Exit Sub
         Dim celda As DataGridViewCell = dgPlaning.Rows(e.RowIndex).Cells(e.ColumnIndex)
+        If celda.Tag IsNot Nothing AndAlso celda.Value & "" = "" Then
+            With frmDesbloquearReservas
+                .lbid.Text = celda.Tag
+                .cargarDatos()
+                .ShowDialog()
+            End With
+            Exit Sub
+        End If
         With frmEditarReserva
             .cargarTipos()
             .lbDestino.Text = "planing"
@@ -105,6 +114,15 @@ Public Class frmHospedajePlaning
     Private Sub btnFecha_Click(sender As Object, e As EventArgs) Handles btnFecha.Click
         With frmCalendario
             .lbDestino.Text = "planingreservas"
+            .ShowDialog()
+        End With
+    End Sub
+
+    Private Sub btnBuscar_Click(sender As Object, e As EventArgs) Handles btnBuscar.Click
+        With frmBuscarReserva
+            .txtDesdeFecha.Text = "01/01/" & primerDia.Year
+            .txtHastaFecha.Text = "31/12/" & primerDia.Year
+            .cargarDatos()
             .ShowDialog()
         End With
     End Sub

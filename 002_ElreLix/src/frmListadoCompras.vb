@@ -160,7 +160,7 @@ Public Class frmListadoCompras
         Dim permisoAlmacen() As String = traducirPermiso(RWUSUARIOACTIVO("permisoAlmacen"), 0).Split(",")
         permisoContabilidad = traducirPermiso(RWUSUARIOACTIVO("permisoContabilidad"), 1).Split(",")
 
-        If permisoGastos(1) Or permisoAlmacen(1) Then
+        If CBool(permisoGastos(1)) Or CBool(permisoAlmacen(1)) Then
             btnAñadir.Visible = True
             btnEliminar.Visible = True
         End If

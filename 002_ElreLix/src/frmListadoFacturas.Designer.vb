@@ -34,6 +34,7 @@ Partial Class frmListadoFacturas
         Me.txtBuscar = New TextBox()
         Me.btnAñadir = New Button()
         Me.btnModificar = New Button()
+        Me.btnDividir = New Button()
         Me.Label8 = New Label()
         Me.lbTotal = New Label()
         Me.lbDestino = New Label()
@@ -117,6 +118,10 @@ Partial Class frmListadoFacturas
         Me.btnModificar.Size = New Size(90, 22)
         Me.btnModificar.Name = "btnModificar"
         Me.btnModificar.Text = "Modificar"
+        Me.btnDividir.Location = New Point(679, 60)
+        Me.btnDividir.Size = New Size(90, 22)
+        Me.btnDividir.Name = "btnDividir"
+        Me.btnDividir.Text = "Dividir"
         Me.Label8.Location = New Point(510, 63)
         Me.Label8.Size = New Size(41, 22)
         Me.Label8.Name = "Label8"
@@ -163,6 +168,7 @@ Partial Class frmListadoFacturas
         Me.Controls.Add(Me.lbDestino)
         Me.Controls.Add(Me.lbTotal)
         Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.btnDividir)
         Me.Controls.Add(Me.btnModificar)
         Me.Controls.Add(Me.btnAñadir)
         Me.Controls.Add(Me.txtBuscar)
@@ -205,6 +211,7 @@ Partial Class frmListadoFacturas
     Friend WithEvents txtBuscar As TextBox
     Friend WithEvents btnAñadir As Button
     Friend WithEvents btnModificar As Button
+    Friend WithEvents btnDividir As Button
     Friend WithEvents Label8 As Label
     Friend WithEvents lbTotal As Label
     Friend WithEvents lbDestino As Label

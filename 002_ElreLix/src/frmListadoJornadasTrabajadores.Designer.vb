@@ -22,6 +22,7 @@ Partial Class frmListadoJornadasTrabajadores
         Me.txtBuscar = New TextBox()
         Me.btnAñadir = New Button()
         Me.btnModificar = New Button()
+        Me.btnCalendario = New Button()
         Me.lvListado = New ListView()
         Me.ColumnHeader1 = New ColumnHeader()
         Me.ColumnHeader2 = New ColumnHeader()
@@ -54,6 +55,10 @@ Partial Class frmListadoJornadasTrabajadores
         Me.btnModificar.Size = New Size(90, 22)
         Me.btnModificar.Name = "btnModificar"
         Me.btnModificar.Text = "Modificar"
+        Me.btnCalendario.Location = New Point(649, 8)
+        Me.btnCalendario.Size = New Size(90, 22)
+        Me.btnCalendario.Name = "btnCalendario"
+        Me.btnCalendario.Text = "Calendario"
         Me.lvListado.Location = New Point(8, 34)
         Me.lvListado.Size = New Size(728, 458)
         Me.lvListado.Anchor = CType(15, AnchorStyles)
@@ -77,6 +82,7 @@ Partial Class frmListadoJornadasTrabajadores
         Me.AutoScaleMode = AutoScaleMode.Font
         Me.ClientSize = New Size(760, 540)
         Me.Controls.Add(Me.lvListado)
+        Me.Controls.Add(Me.btnCalendario)
         Me.Controls.Add(Me.btnModificar)
         Me.Controls.Add(Me.btnAñadir)
         Me.Controls.Add(Me.txtBuscar)
@@ -95,6 +101,7 @@ Partial Class frmListadoJornadasTrabajadores
     Friend WithEvents txtBuscar As TextBox
     Friend WithEvents btnAñadir As Button
     Friend WithEvents btnModificar As Button
+    Friend WithEvents btnCalendario As Button
     Friend WithEvents lvListado As ListView
     Friend WithEvents ColumnHeader1 As ColumnHeader
     Friend WithEvents ColumnHeader2 As ColumnHeader

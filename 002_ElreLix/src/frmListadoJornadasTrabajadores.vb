@@ -23,6 +23,17 @@ Public Class frmListadoJornadasTrabajadores
         cargarListado()
     End Sub
 
+    ''' <summary>
+    ''' El calendario del año de cada trabajador: días laborables, libres, vacaciones y ausencias.
+    ''' </summary>
+    Private Sub btnCalendario_Click(sender As Object, e As EventArgs) Handles btnCalendario.Click
+        With frmJornadaTrabajadores
+            .udEjercicio.Value = udEjercicio.Value
+            .cargarTrabajadores()
+            .ShowDialog()
+        End With
+    End Sub
+
     Private Sub lvListado_DoubleClick(sender As Object, e As EventArgs) Handles lvListado.DoubleClick, btnModificar.Click
         modificar()
     End Sub

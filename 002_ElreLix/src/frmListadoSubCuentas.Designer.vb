@@ -27,6 +27,7 @@ Partial Class frmListadoSubCuentas
         Me.btnAñadir = New Button()
         Me.btnModificar = New Button()
         Me.btnAceptar = New Button()
+        Me.btnLiquidar = New Button()
         Me.lbdestino = New Label()
         Me.lbid = New Label()
         Me.lbCifSujetoInterprete = New Label()
@@ -85,6 +86,10 @@ Partial Class frmListadoSubCuentas
         Me.btnAceptar.Size = New Size(90, 22)
         Me.btnAceptar.Name = "btnAceptar"
         Me.btnAceptar.Text = "Aceptar"
+        Me.btnLiquidar.Location = New Point(360, 60)
+        Me.btnLiquidar.Size = New Size(90, 22)
+        Me.btnLiquidar.Name = "btnLiquidar"
+        Me.btnLiquidar.Text = "Liquidar"
         Me.lbdestino.Visible = False
         Me.lbdestino.Location = New Point(296, 60)
         Me.lbdestino.Size = New Size(10, 22)
@@ -126,6 +131,7 @@ Partial Class frmListadoSubCuentas
         Me.AutoScaleMode = AutoScaleMode.Font
         Me.ClientSize = New Size(900, 600)
         Me.Controls.Add(Me.lvListado)
+        Me.Controls.Add(Me.btnLiquidar)
         Me.Controls.Add(Me.lbTiempoBusqueda)
         Me.Controls.Add(Me.lbCifSujetoInterprete)
         Me.Controls.Add(Me.lbid)
@@ -158,6 +164,7 @@ Partial Class frmListadoSubCuentas
     Friend WithEvents btnAñadir As Button
     Friend WithEvents btnModificar As Button
     Friend WithEvents btnAceptar As Button
+    Friend WithEvents btnLiquidar As Button
     Friend WithEvents lbdestino As Label
     Friend WithEvents lbid As Label
     Friend WithEvents lbCifSujetoInterprete As Label

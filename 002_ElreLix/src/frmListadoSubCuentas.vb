@@ -110,6 +110,23 @@ Public Class frmListadoSubCuentas
         enviarDatos()
     End Sub
 
+    ''' <summary>
+    ''' Lleva a una contrapartida el saldo de las subcuentas listadas que lo tienen, en la
+    ''' actividad y el ejercicio elegidos.
+    ''' </summary>
+    Private Sub btnLiquidar_Click(sender As Object, e As EventArgs) Handles btnLiquidar.Click
+        If Val(txtActividad.SelectedValue & "") = 0 Then MsgBox("Situese en una actividad", MsgBoxStyle.Information, "Aviso") : Exit Sub
+        With frmLiquidarCuenta
+            .lbIdActividad.Text = txtActividad.SelectedValue
+            .lbEjercicio.Text = udEjercicio.Value
+            For Each fila As ListViewItem In lvListado.Items
+                If fila.SubItems(5).Text <> "" Then .lvListado.Items.Add(fila.Text).SubItems.AddRange({fila.SubItems(1).Text, fila.SubItems(2).Text, fila.SubItems(5).Text})
+            Next
+            .ShowDialog()
+        End With
+        cargarListado()
+    End Sub
+
     Private Sub btnAñadir_Click(sender As Object, e As EventArgs) Handles btnAñadir.Click
         frmEditarSubCuenta.ShowDialog()
         cargarListado()

@@ -102,10 +102,8 @@ Partial Public Class frmPrincipal
         Catch ex As Exception
             udEjercicio.Value = System.DateTime.Now.Year
         End Try
+        AddHandler Application.Idle, AddressOf reactivarVentanaSuperior
         frmlogin.ShowDialog()
-        ' The login form closes itself with Dispose, and Mono then leaves the windows it disabled
-        ' for the dialog disabled.
-        Me.Enabled = True
         ' An empty user name after the login dialog means no sign-in, and End stops the whole
         ' process at once.
         If lbUsuario.Text = "" Then
@@ -366,6 +364,17 @@ Partial Public Class frmPrincipal
         ' The tray icon stays in the notification area until it is disposed.
         tmSolicitudesContrato.Stop()
         quitarAvisoWindows()
+        RemoveHandler Application.Idle, AddressOf reactivarVentanaSuperior
+    End Sub
+
+    ''' <summary>
+    ''' Mono enables again the windows that ShowDialog disabled only when the dialog raises
+    ''' FormClosed, and a dialog that closes itself with Dispose never does. Once the program is
+    ''' idle, the window on top (the last modal dialog still open, or this one) is enabled again.
+    ''' </summary>
+    Private Sub reactivarVentanaSuperior(sender As Object, e As EventArgs)
+        Dim superior As Form = If(Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso Not f.IsDisposed), Me)
+        If Not superior.Enabled Then superior.Enabled = True
     End Sub
 
     Private Sub DatosComunesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DatosComunesToolStripMenuItem.Click, btnDatos.Click
@@ -456,6 +465,13 @@ Partial Public Class frmPrincipal
 
     Private Sub CopiaDeSeguridadToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopiaDeSeguridadToolStripMenuItem.Click
         frmCopiaSeguridad.ShowDialog()
+    End Sub
+
+    Private Sub CertificadosElectronicosToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CertificadosElectronicosToolStripMenuItem.Click
+        With frmCertificadosElectronicos
+            .cargarDatos()
+            .ShowDialog()
+        End With
     End Sub
 
     Private Sub btnComprobarImpuestos_Click(sender As Object, e As EventArgs) Handles btnComprobarImpuestos.Click

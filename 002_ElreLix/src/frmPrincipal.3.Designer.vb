@@ -50,6 +50,7 @@ Partial Class frmPrincipal
     Friend WithEvents VideosInteresantesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PublicacionesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents CopiaDeSeguridadToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents CertificadosElectronicosToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents DeclaraciónResposableVerifactuToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents tpMecanica As TabPage
     Friend WithEvents btnAccesosDirectos As ToolStripDropDownButton

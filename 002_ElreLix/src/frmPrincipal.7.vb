@@ -208,7 +208,8 @@ Partial Public Class frmPrincipal
 
     ''' <summary>
     ''' Slots of permisoObligaciones: 0 models 111 and 123, 1 115, 2 130, 3 131, 4 303, 5 309, 6 349,
-    ''' 7 347 and 8 the legalisation of books.
+    ''' 7 347 and 8 the legalisation of books (the register and annual accounts, and the diary and
+    ''' inventory books).
     ''' </summary>
     Private Sub controlesObligaciones()
         tpObligaciones.Controls.Clear()
@@ -226,9 +227,17 @@ Partial Public Class frmPrincipal
             (5, My.Resources.mod309_64, AddressOf clicbtnObligaciones309),
             (6, My.Resources.mod349_64, AddressOf clicbtnObligaciones349),
             (7, My.Resources.mod347_64, AddressOf clicbtnObligaciones347),
-            (8, My.Resources.registroMercantil_64, AddressOf clicbtnObligacionesLegalizacion)
+            (8, My.Resources.registroMercantil_64, AddressOf clicbtnObligacionesLegalizacion),
+            (8, My.Resources.libros_64, AddressOf clicbtnObligacionesLegalizacionLibros)
         }
         añadirBotonesPermiso(tpObligaciones, CStr(RWUSUARIOACTIVO!permisoObligaciones), botones)
+    End Sub
+
+    Private Sub clicbtnObligacionesLegalizacionLibros(sender As Object, e As EventArgs)
+        With frmLegalicacion
+            .udEjercicio.Value = udEjercicio.Value
+            .ShowDialog()
+        End With
     End Sub
 
     Private Sub clicbtnObligaciones123(sender As Object, e As EventArgs)

@@ -81,6 +81,7 @@ Partial Class frmPrincipal
         VideosInteresantesToolStripMenuItem = New ToolStripMenuItem()
         PublicacionesToolStripMenuItem = New ToolStripMenuItem()
         CopiaDeSeguridadToolStripMenuItem = New ToolStripMenuItem()
+        CertificadosElectronicosToolStripMenuItem = New ToolStripMenuItem()
         btnComprobarImpuestos = New ToolStripMenuItem()
         ConfiguraciónToolStripMenuItem = New ToolStripMenuItem()
         ImpuestosToolStripMenuItem = New ToolStripMenuItem()
@@ -626,7 +627,7 @@ Partial Class frmPrincipal
         EmpresasToolStripMenuItem.Size = New Size(203, 22)
         EmpresasToolStripMenuItem.Text = "Empresas"
         ' HerramientasToolStripMenuItem
-        HerramientasToolStripMenuItem.DropDownItems.AddRange(New ToolStripItem() {ImformesToolStripMenuItem, ToolStripSeparator2, tsmiUsuarios, VideosInteresantesToolStripMenuItem, PublicacionesToolStripMenuItem, CopiaDeSeguridadToolStripMenuItem, btnComprobarImpuestos})
+        HerramientasToolStripMenuItem.DropDownItems.AddRange(New ToolStripItem() {ImformesToolStripMenuItem, ToolStripSeparator2, tsmiUsuarios, VideosInteresantesToolStripMenuItem, PublicacionesToolStripMenuItem, CopiaDeSeguridadToolStripMenuItem, CertificadosElectronicosToolStripMenuItem, btnComprobarImpuestos})
         HerramientasToolStripMenuItem.Name = "HerramientasToolStripMenuItem"
         HerramientasToolStripMenuItem.Size = New Size(90, 20)
         HerramientasToolStripMenuItem.Text = "Herramientas"
@@ -656,6 +657,10 @@ Partial Class frmPrincipal
         CopiaDeSeguridadToolStripMenuItem.Name = "CopiaDeSeguridadToolStripMenuItem"
         CopiaDeSeguridadToolStripMenuItem.Size = New Size(260, 22)
         CopiaDeSeguridadToolStripMenuItem.Text = "Copia de seguridad"
+        ' CertificadosElectronicosToolStripMenuItem
+        CertificadosElectronicosToolStripMenuItem.Name = "CertificadosElectronicosToolStripMenuItem"
+        CertificadosElectronicosToolStripMenuItem.Size = New Size(260, 22)
+        CertificadosElectronicosToolStripMenuItem.Text = "Certificados electrónicos"
         ' btnComprobarImpuestos
         btnComprobarImpuestos.Name = "btnComprobarImpuestos"
         btnComprobarImpuestos.Size = New Size(260, 22)

@@ -67,7 +67,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "acd_cursostemario"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN descripcion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN descripcion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idcurso INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN modulo VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN orden INT(11) DEFAULT 0", version)
@@ -110,9 +110,9 @@ Partial Module modBaseServerEmpresa
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN agente VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN avisoescaso VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN conceptoconfirmado TEXT", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN conceptoconfirmado TEXT DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fechaprecio DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN garantiadias DECIMAL(15,4) DEFAULT 0", version)
@@ -130,7 +130,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN modelo VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN orden INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN papelera BOOLEAN DEFAULT False", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN peso VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN peso BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN precio DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN precio1 DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN precio2 DECIMAL(15,4) DEFAULT 0", version)
@@ -153,7 +153,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "conf_informeinspeccionpartidas"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN periodicidad VARCHAR(150) DEFAULT ''", version)
 
         indice += 1
@@ -161,7 +161,7 @@ Partial Module modBaseServerEmpresa
         tabla = "cont_apuntes"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN basecalculo DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idasiento INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idcontejo INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinmobilizado INT(11) DEFAULT 0", version)
@@ -172,7 +172,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN iva DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN linea VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN modelos VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN notasincidencia TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN notasincidencia TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN re DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN ret DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN solicitadaemail VARCHAR(150) DEFAULT ''", version)
@@ -193,15 +193,15 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idusuario INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN orden INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN origen VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN pdf VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN pdf BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN registro DATETIME", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN revisar VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN revisar BOOLEAN DEFAULT False", version)
 
         indice += 1
         frmProgreso.progreso(indice)
         tabla = "cont_concepto_incidencias"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN tipo VARCHAR(150) DEFAULT ''", version)
 
         indice += 1
@@ -210,7 +210,7 @@ Partial Module modBaseServerEmpresa
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN codigo VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuenta VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN descripcion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN descripcion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN grupo VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN subgrupo VARCHAR(150) DEFAULT ''", version)
 
@@ -224,7 +224,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "cont_importar_bancos"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fila VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idsubcuenta INT(11) DEFAULT 0", version)
@@ -236,7 +236,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "cont_importar_bancos_conceptos"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idsubcuenta INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idsubcuentabanco INT(11) DEFAULT 0", version)
 
@@ -244,7 +244,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "cont_importar_diario"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN debe DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fila VARCHAR(150) DEFAULT ''", version)
@@ -263,7 +263,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaiva DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotarecargo DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaretencion DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN escalera VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fila VARCHAR(150) DEFAULT ''", version)
@@ -288,7 +288,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "cont_inmobilizado"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN descripcion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN descripcion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fechainicio DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idsubcuenta INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN importe DECIMAL(15,4) DEFAULT 0", version)
@@ -332,7 +332,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "cont_subcuentas"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN contrapartida VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN frecuencia VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idcuenta INT(11) DEFAULT 0", version)
@@ -351,7 +351,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "cont_subcuentas_conceptos"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idsubcuenta INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN prioridad VARCHAR(150) DEFAULT ''", version)
 
@@ -391,7 +391,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "extintor_conf_informeinspeccionpartidas"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinforme INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN periodicidad VARCHAR(150) DEFAULT ''", version)
 
@@ -399,11 +399,11 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "extintor_contratomantenimiento"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN alarmas VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN bies VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN alarmas BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN bies BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN duracion VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN duracion_prorroga VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN extintores VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN extintores BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idactividad INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idcliente INT(11) DEFAULT 0", version)
@@ -412,7 +412,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN papelera BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN periodo VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN periodo_prorroga VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN senales VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN senales BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN sincronizado DATETIME DEFAULT '2020-01-01 00:00:01'", version)
 
         indice += 1
@@ -426,7 +426,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idactividad INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idclientelocal INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idtarea INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN papelera BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN sincronizado DATETIME DEFAULT '2020-01-01 00:00:01'", version)
 
@@ -451,7 +451,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idactividad INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idclientelocal INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idtarea INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN sincronizado DATETIME DEFAULT '2020-01-01 00:00:01'", version)
 
         indice += 1
@@ -475,7 +475,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idactividad INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idclientelocal INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idtarea INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN papelera BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN sincronizado DATETIME DEFAULT '2020-01-01 00:00:01'", version)
 
@@ -500,7 +500,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idactividad INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idclientelocal INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idtarea INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN papelera BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN sincronizado DATETIME DEFAULT '2020-01-01 00:00:01'", version)
 
@@ -523,7 +523,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idclientelocal INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idtarea INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN numero VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN papelera BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN serie VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN sincronizado DATETIME DEFAULT '2020-01-01 00:00:01'", version)
@@ -535,7 +535,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idactividad INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idclientelocal INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN notas TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN notas TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN numero VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN serie VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN sincronizado DATETIME DEFAULT '2020-01-01 00:00:01'", version)
@@ -554,10 +554,10 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN numero VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN numpagos INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN papelera BOOLEAN DEFAULT False", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN pdf VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN pdf BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN recargo DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN retencion DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN revisar VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN revisar BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN serie VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN sincronizado DATETIME DEFAULT '2020-01-01 00:00:01'", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN total DECIMAL(15,4) DEFAULT 0", version)
@@ -577,7 +577,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN lote VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN orden INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN precio DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN revisar VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN revisar BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN subtotal DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN total DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN uds_conversion DECIMAL(15,4) DEFAULT 0", version)
@@ -629,7 +629,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN apellido2 VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cif VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN codigopostal VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN email VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN escalera VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fax VARCHAR(150) DEFAULT ''", version)
@@ -670,8 +670,8 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "gast_recibos"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dias INT(11) DEFAULT 0", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dias VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fechapago DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idactividad INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idcompra INT(11) DEFAULT 0", version)
@@ -685,7 +685,7 @@ Partial Module modBaseServerEmpresa
         tabla = "hpd_cargosreservas"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cantidad DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fuente VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idreserva INT(11) DEFAULT 0", version)
@@ -717,7 +717,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN parentesco VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN telefono VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN telefono2 VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN titularcontrato VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN titularcontrato BOOLEAN DEFAULT False", version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -727,7 +727,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN apellido2 VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cif VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN codigopostal VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN email VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN escalera VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fax VARCHAR(150) DEFAULT ''", version)
@@ -749,7 +749,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "hpd_partidas"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN referencia VARCHAR(150) DEFAULT ''", version)
 
         indice += 1
@@ -861,7 +861,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN estado VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fechacobro DATE", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN firmacliente TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN firmacliente TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN hora TIME", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idactividad INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idcliente INT(11) DEFAULT 0", version)
@@ -872,7 +872,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN kms DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN numero VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN obra VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN papelera BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN recargo DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN retencion DECIMAL(15,4) DEFAULT 0", version)
@@ -896,10 +896,10 @@ Partial Module modBaseServerEmpresa
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN caducidad DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cantidad DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaiva DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaretencion DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idalbaran INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idproducto INT(11) DEFAULT 0", version)
@@ -960,19 +960,19 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN codigomunicipio VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN codigopostal VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN codigotramitadora VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN email VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN emailadministrador VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN escalera VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN expedicioncif DATE", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN facturaemail VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN facturaemail BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fax VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fechanacimiento DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN formapago VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN iban VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idcomercial INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN igic VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN imprimircuentaempresa VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN igic BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN imprimircuentaempresa BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN nombre VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN nombreadministrador VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN nombrecomercial VARCHAR(150) DEFAULT ''", version)
@@ -992,8 +992,8 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN poblacion VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN provincia VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN puerta VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN recargo DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN ruta TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN recargo BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN ruta TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN sexo VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN sincronizado DATETIME DEFAULT '2020-01-01 00:00:01'", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN soportedocumento VARCHAR(150) DEFAULT ''", version)
@@ -1009,7 +1009,7 @@ Partial Module modBaseServerEmpresa
         tabla = "ing_clientes_cuotas"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cantidad DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN finvigencia VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idactividad INT(11) DEFAULT 0", version)
@@ -1026,7 +1026,7 @@ Partial Module modBaseServerEmpresa
         tabla = "ing_clientes_locales"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN codigopostal VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN email VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN escalera VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fax VARCHAR(150) DEFAULT ''", version)
@@ -1049,22 +1049,22 @@ Partial Module modBaseServerEmpresa
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN antelacionemail VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN antelacionwhatsapp VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN email VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN email BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN finvigencia DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idcliente INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN noficicadoemail VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN noficicadowhatsapp VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN proximo DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN recurencia VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN whatsapp VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN whatsapp BOOLEAN DEFAULT False", version)
 
         indice += 1
         frmProgreso.progreso(indice)
         tabla = "ing_clientes_pendientes"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cantidad DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idactividad INT(11) DEFAULT 0", version)
@@ -1093,7 +1093,7 @@ Partial Module modBaseServerEmpresa
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cif VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN codigopostal VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN email VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN escalera VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fax VARCHAR(150) DEFAULT ''", version)
@@ -1159,14 +1159,14 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idexencioniva INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idusuario INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idvehiculo INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN igic VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN imprimircuentaempresa VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN igic BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN imprimircuentaempresa BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN iva DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN kms DECIMAL(15,4) DEFAULT 0", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN kms VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN numero VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN numpagos INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN obra VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN origen VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN pago1 VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN pago2 VARCHAR(150) DEFAULT ''", version)
@@ -1197,10 +1197,10 @@ Partial Module modBaseServerEmpresa
         tabla = "ing_facturaspartidas"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cantidad DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaiva DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaretencion DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idfactura INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idorigen INT(11) DEFAULT 0", version)
@@ -1218,7 +1218,7 @@ Partial Module modBaseServerEmpresa
         tabla = "ing_facturaspartidaspiezas"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cantidad DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaiva DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaretencion DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
@@ -1246,7 +1246,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idcliente INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idexencioniva INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idusuario INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN imprimircuentaempresa VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN imprimircuentaempresa BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN iva DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN numero VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN numpagos INT(11) DEFAULT 0", version)
@@ -1266,8 +1266,8 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "ing_ordenestrabajo"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN completado VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN completado BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idactividad INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idcliente INT(11) DEFAULT 0", version)
@@ -1286,7 +1286,7 @@ Partial Module modBaseServerEmpresa
         tabla = "ing_ordenestrabajomateriales"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cantidad DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idordentrabajo INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idproducto INT(11) DEFAULT 0", version)
@@ -1303,8 +1303,8 @@ Partial Module modBaseServerEmpresa
         tabla = "ing_ordenestrabajoorden"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cantidad DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idordentrabajo INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN iva DECIMAL(15,4) DEFAULT 0", version)
@@ -1320,7 +1320,7 @@ Partial Module modBaseServerEmpresa
         tabla = "ing_partestrabajo"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN antiguedad DATE", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN autorizoreciclaje VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN autorizoreciclaje BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fingarantia DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN finservicio VARCHAR(150) DEFAULT ''", version)
@@ -1332,12 +1332,12 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idusuario INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN inicioservicio VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN numero VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN papelera BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN precioservicio DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN serie VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN sincronizado DATETIME DEFAULT '2020-01-01 00:00:01'", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN solicituddevolucion VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN solicituddevolucion BOOLEAN DEFAULT False", version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -1384,7 +1384,7 @@ Partial Module modBaseServerEmpresa
         tabla = "ing_pedidospartidas"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cantidad DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaiva DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaretencion DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
@@ -1402,7 +1402,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "ing_presupuestos"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN aceptado VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN aceptado BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN base DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cliente VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN destino VARCHAR(150) DEFAULT ''", version)
@@ -1434,10 +1434,10 @@ Partial Module modBaseServerEmpresa
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN calculos VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cantidad DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaiva DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaretencion DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idmaterial INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idpresupuesto INT(11) DEFAULT 0", version)
@@ -1454,7 +1454,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "ing_productos"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN precio DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN referencia VARCHAR(150) DEFAULT ''", version)
@@ -1465,10 +1465,10 @@ Partial Module modBaseServerEmpresa
         tabla = "ing_proformapartidas"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cantidad DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaiva DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaretencion DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idorigen INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idproforma INT(11) DEFAULT 0", version)
@@ -1500,12 +1500,12 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idcliente INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idexencioniva INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idusuario INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN imprimircuentaempresa VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN imprimircuentaempresa BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN iva DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN numero VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN numpagos INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN obra VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN pago1 VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN pago2 VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN pago3 VARCHAR(150) DEFAULT ''", version)
@@ -1521,7 +1521,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "ing_recibos"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fechacobro DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN formapago VARCHAR(150) DEFAULT ''", version)
@@ -1742,7 +1742,7 @@ Partial Module modBaseServerEmpresa
         tabla = "pyt_ejecucion_proyectos_gastosindirectos"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN afeccion VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN coste DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idproyectoejecucion INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN precio DECIMAL(15,4) DEFAULT 0", version)
@@ -1759,13 +1759,13 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN costemanoobra DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN costemateriales DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN costetotal DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN descripcion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN descripcion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN duracion VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fin VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idproyectoejecucion INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN inicio VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN nombre VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN notas TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN notas TEXT DEFAULT ''", version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -1817,11 +1817,11 @@ Partial Module modBaseServerEmpresa
         tabla = "pyt_proyectos_gastosindirectos"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN afeccion VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN coste DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idproyecto INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN precio DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN prorrateo VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN prorrateo BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN tipo VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN total DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN uds DECIMAL(15,4) DEFAULT 0", version)
@@ -1834,13 +1834,13 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN costemanoobra DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN costemateriales DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN costetotal DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN descripcion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN descripcion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN duracion VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fin DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idproyecto INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN inicio DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN nombre VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN notas TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN notas TEXT DEFAULT ''", version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -1866,7 +1866,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "pyt_proyectos_tareas_materiales"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idproyectotarea INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN precio DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN referencia VARCHAR(150) DEFAULT ''", version)
@@ -1879,7 +1879,7 @@ Partial Module modBaseServerEmpresa
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN base DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN clave VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuentacargo VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuentaliquido VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
@@ -1925,8 +1925,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN apellido2 VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cif VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN codigopostal VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN comercial VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN escalera VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN formapago VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN iban VARCHAR(150) DEFAULT ''", version)
@@ -1945,7 +1944,6 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN provincia VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN puerta VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN serie VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN situacion VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN via VARCHAR(150) DEFAULT ''", version)
 
         indice += 1
@@ -1982,10 +1980,10 @@ Partial Module modBaseServerEmpresa
         tabla = "rrhh_comercialesfacturaspartidas"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cantidad DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaiva DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cuotaretencion DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN detalle TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dto DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idfactura INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN iva DECIMAL(15,4) DEFAULT 0", version)
@@ -2000,7 +1998,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "rrhh_comisiones"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -2054,10 +2052,10 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "rrhh_diaslibres"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idobrero INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN observaciones TEXT DEFAULT ''", version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -2134,7 +2132,7 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN coordenadas VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN costemes DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN costeservicio DECIMAL(15,4) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN direccion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN email VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN entradamanana VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN entradatarde VARCHAR(150) DEFAULT ''", version)
@@ -2161,11 +2159,11 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN precioservicio DECIMAL(15,4) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN provincia VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN puerta VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN registrojornada VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN registrojornada BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN sincronizado DATETIME DEFAULT '2020-01-01 00:00:01'", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN telefono VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN telefono2 VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN vernominasapp VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN vernominasapp BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN via VARCHAR(150) DEFAULT ''", version)
 
         indice += 1
@@ -2210,8 +2208,8 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "rrhh_recibos"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dias INT(11) DEFAULT 0", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN dias VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fechapago DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN formapago VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN iban VARCHAR(150) DEFAULT ''", version)
@@ -2237,10 +2235,10 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "tareas"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN descripcion TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN descripcion TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idorigen INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN notas TEXT", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN notas TEXT DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN origen VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN realizada BOOLEAN DEFAULT False", version)
 
@@ -2249,6 +2247,12 @@ Partial Module modBaseServerEmpresa
         modBaseNominas.actualizarEmpresa(bdEmpresa, versionActual, ing_version)
         If consultarRegistros("SELECT id FROM cont_cuentas LIMIT 1").Rows.Count = 0 Then
             cargarTablas("pgc2008")
+        End If
+        ' The walk-in customer "CLIENTES" that the TPV and the bookings take as theirs, and that the
+        ' client list keeps from being edited or deleted.
+        If consultarRegistros("SELECT id FROM ing_clientes WHERE nombre='CLIENTES'").Rows.Count = 0 Then
+            modConexionServer.execSql("INSERT INTO ing_clientes (nombre) VALUES ('CLIENTES')", bdEmpresa)
+            modConexionServer.execSql("INSERT INTO ing_clientes_locales (idcliente, nombrecomercial) SELECT id, nombre FROM ing_clientes WHERE nombre='CLIENTES'", bdEmpresa)
         End If
         actualizarCodigosMunicipiosCliente()
 
@@ -2301,16 +2305,9 @@ Partial Module modBaseServerEmpresa
 
         tabla = "control"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
-        actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN actualizado VARCHAR(150) DEFAULT ''")
-        actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN actualizar VARCHAR(150) DEFAULT ''")
-        actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN campo VARCHAR(150) DEFAULT ''")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN commit VARCHAR(150) DEFAULT ''")
-        actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN del VARCHAR(150) DEFAULT ''")
-        actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN obtener VARCHAR(150) DEFAULT ''")
-        actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN paso VARCHAR(150) DEFAULT ''")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN start VARCHAR(150) DEFAULT ''")
         actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN transaction VARCHAR(150) DEFAULT ''")
-        actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN valor VARCHAR(150) DEFAULT ''")
 
         tabla = "cuentasbancarias"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
@@ -2427,12 +2424,6 @@ Partial Module modBaseServerEmpresa
 
         tabla = "usuariospermisos"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
-
-        tabla = "valor"
-        modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)
-        actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN clave VARCHAR(150) DEFAULT ''")
-        actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN duplicate VARCHAR(150) DEFAULT ''")
-        actualizarCampoComun("ALTER TABLE " & tabla & " ADD COLUMN key VARCHAR(150) DEFAULT ''")
 
         tabla = "vias"
         modConexionServer.execSql("CREATE TABLE IF NOT EXISTS " & tabla & " (id INT(6) NOT NULL AUTO_INCREMENT, PRIMARY KEY (id))", bdComunServer)

@@ -795,7 +795,7 @@ Module modContabilidad
             If rstFactura.Rows(0).Item("seguridadSocialEmpresa") Then
                 concepto = "SEG. SOC. EMPRESA/" & rstFactura.Rows(0).Item("personal")
                 importe = formatoDecimalDb(rstFactura.Rows(0).Item("seguridadSocialEmpresa"))
-                subcuenta = idSubcuentaPorIdOrigen("476", 0, "")
+                subcuenta = idSubcuentaPorIdOrigen("642", 0, "")
                 execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & linea & ") ", bdEmpresaServer)
             End If
         End If

@@ -597,7 +597,7 @@ Module modFunciones_comunes
     Friend Function cargarActividades(todos As Boolean) As DataTable
         Dim dtActividades As DataTable = consultar("SELECT id, CONCAT('(',epigrafe,') ',descripcion) actividad, seriefactura, principal, alta, baja FROM empresa_actividades WHERE idempresa=" & frmPrincipal.lbId.Text & " ORDER BY descripcion", bdComunServer)
         Dim dtAct As New DataTable("actividades")
-        dtAct.Columns.Add("id")
+        dtAct.Columns.Add("id", GetType(Integer))
         dtAct.Columns.Add("actividad")
         dtAct.Columns.Add("seriefactura")
         dtAct.Columns.Add("principal")

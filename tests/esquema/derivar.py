@@ -6,10 +6,12 @@ $"..." literals joined; a gap between literals becomes {expr}) and collects the 
 that SQL sent to the company database (bdEmpresaServer) names: INSERT column lists, INSERT/UPDATE
 ... SET assignments, qualified table.column references, the bare columns of single-table
 statements, and the columns read back by name (dr("col"), .Item("col"), dr!col) from the rows of
-SELECT * / SELECT t.*. SQL held in a variable (set, &= or built over several statements) counts
-where the variable is sent. Tables that the common database creates, or that the SQL qualifies
-with _god_comun, are left out; so are the tables that other code of the program creates whole (CREATE TABLE with columns)
-and, except when checking, the columns that it adds itself (ALTER TABLE ... ADD COLUMN).
+SELECT * / SELECT t.*. SQL held in a variable (set, &=, StringBuilder.Append, a For Each over an
+array of statements) counts where the variable is sent. Types follow the names and the values
+written; a column read into a check box or as a bare condition is a flag. Tables that the common
+database creates, or that the SQL qualifies with _god_comun, are left out; so are the tables that
+other code of the program creates whole (CREATE TABLE with columns) and, except when checking, the
+columns that it adds itself (ALTER TABLE ... ADD COLUMN).
 
   derivar.py            prints "tabla<TAB>columna<TAB>tipo" lines
   derivar.py --comun    the same for the common database (bdComunServer, and tables qualified _god_comun)
@@ -119,7 +121,7 @@ def base_de(codigo):
     return None
 
 def estados(texto):
-    """Each statement as (code, [sql...], [(base, table, column) read from rows]). Variables that hold
+    """Each statement as (code, [sql...], [(base, table, column, use) read from rows]). Variables that hold
     SQL, and variables that hold the rows of SELECT * / SELECT t.*, are followed within each method."""
     vars_, usados, filas = {}, set(), {}
     for piezas in sentencias(texto):
@@ -129,12 +131,14 @@ def estados(texto):
             vars_, usados, filas = {}, set(), {}
         (sql, prof), base = unir(piezas, vars_), base_de(codigo)
         filas[")"] = fuente(unir(piezas, vars_)[0].split("{,}")[:1], base)
-        lecturas = [(filas[v][0], filas[v][2], c) for v, a, b in re.findall(r'(\b\w+|\))(?:\.Rows\([^()]*\))?(?:(?:\.Item)?\(\s*"(\w+)"\s*\)|!(\w+))', crudo)
-                    for c in [a or b] if filas.get(v) and c.lower() not in filas[v][1]]
-        asig = re.match(r"(?i)(?:dim\s+)?(\w+)(?:\(\))?(?:\s+as\s+(?:new\s+)?[\w.()]+)?\s*(&?=)\s*(""|\{|(\w+)\s*&)", codigo)
-        if asig and not re.match(r"(?i)(if|for|while|return|call|elseif|case)$", asig.group(1)) and sql and prof <= (asig.group(3) == "{"):
-            v = asig.group(1)
-            if asig.group(2) == "&=" or asig.group(4) == v:
+        # A read that sets a check box or stands alone as a condition marks a flag.
+        lecturas = [(filas[v][0], filas[v][2], c, "=True" if re.search(r"\.Checked\s*=\s*\(*\s*$|^\s*(If|ElseIf)\s+$", crudo[:m.start()]) and re.match(r"\)*\s*(Then\b|$)", crudo[m.end():]) else "")
+                    for m in re.finditer(r'(\b\w+|\))(?:\.Rows\([^()]*\))?(?:(?:\.Item)?\(\s*"(\w+)"\s*\)|!(\w+))', crudo)
+                    for v, c in [(m.group(1), m.group(2) or m.group(3))] if filas.get(v) and c.lower() not in filas[v][1]]
+        asig = re.match(r"(?i)(?:dim\s+)?(\w+)(?:\(\))?(?:\s+as\s+(?:new\s+)?[\w.()]+)?\s*(&?=)\s*(""|\{|(\w+)\s*&)|(\w+)\.Append(Line)?\(", codigo)
+        if asig and not re.match(r"(?i)(if|for|while|return|call|elseif|case)$", asig.group(1) or "") and sql and prof <= (asig.group(3) == "{" or bool(asig.group(5))):
+            v = asig.group(1) or asig.group(5)
+            if asig.group(2) == "&=" or asig.group(4) == v or asig.group(5):
                 vars_[v] = (vars_.get(v) or [""])[:-1] + [(vars_.get(v) or [""])[-1] + " " + sql.replace("{" + v + "}", "")]
             else:
                 if v in usados or v not in vars_:
@@ -148,10 +152,11 @@ def estados(texto):
         if m:
             vars_[m.group(1)] = list(vars_.get(m.group(2)) or [x for x in sql.split("{,}") if x.strip()])
         textos = [sql]
-        for v in re.findall(r"\{(\w+)\}", sql) + re.findall(r"\((\w+)\s*,\s*[\w.]*bd\w*", codigo):
+        for v in re.findall(r"\{(\w+)(?:\.ToString(?:\(\))?)?\}", sql) + re.findall(r"\((\w+)(?:\.ToString(?:\(\))?)?\s*,\s*[\w.]*bd\w*", codigo):
             if vars_.get(v):
                 usados.add(v)
-                textos = [s.replace("{" + v + "}", x) if "{" + v + "}" in s else s + " " + x for s in textos for x in vars_[v]][:40]
+                marca = r"\{%s(?:\.ToString(?:\(\))?)?\}" % v
+                textos = [re.sub(marca, lambda _: x, s) if re.search(marca, s) else s + " " + x for s in textos for x in vars_[v]][:40]
         textos = [x for s in textos for x in s.split("{,}")]
         yield codigo, textos, lecturas
         asig = re.match(r"(?i)(?:dim\s+|for\s+each\s+)?(\w+)(?:\s+as\s+[\w.]+)?\s*(?:=|\bin\b)\s*(.*)", codigo)
@@ -181,18 +186,19 @@ def tipo(col, valores):
         return "DATETIME DEFAULT '2020-01-01 00:00:01'"
     if "formatoFechaHoraDb" in v or "HH:mm" in v:
         return "DATETIME"
-    if c.startswith("id") or c.endswith("id") or c.startswith("num") and not c.startswith("numero") or c in ("orden", "ejercicio", "anio", "año", "mes", "periodo_num", "dias", "copias"):
+    if c.startswith("id") or c.endswith("id") or c.startswith("num") and not c.startswith("numero") or c in ("orden", "ejercicio", "anio", "año", "mes", "periodo_num", "copias"):
         return "INT(11) DEFAULT 0"
     if "fecha" in c or "formatoFechaDb" in v or "yyyy-MM-dd" in v or c in ("desde", "hasta", "vencimiento", "alta", "baja", "nacimiento", "caducidad", "entrada", "salida"):
         return "DATE"
     if c.startswith("hora") and not c.startswith("horas"):
         return "TIME"
-    if c in ("papelera", "contabilizado", "activo", "bloqueado", "cobrado", "pagado", "enviado", "facturado", "realizada", "realizado", "presentado", "predeterminado", "seleccionado", "leido", "firmado", "cerrado", "anulada", "anulado") or re.search(r"=\s*(True|False)\b", v):
+    if c in ("papelera", "contabilizado", "activo", "bloqueado", "cobrado", "pagado", "enviado", "facturado", "realizada", "realizado", "presentado", "predeterminado", "seleccionado", "leido", "firmado", "cerrado", "anulada", "anulado", "pdf", "revisar") or re.search(r"=\s*(True|False)\b", v) and not re.search(r"Dec2Sql|formatoDecimalDb|SqlValor", v):
         return "BOOLEAN DEFAULT False"
-    if not c.startswith("tipo") and "exencion" not in c and (re.match(r"(importe|precio|total|base|cuota|iva|irpf|retencion|recargo|re$|dto|descuento|saldo|debe|haber|cantidad|porcentaje|coste|neto|bruto|tarifa|kms|kilometros|horas|uds|unidades|stock|pvp|margen|salario|devengo|liquido|capital|interes|amortizacion|indemnizacion|comision|subtotal|suma|casilla|cotizacion|diascotizados)", c) or "formatoDecimalDb" in v):
+    texto = re.search(r"'\{[^{}]*\.Text\}'", v) and "formatoDecimalDb" not in v
+    if not c.startswith("tipo") and "exencion" not in c and not texto and (re.match(r"(importe|precio|total|base|cuota|iva|irpf|retencion|recargo|re$|dto|descuento|saldo|debe|haber|cantidad|porcentaje|coste|neto|bruto|tarifa|kms|kilometros|horas|uds|unidades|stock|pvp|margen|salario|devengo|liquido|capital|interes|amortizacion|indemnizacion|comision|subtotal|suma|casilla|cotizacion|diascotizados)", c) or "formatoDecimalDb" in v):
         return "DECIMAL(15,4) DEFAULT 0"
     if re.search(r"notas|observaciones|descripcion|concepto|texto|comentario|detalle|contenido|mensaje|cuerpo|xml|json|ruta|html|imagen|firma|direccion", c):
-        return "TEXT"
+        return "TEXT DEFAULT ''"
     return "VARCHAR(150) DEFAULT ''"
 
 def ficheros():
@@ -210,7 +216,7 @@ def analizar(sql, base, cual, tablas, de_comun):
                 tablas[m.group(1).lower()][m.group(2).lower()]
     if base != cual:
         return
-    limpio = re.sub(r"\w*_god_comun\.\w+(\.\w+)?", " ", sql)
+    limpio = re.sub(r"(?i)\w*_god_comun\.\w+(\.\w+)?|\bon\s+duplicate\s+key\s+update\b.*|--[^\n]*", " ", sql)
     limpio = re.sub(r"\{[^{}]*\}_god_comun\.\w+(\.\w+)?", " ", limpio)
     alias = {}
     for m in re.finditer(r"\b(?:from|join|update|into)\s+`?(\w+)`?(?:\s+(?:as\s+)?(?!on\b|where\b|set\b|join\b|left\b|inner\b|group\b|order\b|limit\b|right\b|values\b)(\w+))?", limpio, re.I):
@@ -236,12 +242,13 @@ def analizar(sql, base, cual, tablas, de_comun):
             tablas[t][m.group(2).lower()]
     if len(set(alias.values())) == 1 and not re.search(r"\bjoin\b|,\s*\w+\s+where", limpio, re.I):
         t = list(alias.values())[0]
+        nombres = set(a.lower() for a in re.findall(r"(?:\)|'|\bas)\s+(\w+)", limpio, re.I))
         cuerpo = re.sub(r"'[^']*'|\{[^{}]*\}|\b\w+\.\w+\b", " ", limpio)
         cuerpo = re.sub(r"\b(?:from|into|update)\s+\w+", " ", cuerpo, flags=re.I)
         cuerpo = re.sub(r"\bas\s+\w+", " ", cuerpo, flags=re.I)
         cuerpo = re.sub(r"\)\s*\w+", ")", cuerpo)
         for c in re.findall(r"(?<![\w.@])([a-zA-Z_]\w*)\b(?!\s*\()", cuerpo):
-            if c.lower() not in PALABRAS and not c.lower().startswith("max") and c.lower() not in tablas:
+            if c.lower() not in PALABRAS | nombres and not c.lower().startswith("max") and c.lower() not in tablas:
                 tablas[t][c.lower()]
 
 def derivar(cual="empresa", generar=True):
@@ -261,9 +268,9 @@ def derivar(cual="empresa", generar=True):
                 m = re.search(r"(?i)\bcreate\s+table\s+(?:if\s+not\s+exists\s+)?(\w+)\s*\((.*)", sql)
                 if m and re.search(r"(?i),\s*\w+\s+(int|varchar|decimal|date|text|boolean)", m.group(2)):
                     enteras.add((b, m.group(1).lower()))
-            for b, t, c in lecturas:
+            for b, t, c, uso in lecturas:
                 if b == cual and t not in de_comun:
-                    tablas[t][c.lower()]
+                    tablas[t][c.lower()].append(uso)
     for t in list(tablas):
         for c in list(tablas[t]):
             if (cual, t, c) in creadas and generar or c == "id":
@@ -313,6 +320,12 @@ PIE = """
         modBaseNominas.actualizarEmpresa(bdEmpresa, versionActual, ing_version)
         If consultarRegistros("SELECT id FROM cont_cuentas LIMIT 1").Rows.Count = 0 Then
             cargarTablas("pgc2008")
+        End If
+        ' The walk-in customer "CLIENTES" that the TPV and the bookings take as theirs, and that the
+        ' client list keeps from being edited or deleted.
+        If consultarRegistros("SELECT id FROM ing_clientes WHERE nombre='CLIENTES'").Rows.Count = 0 Then
+            modConexionServer.execSql("INSERT INTO ing_clientes (nombre) VALUES ('CLIENTES')", bdEmpresa)
+            modConexionServer.execSql("INSERT INTO ing_clientes_locales (idcliente, nombrecomercial) SELECT id, nombre FROM ing_clientes WHERE nombre='CLIENTES'", bdEmpresa)
         End If
         actualizarCodigosMunicipiosCliente()
 

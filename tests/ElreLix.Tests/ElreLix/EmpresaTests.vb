@@ -34,16 +34,16 @@ Public Class EmpresaTests
         Return DirectCast(Llamar("modConexionServer", "consultar", sql, bd), DataTable)
     End Function
 
-    ' WinForms work on an STA thread, as the program runs it. A message box is a failure, but for
-    ' the one that says the maker's web service (certificates) cannot be reached: its text is kept
-    ' and the box closed, so the test does not hang.
+    ' WinForms work on an STA thread, as the program runs it. Modal windows are closed as they
+    ' appear, so the test does not hang; a message box or error dialog is a failure, but for the
+    ' box that says the maker's web service (certificates) cannot be reached.
     Private Shared Sub EnSta(prueba As Action)
         Dim fallo As Exception = Nothing, avisos As New List(Of String)
         Dim hilo As New Thread(Sub()
                                    Dim vigilante As New Windows.Forms.Timer With {.Interval = 200}
                                    AddHandler vigilante.Tick, Sub()
-                                                                  For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToList()
-                                                                      avisos.Add(f.Text & ": " & String.Join(" ", f.GetType().GetFields(TODO).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(f))))
+                                                                  For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                                                      If Not f.GetType().Namespace.StartsWith("ElreLix") Then avisos.Add(f.Name & " " & f.Text & ": " & String.Join(" ", f.GetType().GetFields(TODO).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(f))))
                                                                       f.Close()
                                                                   Next
                                                               End Sub
@@ -94,7 +94,7 @@ Public Class EmpresaTests
                   CType(Miembro(ficha, "txtCif"), TextBox).Text = "B00000038"
                   CType(Miembro(ficha, "txtNombre"), TextBox).Text = "Talleres Ñandú SL"
                   ' The rows that frmEditarActividadEmpresa and frmEditarLocal add.
-                  CType(Miembro(ficha, "lvActividades"), ListView).Items.Add(New ListViewItem({"", "1", "1", "Reparación", "F", "21", "True", "01/01/2024", "", "", "General", "700", "600", "4520", "A", "P", "B", "4", "4", "4", "4", "PF", "4", "Servicios"}))
+                  CType(Miembro(ficha, "lvActividades"), ListView).Items.Add(New ListViewItem({"", "1", "1", "Reparación", "F", "21", "True", "01/01/2024", "", "", "General", "700", "600", "4520", "A", "P", "B", "4", "4", "4", "4", "PF", "4", "A01"}))
                   CType(Miembro(ficha, "lvLocal"), ListView).Items.Add(New ListViewItem(Enumerable.Range(0, 25).Select(Function(i) If(i = 1, "Taller", If(i = 19, "Almacén", If(i = 20, "0", "")))).ToArray()))
                   ' Ticking a module is what asks for the company database.
                   Dim ingresos = CType(Miembro(ficha, "cbIngresos"), CheckBox)
@@ -115,13 +115,22 @@ Public Class EmpresaTests
         Assert.Equal("Clientes", Consultar("SELECT descripcion FROM cont_cuentas WHERE cuenta='430'", bd).Rows(0)(0))
         Fijar("modComunes", "RWEMPRESA", Consultar("SELECT * FROM empresas WHERE id=" & id, "esquema_god_comun").Rows(0))
         Fijar("modComunes", "IDEMPRESAACTIVA", CInt(id))
+        Llamar("modConexionServer", "execSql", "INSERT INTO ing_clientes (cif, nombre, apellido1, poblacion) VALUES ('B11111111', 'Ana', 'Peña', 'Soria')", bd)
         EnSta(Sub()
-                  DirectCast(Miembro(Miembro(Miembro("My.MyProject", "Forms"), "frmPrincipal"), "lbId"), Label).Text = id
+                  ' What frmPrincipal shows of the company that it opens.
+                  Dim principal = Miembro(Miembro("My.MyProject", "Forms"), "frmPrincipal")
+                  DirectCast(Miembro(principal, "lbId"), Label).Text = id
+                  DirectCast(Miembro(principal, "lbTipoIva"), Label).Text = "GENERAL"
                   Dim factura As New ElreLix.frmEditarFactura
                   factura.Show()
                   Llamar(factura, "cargarActividades", CInt(Consultar("SELECT id FROM empresa_actividades WHERE idempresa=" & id, "esquema_god_comun").Rows(0)(0)))
-                  For Each c In {"txtFecha|15/03", "lbejercicio|/2025", "txtNumero|7", "txtSerie|F", "lbidcliente|0", "txtCif|B11111111", "txtNombreCliente|Ana Peña", "lbIdVehiculo|0", "lbIdMencion|0",
-                                 "txtReferenciaPartida|R1", "txtConceptoPartida|Cambio de aceite", "txtCantidadPartida|2", "txtPrecioPartida|30,5", "txtSubTotalPartida|61", "txtTotalPartida|61", "txtIvaPartida|21"}
+                  For Each c In {"txtFecha|15/03", "lbejercicio|/2025", "txtNumero|7", "txtSerie|F", "txtCif|B11111111", "lbIdVehiculo|0", "lbIdMencion|0"}
+                      CType(Miembro(factura, c.Split("|"c)(0)), Control).Text = c.Split("|"c)(1)
+                  Next
+                  ' The client's CIF typed in the invoice.
+                  Llamar(factura, "cargarCliente", False)
+                  Llamar(factura, "btnAñadirPartida_Click", Nothing, EventArgs.Empty)
+                  For Each c In {"txtReferenciaPartida|R1", "txtConceptoPartida|Cambio de aceite", "txtCantidadPartida|2", "txtPrecioPartida|30,5", "txtSubTotalPartida|61", "txtTotalPartida|61"}
                       CType(Miembro(factura, c.Split("|"c)(0)), Control).Text = c.Split("|"c)(1)
                   Next
                   Llamar(factura, "gravarPartida")
@@ -133,21 +142,19 @@ Public Class EmpresaTests
                   Llamar(leida, "cargarActividades", 0)
                   CType(Miembro(leida, "lbidfactura"), Label).Text = idFactura
                   Llamar(leida, "cargarfactura", "")
-                  Assert.Equal("7|F|Ana Peña", String.Join("|", {"txtNumero", "txtSerie", "txtNombreCliente"}.Select(Function(n) CType(Miembro(leida, n), Control).Text)))
+                  Assert.Equal("7|F|15/03|Ana Peña ", String.Join("|", {"txtNumero", "txtSerie", "txtFecha", "txtNombreCliente"}.Select(Function(n) CType(Miembro(leida, n), Control).Text)))
                   Dim linea = CType(Miembro(leida, "lvListado"), ListView).Items.Cast(Of ListViewItem).Single()
                   Assert.Equal({"Cambio de aceite", "2,00", "30,50", "61,00"}, linea.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(1).Take(4).Select(Function(s) s.Text).ToArray())
                   leida.Dispose()
                   Assert.Equal("Cambio de aceite", Consultar("SELECT concepto FROM alm_productos WHERE referencia='R1'", bd).Rows(0)(0))
 
-                  ' The main listings load on the new company's database.
-                  For Each listado In {"frmListadoClientes|cargarListado|0", "frmListadoFacturas|cargarListado", "frmListadoAlbaranes|cargarListado", "frmListadoPresupuestos|cargarListado",
-                                       "frmListadoCompras|cargarListado", "frmListadoObreros|cargarListado", "frmListadoNominas|cargarListado", "frmListadoPlanGeneralContable|cargarListado",
-                                       "frmListadoSubCuentas|cargarListado", "frmListadoAsientos|cargarListado", "frmListaProductos|cargarListado"}
-                      Dim p = listado.Split("|"c)
-                      Dim f = CType(Activator.CreateInstance(Programa.GetType("ElreLix." & p(0), True)), Form)
-                      f.Show()
-                      Llamar(f, p(1), p.Skip(2).Select(Function(a) CObj(CInt(a))).ToArray())
-                      f.Dispose()
+                  ' The main listings load on the new company's database, opened as frmPrincipal's
+                  ' buttons open them (each closes as it appears).
+                  DirectCast(Miembro(principal, "udEjercicio"), NumericUpDown).Value = 2025
+                  For Each boton In {"clicbtnIngresosClientes", "clicbtnIngresosFacturas", "clicbtnIngresosAlbaranes", "clicbtnGestionPresupuestos", "clicbtnGastosCompras", "clicbtnRrhhObreros",
+                                     "clicbtnRrhhNominas", "btnPlanGeneralContable_Click", "clicbtnContabilidadCuentas", "clicbtnContabilidadApuntes", "btnProductos_Click"}
+                      Dim metodo = principal.GetType().GetMethod(boton, TODO)
+                      metodo.Invoke(principal, If(metodo.GetParameters().Length = 0, Nothing, {Nothing, EventArgs.Empty}))
                   Next
               End Sub)
     End Sub

@@ -11,11 +11,14 @@ Public Class FormulariosTests
 
     <Fact>
     Public Sub CadaFormularioConstruyeSusControles()
-        Dim fallos As New List(Of String)
+        ' The program's own connection, so that a constructor that queries gets an error, not the connection dialog.
+        PruebasBd.Empresa("formularios")
+        Dim fallos As New List(Of String), actual As String = ""
         Dim hilo As New Thread(
             Sub()
                 Dim programa = GetType(ElreLix.frmTutoriales).Assembly
                 For Each t In programa.GetTypes().Where(Function(x) GetType(Form).IsAssignableFrom(x) AndAlso Not x.IsAbstract AndAlso x.GetConstructor(Type.EmptyTypes) IsNot Nothing)
+                    actual = t.Name
                     Try
                         DirectCast(Activator.CreateInstance(t), Form).Dispose()
                     Catch ex As TargetInvocationException
@@ -29,8 +32,9 @@ Public Class FormulariosTests
                 Next
             End Sub)
         hilo.SetApartmentState(ApartmentState.STA)
+        hilo.IsBackground = True
         hilo.Start()
-        hilo.Join()
+        Assert.True(hilo.Join(TimeSpan.FromMinutes(2)), "Se queda esperando en " & actual)
         Assert.Empty(fallos)
     End Sub
 

@@ -73,7 +73,7 @@ Public Class ModelosTests
     <Fact>
     Public Sub Modelo347ConImportesTrimestrales()
         Dim t = tabla("cif,nombre,apellido1,apellido2,provincia,clave,1t,2t,3t,4t,total",
-                      {"B87654321", "Proveedora SA", "", "", "41", "A", "1000", "2000", "0", "1500.5", "4500.5"})
+                      {"B87654321", "Proveedora SA", "", "", "41", "A", "1000", "2000", "0", 1500.5D.ToString(), 4500.5D.ToString()})
         Dim f = generar(Function(r) CBool(Llamar("modModelo347", "presentacionTelematica", empresa(), "2025", t, r)))
         Assert.Equal(1000, f.Length)
         Assert.Equal("000000001 000000000450050", f.Substring(135, 25))
@@ -180,6 +180,12 @@ Public Class ModelosTests
         Assert.Equal({2D, 3800D, 480D, 1D, 1000D, 150D, 630D}, {"01", "02", "03", "07", "08", "09", "30"}.Select(Function(n) casilla(d, n)).ToArray())
     End Sub
 
+    ' La tabla común de operaciones fiscales tal como la carga el programa desde operaciones_fiscales.xml.
+    Private Shared Sub cargarOperacionesFiscales()
+        PruebasBd.Sql("DROP TABLE IF EXISTS " & PruebasBd.Usuario & "_god_comun.operaciones_fiscales")
+        Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
+    End Sub
+
     ' Entregas a un cliente francés y adquisiciones de bienes a un proveedor alemán: el formulario
     ' las suma por operador y clave en el trimestre, y el fichero lleva un registro por operador.
     <Fact>
@@ -187,10 +193,7 @@ Public Class ModelosTests
         PruebasBd.Empresa("m349")
         Dim comun = PruebasBd.Usuario & "_god_comun.operaciones_fiscales"
         Dim op = Function(d As String, o As String) "(SELECT id FROM " & comun & " WHERE descripcion='" & d & "' AND origen='" & o & "' LIMIT 1)"
-        PruebasBd.Sql("CREATE TABLE IF NOT EXISTS " & comun & " (id INT AUTO_INCREMENT PRIMARY KEY, descripcion VARCHAR(100), origen VARCHAR(25))")
-        For Each o In {"Entregas intracomunitarias|Fact. Expedida", "Adquisiciones Intracomunitarias de bienes|Fact. Recibida"}
-            PruebasBd.Sql("INSERT INTO " & comun & " (descripcion, origen) SELECT '" & o.Replace("|", "', '") & "' FROM DUAL WHERE NOT EXISTS " & op(o.Split("|"c)(0), o.Split("|"c)(1)))
-        Next
+        cargarOperacionesFiscales()
         For Each orden In {"CREATE TABLE ing_clientes (id INT PRIMARY KEY, cif VARCHAR(20), nombre VARCHAR(50), apellido1 VARCHAR(50), apellido2 VARCHAR(50))",
                          "CREATE TABLE gast_proveedores LIKE ing_clientes",
                          "CREATE TABLE cont_asientos (id INT PRIMARY KEY, fecha DATE, origen VARCHAR(30), idsujeto INT)",
@@ -260,20 +263,16 @@ Public Class ModelosTests
     End Sub
 
     ' Resumen anual del IVA sobre la base común y la de empresa que crea el propio programa, con
-    ' las operaciones fiscales por las que pregunta el 390 y una venta de 1000 al 21 %.
+    ' una venta de 1000 al 21 %.
     <Fact>
     Public Sub Modelo390DelEjercicioYSuFichero()
         PruebasBd.Empresa("m390")
         Dim comun = PruebasBd.Usuario & "_god_comun", bd = PruebasBd.Usuario & "_god_emp_pruebas_m390"
-        Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
+        cargarOperacionesFiscales()
         Llamar("modConexionServer", "conectar")
         Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", bd, 0.0, Nothing, True)
         PruebasBd.Programa.GetType("ElreLix.modConexionServer").GetField("bdEmpresaServer").SetValue(Nothing, bd)
         PruebasBd.Programa.GetType("ElreLix.modComunes").GetField("IDEMPRESAACTIVA").SetValue(Nothing, 390)
-        For Each o In {"Adquisiciones Intracomunitaria de servicios|Fact. Recibida", "Adquisiciones Intracomunitarias de bienes|Fact. Recibida", "Deducible por Inv. Sujeto Pasivo|Fact. Recibida",
-                       "Exentas con derecho a deducción|Fact. Expedida", "Exentas sin derecho a deducción|Fact. Expedida", "Interiores Exentas de I.V.A.|Fact. Recibida", "No sujetas o Inv. Sujeto Pasivo|Fact. Expedida"}
-            PruebasBd.Sql("INSERT INTO " & comun & ".operaciones_fiscales (descripcion, origen) SELECT '" & o.Replace("|", "', '") & "' FROM DUAL WHERE NOT EXISTS (SELECT id FROM " & comun & ".operaciones_fiscales WHERE descripcion='" & o.Replace("|", "' AND origen='") & "')")
-        Next
         For Each orden In {"DELETE FROM " & comun & ".empresas WHERE id=390",
                            "INSERT INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2) VALUES (390, 'B12345678', 'Talleres Ñandú SL', '', '')",
                            "INSERT INTO cont_subcuentas (id, subcuenta) VALUES (1, '70000000')",

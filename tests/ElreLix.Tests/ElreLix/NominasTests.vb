@@ -15,6 +15,9 @@ Public Class NominasTests
     ' dos hijos y discapacidad del 33 al 65 %.
     Private Shared Sub empresaConNominas()
         PruebasBd.Empresa("nominas")
+        ' El plan contable común tal como lo carga el programa, del que la empresa toma sus cuentas.
+        PruebasBd.Sql("DROP TABLE IF EXISTS " & PruebasBd.Usuario & "_god_comun.pgc2008")
+        Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
         Llamar("modBaseNominas", "actualizarComun", 0.0)
         Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", PruebasBd.Usuario & "_god_emp_pruebas_nominas", 0.0, Nothing, True)
         For Each orden In {"INSERT INTO rrhh_obreros (id, nombre, apellido1, apellido2, cif, fechanacimiento) VALUES (1, 'Ana', 'Gil', 'Sanz', '11111111H', '1990-05-01')",
@@ -79,6 +82,18 @@ Public Class NominasTests
         frm.Dispose()
         Assert.Equal(76.71D, r.SalarioDiarioIndemnizacion)
         Assert.Equal(383.55D, r.Indemnizacion)
+    End Sub
+
+    ' Asiento de una nómina guardada (modContabilidad.nomina, como al guardar el cálculo del mes): la
+    ' Seguridad Social de la empresa va a gasto (642), la 476 recoge el TC1 entero y el IRPF va a la 4751.
+    <Fact>
+    Public Sub AsientoDeLaNominaPorCuentas()
+        empresaConNominas()
+        PruebasBd.Sql("INSERT INTO rrhh_nominas (id, idobrero, fecha, liquidoPercibir, totalDevengado, tributacionIrpf, totalTc1, seguridadSocialEmpresa, idactividad) VALUES (1, 1, '2026-03-31', 1535.77, 2000, 311.4, 896, 743.17, 0)")
+        Llamar("modContabilidad", "nomina", 1)
+        Dim t = DirectCast(Llamar("modConexionServer", "consultar", "SELECT CONCAT(LEFT(s.subcuenta, 4), ' ', SUM(a.importe)) FROM cont_apuntes a JOIN cont_subcuentas s ON s.id=a.idsubcuenta GROUP BY LEFT(s.subcuenta, 4) ORDER BY 1",
+                                        PruebasBd.Usuario & "_god_emp_pruebas_nominas"), DataTable)
+        Assert.Equal({"4650 -1535.7700", "4751 -311.4000", "4760 -896.0000", "6400 2000.0000", "6420 743.1700"}, t.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToArray())
     End Sub
 
     Private Shared Function nomina(salario As Decimal, duracion As DuracionContrato) As ResultadoNomina

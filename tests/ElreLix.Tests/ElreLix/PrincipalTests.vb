@@ -6,10 +6,13 @@ Imports MySql.Data.MySqlClient
 ''' <summary>
 ''' The main window, behind the licence check (licence 18, remote connection), signed in through
 ''' its login form as a user with every permission, on a company with every module on: each menu
-''' item, toolbar button and tab button opens the form it names.
+''' item, toolbar button and tab button opens the form it names. The program names its databases
+''' after the server user, so this class signs in to MariaDB as a user of its own: the one whose
+''' common database the custom tab's parts invoices read.
 ''' </summary>
 Public Class PrincipalTests
-    Private Const EMPRESA As Integer = 38, USUARIO As String = "pruebaH", CLAVE As String = "claveH"
+    Implements IDisposable
+    Private Const EMPRESA As Integer = 38, USUARIO As String = "pruebaH", CLAVE As String = "claveH", SERVIDOR As String = "drarinor"
     Private Shared ReadOnly BD_USUARIO As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
     Private Shared ReadOnly BD_CLAVE As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
 
@@ -26,7 +29,25 @@ Public Class PrincipalTests
         {"btnEmpresas", "frmEditarEmpresa"}, {"btnProductos", "frmListaProductos"},
         {"btnPlanGeneralContable", "frmListadoPlanGeneralContable"}, {"btnArchivoBuzon", "frmArchivo"},
         {"btnArchivoArchivo", "frmArchivo"}, {"btnAyuda", "frmTutoriales"}, {"btnCambiarEmpresa", "frmListadoEmpresas"},
-        {"btnAñadirCita", "frmEditarTarea"}, {"btnWhatsapp", "frmWhatsapp"}}
+        {"btnAñadirCita", "frmEditarTarea"}, {"btnWhatsapp", "frmWhatsapp"}, {"CertificadosElectronicosToolStripMenuItem", "frmCertificadosElectronicos"}}
+
+    ' Inside some of the listings that the tabs open: a control of theirs, pressed once with the
+    ' listing's first row and the test's activity chosen, and the form that it opens.
+    Private Shared ReadOnly Dentro As New Dictionary(Of String, String()) From {
+        {"frmHospedajePlaning", {"btnBuscar", "frmBuscarReserva", "dgPlaning", "frmDesbloquearReservas"}},
+        {"frmListadoFacturas", {"btnDividir", "frmDividirFacturas"}},
+        {"frmListadoJornadasTrabajadores", {"btnCalendario", "frmJornadaTrabajadores"}},
+        {"frmListadoSubCuentas", {"btnLiquidar", "frmLiquidarCuenta"}}}
+
+    ' The program's globals as they were before this class set them, restored once it ends.
+    Private Shared ReadOnly previos As New Dictionary(Of FieldInfo, Object)
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p In previos
+            p.Key.SetValue(Nothing, p.Value)
+        Next
+        previos.Clear()
+    End Sub
 
     ' Each tab's buttons, in the order its builder adds them.
     Private Shared ReadOnly Pestañas As New Dictionary(Of String, String()) From {
@@ -43,7 +64,7 @@ Public Class PrincipalTests
                     "frmContratosLaborales", "frmCalculoNominas", "frmProcesosIT", "frmConceptosSalariales", "frmConveniosLaborales", "frmParametrosLaborales", "frmFiniquitos", "frmAvisosLaborales", "frmResumenCotizacion", "frmVigilanciaConvenios", "frmResumenAnualLaboral"}},
         {"tpComerciales", {"frmListadoComerciales", "frmListadoComisionesComerciales", "frmListadoFacturaComerciales"}},
         {"tpContabilidad", {"frmListadoSubCuentas", "frmListadoAsientos", "frmListadoRecibosIngresos_contabilidad", "frmInformePyg", "frmInformeSs", "frmInformBs"}},
-        {"tpObligaciones", {"frmMod111_190", "frmMod123_193", "frmMod115_180", "frmMod130", "frmContruccion", "frmMod303_390", "frmMod309", "frmMod349", "frmMod347", "frmLegalizacionNeo"}},
+        {"tpObligaciones", {"frmMod111_190", "frmMod123_193", "frmMod115_180", "frmMod130", "frmContruccion", "frmMod303_390", "frmMod309", "frmMod349", "frmMod347", "frmLegalizacionNeo", "frmLegalicacion"}},
         {"tpComuncaciones", {"frmSubirDocumento", "frmChatGpt"}},
         {"tpPersonalizado", {"frmListadoParteTrabajoPiezas", "frmListadoAlbaranesPiezas", "frmListadoFacturasPiezas", "frmPiezasFabricadas"}}}
 
@@ -64,9 +85,34 @@ Public Class PrincipalTests
     End Sub
 
     Private Shared Sub Recorrer(fallos As List(Of String))
-        Dim abiertos As New List(Of String)
+        Dim abiertos As New List(Of String), vistos As New List(Of String)
         Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
         AddHandler Application.ThreadException, Sub(s, e) abiertos.Add("! " & e.Exception.Message)
+        ' A control inside a listing, pressed from the listing's own loop once it shows; the listing
+        ' is left open until then.
+        Dim enCurso As Form = Nothing
+        Dim dentroDe = Sub(f As Form)
+                           Dim pares = Dentro(f.GetType().Name)
+                           For i = 0 To pares.Length - 1 Step 2
+                               Try
+                                   For Each lv In f.Controls.Find("lvListado", True).OfType(Of ListView)().Where(Function(l) l.Items.Count > 0)
+                                       lv.Items(0).Selected = True
+                                   Next
+                                   For Each cb In f.Controls.Find("txtActividad", True).OfType(Of ComboBox)().Where(Function(c) Val(c.SelectedValue & "") = 0)
+                                       cb.SelectedIndex = cb.Items.Count - 1
+                                   Next
+                                   Dim control = f.Controls.Find(pares(i), True)(0)
+                                   If TypeOf control Is Button Then
+                                       CType(control, Button).PerformClick()
+                                   Else
+                                       control.GetType().GetMethod("OnCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(control, {New DataGridViewCellEventArgs(0, 0)})
+                                   End If
+                               Catch ex As Exception
+                                   vistos.Add("! " & If(ex.InnerException, ex).Message)
+                               End Try
+                           Next
+                           enCurso = Nothing
+                       End Sub
         Dim principal = CType(Instancia("frmPrincipal"), Form)
         PrepararDatos(principal.Controls.Find("lbVersion", True)(0).Text.Replace("Version:", "").Trim())
 
@@ -74,12 +120,17 @@ Public Class PrincipalTests
         Dim vigilante As New Windows.Forms.Timer With {.Interval = 50}
         AddHandler vigilante.Tick, Sub()
                                        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
-                                           If f Is principal OrElse Not f.Visible Then Continue For
+                                           If f Is principal OrElse f Is enCurso OrElse Not f.Visible Then Continue For
                                            If f.GetType().Name = "frmlogin" Then
                                                f.Controls.Find("txtClave", True)(0).Text = CLAVE
                                                CType(f.Controls.Find("btnAceptar", True)(0), Button).PerformClick()
+                                           ElseIf Dentro.ContainsKey(f.GetType().Name) AndAlso Not vistos.Contains(f.GetType().Name) Then
+                                               vistos.Add(f.GetType().Name)
+                                               enCurso = f
+                                               f.BeginInvoke(dentroDe, f)
                                            Else
                                                abiertos.Add(f.GetType().Name)
+                                               vistos.Add(f.GetType().Name)
                                                f.Close()
                                            End If
                                        Next
@@ -87,6 +138,7 @@ Public Class PrincipalTests
         vigilante.Start()
         principal.Show()
         Application.DoEvents()
+        Application.RaiseIdle(EventArgs.Empty)
         ' The pending contract request put in for the company shows on the advisory's bell.
         If principal.Controls.OfType(Of Global.ElreLix.BotonCampana)().Single().Pendientes = 0 Then fallos.Add("La campana no cuenta la solicitud pendiente")
 
@@ -98,6 +150,8 @@ Public Class PrincipalTests
                              abiertos.Add("! " & ex.Message)
                          End Try
                          Application.DoEvents()
+                         ' The program is idle again before a person's next click.
+                         Application.RaiseIdle(EventArgs.Empty)
                          If Not abiertos.Contains(esperado) Then fallos.Add(nombre & ": " & esperado & " no se abrió (" & String.Join(", ", abiertos) & ")")
                      End Sub
         Dim elementosMenu As New List(Of ToolStripItem)
@@ -136,6 +190,12 @@ Public Class PrincipalTests
             Next
         Next
 
+        For Each d In Dentro
+            For i = 1 To d.Value.Length - 1 Step 2
+                If Not vistos.Contains(d.Value(i)) Then fallos.Add(d.Key & "." & d.Value(i - 1) & ": " & d.Value(i) & " no se abrió (" & String.Join(", ", vistos.Where(Function(v) v.StartsWith("!"))) & ")")
+            Next
+        Next
+
         elementosMenu.First(Function(t) t.Name = "SalirDeLaAplicaciónToolStripMenuItem").PerformClick()
         Application.DoEvents()
         vigilante.Stop()
@@ -143,21 +203,29 @@ Public Class PrincipalTests
     End Sub
 
     ''' <summary>
-    ''' Leaves the program where its licence check leaves it, with base_app pointing at MariaDB, the
-    ''' common database upgraded, and the test company and user in it.
+    ''' Leaves the program where its licence check leaves it, with base_app pointing at MariaDB as
+    ''' this class's own user, the common database upgraded, and the test company and user in it.
     ''' </summary>
     Private Shared Sub PrepararDatos(version As String)
+        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & BD_USUARIO & ";Pwd=" & BD_CLAVE)
+            cn.Open()
+            For Each orden In {"CREATE USER IF NOT EXISTS '{0}'@'%' IDENTIFIED BY '{0}'", "CREATE USER IF NOT EXISTS '{0}'@'localhost' IDENTIFIED BY '{0}'", "GRANT ALL ON *.* TO '{0}'@'%'", "GRANT ALL ON *.* TO '{0}'@'localhost'"}
+                Using cmd As New MySqlCommand(String.Format(orden, SERVIDOR), cn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
         Fijar("modLicencia", "IDLICENCIA", 18)
         Fijar("modLicencia", "PERMISO_CONEXION_REMOTA", True)
         Fijar("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
         Fijar("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
         Llamar("modConexionApp", "conexionBdApp")
-        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & BD_USUARIO & "', contrasenaservidor='" & BD_CLAVE & "', puertoservidor=3306, idempresa=" & EMPRESA & ", version='" & version & "'")
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & SERVIDOR & "', contrasenaservidor='" & SERVIDOR & "', puertoservidor=3306, idempresa=" & EMPRESA & ", version='" & version & "'")
         Llamar("modConexionServer", "reiniciarConfiguracion")
         Llamar("modConexionServer", "conectar")
         Llamar("modBaseServerComun", "actualizaBaseComunServer", 0.0)
 
-        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & BD_USUARIO & ";Pwd=" & BD_CLAVE & ";Database=" & BD_USUARIO & "_god_comun;Charset=utf8mb4")
+        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & BD_USUARIO & ";Pwd=" & BD_CLAVE & ";Database=" & SERVIDOR & "_god_comun;Charset=utf8mb4")
             cn.Open()
             Dim ejecutar = Function(sql As String) As Object
                                Using cmd As New MySqlCommand(sql, cn)
@@ -207,8 +275,19 @@ Public Class PrincipalTests
                 da.Fill(empresas)
             End Using
             Llamar("modConexionServer", "conectar")
-            Fijar("modConexionServer", "bdEmpresaServer", BD_USUARIO & "_god_emp" & EMPRESA)
-            Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", BD_USUARIO & "_god_emp" & EMPRESA, Double.Parse(version, Globalization.CultureInfo.InvariantCulture), empresas.Rows(0), False)
+            Fijar("modConexionServer", "bdEmpresaServer", SERVIDOR & "_god_emp" & EMPRESA)
+            Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", SERVIDOR & "_god_emp" & EMPRESA, Double.Parse(version, Globalization.CultureInfo.InvariantCulture), empresas.Rows(0), False)
+            ' An activity, a room blocked for tonight and an invoice of today, for the listings' joins.
+            Dim bd = SERVIDOR & "_god_emp" & EMPRESA & "."
+            ejecutar("DELETE FROM empresa_actividades WHERE idempresa=@e")
+            ejecutar("INSERT INTO empresa_actividades (idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (@e, '1', 'Prueba', '', 1, 1)")
+            For Each t In {"hpd_tipos", "hpd_habitaciones", "hpd_reservas", "ing_facturas"}
+                ejecutar("DELETE FROM " & bd & t)
+            Next
+            ejecutar("INSERT INTO " & bd & "hpd_tipos (id, tipo) VALUES (1, 'Doble')")
+            ejecutar("INSERT INTO " & bd & "hpd_habitaciones (id, nombre, idtipo, adultos) VALUES (1, '101', 1, '2')")
+            ejecutar("INSERT INTO " & bd & "hpd_reservas (fecha, entrada, salida, idhabitacion, cliente, idcliente, checkin, checkout, papelera, idvinculo) VALUES (CURDATE(), CURDATE(), CURDATE() + INTERVAL 1 DAY, 1, '', 0, '0001-01-01 00:00:00', '0001-01-01 00:00:00', 0, 0)")
+            ejecutar("INSERT INTO " & bd & "ing_facturas (fecha, numero, serie, idcliente, cif, cliente, obra, idactividad, base, iva, total, papelera) SELECT CURDATE(), '1', '', 1, 'B1', 'Cliente', '', id, 0, 0, 0, 0 FROM empresa_actividades WHERE idempresa=@e")
         End Using
     End Sub
 
@@ -221,7 +300,9 @@ Public Class PrincipalTests
     End Function
 
     Private Shared Sub Fijar(nombre As String, campo As String, valor As Object)
-        Modulo(nombre).InvokeMember(campo, BindingFlags.SetField Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, Nothing, {valor})
+        Dim f = Modulo(nombre).GetField(campo, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
+        If Not previos.ContainsKey(f) Then previos(f) = f.GetValue(Nothing)
+        f.SetValue(Nothing, valor)
     End Sub
 
     ''' <summary>
