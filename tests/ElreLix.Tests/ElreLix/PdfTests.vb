@@ -77,10 +77,16 @@ Public Class PdfTests
         Dim control As New DataTable
         control.Columns.Add("almacenamiento_archivos")
         control.Rows.Add(_dir)
-        Programa.GetType("ElreLix.modComunes").GetField("RWCONTROL").SetValue(Nothing, control.Rows(0))
-        Dim escaneado As New Spire.Pdf.PdfDocument()
-        escaneado.LoadFromFile(Llamar("modComunes", "imagen_pdf", New Bitmap(Dato("factura_ocr.png"))))
-        Assert.Equal("Escaneado", Llamar("modComunes", "DetectarTipoPdfRapido", escaneado))
+        Dim campo = Programa.GetType("ElreLix.modComunes").GetField("RWCONTROL")
+        Dim antes = campo.GetValue(Nothing)
+        campo.SetValue(Nothing, control.Rows(0))
+        Try
+            Dim escaneado As New Spire.Pdf.PdfDocument()
+            escaneado.LoadFromFile(Llamar("modComunes", "imagen_pdf", New Bitmap(Dato("factura_ocr.png"))))
+            Assert.Equal("Escaneado", Llamar("modComunes", "DetectarTipoPdfRapido", escaneado))
+        Finally
+            campo.SetValue(Nothing, antes)
+        End Try
     End Sub
 
     <Fact>
