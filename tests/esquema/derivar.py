@@ -294,6 +294,8 @@ Partial Module modBaseServerEmpresa
     ''' interrupted run repeats on the next start.
     ''' </summary>
     Friend Sub actualizaBaseEmpresaServer(nombreBd As String, version As Double, drEmpresa As DataRow, nueva As Boolean)
+        ' modConexionServer closes conexionServidor once it has handed out a connection of its own.
+        If conexionServidor.State <> ConnectionState.Open Then conectar()
         conexion = conexionServidor
         bdEmpresa = nombreBd
         ing_version = nueva
