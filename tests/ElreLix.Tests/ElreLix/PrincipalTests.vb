@@ -242,6 +242,8 @@ Public Class PrincipalTests
             Dim idUsuario = ejecutar("SELECT id FROM usuarios WHERE nombre=@u")
             ejecutar("INSERT INTO empresas (id, idlicencia, nombre, cif) VALUES (@e, 18, 'Empresa de prueba', 'B00000038')")
             ejecutar("INSERT INTO empresa_obligaciones (idempresa, mod_303) VALUES (@e, 'Trimestral')")
+            ' The module remembers a table that it checked in another common database.
+            Fijar("modSolicitudesContrato", "tablaComprobada", False)
             Llamar("modSolicitudesContrato", "asegurarTabla")
             ejecutar("DELETE FROM rrhh_solicitudes_contrato WHERE idempresa=@e")
             ejecutar("INSERT INTO rrhh_solicitudes_contrato (idempresa, fechaSolicitud, trabajador, estado) VALUES (@e, NOW(), @u, 0)")
