@@ -188,11 +188,14 @@ def tipo(col, valores):
         return "DATETIME"
     if c.startswith("id") or c.endswith("id") or c.startswith("num") and not c.startswith("numero") or c in ("orden", "ejercicio", "anio", "año", "mes", "periodo_num", "copias"):
         return "INT(11) DEFAULT 0"
+    if c == "fechaprecio":
+        # frmListadoPiezas shows it for every product; the products saved from document lines leave it out.
+        return "DATE DEFAULT (CURRENT_DATE)"
     if "fecha" in c or "formatoFechaDb" in v or "yyyy-MM-dd" in v or c in ("desde", "hasta", "vencimiento", "alta", "baja", "nacimiento", "caducidad", "entrada", "salida"):
         return "DATE"
     if c.startswith("hora") and not c.startswith("horas"):
         return "TIME"
-    if c in ("papelera", "contabilizado", "activo", "bloqueado", "cobrado", "pagado", "enviado", "facturado", "realizada", "realizado", "presentado", "predeterminado", "seleccionado", "leido", "firmado", "cerrado", "anulada", "anulado", "pdf", "revisar") or re.search(r"=\s*(True|False)\b", v) and not re.search(r"Dec2Sql|formatoDecimalDb|SqlValor", v):
+    if c in ("papelera", "contabilizado", "activo", "bloqueado", "cobrado", "pagado", "enviado", "facturado", "realizada", "realizado", "presentado", "predeterminado", "seleccionado", "leido", "firmado", "cerrado", "anulada", "anulado", "pdf", "revisar") or re.search(r"=\s*(True|False)\b", v) and not re.search(r"Dec2Sql|formatoDecimalDb|SqlValor", v) or any(re.fullmatch(r"\s*(True|False)\s*", x, re.I) for x in valores):
         return "BOOLEAN DEFAULT False"
     texto = re.search(r"'\{[^{}]*\.Text\}'", v) and "formatoDecimalDb" not in v
     if not c.startswith("tipo") and "exencion" not in c and not texto and (re.match(r"(importe|precio|total|base|cuota|iva|irpf|retencion|recargo|re$|dto|descuento|saldo|debe|haber|cantidad|porcentaje|coste|neto|bruto|tarifa|kms|kilometros|horas|uds|unidades|stock|pvp|margen|salario|devengo|liquido|capital|interes|amortizacion|indemnizacion|comision|subtotal|suma|casilla|cotizacion|diascotizados)", c) or "formatoDecimalDb" in v):
