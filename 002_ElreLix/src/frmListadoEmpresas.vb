@@ -29,7 +29,7 @@ Public Class frmListadoEmpresas
             If permisos.Rows.Count > 0 Then frmEditarUsuario.añadirEmpresa(permisos.Rows(0))
         End If
         ' "principal" (la ventana principal) hace activa la empresa elegida; la ventana la carga al cerrarse esta.
-        If lbdestino.Text = "principal" Then execSql("UPDATE control SET idempresa=" & CInt(id))
+        If lbdestino.Text = "principal" Then modConexionApp.execSql("UPDATE control SET idempresa=?", CInt(id))
         Me.Dispose()
     End Sub
 

@@ -551,7 +551,7 @@ Partial Public Class frmPrincipal
         ' Only user edits are stored: the values set while building the window and loading the
         ' company come from control already. cargarEmpresa reads the lead days back from there.
         If Not udAntelacionNotificaciones.Focused Then Exit Sub
-        execSql("UPDATE control SET antelacionnotificaciones=" & CInt(udAntelacionNotificaciones.Value))
+        modConexionApp.execSql("UPDATE control SET antelacionnotificaciones=?", CInt(udAntelacionNotificaciones.Value))
         cargarNotificaciones()
     End Sub
 
@@ -559,7 +559,7 @@ Partial Public Class frmPrincipal
         ' Load starts on the exercise stored in control. The designer's and Load's own values are
         ' not stored, or the designer's would overwrite the stored one before Load reads it.
         If Not udEjercicio.Focused Then Exit Sub
-        execSql("UPDATE control SET ejercicio=" & CInt(udEjercicio.Value))
+        modConexionApp.execSql("UPDATE control SET ejercicio=?", CInt(udEjercicio.Value))
     End Sub
 
     ''' <summary>

@@ -32,8 +32,11 @@ Class modConexionApp
         da.Fill(ds)
         Return ds.Tables(0)
     End Function
-    Public Shared Sub execSql(ByVal sql As String)
+    Public Shared Sub execSql(ByVal sql As String, ParamArray valores() As Object)
         Dim comando As OleDbCommand = New OleDbCommand(sql, conexion)
+        For Each valor In valores
+            comando.Parameters.AddWithValue("?", valor)
+        Next
         comando.ExecuteNonQuery()
         If sql.IndexOf("control", StringComparison.OrdinalIgnoreCase) >= 0 Then
             reiniciarConfiguracion()

@@ -51,14 +51,24 @@ Namespace Global.System.Data.OleDb
 
     Public Class OleDbCommand
         Private ReadOnly sql As String, conexion As OleDbConnection
+        Public ReadOnly Property Parameters As New OleDbParameterCollection
 
         Public Sub New(sql As String, conexion As OleDbConnection)
             Me.sql = sql : Me.conexion = conexion
         End Sub
 
         Public Function ExecuteNonQuery() As Integer
-            Return MotorJet.ejecutar(sql, conexion, Nothing)
+            Return MotorJet.ejecutar(MotorJet.enlazar(sql, Parameters), conexion, Nothing)
         End Function
+    End Class
+
+    ' Jet's parameters are positional: each ? takes the next value added, whatever its name.
+    Public Class OleDbParameterCollection
+        Inherits List(Of Object)
+
+        Public Sub AddWithValue(nombre As String, valor As Object)
+            Add(valor)
+        End Sub
     End Class
 
     Public Class OleDbDataAdapter
@@ -165,6 +175,21 @@ Namespace Global.System.Data.OleDb
                 End If
             End SyncLock
             Throw New NotSupportedException("Sentencia no admitida por el motor Jet sustituto: " & sql)
+        End Function
+
+        ' Puts each value, as a literal of the engine, in place of the ? outside quoted literals.
+        Friend Shared Function enlazar(sql As String, valores As List(Of Object)) As String
+            If valores.Count = 0 Then Return sql
+            Dim i = 0
+            Return Regex.Replace(sql, "'(?:[^']|'')*'|\?",
+                Function(m)
+                    If m.Value <> "?" Then Return m.Value
+                    Dim v = valores(i) : i += 1
+                    If v Is Nothing OrElse IsDBNull(v) Then Return "Null"
+                    If TypeOf v Is Date Then Return "#" & CDate(v).ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture) & "#"
+                    If TypeOf v Is String Then Return "'" & CStr(v).Replace("'", "''") & "'"
+                    Return Convert.ToString(v, CultureInfo.InvariantCulture)
+                End Function)
         End Function
 
         Private Shared Function tabla(ds As DataSet, nombre As String) As DataTable

@@ -3,12 +3,6 @@ Imports System.Reflection
 ' The local app database (base_app, through the Jet stand-in) and the start behind the licence check.
 ' The program's modules are Friend, so they are called by name. WinForms needs a display (Xvfb).
 Public Class BaseAppTests
-    Private Shared ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
-
-    Private Shared Function Llamar(tipo As String, metodo As String, ParamArray args() As Object) As Object
-        Return Programa.GetType("ElreLix." & tipo).InvokeMember(metodo, BindingFlags.InvokeMethod Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static, Nothing, Nothing, args)
-    End Function
-
     ' The program's folder (My.Application.Info.DirectoryPath), with the common data beside it.
     Private Shared Function Carpeta() As String
         Dim app As Object = Programa.GetType("ElreLix.My.MyProject").GetProperty("Application", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
@@ -41,7 +35,7 @@ Public Class BaseAppTests
         Assert.Equal("id,año,rutabd", columnas("rutas_externas"))
         Assert.Equal("id,serie", columnas("config_empresa"))
 
-        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', puertoservidor=3306")
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', puertoservidor=3306", New Object() {})
         ' A version upgrade runs actualizaBaseApp again over the existing file.
         Llamar("modBaseApp", "actualizaBaseApp", "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & dir & "\base_app;")
         Llamar("modConexionApp", "conexionBdApp")
@@ -55,17 +49,13 @@ Public Class BaseAppTests
     ' upgrade of a new common database with the version stored in control.
     Private Shared Function Conectar() As String
         Carpeta()
-        Llamar("modConexionApp", "conexionBdApp")
-        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & Usuario & "', contrasenaservidor='" &
-               If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix") & "', puertoservidor=3306, version='1.00'")
+        ConectarBaseApp("1.00")
         Llamar("modConexionServer", "conectar")
         Dim comun As String = Programa.GetType("ElreLix.modConexionServer").GetField("bdComunServer").GetValue(Nothing)
         Llamar("modConexionServer", "execSql", "DROP DATABASE IF EXISTS " & comun, "")
         Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
         Return comun
     End Function
-
-    Private Shared ReadOnly Usuario As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
 
     <Fact>
     Public Sub ConectarYCargarLaVentanaPrincipalCreanLaBaseComun()

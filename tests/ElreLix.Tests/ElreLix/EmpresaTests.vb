@@ -10,25 +10,6 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class EmpresaTests
     Private Const TODO As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
-    Private Shared ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
-    Private Shared ReadOnly Usuario As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
-    Private Shared ReadOnly Clave As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
-
-    Private Shared Function Llamar(objeto As Object, metodo As String, ParamArray args() As Object) As Object
-        Dim tipo As Type = If(TypeOf objeto Is String, Programa.GetType("ElreLix." & objeto, True), objeto.GetType())
-        Return tipo.InvokeMember(metodo, BindingFlags.InvokeMethod Or TODO, Nothing, If(TypeOf objeto Is String, Nothing, objeto), args)
-    End Function
-
-    Private Shared Function Miembro(objeto As Object, nombre As String) As Object
-        Dim tipo As Type = If(TypeOf objeto Is String, Programa.GetType("ElreLix." & objeto, True), objeto.GetType())
-        Dim o = If(TypeOf objeto Is String, Nothing, objeto)
-        Dim p = tipo.GetProperty(nombre, TODO)
-        Return If(p IsNot Nothing, p.GetValue(o), tipo.GetField(nombre, TODO).GetValue(o))
-    End Function
-
-    Private Shared Sub Fijar(modulo As String, campo As String, valor As Object)
-        Programa.GetType("ElreLix." & modulo, True).GetField(campo, TODO).SetValue(Nothing, valor)
-    End Sub
 
     Private Shared Function Consultar(sql As String, bd As String) As DataTable
         Return DirectCast(Llamar("modConexionServer", "consultar", sql, bd), DataTable)
@@ -68,9 +49,7 @@ Public Class EmpresaTests
     ''' </summary>
     Private Shared Function CrearEmpresa() As String
         Fijar("modLicencia", "IDLICENCIA", 18)
-        Llamar("modConexionApp", "conexionBdApp")
-        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & Usuario & "', contrasenaservidor='" & Clave & "', puertoservidor=3306, version='9.30'")
-        Llamar("modConexionServer", "reiniciarConfiguracion")
+        ConectarBaseApp("9.30")
         Llamar("modConexionServer", "conectar")
         Fijar("modConexionServer", "USUARIOSERVIDOR", "esquema")
         Fijar("modConexionServer", "bdComunServer", "esquema_god_comun")

@@ -220,7 +220,7 @@ Public Class PrincipalTests
         Fijar("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
         Fijar("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
         Llamar("modConexionApp", "conexionBdApp")
-        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & SERVIDOR & "', contrasenaservidor='" & SERVIDOR & "', puertoservidor=3306, idempresa=" & EMPRESA & ", version='" & version & "'")
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor=?, contrasenaservidor=?, puertoservidor=3306, idempresa=?, version=?", New Object() {SERVIDOR, SERVIDOR, EMPRESA, version})
         Llamar("modConexionServer", "reiniciarConfiguracion")
         Llamar("modConexionServer", "conectar")
         Llamar("modBaseServerComun", "actualizaBaseComunServer", 0.0)
@@ -269,7 +269,7 @@ Public Class PrincipalTests
                 End Using
                 ejecutar("UPDATE " & nombreTabla & " SET " & String.Join(", ", columnas) & " WHERE " & If(nombreTabla = "usuarios", "nombre=@u", "id=@e"))
             Next
-            Llamar("modConexionApp", "execSql", "UPDATE control SET idusuario=" & CInt(idUsuario))
+            Llamar("modConexionApp", "execSql", "UPDATE control SET idusuario=?", New Object() {CInt(idUsuario)})
             ' The company's own database, as the program leaves it once the company exists.
             Dim empresas As New DataTable
             Using da As New MySqlDataAdapter("SELECT * FROM empresas WHERE id=@e", cn)
@@ -295,10 +295,6 @@ Public Class PrincipalTests
 
     Private Shared Function Modulo(nombre As String) As Type
         Return GetType(Global.ElreLix.frmPrincipal).Assembly.GetType("ElreLix." & nombre, True)
-    End Function
-
-    Private Shared Function Llamar(nombre As String, metodo As String, ParamArray argumentos() As Object) As Object
-        Return Modulo(nombre).InvokeMember(metodo, BindingFlags.InvokeMethod Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, Nothing, argumentos)
     End Function
 
     Private Shared Sub Fijar(nombre As String, campo As String, valor As Object)

@@ -1,0 +1,61 @@
+Imports System.Reflection
+Imports MySql.Data.MySqlClient
+
+' Lo que comparten las pruebas: las llamadas al programa por su nombre (sus módulos son Friend), su
+' conexión con MariaDB (base_app apuntando al servidor de pruebas) y una base de empresa de prueba
+' nueva para cada prueba que la pide.
+Friend Module PruebasBd
+    Friend ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
+    Friend ReadOnly Usuario As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
+    Friend ReadOnly Clave As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
+    Private Const TODO As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
+    Private bd As String = ""
+
+    ' Un método de un módulo del programa (por su nombre) o de un objeto; Miembro lee igual un campo
+    ' o una propiedad, y Fijar pone el valor de un campo de un módulo.
+    Friend Function Llamar(objeto As Object, metodo As String, ParamArray args() As Object) As Object
+        Dim tipo As Type = If(TypeOf objeto Is String, Programa.GetType("ElreLix." & objeto, True), objeto.GetType())
+        Return tipo.InvokeMember(metodo, BindingFlags.InvokeMethod Or TODO, Nothing, If(TypeOf objeto Is String, Nothing, objeto), args)
+    End Function
+
+    Friend Function Miembro(objeto As Object, nombre As String) As Object
+        Dim tipo As Type = If(TypeOf objeto Is String, Programa.GetType("ElreLix." & objeto, True), objeto.GetType())
+        Dim o = If(TypeOf objeto Is String, Nothing, objeto)
+        Dim p = tipo.GetProperty(nombre, TODO)
+        Return If(p IsNot Nothing, p.GetValue(o), tipo.GetField(nombre, TODO).GetValue(o))
+    End Function
+
+    Friend Sub Fijar(modulo As String, campo As String, valor As Object)
+        Programa.GetType("ElreLix." & modulo, True).GetField(campo, TODO).SetValue(Nothing, valor)
+    End Sub
+
+    ' base_app apunta al servidor de pruebas, como lo guarda frmEditarConexion; extra añade otros
+    ' campos de control (", version='1.00'").
+    Friend Sub ConectarBaseApp(Optional version As String = Nothing)
+        Llamar("modConexionApp", "conexionBdApp")
+        Dim valores As New List(Of Object) From {Usuario, Clave}
+        If version IsNot Nothing Then valores.Add(version)
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor=?, contrasenaservidor=?, puertoservidor=3306" & If(version Is Nothing, "", ", version=?"), valores.ToArray())
+    End Sub
+
+    ' Crea de nuevo la base «usuario_god_emp_pruebas_nombre» y la deja como la de la empresa activa.
+    Friend Sub Empresa(nombre As String)
+        ConectarBaseApp()
+        bd = ""
+        Sql("CREATE DATABASE IF NOT EXISTS " & Usuario & "_god_comun")
+        Sql("DROP DATABASE IF EXISTS " & Usuario & "_god_emp_pruebas_" & nombre)
+        Sql("CREATE DATABASE " & Usuario & "_god_emp_pruebas_" & nombre)
+        bd = Usuario & "_god_emp_pruebas_" & nombre
+        Llamar("modConexionServer", "conectar")
+        Programa.GetType("ElreLix.modConexionServer").GetField("bdEmpresaServer").SetValue(Nothing, bd)
+    End Sub
+
+    Friend Sub Sql(texto As String)
+        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave & ";Charset=utf8mb4" & If(bd = "", "", ";Database=" & bd))
+            cn.Open()
+            Using cmd As New MySqlCommand(texto, cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+End Module
