@@ -4,13 +4,8 @@ Imports System.Reflection
 ' modules are Friend, so they are called by name. The databases are this class's own, on MariaDB.
 Public Class ClashesTests
     Implements IDisposable
-    Private Shared ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
     ' The program's database names as they were before this class pointed them at its own.
     Private ReadOnly previos As New Dictionary(Of String, Object)
-
-    Private Shared Function Llamar(modulo As String, metodo As String, ParamArray args() As Object) As Object
-        Return Programa.GetType("ElreLix." & modulo, True).InvokeMember(metodo, BindingFlags.InvokeMethod Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, Nothing, args)
-    End Function
 
     Private Sub Fijar(campo As String, valor As Object)
         Dim f = Programa.GetType("ElreLix.modConexionServer").GetField(campo)
@@ -33,10 +28,7 @@ Public Class ClashesTests
     ''' and company databases at this class's own, made anew with the tables that the job reads.
     ''' </summary>
     Private Sub Preparar(ParamArray tablas() As String)
-        Llamar("modConexionApp", "conexionBdApp")
-        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix") &
-               "', contrasenaservidor='" & If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix") & "', puertoservidor=3306")
-        Llamar("modConexionServer", "reiniciarConfiguracion")
+        ConectarBaseApp()
         Llamar("modConexionServer", "conectar")
         Fijar("USUARIOSERVIDOR", "clashes")
         Fijar("bdComunServer", "clashes_god_comun")

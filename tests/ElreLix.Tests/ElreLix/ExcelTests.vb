@@ -6,9 +6,6 @@ Imports OfficeOpenXml
 ' Office escribe el libro con EPPlus, y aquí se lee de vuelta. WinForms necesita pantalla (Xvfb).
 Public Class ExcelTests
     Implements IDisposable
-    Private Shared ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
-    Private Shared ReadOnly Usuario As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
-    Private Shared ReadOnly Clave As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
     Private Const Todo As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
 
     ' El programa trabaja con la cultura del equipo, que es la española (el diario calcula así el fin de mes).
@@ -22,41 +19,27 @@ Public Class ExcelTests
         Threading.Thread.CurrentThread.CurrentCulture = cultura
     End Sub
 
-    Private Shared Function Llamar(modulo As String, metodo As String, ParamArray args() As Object) As Object
-        Return Programa.GetType("ElreLix." & modulo, True).InvokeMember(metodo, BindingFlags.InvokeMethod Or Todo, Nothing, Nothing, args)
-    End Function
-
     ' Una empresa de prueba con las tablas de contabilidad que leen las exportaciones, y la base
     ' común con sus actividades y operaciones fiscales.
     Private Shared Sub Empresa(ParamArray filas() As String)
-        Dim bd = Usuario & "_god_emp_pruebas_excel", comun = Usuario & "_god_comun"
-        Llamar("modConexionApp", "conexionBdApp")
-        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & Usuario & "', contrasenaservidor='" & Clave & "', puertoservidor=3306")
-        Llamar("modConexionServer", "reiniciarConfiguracion")
-        Llamar("modConexionServer", "conectar")
-        Programa.GetType("ElreLix.modConexionServer").GetField("bdEmpresaServer").SetValue(Nothing, bd)
-        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave & ";Charset=utf8mb4")
-            cn.Open()
-            For Each s In {"CREATE DATABASE IF NOT EXISTS " & comun, "DROP DATABASE IF EXISTS " & bd, "CREATE DATABASE " & bd, "USE " & bd,
-                           "CREATE TABLE IF NOT EXISTS " & comun & ".empresa_actividades (id INT PRIMARY KEY)",
-                           "ALTER TABLE " & comun & ".empresa_actividades ADD COLUMN IF NOT EXISTS epigrafe VARCHAR(6)",
-                           "CREATE TABLE IF NOT EXISTS " & comun & ".operaciones_fiscales (id INT PRIMARY KEY)",
-                           "ALTER TABLE " & comun & ".operaciones_fiscales ADD COLUMN IF NOT EXISTS tipo VARCHAR(2)",
-                           "CREATE TABLE IF NOT EXISTS " & comun & ".empresas (id INT PRIMARY KEY)",
-                           "ALTER TABLE " & comun & ".empresas ADD COLUMN IF NOT EXISTS cif VARCHAR(9), ADD COLUMN IF NOT EXISTS nombre VARCHAR(80), ADD COLUMN IF NOT EXISTS apellido1 VARCHAR(50), ADD COLUMN IF NOT EXISTS apellido2 VARCHAR(50)",
-                           "REPLACE INTO " & comun & ".empresa_actividades (id, epigrafe) VALUES (9101, '691.2')",
-                           "REPLACE INTO " & comun & ".operaciones_fiscales (id, tipo) VALUES (9101, 'S1')",
-                           "REPLACE INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2) VALUES (9101, 'B12345678', 'Talleres Ñandú SL', '', '')",
-                           "CREATE TABLE cont_asientos (id INT PRIMARY KEY, fecha DATE, orden INT, documento VARCHAR(20), idsujeto INT, idactividad INT, origen VARCHAR(30), pdf VARCHAR(100), idorigen INT)",
-                           "CREATE TABLE cont_apuntes (id INT AUTO_INCREMENT PRIMARY KEY, idasiento INT, linea INT, concepto VARCHAR(100), importe DECIMAL(12,2), iva DECIMAL(5,2), re DECIMAL(5,2), ret DECIMAL(5,2), modelos VARCHAR(50), idsubcuenta INT, basecalculo TINYINT(1), idtipooperacion INT)",
-                           "CREATE TABLE cont_subcuentas (id INT PRIMARY KEY, subcuenta VARCHAR(10), concepto VARCHAR(100))",
-                           "CREATE TABLE ing_clientes (id INT PRIMARY KEY, cif VARCHAR(9), nombre VARCHAR(50), apellido1 VARCHAR(50), apellido2 VARCHAR(50), telefono VARCHAR(15), email VARCHAR(50), papelera TINYINT(1) DEFAULT 0)",
-                           "CREATE TABLE ing_clientes_locales (id INT PRIMARY KEY, idcliente INT, nombrecomercial VARCHAR(80), via VARCHAR(10), direccion VARCHAR(80), numero VARCHAR(5), escalera VARCHAR(5), piso VARCHAR(5), puerta VARCHAR(5), codigopostal VARCHAR(5), poblacion VARCHAR(50), provincia VARCHAR(50), pais VARCHAR(50))"}.Concat(filas)
-                Using cmd As New MySqlCommand(s, cn)
-                    cmd.ExecuteNonQuery()
-                End Using
-            Next
-        End Using
+        PruebasBd.Empresa("excel")
+        Dim comun = Usuario & "_god_comun"
+        For Each s In {"CREATE TABLE IF NOT EXISTS " & comun & ".empresa_actividades (id INT PRIMARY KEY)",
+                       "ALTER TABLE " & comun & ".empresa_actividades ADD COLUMN IF NOT EXISTS epigrafe VARCHAR(6)",
+                       "CREATE TABLE IF NOT EXISTS " & comun & ".operaciones_fiscales (id INT PRIMARY KEY)",
+                       "ALTER TABLE " & comun & ".operaciones_fiscales ADD COLUMN IF NOT EXISTS tipo VARCHAR(2)",
+                       "CREATE TABLE IF NOT EXISTS " & comun & ".empresas (id INT PRIMARY KEY)",
+                       "ALTER TABLE " & comun & ".empresas ADD COLUMN IF NOT EXISTS cif VARCHAR(9), ADD COLUMN IF NOT EXISTS nombre VARCHAR(80), ADD COLUMN IF NOT EXISTS apellido1 VARCHAR(50), ADD COLUMN IF NOT EXISTS apellido2 VARCHAR(50)",
+                       "REPLACE INTO " & comun & ".empresa_actividades (id, epigrafe) VALUES (9101, '691.2')",
+                       "REPLACE INTO " & comun & ".operaciones_fiscales (id, tipo) VALUES (9101, 'S1')",
+                       "REPLACE INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2) VALUES (9101, 'B12345678', 'Talleres Ñandú SL', '', '')",
+                       "CREATE TABLE cont_asientos (id INT PRIMARY KEY, fecha DATE, orden INT, documento VARCHAR(20), idsujeto INT, idactividad INT, origen VARCHAR(30), pdf VARCHAR(100), idorigen INT)",
+                       "CREATE TABLE cont_apuntes (id INT AUTO_INCREMENT PRIMARY KEY, idasiento INT, linea INT, concepto VARCHAR(100), importe DECIMAL(12,2), iva DECIMAL(5,2), re DECIMAL(5,2), ret DECIMAL(5,2), modelos VARCHAR(50), idsubcuenta INT, basecalculo TINYINT(1), idtipooperacion INT)",
+                       "CREATE TABLE cont_subcuentas (id INT PRIMARY KEY, subcuenta VARCHAR(10), concepto VARCHAR(100))",
+                       "CREATE TABLE ing_clientes (id INT PRIMARY KEY, cif VARCHAR(9), nombre VARCHAR(50), apellido1 VARCHAR(50), apellido2 VARCHAR(50), telefono VARCHAR(15), email VARCHAR(50), papelera TINYINT(1) DEFAULT 0)",
+                       "CREATE TABLE ing_clientes_locales (id INT PRIMARY KEY, idcliente INT, nombrecomercial VARCHAR(80), via VARCHAR(10), direccion VARCHAR(80), numero VARCHAR(5), escalera VARCHAR(5), piso VARCHAR(5), puerta VARCHAR(5), codigopostal VARCHAR(5), poblacion VARCHAR(50), provincia VARCHAR(50), pais VARCHAR(50))"}.Concat(filas)
+            PruebasBd.Sql(s)
+        Next
     End Sub
 
     Private Shared Function Formulario(nombre As String, ParamArray valores() As Object) As Object

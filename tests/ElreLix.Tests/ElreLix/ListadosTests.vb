@@ -10,22 +10,6 @@ Imports System.Windows.Forms
 Public Class ListadosTests
     Private Const BD As String = "elrelix_test_listados"
     Private Const TODO As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
-    Private Shared ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
-
-    ' A module by name (String) or a form instance.
-    Private Shared Function Llamar(objeto As Object, metodo As String, ParamArray args() As Object) As Object
-        Dim tipo As Type = If(TypeOf objeto Is String, Programa.GetType("ElreLix." & objeto, True), objeto.GetType())
-        Return tipo.InvokeMember(metodo, BindingFlags.InvokeMethod Or TODO, Nothing, If(TypeOf objeto Is String, Nothing, objeto), args)
-    End Function
-
-    Private Shared Function Miembro(objeto As Object, nombre As String) As Object
-        Dim p = objeto.GetType().GetProperty(nombre, TODO)
-        Return If(p IsNot Nothing, p.GetValue(objeto), objeto.GetType().GetField(nombre, TODO).GetValue(objeto))
-    End Function
-
-    Private Shared Sub Fijar(modulo As String, campo As String, valor As Object)
-        Programa.GetType("ElreLix." & modulo, True).GetField(campo, TODO).SetValue(Nothing, valor)
-    End Sub
 
     Private Shared Sub Sql(ParamArray sentencias() As String)
         For Each s In sentencias
@@ -37,11 +21,7 @@ Public Class ListadosTests
     ''' Points the program's server connection at MariaDB and both its databases at a fresh test one.
     ''' </summary>
     Private Shared Sub PrepararBase()
-        Dim usuario = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
-        Dim clave = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
-        Llamar("modConexionApp", "conexionBdApp")
-        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & usuario & "', contrasenaservidor='" & clave & "', puertoservidor=3306")
-        Llamar("modConexionServer", "reiniciarConfiguracion")
+        ConectarBaseApp()
         Llamar("modConexionServer", "conectar")
         Llamar("modConexionServer", "execSql", "DROP DATABASE IF EXISTS " & BD, "")
         Llamar("modConexionServer", "execSql", "CREATE DATABASE " & BD & " CHARACTER SET utf8mb4", "")

@@ -4,32 +4,9 @@ Imports MySql.Data.MySqlClient
 ' Las pruebas comparten las variables globales del programa (base_app, la conexión, la empresa activa): de una en una.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
-' Ficheros de presentación de los modelos informativos generados por los módulos del programa
-' (módulos Friend: se llaman por su nombre).
+' Cada modelo lo calcula su propio formulario desde los datos de una empresa en MariaDB, y el
+' módulo del modelo escribe con él su fichero de presentación.
 Public Class ModelosTests
-
-    Private Shared Function Llamar(modulo As String, metodo As String, ParamArray args() As Object) As Object
-        Return GetType(ElreLix.frmPrincipal).Assembly.GetType("ElreLix." & modulo, True).InvokeMember(metodo, BindingFlags.InvokeMethod Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, Nothing, args)
-    End Function
-
-    Private Shared Function empresa() As DataRow
-        Dim t As New DataTable
-        For Each c In {"cif", "nombre", "apellido1", "apellido2", "telefonoContactoObligaciones", "nombreContactoObligaciones", "apellido1ContactoObligaciones", "apellido2ContactoObligaciones"}
-            t.Columns.Add(c)
-        Next
-        Return t.Rows.Add("B12345678", "Talleres Ñandú SL", "", "", "600111222", "Ana", "Pérez", "Gil")
-    End Function
-
-    Private Shared Function tabla(columnas As String, ParamArray filas()() As Object) As DataTable
-        Dim t As New DataTable
-        For Each c In columnas.Split(","c)
-            t.Columns.Add(c)
-        Next
-        For Each f In filas
-            t.Rows.Add(f)
-        Next
-        Return t
-    End Function
 
     Private Shared Function generar(f As Func(Of String, Boolean)) As String
         Dim ruta = Path.GetTempFileName()
@@ -39,110 +16,237 @@ Public Class ModelosTests
         Return texto
     End Function
 
+    ' Bases común y de empresa creadas por el programa, con la empresa activa «id» abierta (RWEMPRESA),
+    ' su contacto de obligaciones y su cuenta bancaria.
+    Private Shared Sub empresaDelPrograma(nombre As String, id As Integer)
+        PruebasBd.Empresa(nombre)
+        Dim comun = PruebasBd.Usuario & "_god_comun", bd = PruebasBd.Usuario & "_god_emp_pruebas_" & nombre
+        cargarOperacionesFiscales()
+        Llamar("modConexionServer", "conectar")
+        Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", bd, 0.0, Nothing, True)
+        Fijar("modConexionServer", "bdEmpresaServer", bd)
+        Fijar("modComunes", "IDEMPRESAACTIVA", id)
+        For Each orden In {"DELETE FROM " & comun & ".empresas WHERE id=" & id, "DELETE FROM " & comun & ".empresa_obligaciones WHERE idempresa=" & id, "DELETE FROM " & comun & ".cuentasbancarias WHERE idempresa=" & id,
+                           "INSERT INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, provincia, telefono) VALUES (" & id & ", 'B12345678', 'Talleres Ñandú SL', '', '', 'CL', 'Mayor', '1', '', '', '', '28001', 'Madrid', 'Madrid', '910000000')",
+                           "INSERT INTO " & comun & ".empresa_obligaciones (idempresa, nombreContacto, apellido1Contacto, apellido2Contacto, telefono_contacto, email_contacto) VALUES (" & id & ", 'Ana', 'Pérez', 'Gil', '600111222', '')",
+                           "INSERT INTO " & comun & ".cuentasbancarias (idempresa, cuentabanco, pordefecto) VALUES (" & id & ", 'ES9121000418450200051332', 1)"}
+            PruebasBd.Sql(orden)
+        Next
+        Fijar("modComunes", "RWEMPRESA", DirectCast(Llamar("modConexionServer", "consultar", "SELECT * FROM empresas WHERE id=" & id, comun), DataTable).Rows(0))
+    End Sub
+
+    ' El ejercicio en el selector del contenedor (instancia por defecto de My.Forms) que leen los modelos.
+    Private Shared Sub ejercicio(contenedor As String, valor As Integer)
+        Dim formularios = PruebasBd.Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        DirectCast(Miembro(formularios.GetType().GetProperty(contenedor).GetValue(formularios), "udEjercicio"), Windows.Forms.NumericUpDown).Value = valor
+    End Sub
+
+    ' Alquileres de 2026 con retención del 19 %: dos arrendadores en el primer trimestre (1000 y
+    ' 500), el primero otra vez en mayo (1000), y una compra sin el modelo 115.
+    Private Shared Sub arrendamientos()
+        empresaDelPrograma("m115", 115)
+        For Each orden In {"INSERT INTO gast_proveedores (id, cif, nombre, apellido1, apellido2, codigopostal) VALUES (1, '11111111H', 'Luis', 'Sanz', 'Mora', '28002'), (2, 'B87654321', 'Inmuebles SL', '', '', '08001')",
+                           "DELETE FROM " & PruebasBd.Usuario & "_god_comun.empresa_locales WHERE idempresa=115",
+                           "INSERT INTO " & PruebasBd.Usuario & "_god_comun.empresa_locales (idempresa, idArrendador, referenciaCatastral, via, direccion, numero, poblacion, codigopostal) VALUES (115, 1, '1234567AB1234C0001XY', 'CL', 'Mayor', '1', 'Madrid', '28001')",
+                           "INSERT INTO cont_subcuentas (id, subcuenta) VALUES (1, '62100000'), (2, '47510000'), (3, '60000000')",
+                           "INSERT INTO cont_asientos (id, fecha, origen, idsujeto) VALUES (1, '2026-02-01', 'Fact. Recibida', 1), (2, '2026-03-01', 'Fact. Recibida', 2), (3, '2026-05-01', 'Fact. Recibida', 1), (4, '2026-03-10', 'Fact. Recibida', 2)",
+                           "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, ret, basecalculo, modelos) VALUES (1, 1, 1000, 19, 1, '115'), (1, 2, -190, 0, 0, '115'), (2, 1, 500, 19, 1, '115'), (2, 2, -95, 0, 0, '115'), " &
+                           "(3, 1, 1000, 19, 1, '115'), (3, 2, -190, 0, 0, '115'), (4, 3, 700, 0, 1, '303')"}
+            PruebasBd.Sql(orden)
+        Next
+        ejercicio("frmMod115_180", 2026)
+    End Sub
+
     <Fact>
-    Public Sub Modelo180SumaBasesYRetenciones()
-        Dim t = tabla("cif,nombre,apellido1,apellido2,codProvincia,modalidad,base,ret,referenciaCatastral",
-                      {"11111111H", "Luis", "Sanz", "Mora", "28", "1", "12000", "19", "1234567AB1234C0001XY"},
-                      {"22222222J", "Eva", "Ruiz", "", "08", "1", "6000", "19", ""})
-        Dim f = generar(Function(r) CBool(Llamar("modModelo180", "presentacionTelematica", empresa(), "2025", t, r)))
+    Public Sub Modelo180DesdeSuFormulario()
+        arrendamientos()
+        Dim frm As Object = Activator.CreateInstance(PruebasBd.Programa.GetType("ElreLix.frmMod180"))
+        Llamar(frm, "cargarDatos")
+        Assert.Equal({"2", FormatNumber(2500), FormatNumber(475)}, {"txtCasilla01", "txtCasilla02", "txtCasilla03"}.Select(Function(c) CStr(Miembro(frm, c).Text)).ToArray())
+        Dim f = generar(Function(r) CBool(Llamar("modModelo180", "presentacionTelematica", Miembro(frm, "rwEmpresa"), "2026", Miembro(frm, "tbRetenciones"), r)))
+        frm.Dispose()
         Assert.Equal(750, f.Length)
-        Assert.Equal("11802025B12345678TALLERES ÑANDÚ SL", f.Substring(0, 34))
-        Assert.Equal("000000002" & "000000001800000" & "000000000342000", f.Substring(135, 39))
+        Assert.Equal("11802026B12345678TALLERES ÑANDÚ SL", f.Substring(0, 34))
+        Assert.Equal("000000002" & "000000000250000" & "000000000047500", f.Substring(135, 39))
         Dim r2 = f.Substring(250, 250)
-        Assert.Equal("21802025B1234567811111111H", r2.Substring(0, 26))
+        Assert.Equal("21802026B1234567811111111H", r2.Substring(0, 26))
         Assert.Equal("SANZ MORA LUIS", r2.Substring(35, 40).Trim)
-        Assert.Equal("281" & "000000001200000" & "1900" & "000000000228000", r2.Substring(75, 37))
+        Assert.Equal("281" & "000000000200000" & "1900" & "000000000038000", r2.Substring(75, 37))
         Assert.Equal("1234567AB1234C0001XY", r2.Substring(117, 20))
     End Sub
 
+    ' Nóminas de 2026 de un trabajador (3800 con 480 retenidos) y de otro sin retribución, y la
+    ' factura de un profesional al 21 % de IVA con el 7 % de retención (tipo de operación 17).
     <Fact>
-    Public Sub Modelo190OmiteSinPercepcionYAplicaClaves()
-        Dim t = tabla("cif,nombre,apellido1,apellido2,provincia,clave,subclave,base,retencion,especie,ingresocuenta,repercutido,fechanacimiento,idtipooperacion,iva,ret",
-                      {"11111111H", "Luis", "Sanz", "Mora", "28", "A", "", "20000", "-3000", "0", "0", "0", New Date(1980, 5, 1), "0", "0", "15"},
-                      {"B87654321", "Asesores SL", "", "", "46", "G", "01", "1000", "-70", "0", "0", "0", DBNull.Value, "17", "21", "7"},
-                      {"33333333P", "Sin", "Cobro", "", "46", "A", "", "0", "0", "0", "0", "0", DBNull.Value, "0", "0", "0"})
-        Dim f = generar(Function(r) CBool(Llamar("modModelo190", "presentacionTelematica", empresa(), "2025", t, r)))
+    Public Sub Modelo190DesdeSuFormulario()
+        empresaDelPrograma("m190", 190)
+        For Each orden In {"INSERT INTO rrhh_obreros (id, cif, nombre, apellido1, apellido2, codigopostal, fechanacimiento) VALUES (1, '11111111H', 'Luis', 'Sanz', 'Mora', '28002', '1980-05-01'), (2, '33333333P', 'Sin', 'Cobro', '', '46001', NULL)",
+                           "INSERT INTO gast_proveedores (id, cif, nombre, apellido1, apellido2, codigopostal) VALUES (1, 'B87654321', 'Asesores SL', '', '', '46002')",
+                           "INSERT INTO cont_subcuentas (id, subcuenta) VALUES (1, '64000000'), (2, '47510000'), (3, '64200000'), (4, '62300000')",
+                           "INSERT INTO cont_asientos (id, fecha, origen, idsujeto) VALUES (1, '2026-01-31', 'Nomina', 1), (2, '2026-02-28', 'Nomina', 1), (3, '2026-02-28', 'Nomina', 2), (4, '2026-03-15', 'Fact. Recibida', 1)",
+                           "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, ret, idtipooperacion, modelos) VALUES (1, 1, 2000, 0, 0, 0, ''), (1, 2, -300, 0, 0, 0, ''), (2, 1, 1800, 0, 0, 0, ''), (2, 2, -180, 0, 0, 0, ''), (3, 3, 100, 0, 0, 0, ''), " &
+                           "(4, 4, 1000, 21, 7, 17, '111'), (4, 2, -70, 0, 0, 0, '111')"}
+            PruebasBd.Sql(orden)
+        Next
+        ejercicio("frmMod111_190", 2026)
+        Dim frm As Object = Activator.CreateInstance(PruebasBd.Programa.GetType("ElreLix.frmMod190"))
+        Llamar(frm, "cargarDatos")
+        Assert.Equal({"2", FormatNumber(5010), FormatNumber(550)}, {"txtCasilla01", "txtCasilla02", "txtCasilla03"}.Select(Function(c) CStr(Miembro(frm, c).Text)).ToArray())
+        Dim f = generar(Function(r) CBool(Llamar("modModelo190", "presentacionTelematica", Miembro(frm, "rwEmpresa"), "2026", Miembro(frm, "tbRetenciones"), r)))
+        frm.Dispose()
         Assert.Equal(1500, f.Length)
-        ' 20000 + 1000 con el 21 % de IVA (clave H, subclave 03 por retener menos del 15 %).
-        Assert.Equal("000000002 000000002121000000000000307000", f.Substring(135, 40))
-        Assert.Equal("28A   000000002000000000000000300000", f.Substring(500 + 75, 36))
+        Assert.Equal("000000002 000000000501000000000000055000", f.Substring(135, 40))
+        Assert.Equal("28A   000000000380000000000000048000", f.Substring(500 + 75, 36))
         Assert.Equal("1980", f.Substring(500 + 162, 4))
+        ' Base con su IVA, clave H y subclave 03 por retener menos del 15 %.
         Assert.Equal("46H03 000000000121000000000000007000", f.Substring(1000 + 75, 36))
     End Sub
 
+    ' Compras de 2026 a un proveedor (1000 y 2000 con el 21 % de IVA), una venta de 3000 con IVA
+    ' y recargo a un cliente, y otra a un cliente que no llega al mínimo de 3005,06.
     <Fact>
-    Public Sub Modelo347ConImportesTrimestrales()
-        Dim t = tabla("cif,nombre,apellido1,apellido2,provincia,clave,1t,2t,3t,4t,total",
-                      {"B87654321", "Proveedora SA", "", "", "41", "A", "1000", "2000", "0", 1500.5D.ToString(), 4500.5D.ToString()})
-        Dim f = generar(Function(r) CBool(Llamar("modModelo347", "presentacionTelematica", empresa(), "2025", t, r)))
-        Assert.Equal(1000, f.Length)
-        Assert.Equal("000000001 000000000450050", f.Substring(135, 25))
-        Dim r2 = f.Substring(500)
+    Public Sub Modelo347DesdeSuFormulario()
+        empresaDelPrograma("m347", 347)
+        For Each orden In {"INSERT INTO gast_proveedores (id, cif, nombre, apellido1, apellido2, codigopostal) VALUES (1, 'B87654321', 'Proveedora SA', '', '', '41001')",
+                           "INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2, codigopostal) VALUES (11, '44444444A', 'Juan', 'Gil', '', '08001'), (12, '55555555K', 'Poco', '', '', '08002')",
+                           "INSERT INTO cont_subcuentas (id, subcuenta) VALUES (1, '60000000'), (2, '70000000')",
+                           "INSERT INTO cont_asientos (id, fecha, origen, idsujeto) VALUES (1, '2026-02-01', 'Fact. Recibida', 1), (2, '2026-11-01', 'Fact. Recibida', 1), (3, '2026-05-01', 'Fact. Expedida', 11), (4, '2026-05-02', 'Fact. Expedida', 12)",
+                           "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, re, ret, basecalculo, idtipooperacion, modelos) VALUES (1, 1, 1000, 21, 0, 0, 1, 10, '303,347'), (2, 1, 2000, 21, 0, 0, 1, 10, '303,347'), " &
+                           "(3, 2, -3000, 21, 5.2, 0, 1, 1, '303,347'), (4, 2, -1000, 21, 0, 0, 1, 1, '303,347')"}
+            PruebasBd.Sql(orden)
+        Next
+        Dim frm As Object = Activator.CreateInstance(PruebasBd.Programa.GetType("ElreLix.frmMod347"))
+        DirectCast(Miembro(frm, "udEjercicio"), Windows.Forms.NumericUpDown).Value = 2026
+        Llamar(frm, "cargarDatos")
+        Assert.Equal({"2", FormatNumber(7416)}, {"txtCasilla01", "txtCasilla02"}.Select(Function(c) CStr(Miembro(frm, c).Text)).ToArray())
+        Dim f = generar(Function(r) CBool(Llamar("modModelo347", "presentacionTelematica", Miembro(frm, "rwEmpresa"), "2026", Miembro(frm, "tbModelo"), r)))
+        frm.Dispose()
+        Assert.Equal(1500, f.Length)
+        Assert.Equal("000000002 000000000741600", f.Substring(135, 25))
+        Dim r2 = f.Substring(500, 500), r3 = f.Substring(1000)
         Assert.Equal("2347", r2.Substring(0, 4))
-        Assert.Equal("D41   A 000000000450050", r2.Substring(75, 23))
-        Assert.Equal(" 000000000100000", r2.Substring(135, 16))
-        Assert.Equal(" 000000000150050", r2.Substring(135 + 96, 16))
+        Assert.Equal("D41   A 000000000363000", r2.Substring(75, 23))
+        Assert.Equal(" 000000000121000", r2.Substring(135, 16))
+        Assert.Equal(" 000000000242000", r2.Substring(135 + 96, 16))
+        Assert.Equal("D08   B 000000000378600", r3.Substring(75, 23))
+        Assert.Equal(" 000000000378600", r3.Substring(135 + 32, 16))
     End Sub
 
+    ' Fichero de presentación de un modelo de frmModeloAeat (que avisa con MsgBox si no valida).
+    Private Shared Function ficheroConAvisos(modulo As String, frm As Object) As String
+        Return generar(Function(r)
+                           Dim ok As Boolean
+                           sinAvisos(Sub() ok = CBool(Llamar(modulo, "presentacionTelematica", r, frm)))
+                           Return ok
+                       End Function)
+    End Function
+
+    ' Cierra los avisos (MsgBox) que muestre el formulario mientras corre «accion».
+    Private Shared Sub sinAvisos(accion As Action)
+        Using t As New Windows.Forms.Timer With {.Interval = 300}
+            AddHandler t.Tick, Sub()
+                                   For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToArray()
+                                       f.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            accion()
+        End Using
+    End Sub
+
+    ' Liquidaciones de capital mobiliario de 2026 con su asiento: dos a un perceptor (clave A) y
+    ' una a otro (clave B); una cuarta sin asiento queda fuera. Declarante sin naturaleza «S».
     <Fact>
-    Public Sub Modelo193SumaBasesYRetencionesDeLosPerceptores()
-        Dim d As New ElreLix.CapitalMobiliario.Declarante193 With {.Ejercicio = 2025, .Nif = "B12345678", .Nombre = "Talleres Ñandú SL", .NaturalezaS = False}
-        Dim p = {New ElreLix.CapitalMobiliario.Perceptor193 With {.Nif = "11111111H", .Nombre = "Sanz Mora Luis", .Provincia = "28", .Clave = "A", .Naturaleza = 1, .Importe = 1000D, .Base = 1000D, .Porcentaje = 19D, .Retencion = 190D, .FechaDevengo = New Date(2025, 6, 30)},
-                 New ElreLix.CapitalMobiliario.Perceptor193 With {.Nif = "22222222J", .Nombre = "Ruiz Eva", .Provincia = "08", .Clave = "B", .Importe = 500.5D, .Base = 500.5D, .Porcentaje = 19D, .Retencion = 95.1D}}
-        Dim f = ElreLix.CapitalMobiliario.Fichero193.Generar(d, p).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+    Public Sub Modelo193DesdeSuFormulario()
+        empresaDelPrograma("m193", 193)
+        Llamar("modCapitalMobiliario", "RcmAsegurarTablas")
+        For Each orden In {"INSERT INTO rcm_perceptores (id, nif, nombre, apellido1, apellido2, provincia, codigoPostal) VALUES (1, '11111111H', 'Luis', 'Sanz', 'Mora', '28', ''), (2, '22222222J', 'Eva', 'Ruiz', '', '', '08001')",
+                           "INSERT INTO rcm_liquidaciones (id, idperceptor, fecha, clave, naturaleza, importe, base, porcentaje, retencion) VALUES (1, 1, '2026-03-31', 'A', 1, 600, 600, 19, 114), (2, 1, '2026-06-30', 'A', 1, 400, 400, 19, 76), " &
+                           "(3, 2, '2026-05-10', 'B', 3, 500.5, 500.5, 19, 95.1), (4, 2, '2026-07-01', 'B', 3, 300, 300, 19, 57)",
+                           "INSERT INTO cont_asientos (id, fecha, origen, idorigen) VALUES (1, '2026-03-31', 'Capital Mobiliario', 1), (2, '2026-06-30', 'Capital Mobiliario', 2), (3, '2026-05-10', 'Capital Mobiliario', 3)",
+                           "INSERT INTO rcm_modelo193 (ejercicio, numeroJustificante, naturalezaS, presentado) VALUES (2026, '1932026000001', 0, 0)"}
+            PruebasBd.Sql(orden)
+        Next
+        Dim frm As Object = Activator.CreateInstance(PruebasBd.Programa.GetType("ElreLix.frmMod193"))
+        frm.GetType().GetField("Ejercicio", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, 2026)
+        Llamar(frm, "cargarDatos")
+        Assert.StartsWith("2 registros   ·   base 1.500,50 €   ·   retenciones 285,10 €", CStr(Miembro(frm, "lbTotales").Text))
+        Dim carpeta = Path.Combine(Path.GetTempPath(), "m193")
+        Directory.CreateDirectory(carpeta)
+        sinAvisos(Sub() Llamar(frm, "GenerarFichero", carpeta))
+        frm.Dispose()
+        Dim f = File.ReadAllText(Path.Combine(carpeta, "B12345678_2026.193"), Text.Encoding.GetEncoding("ISO-8859-1")).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+        Directory.Delete(carpeta, True)
         Assert.Equal({500, 500, 500}, f.Select(Function(r) r.Length).ToArray())
-        Assert.Equal("11932025B12345678TALLERES ÑANDU SL", f(0).Substring(0, 34))
+        Assert.Equal("11932026B12345678TALLERES ÑANDU SL", f(0).Substring(0, 34))
         ' Nº de perceptores, base y retenciones totales, y retenciones de entidades (claves A y B, pago 1).
         Assert.Equal("000000002" & "000000000150050" & "000000000028510" & "000000000028510", f(0).Substring(135, 54))
-        Assert.Equal("2193202511111111H", f(1).Substring(0, 8) & f(1).Substring(17, 9))
-        Assert.Equal("A01", f(1).Substring(91, 3))
-        Assert.Equal("0000000100000" & "   " & "0000000000000" & "0000000100000" & "1900" & "0000000019000", f(1).Substring(122, 59))
-        Assert.Equal("30062025", f(1).Substring(330, 8))
+        Assert.Equal("2193202622222222J", f(1).Substring(0, 8) & f(1).Substring(17, 9))
+        Assert.Equal("2193202611111111H", f(2).Substring(0, 8) & f(2).Substring(17, 9))
+        Assert.Equal("A01", f(2).Substring(91, 3))
+        Assert.Equal("0000000100000" & "   " & "0000000000000" & "0000000100000" & "1900" & "0000000019000", f(2).Substring(122, 59))
+        Assert.Equal("30062026", f(2).Substring(330, 8))
     End Sub
 
-    ' Un formulario del programa con sus cuadros rellenos como los deja su propio cálculo.
+    ' Un formulario del programa con sus cuadros rellenos.
     Private Shared Function formulario(nombre As String, valores As String) As Object
         Dim tipo = PruebasBd.Programa.GetType("ElreLix." & nombre)
         Dim frm = Activator.CreateInstance(tipo)
         For Each par In valores.Split("|"c)
             Dim control = tipo.GetProperty(par.Split("="c)(0), BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(frm)
-            If TypeOf control Is Windows.Forms.RadioButton Then control.Checked = True Else control.Text = par.Split("="c)(1)
+            control.Text = par.Split("="c)(1)
         Next
         Return frm
     End Function
 
     <Fact>
-    Public Sub Modelo115DomiciliadoConSusCasillas()
-        Dim frm = formulario("frmModelo115", "txtEjercicio=2026|txtPeriodo=2T|txtCifEmpresa=B12345678|txtNombreEmpresa=Talleres Ñandú SL|rbAdeudo|txtIban=ES91 2100 0418 4502 0005 1332|" &
-                             "txtCasilla01=2|txtCasilla02=" & FormatNumber(1000) & "|txtCasilla03=" & FormatNumber(190) & "|txtCasilla05=" & FormatNumber(190))
+    Public Sub Modelo115DelTrimestreDomiciliado()
+        arrendamientos()
+        Dim frm As Object = Activator.CreateInstance(PruebasBd.Programa.GetType("ElreLix.frmModelo115"))
+        Llamar(frm, "cargarDatos", "1T")
         Dim f = generar(Function(r) CBool(Llamar("modModelo115", "presentacionTelematica", r, frm)))
         frm.Dispose()
-        Assert.StartsWith("<T1150" & "20262T0000><AUX>", f)
+        Assert.StartsWith("<T1150" & "20261T0000><AUX>", f)
         Dim p = f.Substring(f.IndexOf("<T11501000>"))
-        Assert.Equal(" U" & "B12345678" & "TALLERES ÑANDÚ SL".PadRight(60) & Space(20) & "20262T" & "000000000000002" & "00000000000100000" & "00000000000019000" & New String("0"c, 17) & "00000000000019000" &
+        Assert.Equal(" U" & "B12345678" & "TALLERES ÑANDÚ SL".PadRight(60) & Space(20) & "20261T" & "000000000000002" & "00000000000150000" & "00000000000028500" & New String("0"c, 17) & "00000000000028500" &
                      Space(14) & "ES9121000418450200051332".PadRight(34), p.Substring(11, 228))
-        Assert.EndsWith("</T11501000></T115020262T0000>", f)
+        Assert.EndsWith("</T11501000></T115020261T0000>", f)
     End Sub
 
+    ' Autónomo en el segundo trimestre de 2026 (acumulado desde enero): ventas de 10000 con el 15 %
+    ' retenido y de 5000, gastos de 3000, 400 ingresados en el primer trimestre y una venta de julio.
     <Fact>
-    Public Sub Modelo130NegativoSinIban()
-        Dim frm = formulario("frmMod130", "txtEjercicio=2026|txtPeriodo=1T|txtCifEmpresa=11111111H|txtApellidos=Sanz  Mora|txtNombre=Luis|txtNegativa=x|txtCasilla01=" & FormatNumber(12000) & "|txtCasilla19=" & FormatNumber(-150))
+    Public Sub Modelo130DelTrimestreDomiciliado()
+        empresaDelPrograma("m130", 130)
+        Dim comun = PruebasBd.Usuario & "_god_comun"
+        For Each orden In {"UPDATE " & comun & ".empresas SET cif='11111111H', nombre='Luis', apellido1='Sanz', apellido2='Mora' WHERE id=130",
+                           "DELETE FROM " & comun & ".empresa_actividades WHERE idempresa=130",
+                           "INSERT INTO " & comun & ".empresa_actividades (id, idempresa, regimen) VALUES (1301, 130, 'GENERAL')",
+                           "INSERT INTO modelo130 (ejercicio, periodo, casilla1, casilla7) VALUES (2026, '1T', 4000, 400)",
+                           "INSERT INTO cont_subcuentas (id, subcuenta) VALUES (1, '70000000'), (2, '60000000')",
+                           "INSERT INTO cont_asientos (id, fecha, origen, idactividad) VALUES (1, '2026-02-10', 'Fact. Expedida', 1301), (2, '2026-05-10', 'Fact. Expedida', 1301), (3, '2026-03-01', 'Fact. Recibida', 1301), (4, '2026-07-01', 'Fact. Expedida', 1301)",
+                           "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, ret) VALUES (1, 1, -10000, 15), (2, 1, -5000, 0), (3, 2, 3000, 0), (4, 1, -9999, 0)"}
+            PruebasBd.Sql(orden)
+        Next
+        Dim frm As Object = Activator.CreateInstance(PruebasBd.Programa.GetType("ElreLix.frmMod130"))
+        DirectCast(Miembro(frm, "udEjercicio"), Windows.Forms.NumericUpDown).Value = 2026
+        frm.GetType().GetField("periodo", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(frm, "2T")
+        Llamar(frm, "cargarModelo")
         Dim f = generar(Function(r) CBool(Llamar("modModelo130", "presentacionTelematica", r, frm)))
         frm.Dispose()
         Dim p = f.Substring(f.IndexOf("<T13001000>"))
-        Assert.Equal(" N11111111H" & "SANZ MORA".PadRight(60) & "LUIS".PadRight(20) & "20261T" & "00000000001200000", p.Substring(11, 114))
-        Assert.Equal("N0000000000015000", p.Substring(11 + 97 + 18 * 17, 17))
+        ' [01] ingresos, [02] gastos, [03] rendimiento, [04] 20 %, [05] pagos anteriores, [06] retenciones, [07] resultado.
+        Assert.Equal(" U11111111H" & "SANZ MORA".PadRight(60) & "LUIS".PadRight(20) & "20262T" & "00000000001500000" & "00000000000300000" & "00000000001200000" &
+                     "00000000000240000" & "00000000000040000" & "00000000000150000" & "00000000000050000", p.Substring(11, 216))
+        Assert.Equal("00000000000050000" & Space(14) & "ES9121000418450200051332", p.Substring(11 + 97 + 18 * 17, 55))
     End Sub
 
     ' Primer trimestre de 2026: ventas al 21 % y al 10 %, una compra al 21 %, dos nóminas y la
     ' factura de un profesional con retención (la venta de abril queda fuera).
     Private Shared Sub contabilidad()
-        PruebasBd.Empresa("modelos")
-        For Each orden In {"CREATE TABLE cont_subcuentas (id INT AUTO_INCREMENT PRIMARY KEY, subcuenta VARCHAR(15))",
-                         "CREATE TABLE cont_asientos (id INT AUTO_INCREMENT PRIMARY KEY, fecha DATE, origen VARCHAR(30), idsujeto INT)",
-                         "CREATE TABLE cont_apuntes (id INT AUTO_INCREMENT PRIMARY KEY, idasiento INT, idsubcuenta INT, importe DECIMAL(12,2), iva DECIMAL(5,2) DEFAULT 0, re DECIMAL(5,2) DEFAULT 0, ret DECIMAL(5,2) DEFAULT 0, basecalculo BOOLEAN DEFAULT 0, modelos VARCHAR(50) DEFAULT '', idtipooperacion INT DEFAULT 0, idinmobilizado INT DEFAULT 0)",
-                         "INSERT INTO cont_subcuentas VALUES (1, '70000000'), (2, '60000000'), (3, '64000000'), (4, '47510000'), (5, '62300000')",
-                         "INSERT INTO cont_asientos VALUES (1, '2026-02-10', 'Fact. Expedida', 7), (2, '2026-03-05', 'Fact. Recibida', 8), (3, '2026-01-31', 'Nomina', 1), (4, '2026-02-28', 'Nomina', 2), (5, '2026-03-15', 'Fact. Recibida', 9), (6, '2026-04-02', 'Fact. Expedida', 7)",
+        empresaDelPrograma("modelos", 303)
+        For Each orden In {"INSERT INTO cont_subcuentas (id, subcuenta) VALUES (1, '70000000'), (2, '60000000'), (3, '64000000'), (4, '47510000'), (5, '62300000')",
+                         "INSERT INTO cont_asientos (id, fecha, origen, idsujeto) VALUES (1, '2026-02-10', 'Fact. Expedida', 7), (2, '2026-03-05', 'Fact. Recibida', 8), (3, '2026-01-31', 'Nomina', 1), (4, '2026-02-28', 'Nomina', 2), (5, '2026-03-15', 'Fact. Recibida', 9), (6, '2026-04-02', 'Fact. Expedida', 7)",
                          "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, basecalculo, modelos) VALUES (1, 1, -1000, 21, 1, '303,347'), (1, 1, -500, 10, 1, '303'), (2, 2, 400, 21, 1, '303'), " &
                          "(3, 3, 2000, 0, 0, ''), (3, 4, -300, 0, 0, ''), (4, 3, 1800, 0, 0, ''), (4, 4, -180, 0, 0, ''), (5, 5, 1000, 21, 1, '111,303'), (5, 4, -150, 0, 0, '111'), (6, 1, -9999, 21, 1, '303')"}
             PruebasBd.Sql(orden)
@@ -154,16 +258,20 @@ Public Class ModelosTests
     End Function
 
     <Fact>
-    Public Sub Modelo303DesdeLaContabilidadYSuFichero()
+    Public Sub Modelo303DesdeSuFormulario()
         contabilidad()
-        Dim d = Llamar("modModelosAeat", "CalcularDesdeContabilidad", "303", 2026, "1T")
+        ejercicio("frmMod303_390", 2026)
+        Dim frm As Object = Activator.CreateInstance(PruebasBd.Programa.GetType("ElreLix.frmModelo303"))
+        sinAvisos(Sub() Llamar(frm, "cargarDatos", "1T"))
+        Dim d = Miembro(frm, "Declaracion")
         Assert.Equal(1000D, casilla(d, "07"))
         Assert.Equal(210D, casilla(d, "09"))
         Assert.Equal(50D, casilla(d, "06"))
         ' Compras de 400 y 1000 al 21 %: 294 deducibles; 260 - 294 = -34 a compensar.
         Assert.Equal(1400D, casilla(d, "28"))
         Assert.Equal(-34D, casilla(d, "71"))
-        Dim f = CStr(Llamar("modModelosAeat", "GenerarFichero", d, "B12345678", "Talleres Ñandú SL", "Talleres Ñandú SL", ""))
+        Dim f = ficheroConAvisos("modModelo303", frm)
+        frm.Dispose()
         Assert.StartsWith("<T303020261T0000><AUX>", f)
         Assert.EndsWith("</T303020261T0000>", f)
         Dim p1 = f.Substring(f.IndexOf("<T30301000>"), 1009)
@@ -174,10 +282,19 @@ Public Class ModelosTests
     End Sub
 
     <Fact>
-    Public Sub Modelo111DesdeLaContabilidad()
+    Public Sub Modelo111DesdeSuFormulario()
         contabilidad()
-        Dim d = Llamar("modModelosAeat", "CalcularDesdeContabilidad", "111", 2026, "1T")
+        ejercicio("frmMod111_190", 2026)
+        Dim frm As Object = Activator.CreateInstance(PruebasBd.Programa.GetType("ElreLix.frmModelo111"))
+        sinAvisos(Sub() Llamar(frm, "cargarDatos", "1T"))
+        Dim d = Miembro(frm, "Declaracion")
         Assert.Equal({2D, 3800D, 480D, 1D, 1000D, 150D, 630D}, {"01", "02", "03", "07", "08", "09", "30"}.Select(Function(n) casilla(d, n)).ToArray())
+        Dim f = ficheroConAvisos("modModelo111", frm)
+        frm.Dispose()
+        Assert.StartsWith("<T111020261T0000><AUX>", f)
+        Assert.EndsWith("</T11101000></T111020261T0000>", f)
+        ' [01] perceptores, [02] base y [03] retenciones de los rendimientos del trabajo.
+        Assert.Equal("<T11101000> IB12345678" & "TALLERES ÑANDU SL".PadRight(80) & "20261T" & "00000002" & "00000000000380000" & "00000000000048000", f.Substring(f.IndexOf("<T11101000>"), 150))
     End Sub
 
     ' La tabla común de operaciones fiscales tal como la carga el programa desde operaciones_fiscales.xml.
@@ -266,24 +383,13 @@ Public Class ModelosTests
     ' una venta de 1000 al 21 %.
     <Fact>
     Public Sub Modelo390DelEjercicioYSuFichero()
-        PruebasBd.Empresa("m390")
-        Dim comun = PruebasBd.Usuario & "_god_comun", bd = PruebasBd.Usuario & "_god_emp_pruebas_m390"
-        cargarOperacionesFiscales()
-        Llamar("modConexionServer", "conectar")
-        Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", bd, 0.0, Nothing, True)
-        PruebasBd.Programa.GetType("ElreLix.modConexionServer").GetField("bdEmpresaServer").SetValue(Nothing, bd)
-        PruebasBd.Programa.GetType("ElreLix.modComunes").GetField("IDEMPRESAACTIVA").SetValue(Nothing, 390)
-        For Each orden In {"DELETE FROM " & comun & ".empresas WHERE id=390",
-                           "INSERT INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2) VALUES (390, 'B12345678', 'Talleres Ñandú SL', '', '')",
-                           "INSERT INTO cont_subcuentas (id, subcuenta) VALUES (1, '70000000')",
+        empresaDelPrograma("m390", 390)
+        For Each orden In {"INSERT INTO cont_subcuentas (id, subcuenta) VALUES (1, '70000000')",
                            "INSERT INTO cont_asientos (id, fecha, origen, idsujeto) VALUES (1, '2026-02-10', 'Fact. Expedida', 7)",
                            "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, basecalculo, modelos, idtipooperacion) VALUES (1, 1, -1000, 21, 1, '303', 1)"}
             PruebasBd.Sql(orden)
         Next
-        PruebasBd.Programa.GetType("ElreLix.modComunes").GetField("RWEMPRESA").SetValue(Nothing, DirectCast(Llamar("modConexionServer", "consultar", "SELECT * FROM empresas WHERE id=390", comun), DataTable).Rows(0))
-        Dim formularios = PruebasBd.Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        Dim contenedor = formularios.GetType().GetProperty("frmMod303_390").GetValue(formularios)
-        DirectCast(contenedor.GetType().GetProperty("udEjercicio", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(contenedor), Windows.Forms.NumericUpDown).Value = 2026
+        ejercicio("frmMod303_390", 2026)
         Dim tipo = PruebasBd.Programa.GetType("ElreLix.frmModelo390")
         Dim frm = Activator.CreateInstance(tipo)
         tipo.InvokeMember("cargarDatos", BindingFlags.InvokeMethod Or BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, frm, Nothing)
@@ -298,36 +404,3 @@ Public Class ModelosTests
     End Sub
 
 End Class
-
-' Conexión del programa con MariaDB (base_app apuntando al servidor de pruebas) y una base de
-' empresa de prueba nueva para cada prueba que la pide.
-Friend Module PruebasBd
-    Friend ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
-    Friend ReadOnly Usuario As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
-    Friend ReadOnly Clave As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
-    Private bd As String = ""
-
-    ' Crea de nuevo la base «usuario_god_emp_pruebas_nombre» y la deja como la de la empresa activa.
-    Friend Sub Empresa(nombre As String)
-        Dim llamar = Sub(modulo As String, metodo As String, args() As Object) Programa.GetType("ElreLix." & modulo, True).InvokeMember(metodo, BindingFlags.InvokeMethod Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, Nothing, args)
-        llamar("modConexionApp", "conexionBdApp", Nothing)
-        llamar("modConexionApp", "execSql", {"UPDATE control SET servidor='127.0.0.1', usuarioservidor='" & Usuario & "', contrasenaservidor='" & Clave & "', puertoservidor=3306"})
-        llamar("modConexionServer", "reiniciarConfiguracion", Nothing)
-        bd = ""
-        Sql("CREATE DATABASE IF NOT EXISTS " & Usuario & "_god_comun")
-        Sql("DROP DATABASE IF EXISTS " & Usuario & "_god_emp_pruebas_" & nombre)
-        Sql("CREATE DATABASE " & Usuario & "_god_emp_pruebas_" & nombre)
-        bd = Usuario & "_god_emp_pruebas_" & nombre
-        llamar("modConexionServer", "conectar", Nothing)
-        Programa.GetType("ElreLix.modConexionServer").GetField("bdEmpresaServer").SetValue(Nothing, bd)
-    End Sub
-
-    Friend Sub Sql(texto As String)
-        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave & ";Charset=utf8mb4" & If(bd = "", "", ";Database=" & bd))
-            cn.Open()
-            Using cmd As New MySqlCommand(texto, cn)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-End Module

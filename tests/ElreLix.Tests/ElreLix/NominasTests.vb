@@ -3,12 +3,7 @@ Imports ElreLix.Nominas
 
 ' Nómina, retención de IRPF y finiquito con los parámetros que el programa siembra para 2026.
 Public Class NominasTests
-    Private Shared ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
     Private Const Todo As BindingFlags = BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
-
-    Private Shared Function Llamar(modulo As String, metodo As String, ParamArray args() As Object) As Object
-        Return Programa.GetType("ElreLix." & modulo, True).InvokeMember(metodo, BindingFlags.InvokeMethod Or Todo, Nothing, Nothing, args)
-    End Function
 
     ' Una empresa de prueba creada por el propio programa: un contrato
     ' temporal desde el 1 de enero de 2026 de 2000 al mes con dos pagas, y una trabajadora casada con

@@ -6,12 +6,7 @@ Imports System.Runtime.CompilerServices
 ' program's own modules, which are Friend and so are called by name. ObtenerAnalisis needs a display.
 Public Class PdfTests
     Implements IDisposable
-    Private Shared ReadOnly Programa As Assembly = GetType(ElreLix.frmPrincipal).Assembly
     Private ReadOnly _dir As String = Path.Combine(Path.GetTempPath(), "ElreLix.PdfTests." & Guid.NewGuid().ToString("N"))
-
-    Private Shared Function Llamar(tipo As String, metodo As String, ParamArray args() As Object) As Object
-        Return Programa.GetType("ElreLix." & tipo).InvokeMember(metodo, BindingFlags.InvokeMethod Or BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static, Nothing, Nothing, args)
-    End Function
 
     Private Shared Function Textos(ruta As String) As List(Of String)
         Using d = UglyToad.PdfPig.PdfDocument.Open(ruta)
