@@ -6,6 +6,7 @@ set -u
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 fallos=0
+registro=$(mktemp)
 dotnet build 001_ElreLixInformes/src/ElreLixInformes.vbproj -v q -nologo -clp:ErrorsOnly || fallos=1
 dotnet build 002_ElreLix/src/ElreLix.vbproj -v q -nologo -clp:ErrorsOnly || fallos=1
 dotnet build tests/ElreLix.Tests/ElreLix.Tests.vbproj -v q -nologo -clp:ErrorsOnly -o tests/ElreLix.Tests/out || fallos=1
@@ -13,9 +14,9 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.cons
 envolver=""
 [ -n "${DISPLAY:-}" ] || envolver="xvfb-run -a"
 # The program is Spanish: dates and amounts are read and written in the es-ES culture.
-LANG=es_ES.UTF-8 timeout 2400 $envolver mono "$runner" tests/ElreLix.Tests/out/ElreLix.Tests.dll -noshadow -parallel none 2>&1 | tee /tmp/elrelix-tests.log
-total=$(grep -oE "Total: [0-9]+" /tmp/elrelix-tests.log | tail -1 | grep -oE "[0-9]+")
-fallidos=$(( $(grep -oE "Failed: [0-9]+" /tmp/elrelix-tests.log | tail -1 | grep -oE "[0-9]+" || echo 1) + $(grep -oE "Errors: [0-9]+" /tmp/elrelix-tests.log | tail -1 | grep -oE "[0-9]+" || echo 0) ))
+LANG=es_ES.UTF-8 timeout 2400 $envolver mono "$runner" tests/ElreLix.Tests/out/ElreLix.Tests.dll -noshadow -parallel none 2>&1 | tee "$registro"
+total=$(grep -oE "Total: [0-9]+" "$registro" | tail -1 | grep -oE "[0-9]+")
+fallidos=$(( $(grep -oE "Failed: [0-9]+" "$registro" | tail -1 | grep -oE "[0-9]+" || echo 1) + $(grep -oE "Errors: [0-9]+" "$registro" | tail -1 | grep -oE "[0-9]+" || echo 0) ))
 [ -n "$total" ] || { total=0; fallidos=1; }
 echo "$(( total - fallidos < 0 ? 0 : total - fallidos )) passed, $fallidos failed"
 [ "$fallidos" -eq 0 ] && [ "$fallos" -eq 0 ]
