@@ -50,6 +50,9 @@ Public Class EmpresaTests
     Private Shared Function CrearEmpresa() As String
         Fijar("modLicencia", "IDLICENCIA", 18)
         ConectarBaseApp("9.30")
+        ' A base_app write to control reloads the server settings, and with them the real user's
+        ' database names: the installation number that actualizaBaseComunServer draws is set here.
+        Llamar("modConexionApp", "execSql", "UPDATE control SET numInstalacion=?", New Object() {1})
         Llamar("modConexionServer", "conectar")
         Fijar("modConexionServer", "USUARIOSERVIDOR", "esquema")
         Fijar("modConexionServer", "bdComunServer", "esquema_god_comun")
