@@ -10,11 +10,14 @@ registro=$(mktemp)
 dotnet build 001_ElreLixInformes/src/ElreLixInformes.vbproj -v q -nologo -clp:ErrorsOnly || fallos=1
 dotnet build 002_ElreLix/src/ElreLix.vbproj -v q -nologo -clp:ErrorsOnly || fallos=1
 dotnet build tests/ElreLix.Tests/ElreLix.Tests.vbproj -v q -nologo -clp:ErrorsOnly -o tests/ElreLix.Tests/out || fallos=1
-runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+# The runner sits beside the program and runs the tests in its own AppDomain (-noappdomain), so
+# that My.Application.Info.DirectoryPath is the program's folder, with its data, as when it starts.
+cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/* tests/ElreLix.Tests/out/
+runner=tests/ElreLix.Tests/out/xunit.console.exe
 envolver=""
 [ -n "${DISPLAY:-}" ] || envolver="xvfb-run -a"
 # The program is Spanish: dates and amounts are read and written in the es-ES culture.
-LANG=es_ES.UTF-8 timeout 2400 $envolver mono "$runner" tests/ElreLix.Tests/out/ElreLix.Tests.dll -noshadow -parallel none 2>&1 | tee "$registro"
+LANG=es_ES.UTF-8 timeout 2400 $envolver mono "$runner" tests/ElreLix.Tests/out/ElreLix.Tests.dll -noshadow -noappdomain -parallel none 2>&1 | tee "$registro"
 total=$(grep -oE "Total: [0-9]+" "$registro" | tail -1 | grep -oE "[0-9]+")
 fallidos=$(( $(grep -oE "Failed: [0-9]+" "$registro" | tail -1 | grep -oE "[0-9]+" || echo 1) + $(grep -oE "Errors: [0-9]+" "$registro" | tail -1 | grep -oE "[0-9]+" || echo 0) ))
 [ -n "$total" ] || { total=0; fallidos=1; }
