@@ -7,8 +7,12 @@ that SQL sent to the company database (bdEmpresaServer) names: INSERT column lis
 ... SET assignments, qualified table.column references, the bare columns of single-table
 statements, and the columns read back by name (dr("col"), .Item("col"), dr!col) from the rows of
 SELECT * / SELECT t.*. SQL held in a variable (set, &=, StringBuilder.Append, a For Each over an
-array of statements) counts where the variable is sent. Types follow the names and the values
-written; a column read into a check box or as a bare condition is a flag. Tables that the common
+array of statements) counts where the variable is sent. Types follow the names, the values
+written and how the code uses the column: read into a check box, as a bare condition or through
+CBool, a flag; converted, formatted, summed or computed with as a number, a number; passed to
+ivaValor/retencionValor, a type's name; the rows of a list of columns count as those of SELECT *.
+No column is made that nothing writes and that a SELECT t.*, ... takes by the same name from
+elsewhere, nor one that the code reads only when the rows have it (Columns.Contains). Tables that the common
 database creates, or that the SQL qualifies with _god_comun, are left out; so are the tables that
 other code of the program creates whole (CREATE TABLE with columns) and, except when checking, the
 columns that it adds itself (ALTER TABLE ... ADD COLUMN).
@@ -123,19 +127,28 @@ def base_de(codigo):
 def estados(texto):
     """Each statement as (code, [sql...], [(base, table, column, use) read from rows]). Variables that hold
     SQL, and variables that hold the rows of SELECT * / SELECT t.*, are followed within each method."""
-    vars_, usados, filas = {}, set(), {}
+    vars_, usados, filas, valores_, numericas, guardadas = {}, set(), {}, {}, {}, set()
     for piezas in sentencias(texto):
         codigo = " ".join(p if t == "c" else '""' for t, p in piezas).strip()
         crudo = "".join(p if t == "c" else '"%s"' % p for t, p in piezas)
         if re.match(r"(?i)((private|public|friend|protected|shared|overrides|overloads|async)\s+)*(sub|function|property)\s", codigo):
-            vars_, usados, filas = {}, set(), {}
+            vars_, usados, filas, valores_, numericas, guardadas = {}, set(), {}, {}, {}, set()
         (sql, prof), base = unir(piezas, vars_), base_de(codigo)
+        # A read that the code makes only if the rows have the column (Columns.Contains) adds none.
+        guardadas.update(x.lower() for x in re.findall(r'Columns\.Contains\(\s*"(\w+)"', crudo))
         filas[")"] = fuente(unir(piezas, vars_)[0].split("{,}")[:1], base)
         # A read that sets a check box or stands alone as a condition marks a flag.
-        lecturas = [(filas[v][0], filas[v][2], c, "=True" if re.search(r"\.Checked\s*=\s*\(*\s*$|^\s*(If|ElseIf)\s+$", crudo[:m.start()]) and re.match(r"\)*\s*(Then\b|$)", crudo[m.end():]) else "")
+        lecturas = [(filas[v][0], t, c, "?" * (c.lower() in guardadas) + uso(crudo[:m.start()], crudo[m.end():], numericas))
                     for m in re.finditer(r'(\b\w+|\))(?:\.Rows\([^()]*\))?(?:(?:\.Item)?\(\s*"(\w+)"\s*\)|!(\w+))', crudo)
-                    for v, c in [(m.group(1), m.group(2) or m.group(3))] if filas.get(v) and c.lower() not in filas[v][1]]
-        asig = re.match(r"(?i)(?:dim\s+)?(\w+)(?:\(\))?(?:\s+as\s+(?:new\s+)?[\w.()]+)?\s*(&?=)\s*(""|\{|(\w+)\s*&)|(\w+)\.Append(Line)?\(", codigo)
+                    for v, c in [(m.group(1), m.group(2) or m.group(3))] if filas.get(v) and c.lower() not in filas[v][1]
+                    for t in [filas[v][3].get(c.lower()) if filas[v][3] is not None else filas[v][2]] if t]
+        numericas.update(re.findall(r"(?i)\b(?:dim|private|public)\s+(\w+)\s+as\s+(integer|double|decimal|long|single)\b", codigo))
+        # A variable that holds a value formatted for the database, or that is declared as a number,
+        # counts as such a value where SQL writes it.
+        m = re.match(r"(?i)(?:dim\s+)?(\w+)(?:\s+as\s+\w+)?\s*=\s*(formato\w+Db\(.*\))$", crudo.strip())
+        if m:
+            valores_[m.group(1)] = m.group(2)
+        asig = re.match(r"(?i)(?:dim\s+)?(\w+)(?:\(\))?(?:\s+as\s+(?:new\s+)?[\w.()]+)?\s*(&?=)\s*(\{|""|(\w+)\s*&)|(\w+)\.Append(Line)?\(", codigo)
         if asig and not re.match(r"(?i)(if|for|while|return|call|elseif|case)$", asig.group(1) or "") and sql and prof <= (asig.group(3) == "{" or bool(asig.group(5))):
             v = asig.group(1) or asig.group(5)
             if asig.group(2) == "&=" or asig.group(4) == v or asig.group(5):
@@ -157,7 +170,7 @@ def estados(texto):
                 usados.add(v)
                 marca = r"\{%s(?:\.ToString(?:\(\))?)?\}" % v
                 textos = [re.sub(marca, lambda _: x, s) if re.search(marca, s) else s + " " + x for s in textos for x in vars_[v]][:40]
-        textos = [x for s in textos for x in s.split("{,}")]
+        textos = [re.sub(r"\{(\w+)\}", lambda x: "{%s}" % valores_.get(x.group(1), x.group(1) + (" As " + numericas[x.group(1)].capitalize() if x.group(1) in numericas else "")), x) for s in textos for x in s.split("{,}")]
         yield codigo, textos, lecturas
         asig = re.match(r"(?i)(?:dim\s+|for\s+each\s+)?(\w+)(?:\s+as\s+[\w.]+)?\s*(?:=|\bin\b)\s*(.*)", codigo)
         if asig:
@@ -169,47 +182,95 @@ def estados(texto):
             filas[v] = fuente(textos, base)
 
 def fuente(textos, base):
-    """(base, select-list words, table) of SELECT * / SELECT t.* rows, or None."""
+    """(base, select-list words, table, None) of SELECT * / SELECT t.* rows; for a list of columns,
+    (base, set(), None, {name: table}) of the columns that it selects by their own name (t.col, or
+    col of a single table), or None."""
     for s in textos:
         m = re.search(r"(?i)\bselect\s+(?:(\w+)\.)?\*(.*?)\bfrom\s+(\w+)(?:\s+(?:as\s+)?(\w+))?", s)
         if base and m and m.group(1) in (None, m.group(3), m.group(4)) and (m.group(1) or not re.search(r"(?i)\bjoin\b", s)):
-            return base, set(w.lower() for w in re.findall(r"\w+", m.group(2))), m.group(3).lower()
+            return base, set(w.lower() for w in re.findall(r"\w+", m.group(2))), m.group(3).lower(), None
+        while re.search(r"\([^()]*\)", s):
+            s = re.sub(r"\([^()]*\)", "§", s)
+        m = re.match(r"(?is)\s*select\s+(?:distinct\s+)?(.*?)\bfrom\s+(\w+)(.*)", s)
+        if base and m and "*" not in m.group(1):
+            alias = {t.lower(): t.lower() for t in re.findall(r"(?i)\b(?:from|join)\s+(\w+)", s) if t.lower() not in PALABRAS}
+            alias.update((a.lower(), t.lower()) for t, a in re.findall(r"(?i)\b(?:from|join)\s+(\w+)\s+(?:as\s+)?(?!on\b|where\b|join\b|left\b|inner\b|right\b|group\b|order\b|limit\b)(\w+)", s))
+            unica = m.group(2).lower() if len(set(alias.values())) == 1 else None
+            nombres = {}
+            for a, c in re.findall(r"(?:^|,)\s*(?:(\w+)\.)?(\w+)\s*(?=,|$)", m.group(1).strip()):
+                t = alias.get(a.lower()) if a else unica
+                if t:
+                    nombres[c.lower()] = t
+            return base, set(), None, nombres
+
+def uso(antes, despues, numericas):
+    """How the code uses a value that it reads from a row: as a flag (a check box, a bare
+    condition, CBool), a number (CDbl, Val, FormatNumber..., a numeric variable), the name of a
+    VAT or withholding type (ivaValor, retencionValor), or tested for NULL."""
+    if re.search(r"\.Checked\s*=\s*\(*\s*$|^\s*(If|ElseIf)\s+$", antes) and re.match(r"\)*\s*(Then\b|$)", despues) or re.search(r"\bCBool\(\s*$", antes):
+        return "=True"
+    if re.search(r"(?i)\b(IsDBNull\(\s*|TypeOf\s*\(\s*)$", antes):
+        return "null"
+    if re.search(r"\b(ivaValor|retencionValor)\(\s*$", antes):
+        return "nombre"
+    m = re.search(r"(?i)(\b(CDbl|CDec|CInt|CLng|FormatNumber|FormatCurrency)\(\s*|\bas\s+(integer|double|decimal|long|single)\s*=\s*|\b(\w+)\s*=\s*)$", antes)
+    if m and (m.group(4) is None or m.group(4) in numericas):
+        return "entero" if re.match(r"(?i)CInt|CLng|integer|long", m.group(2) or m.group(3) or numericas[m.group(4)]) else "numero"
+    return ""
 
 def comunes():
     t = open(os.path.join(RAIZ, "modBaseServerComun.vb"), encoding="utf-8").read()
     return set(x.lower() for x in re.findall(r'tabla = "(\w+)"', t))
 
+# Amounts have two decimals, as the program's money columns had (the bank files write them as they
+# are read); prices, quantities and rates keep four.
+CUATRO = r"(precio|pvp|tarifa|cantidad|uds|unidades|stock|margen|porcentaje|dto|descuento|kms|kilometros|horas|tipo)"
+
 def tipo(col, valores):
     c = col.lower()
     v = " ".join(valores)
+    usos = set(valores)
     if c == "sincronizado":
         return "DATETIME DEFAULT '2020-01-01 00:00:01'"
-    if "formatoFechaHoraDb" in v or "HH:mm" in v:
+    # Read back as the name of a VAT or withholding type (ivaValor, retencionValor).
+    if "nombre" in usos:
+        return "VARCHAR(150) DEFAULT ''"
+    if "formatoFechaHoraDb" in v or "HH:mm" in v or c.startswith("sincronizado") or re.search(r"'\d{4}-\d\d-\d\d \d\d:\d\d", v):
         return "DATETIME"
-    if c.startswith("id") or c.endswith("id") or c.startswith("num") and not c.startswith("numero") or c in ("orden", "ejercicio", "anio", "año", "mes", "periodo_num", "copias"):
+    # Read or computed as a number (CDbl, FormatNumber, a numeric variable, SUM, arithmetic,
+    # col=col+1, a numeric variable written unquoted), or a NumericUpDown's value.
+    numero = "numero" in usos or any(re.match(r"\s*\w+\s*[-+*/]\s*[\w{(]|\s*\{\w+ As (Double|Decimal|Single)\}\s*$", x) for x in valores)
+    if any(re.fullmatch(r"\s*'?\{[\w.]*\.Value\}'?\s*", x) for x in valores):
+        return "INT(11) DEFAULT 0"
+    # A text box's own text, written as it is typed (not through a number or date formatter).
+    entero = "entero" in usos or any(re.fullmatch(r"\s*\{\w+ As (Integer|Long)\}\s*", x) for x in valores)
+    caja = not numero and not entero and re.search(r"'\{(?:textoSql\()?txt\w*\.Text\b[^{}]*\}'|\{sqlTexto\(txt\w*\.Text\)\}", v)
+    bandera = c in ("papelera", "contabilizado", "activo", "bloqueado", "cobrado", "pagado", "enviado", "facturado", "realizada", "realizado", "presentado", "predeterminado", "seleccionado", "leido", "firmado", "cerrado", "anulada", "anulado", "pdf", "revisar") or re.search(r"=\s*(True|False)\b", v) and not re.search(r"Dec2Sql|formatoDecimalDb|SqlValor", v) or any(re.fullmatch(r"\s*(True|False)\s*", x, re.I) for x in valores)
+    if not caja and not bandera and (entero and not numero or c.startswith("id") or c.endswith("id") or c.startswith("num") and (numero or not c.startswith("numero")) or c in ("orden", "ejercicio", "anio", "año", "mes", "periodo_num", "copias")):
         return "INT(11) DEFAULT 0"
     if c == "fechaprecio":
         # frmListadoPiezas shows it for every product; the products saved from document lines leave it out.
         return "DATE DEFAULT (CURRENT_DATE)"
-    if "fecha" in c or "formatoFechaDb" in v or "yyyy-MM-dd" in v or c in ("desde", "hasta", "vencimiento", "alta", "baja", "nacimiento", "caducidad", "entrada", "salida"):
+    if not caja and ("fecha" in c or "formatoFechaDb" in v or "yyyy-MM-dd" in v or c in ("desde", "hasta", "vencimiento", "alta", "baja", "nacimiento", "caducidad", "entrada", "salida")):
         return "DATE"
-    if c.startswith("hora") and not c.startswith("horas"):
-        return "TIME"
-    if c in ("papelera", "contabilizado", "activo", "bloqueado", "cobrado", "pagado", "enviado", "facturado", "realizada", "realizado", "presentado", "predeterminado", "seleccionado", "leido", "firmado", "cerrado", "anulada", "anulado", "pdf", "revisar") or re.search(r"=\s*(True|False)\b", v) and not re.search(r"Dec2Sql|formatoDecimalDb|SqlValor", v) or any(re.fullmatch(r"\s*(True|False)\s*", x, re.I) for x in valores):
+    if bandera:
         return "BOOLEAN DEFAULT False"
     texto = re.search(r"'\{[^{}]*\.Text\}'", v) and "formatoDecimalDb" not in v
-    if not c.startswith("tipo") and "exencion" not in c and not texto and (re.match(r"(importe|precio|total|base|cuota|iva|irpf|retencion|recargo|re$|dto|descuento|saldo|debe|haber|cantidad|porcentaje|coste|neto|bruto|tarifa|kms|kilometros|horas|uds|unidades|stock|pvp|margen|salario|devengo|liquido|capital|interes|amortizacion|indemnizacion|comision|subtotal|suma|casilla|cotizacion|diascotizados)", c) or "formatoDecimalDb" in v):
-        return "DECIMAL(15,4) DEFAULT 0"
+    if numero or not caja and not c.startswith("tipo") and "exencion" not in c and not texto and (re.match(r"(importe|precio|total|base|cuota|iva|irpf|retencion|recargo|re$|dto|descuento|saldo|debe|haber|cantidad|porcentaje|coste|neto|bruto|tarifa|kms|kilometros|horas|uds|unidades|stock|pvp|margen|salario|devengo|liquido|capital|interes|amortizacion|indemnizacion|comision|subtotal|suma|casilla|cotizacion|diascotizados)", c) or "formatoDecimalDb" in v):
+        return "DECIMAL(15,%d) DEFAULT 0" % (4 if re.match(CUATRO, c) else 2)
+    # A signature, image or document that the code tests with IsDBNull is NULL until it is written
+    # ('' is no such content).
+    nulo = "NULL" if "null" in usos and re.search(r"firma|imagen|foto|logo|xml|json|html|pdf", c) else "''"
     if re.search(r"notas|observaciones|descripcion|concepto|texto|comentario|detalle|contenido|mensaje|cuerpo|xml|json|ruta|html|imagen|firma|direccion", c):
-        return "TEXT DEFAULT ''"
-    return "VARCHAR(150) DEFAULT ''"
+        return "TEXT DEFAULT " + nulo
+    return "VARCHAR(150) DEFAULT " + nulo
 
 def ficheros():
     for f in sorted(glob.glob(os.path.join(RAIZ, "**", "*.vb"), recursive=True)):
         if os.path.basename(f) != GENERADO:
             yield os.path.basename(f), estados(open(f, encoding="utf-8", errors="replace").read())
 
-def analizar(sql, base, cual, tablas, de_comun):
+def analizar(sql, base, cual, tablas, de_comun, escritas=set(), sombras=defaultdict(set)):
     if not re.search(r"\b(select|insert|update|delete)\b", sql, re.I) or re.match(r"\s*(create|alter|drop)\b", sql, re.I):
         return
     if cual == "comun":
@@ -222,7 +283,8 @@ def analizar(sql, base, cual, tablas, de_comun):
     limpio = re.sub(r"(?i)\w*_god_comun\.\w+(\.\w+)?|\bon\s+duplicate\s+key\s+update\b.*|--[^\n]*", " ", sql)
     limpio = re.sub(r"\{[^{}]*\}_god_comun\.\w+(\.\w+)?", " ", limpio)
     alias = {}
-    for m in re.finditer(r"\b(?:from|join|update|into)\s+`?(\w+)`?(?:\s+(?:as\s+)?(?!on\b|where\b|set\b|join\b|left\b|inner\b|group\b|order\b|limit\b|right\b|values\b)(\w+))?", limpio, re.I):
+    # Tables named in FROM / JOIN, also those that follow a table or a join condition after a comma.
+    for m in re.finditer(r"(?:\b(?:from|join|update|into)|\bfrom\s+\w+(?:\s+\w+)?\s*,|\bon\s+[\w.]+\s*=\s*[\w.]+\s*,)\s+`?(\w+)`?(?:\s+(?:as\s+)?(?!on\b|where\b|set\b|join\b|left\b|inner\b|group\b|order\b|limit\b|right\b|values\b)(\w+))?", limpio, re.I):
         t = m.group(1)
         if t.lower() in PALABRAS or t.lower() in de_comun or not re.match(r"^[a-zA-Z]", t):
             continue
@@ -236,9 +298,26 @@ def analizar(sql, base, cual, tablas, de_comun):
         for i, c in enumerate(cols):
             if re.match(r"^\w+$", c):
                 tablas[m.group(1).lower()][c.lower()].append(vals[i] if i < len(vals) else "")
+                escritas.add((m.group(1).lower(), c.lower()))
     for m in re.finditer(r"\b(?:update\s+(\w+)|insert\s+into\s+(\w+))\s+set\s+(.*?)(?:\bwhere\b|$)", limpio, re.I):
         for a in re.finditer(r"(?:^|,)\s*(?:\w+\.)?(\w+)\s*=\s*('[^']*'|\{[^{}]*\}|[^,]*)", m.group(3)):
             tablas[(m.group(1) or m.group(2)).lower()][a.group(1).lower()].append(a.group(2))
+            escritas.add(((m.group(1) or m.group(2)).lower(), a.group(1).lower()))
+    # What a SELECT t.*, ... selects beside the table's own columns: another table's column or an alias.
+    plano = limpio
+    while re.search(r"\([^()]*\)", plano):
+        plano = re.sub(r"\([^()]*\)", "", plano)
+    for m in re.finditer(r"(?is)\bselect\s+(\w+)\.\*\s*,(.*?)\bfrom\b", plano):
+        if m.group(1).lower() in alias:
+            sombras[alias[m.group(1).lower()]].update(x.lower() for x in re.findall(r"(\w+)\s*(?:,|$)", m.group(2).strip()))
+    # Columns that the SQL computes with: summed, averaged, in arithmetic.
+    calculo = re.sub(r"'[^']*'|\{[^{}]*\}", " ", limpio)
+    unica = list(alias.values())[0] if len(set(alias.values())) == 1 else None
+    for m in re.finditer(r"(?i)\b(?:sum|avg)\s*\(\s*(?:(\w+)\.)?(\w+)\s*\)|\b(\w+)\.(\w+)\s*[-+*/](?!\*)|[-+*/]\s*(\w+)\.(\w+)\b", calculo):
+        a, c = [g for g in zip(m.groups()[::2], m.groups()[1::2]) if g[1]][0]
+        t = alias.get(a.lower()) if a else unica
+        if t and c.lower() != "id":
+            tablas[t][c.lower()].append("numero")
     for m in re.finditer(r"\b(\w+)\.(\w+)\b", limpio):
         t = alias.get(m.group(1).lower())
         if t and m.group(2).lower() not in PALABRAS:
@@ -257,12 +336,12 @@ def analizar(sql, base, cual, tablas, de_comun):
 def derivar(cual="empresa", generar=True):
     tablas = defaultdict(lambda: defaultdict(list))
     de_comun = comunes() if cual == "empresa" else set()
-    creadas, enteras = set(), set()
+    creadas, enteras, escritas, sombras, si_hay = set(), set(), set(), defaultdict(set), []
     for nombre, sentencias_ in ficheros():
         for codigo, textos, lecturas in sentencias_:
             base = base_de(codigo)
             for sql in textos:
-                analizar(sql, base, cual, tablas, de_comun)
+                analizar(sql, base, cual, tablas, de_comun, escritas, sombras)
                 # What other code of the program creates: by ALTER TABLE, or whole by CREATE TABLE.
                 if nombre.startswith("modBaseServerEmpresa"):
                     continue
@@ -273,10 +352,21 @@ def derivar(cual="empresa", generar=True):
                     enteras.add((b, m.group(1).lower()))
             for b, t, c, uso in lecturas:
                 if b == cual and t not in de_comun:
-                    tablas[t][c.lower()].append(uso)
+                    (si_hay if uso[:1] == "?" else tablas[t][c.lower()]).append((t, c.lower(), uso.strip("?")) if uso[:1] == "?" else uso)
+    for t, c, uso in si_hay:
+        if c in tablas.get(t, {}):
+            tablas[t][c].append(uso)
+    if cual == "empresa":
+        # frmComprobarImpuestos.GuardarCsvModelo writes the CSV of models 111, 115, 130 and 303 into a
+        # table whose name it builds from the model's number, on a connection of its own.
+        for n in (111, 115, 130, 303):
+            for c in ("ejercicio", "periodo", "csv"):
+                tablas["modelo%d" % n][c]
     for t in list(tablas):
         for c in list(tablas[t]):
-            if (cual, t, c) in creadas and generar or c == "id":
+            # A column that nothing writes and that a SELECT t.*, ... also takes from elsewhere by the
+            # same name would shadow that one in the rows read.
+            if (cual, t, c) in creadas and generar or c == "id" or c in sombras[t] and (t, c) not in escritas:
                 del tablas[t][c]
         if (cual, t) in enteras or t == "control" and cual == "empresa":
             del tablas[t]
