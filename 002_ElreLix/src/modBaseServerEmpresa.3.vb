@@ -313,14 +313,14 @@ Partial Module modBaseServerEmpresa
         tabla = "cont_nominas_ocr"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN comas VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN devengo DECIMAL(15,2) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha DATE", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN irpf DECIMAL(15,2) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN liquido DECIMAL(15,2) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN planpensiones VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN devengo TEXT DEFAULT NULL", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN fecha TEXT DEFAULT NULL", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN irpf TEXT DEFAULT NULL", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN liquido TEXT DEFAULT NULL", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN planpensiones TEXT DEFAULT NULL", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN recortar DECIMAL(15,2) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN segsocempresa VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN tc1 VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN segsocempresa TEXT DEFAULT NULL", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN tc1 TEXT DEFAULT NULL", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN tipo VARCHAR(150) DEFAULT ''", version)
 
         indice += 1
@@ -2228,6 +2228,11 @@ Partial Module modBaseServerEmpresa
         If consultarRegistros("SELECT id FROM ing_clientes WHERE nombre='CLIENTES'").Rows.Count = 0 Then
             modConexionServer.execSql("INSERT INTO ing_clientes (nombre) VALUES ('CLIENTES')", bdEmpresa)
             modConexionServer.execSql("INSERT INTO ing_clientes_locales (idcliente, nombrecomercial) SELECT id, nombre FROM ing_clientes WHERE nombre='CLIENTES'", bdEmpresa)
+        End If
+        ' The one row of the payslip interpreter's layout: its SQL updates every row of the table and
+        ' joins it to each worker.
+        If consultarRegistros("SELECT id FROM cont_nominas_ocr LIMIT 1").Rows.Count = 0 Then
+            modConexionServer.execSql("INSERT INTO cont_nominas_ocr (recortar) VALUES (0)", bdEmpresa)
         End If
         actualizarCodigosMunicipiosCliente()
 

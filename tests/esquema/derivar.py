@@ -205,14 +205,17 @@ def fuente(textos, base):
 
 def uso(antes, despues, numericas):
     """How the code uses a value that it reads from a row: as a flag (a check box, a bare
-    condition, CBool), a number (CDbl, Val, FormatNumber..., a numeric variable), the name of a
-    VAT or withholding type (ivaValor, retencionValor), or tested for NULL."""
+    condition, CBool), a number (CDbl, FormatNumber..., a numeric variable), the name of a VAT or
+    withholding type (ivaValor, retencionValor), content such as an image or the boxes of a
+    layout (Base64ToImage, mapearImagenInterprete), or tested for NULL."""
     if re.search(r"\.Checked\s*=\s*\(*\s*$|^\s*(If|ElseIf)\s+$", antes) and re.match(r"\)*\s*(Then\b|$)", despues) or re.search(r"\bCBool\(\s*$", antes):
         return "=True"
     if re.search(r"(?i)\b(IsDBNull\(\s*|TypeOf\s*\(\s*)$", antes):
         return "null"
     if re.search(r"\b(ivaValor|retencionValor)\(\s*$", antes):
         return "nombre"
+    if re.search(r"\b(Base64ToImage|mapearImagenInterprete)\(\s*$", antes):
+        return "contenido"
     m = re.search(r"(?i)(\b(CDbl|CDec|CInt|CLng|FormatNumber|FormatCurrency)\(\s*|\bas\s+(integer|double|decimal|long|single)\s*=\s*|\b(\w+)\s*=\s*)$", antes)
     if m and (m.group(4) is None or m.group(4) in numericas):
         return "entero" if re.match(r"(?i)CInt|CLng|integer|long", m.group(2) or m.group(3) or numericas[m.group(4)]) else "numero"
@@ -235,6 +238,10 @@ def tipo(col, valores):
     # Read back as the name of a VAT or withholding type (ivaValor, retencionValor).
     if "nombre" in usos:
         return "VARCHAR(150) DEFAULT ''"
+    # Content (an image, the boxes of a layout): NULL until it is written where the code tests
+    # for NULL, as '' is no such content.
+    if "contenido" in usos:
+        return "TEXT DEFAULT " + ("NULL" if "null" in usos else "''")
     if "formatoFechaHoraDb" in v or "HH:mm" in v or c.startswith("sincronizado") or re.search(r"'\d{4}-\d\d-\d\d \d\d:\d\d", v):
         return "DATETIME"
     # Read or computed as a number (CDbl, FormatNumber, a numeric variable, SUM, arithmetic,
@@ -258,12 +265,9 @@ def tipo(col, valores):
     texto = re.search(r"'\{[^{}]*\.Text\}'", v) and "formatoDecimalDb" not in v
     if numero or not caja and not c.startswith("tipo") and "exencion" not in c and not texto and (re.match(r"(importe|precio|total|base|cuota|iva|irpf|retencion|recargo|re$|dto|descuento|saldo|debe|haber|cantidad|porcentaje|coste|neto|bruto|tarifa|kms|kilometros|horas|uds|unidades|stock|pvp|margen|salario|devengo|liquido|capital|interes|amortizacion|indemnizacion|comision|subtotal|suma|casilla|cotizacion|diascotizados)", c) or "formatoDecimalDb" in v):
         return "DECIMAL(15,%d) DEFAULT 0" % (4 if re.match(CUATRO, c) else 2)
-    # A signature, image or document that the code tests with IsDBNull is NULL until it is written
-    # ('' is no such content).
-    nulo = "NULL" if "null" in usos and re.search(r"firma|imagen|foto|logo|xml|json|html|pdf", c) else "''"
     if re.search(r"notas|observaciones|descripcion|concepto|texto|comentario|detalle|contenido|mensaje|cuerpo|xml|json|ruta|html|imagen|firma|direccion", c):
-        return "TEXT DEFAULT " + nulo
-    return "VARCHAR(150) DEFAULT " + nulo
+        return "TEXT DEFAULT ''"
+    return "VARCHAR(150) DEFAULT ''"
 
 def ficheros():
     for f in sorted(glob.glob(os.path.join(RAIZ, "**", "*.vb"), recursive=True)):
@@ -362,6 +366,11 @@ def derivar(cual="empresa", generar=True):
         for n in (111, 115, 130, 303):
             for c in ("ejercicio", "periodo", "csv"):
                 tablas["modelo%d" % n][c]
+        # The boxes of the payslip interpreter's layout ("0,1x0,2x0,3x0,1"), that
+        # modNominaInterprete.guardarInterpretado writes through a column name held in a variable
+        # and reads, tested with IsDBNull, from rows handed to mapearImagenInterprete.
+        for c in ("fecha", "liquido", "irpf", "devengo", "segsocempresa", "tc1", "planpensiones"):
+            tablas["cont_nominas_ocr"][c] += ["contenido", "null"]
     for t in list(tablas):
         for c in list(tablas[t]):
             # A column that nothing writes and that a SELECT t.*, ... also takes from elsewhere by the
@@ -421,6 +430,11 @@ PIE = """
         If consultarRegistros("SELECT id FROM ing_clientes WHERE nombre='CLIENTES'").Rows.Count = 0 Then
             modConexionServer.execSql("INSERT INTO ing_clientes (nombre) VALUES ('CLIENTES')", bdEmpresa)
             modConexionServer.execSql("INSERT INTO ing_clientes_locales (idcliente, nombrecomercial) SELECT id, nombre FROM ing_clientes WHERE nombre='CLIENTES'", bdEmpresa)
+        End If
+        ' The one row of the payslip interpreter's layout: its SQL updates every row of the table and
+        ' joins it to each worker.
+        If consultarRegistros("SELECT id FROM cont_nominas_ocr LIMIT 1").Rows.Count = 0 Then
+            modConexionServer.execSql("INSERT INTO cont_nominas_ocr (recortar) VALUES (0)", bdEmpresa)
         End If
         actualizarCodigosMunicipiosCliente()
 
