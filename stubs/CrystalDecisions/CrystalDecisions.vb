@@ -1,7 +1,8 @@
 ' Stand-in for the Crystal Reports engine, which can't be had here. It renders no layout: the
-' templates are blank placeholders, so ExportToDisk writes a text file that shows what the job
-' handed in (template, parameters, data rows), and PrintToPrinter sends that text to the printer
-' with lp, or writes it beside the job when no printer takes it.
+' templates are blank placeholders, so ExportToDisk writes a PDF of the text that shows what the job
+' handed in (template, parameters, data rows), one line per text line (stubs/ElreLix/Pdf/TextoPdf.vb),
+' and PrintToPrinter sends that text to the printer with lp, or writes it beside the job when no
+' printer takes it.
 Imports System.Collections.Specialized
 Imports System.Data
 Imports System.Globalization
@@ -114,7 +115,7 @@ Namespace Global.CrystalDecisions.CrystalReports.Engine
         End Sub
 
         Public Sub ExportToDisk(formato As CrystalDecisions.Shared.ExportFormatType, ruta As String)
-            File.WriteAllText(ruta, "Formato: " & formato.ToString() & vbCrLf & Texto(), Encoding.UTF8)
+            ElreLix.Stubs.TextoPdf.Escribir(ruta, ("Formato: " & formato.ToString() & vbCrLf & Texto()).Split({vbCrLf, vbLf}, StringSplitOptions.None))
         End Sub
 
         Public Sub PrintToPrinter(copias As Integer, intercalar As Boolean, paginaInicio As Integer, paginaFin As Integer)

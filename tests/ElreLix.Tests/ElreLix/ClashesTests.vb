@@ -74,7 +74,7 @@ Public Class ClashesTests
         ' What frmEditarFactura saves: the invoice, its path, "Guardar", no delivery-note titles, the company.
         Llamar("modIngresos", "facturaPdf", 11, ruta, "Guardar", False, fila)
 
-        Dim texto = File.ReadAllText(ruta)
+        Dim texto = ProgramaTests.TextoPdf(ruta)
         File.Delete(ruta)
         Assert.Contains("rptFactura.rpt", texto)
         Assert.Contains("prmNumero = 0042A", texto)

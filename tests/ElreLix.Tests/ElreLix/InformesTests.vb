@@ -15,7 +15,7 @@ Public Class InformesTests
         Dim ruta = Path.Combine(Path.GetTempPath(), "ElreLix.Tests." & Guid.NewGuid().ToString("N"), "productos.pdf")
         Directory.CreateDirectory(Path.GetDirectoryName(ruta))
         modAlmacen.listadoProductosPdf(t, ruta)
-        Dim texto = File.ReadAllText(ruta)
+        Dim texto = ProgramaTests.TextoPdf(ruta)
         Assert.Contains("rptListadoProductos.rpt", texto)
         Assert.Contains("prmNombreEmpresa = Ferretería Ñandú", texto)
         Assert.Contains("T-1 Tornillo | 0" & Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & "25", texto)

@@ -39,11 +39,18 @@ Public Class ProgramaTests
         Return c
     End Function
 
+    ' The text of a PDF, its pages one after another.
+    Friend Shared Function TextoPdf(ruta As String) As String
+        Using d = UglyToad.PdfPig.PdfDocument.Open(ruta)
+            Return String.Join(vbLf, d.GetPages().Select(Function(p) p.Text))
+        End Using
+    End Function
+
     <Fact>
     Public Sub ExportaElTrabajo()
         Dim c = Carpeta()
         Assert.Equal(0, Ejecutar(Trabajo("rptListadoProductos.rpt", c)))
-        Dim texto = File.ReadAllText(Path.Combine(c, "salida", "listado.pdf"))
+        Dim texto = TextoPdf(Path.Combine(c, "salida", "listado.pdf"))
         Assert.Contains("rptListadoProductos.rpt", texto)
         Assert.Contains("prmTotal = 1234,5", texto)
         Assert.Contains("Tornillo", texto)
