@@ -30,11 +30,12 @@ Public Class frmImportarDatos
                 If campo IsNot Nothing Then columnas(campo) = c
             Next
             If Not columnas.ContainsKey("cif") Then MsgBox("La primera fila debe nombrar las columnas, al menos cif", MsgBoxStyle.Information, "Aviso") : Return 0
-            Dim sql As String = "INSERT INTO datos (" & String.Join(", ", columnas.Keys) & ") VALUES (" & String.Join(", ", columnas.Keys.Select(Function(k, i) "@p" & i)) & ")"
+            ' Las columnas que la hoja no nombra se guardan vacías, como las guardan los formularios.
+            Dim sql As String = "INSERT INTO datos (" & String.Join(", ", campos) & ") VALUES (" & String.Join(", ", campos.Select(Function(k, i) "@p" & i)) & ")"
             For f As Integer = 2 To hoja.Dimension.End.Row
                 Dim cif As String = hoja.Cells(f, columnas("cif")).Text.Trim
                 If cif = "" OrElse consultar("SELECT id FROM datos WHERE cif=@p0", bdComunServer, cif).Rows.Count > 0 Then Continue For
-                execSql(sql, bdComunServer, columnas.Values.Select(Function(c) CObj(hoja.Cells(f, c).Text.Trim)).ToArray)
+                execSql(sql, bdComunServer, campos.Select(Function(k) CObj(If(columnas.ContainsKey(k), hoja.Cells(f, columnas(k)).Text.Trim, ""))).ToArray)
                 importados += 1
             Next
         End Using

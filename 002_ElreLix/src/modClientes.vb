@@ -199,7 +199,7 @@ Module modClientes
                 cif = cif.Replace("CIF:", "")
                 cif = cif.Replace(".", "")
 
-                If Not IsNothing(.Range("G" & CStr(i)).Value()) Then : telefono = textoSql(.Range("G" & CStr(i)).Value.ToString.ToUpper.Trim) : Else : telefono = "" : End If
+                If Not IsNothing(.Range("I" & CStr(i)).Value()) Then : telefono = textoSql(.Range("I" & CStr(i)).Value.ToString.ToUpper.Trim) : Else : telefono = "" : End If
 
                 telefono2 = ""
                 fax = ""

@@ -1,9 +1,12 @@
 ' Stand-in for Word automation (Microsoft.Office.Interop.Word): no Office can be had here.
-' A document holds its text (read from a .docx's paragraphs, or a plain file); Save and SaveAs
-' write that text. Printing has no device here: PrintOut is accepted.
+' A document holds its text, one paragraph per line (read from a .docx's paragraphs, an .rtf's
+' text, or a plain file); Save and SaveAs write it in the file's format: a .docx of those
+' paragraphs, with wdFormatPDF a PDF of them (stubs/ElreLix/Pdf/TextoPdf.vb), else plain text.
+' Printing has no device here: PrintOut is accepted.
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Runtime.InteropServices
+Imports System.Text.RegularExpressions
 
 Namespace Global.Microsoft.Office.Interop.Word
 
@@ -59,6 +62,12 @@ Namespace Global.Microsoft.Office.Interop.Word
                     Dim w As XNamespace = "http://schemas.openxmlformats.org/wordprocessingml/2006/main"
                     doc.texto = String.Join(vbCr, From p In XDocument.Load(xml).Descendants(w + "p") Select String.Concat(From t In p.Descendants(w + "t") Select t.Value))
                 End Using
+            ElseIf Path.GetExtension(ruta).ToLowerInvariant() = ".rtf" Then
+                ' The text of the RTF: the font table and control words go, \par ends a paragraph.
+                Dim rtf = Regex.Replace(File.ReadAllText(ruta), "\{\\fonttbl(\{[^}]*\}|[^{}])*\}", "")
+                doc.texto = Regex.Replace(rtf, "\\u(-?\d+)\??|\\'([0-9a-f]{2})|\\(par|line|tab)\b ?|\\([\\{}])|\\[a-z]+-?\d* ?|[{}\r\n]",
+                    Function(m) If(m.Groups(1).Success, ChrW(CInt(m.Groups(1).Value) And &HFFFF).ToString, If(m.Groups(2).Success, Chr(Convert.ToInt32(m.Groups(2).Value, 16)).ToString,
+                        If(m.Groups(3).Success, If(m.Groups(3).Value = "tab", vbTab, If(m.Groups(3).Value = "par", vbCr, ChrW(11).ToString)), m.Groups(4).Value))), RegexOptions.IgnoreCase).TrimEnd(ChrW(13))
             Else
                 doc.texto = File.ReadAllText(ruta)
             End If
@@ -81,7 +90,22 @@ Namespace Global.Microsoft.Office.Interop.Word
         End Sub
 
         Public Sub Save()
-            File.WriteAllText(FullName, texto)
+            If Path.GetExtension(FullName).ToLowerInvariant() <> ".docx" Then File.WriteAllText(FullName, texto) : Return
+            Dim w As XNamespace = "http://schemas.openxmlformats.org/wordprocessingml/2006/main"
+            Dim cuerpo As New XElement(w + "document", New XAttribute(XNamespace.Xmlns + "w", w.NamespaceName), New XElement(w + "body",
+                From p In texto.Split(ChrW(13)) Select New XElement(w + "p", New XElement(w + "r", New XElement(w + "t", New XAttribute(XNamespace.Xml + "space", "preserve"), p)))))
+            Dim partes As New Dictionary(Of String, String) From {
+                {"[Content_Types].xml", "<Types xmlns=""http://schemas.openxmlformats.org/package/2006/content-types""><Default Extension=""rels"" ContentType=""application/vnd.openxmlformats-package.relationships+xml""/><Default Extension=""xml"" ContentType=""application/xml""/><Override PartName=""/word/document.xml"" ContentType=""application/vnd.openxmlformats-officedocument.wordprocessingml.document.main+xml""/></Types>"},
+                {"_rels/.rels", "<Relationships xmlns=""http://schemas.openxmlformats.org/package/2006/relationships""><Relationship Id=""rId1"" Type=""http://schemas.openxmlformats.org/officeDocument/2006/relationships/officeDocument"" Target=""word/document.xml""/></Relationships>"},
+                {"word/document.xml", cuerpo.ToString(SaveOptions.DisableFormatting)}}
+            File.Delete(FullName)
+            Using zip As ZipArchive = ZipFile.Open(FullName, ZipArchiveMode.Create)
+                For Each parte In partes
+                    Using escritor As New StreamWriter(zip.CreateEntry(parte.Key).Open())
+                        escritor.Write("<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?>" & parte.Value)
+                    End Using
+                Next
+            End Using
         End Sub
 
         Public Sub SaveAs(FileName As Object, Optional FileFormat As Object = Nothing, Optional LockComments As Object = Nothing, Optional Password As Object = Nothing,
@@ -90,7 +114,7 @@ Namespace Global.Microsoft.Office.Interop.Word
                           Optional SaveAsAOCELetter As Object = Nothing, Optional Encoding As Object = Nothing, Optional InsertLineBreaks As Object = Nothing,
                           Optional AllowSubstitutions As Object = Nothing, Optional LineEnding As Object = Nothing, Optional AddBiDiMarks As Object = Nothing)
             FullName = Path.GetFullPath(CStr(FileName).Replace("\"c, Path.DirectorySeparatorChar))
-            Save()
+            If WdSaveFormat.wdFormatPDF.Equals(FileFormat) Then ElreLix.Stubs.TextoPdf.Escribir(FullName, texto.Split(ChrW(13), ChrW(11))) Else Save()
         End Sub
 
         Public Sub Close(Optional SaveChanges As Object = Nothing)

@@ -45,6 +45,24 @@ Public Class DocumentosTests
         End Using
     End Sub
 
+    ' El texto de un .docx: el de sus párrafos, seguido.
+    Private Shared Function TextoDocx(ruta As String) As String
+        Dim zip = Activator.CreateInstance(Type.GetType("System.IO.Compression.ZipArchive, System.IO.Compression, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089", True), File.OpenRead(ruta))
+        Dim xml As New Xml.XmlDocument
+        xml.Load(CType(zip.GetEntry("word/document.xml").Open(), Stream))
+        Return xml.InnerText
+    End Function
+
+    ' Un libro con las filas dadas desde la celda «desde» de su primera hoja.
+    Private Shared Function Libro(desde As String, ParamArray filas As Object()()) As String
+        Dim ruta = Path.Combine(Carpeta(), "libro.xlsx")
+        Using paquete As New ExcelPackage(New FileInfo(ruta))
+            paquete.Workbook.Worksheets.Add("Hoja1").Cells(desde).LoadFromArrays(filas)
+            paquete.Save()
+        End Using
+        Return ruta
+    End Function
+
     Private Shared Function Carpeta() As String
         Dim c = Path.Combine(Path.GetTempPath(), "ElreLix.DocumentosTests." & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(c)
@@ -79,6 +97,61 @@ Public Class DocumentosTests
             Assert.Contains("| Recarga de polvo |", paginas(1))
         End Using
         Directory.Delete(c, True)
+    End Sub
+
+    ' El botón Word de frmEditarContratoMantenimiento escribe el contrato, que Word guarda como PDF
+    ' (modComunes.convertirWordPdf).
+    <Fact>
+    Public Sub ContratoDeMantenimientoGuardadoComoPdf()
+        EmpresaDelPrograma()
+        PruebasBd.Sql("INSERT INTO extintor_contratomantenimiento (id, fecha, idcliente, extintores, duracion, periodo) VALUES (5, '2026-03-02', 101, 1, '1', 'año')")
+        SinAvisos(Sub() Llamar("modExtintores", "imprimirContratoMantenimiento", 5))
+        Dim pdf = CStr(Llamar("modComunes", "convertirWordPdf", Path.Combine(Path.GetTempPath(), "Contrato mantenimiento 5.rtf")))
+        Dim texto = ProgramaTests.TextoPdf(pdf)
+        Assert.StartsWith("CONTRATO DE MANTENIMIENTO", texto)
+        Assert.Contains("como CLIENTE, Ana Núñez Gil, con NIF 12345678Z", texto)
+        Assert.Contains("equipos del cliente: extintores.", texto)
+    End Sub
+
+    ' Diploma de un alumno de un grupo (modAcademia.diploma, desde Formaciones del cliente).
+    <Fact>
+    Public Sub DiplomaDeUnAlumnoDelGrupo()
+        EmpresaDelPrograma()
+        PruebasBd.Sql("INSERT INTO acd_cursos (id, nombre, horasteoria, horaspractica, modalidad) VALUES (3, 'Manipulador de alimentos', 10, 5, 'Presencial')")
+        PruebasBd.Sql("INSERT INTO acd_grupos (id, idcurso, fechainicio, fechafin) VALUES (4, 3, '2026-02-02', '2026-02-06')")
+        PruebasBd.Sql("INSERT INTO acd_gruposalumnos (id, idgrupo, idalumno) VALUES (6, 4, 101)")
+        Llamar("modAcademia", "diploma", 6)
+        Dim texto = TextoDocx(Path.Combine(Path.GetTempPath(), "diploma.docx"))
+        Assert.Contains("Ana Núñez Gil, con DNI 12345678Z", texto)
+        Assert.Contains("el curso Manipulador de alimentos, de 15", texto)
+        Assert.Contains("del 02/02/2026 al 06/02/2026", texto)
+    End Sub
+
+    ' Importar de Excel en el listado de clientes: nombre en B, provincia en G, CIF en H, teléfono en I.
+    <Fact>
+    Public Sub ClientesImportadosDeExcelGuardanTelefonoYProvincia()
+        EmpresaDelPrograma()
+        Dim ruta = Libro("B3", New Object() {"Bar Sol", "", "Feria 1", "41700", "Dos Hermanas", "Sevilla", "B11111111", "955000111"},
+                         New Object() {"Taller Luz", "", "Mar 2", "46001", "Valencia", "Valencia", "22222222J", "963000222"})
+        Assert.True(Llamar("modClientes", "importarExcel", ruta))
+        Dim filas = Consultar("SELECT cif, poblacion, provincia, telefono FROM ing_clientes WHERE cif IN ('B11111111', '22222222J') ORDER BY cif")
+        Assert.Equal({"22222222J|VALENCIA|VALENCIA|963000222", "B11111111|DOS HERMANAS|SEVILLA|955000111"}, filas.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+    End Sub
+
+    ' Importar de Excel en el listado de datos comunes (frmImportarDatos), y el listado que los busca.
+    <Fact>
+    Public Sub DatosImportadosDeExcelSalenEnElListado()
+        EmpresaDelPrograma()
+        PruebasBd.Sql("DELETE FROM " & Usuario & "_god_comun.datos WHERE cif IN ('33333333P', '44444444A')")
+        Dim ruta = Libro("A1", New Object() {"cif", "nombre", "apellido1"}, New Object() {"33333333P", "Eva", "Quintanilla"}, New Object() {"44444444A", "Luis", "Quintanilla"})
+        Using importar As New ElreLix.frmImportarDatos
+            Assert.Equal(2, importar.importar(ruta))
+        End Using
+        Using listado As New ElreLix.frmListadoDatos
+            listado.txtbusca.Text = "Quintanilla"
+            listado.cargarListado()
+            Assert.Equal({"Eva Quintanilla |33333333P", "Luis Quintanilla |44444444A"}, listado.lvListado.Items.Cast(Of Windows.Forms.ListViewItem).Select(Function(i) i.SubItems(1).Text & "|" & i.SubItems(2).Text))
+        End Using
     End Sub
 
 End Class
