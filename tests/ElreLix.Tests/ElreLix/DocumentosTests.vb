@@ -4,6 +4,7 @@ Imports OfficeOpenXml
 ' por el sustituto de Word) e importaciones de Excel, sobre bases común y de empresa creadas por el
 ' propio programa en MariaDB. Los módulos del programa son Friend: se llaman por su nombre.
 Public Class DocumentosTests
+    Implements IDisposable
     Private Const ID As Integer = 9151
 
     Private Shared Function Consultar(sql As String, Optional bd As String = Nothing) As DataTable
@@ -11,25 +12,41 @@ Public Class DocumentosTests
     End Function
 
     Private Shared creada As Boolean
+    ' Las globales del programa como estaban antes de la prueba, que Dispose devuelve.
+    Private ReadOnly previos As New Dictionary(Of String, Object)
 
-    ' La empresa activa «ID», con su actividad, en bases creadas por el programa (una vez por clase);
-    ' RWEMPRESA como la lee.
-    Private Shared Sub EmpresaDelPrograma()
-        If creada Then Exit Sub
-        creada = True
-        PruebasBd.Empresa("documentos")
-        Dim comun = Usuario & "_god_comun"
-        Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
-        Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", Usuario & "_god_emp_pruebas_documentos", 0.0, Nothing, True)
-        Fijar("modComunes", "IDEMPRESAACTIVA", ID)
-        For Each orden In {"DELETE FROM " & comun & ".empresas WHERE id=" & ID, "DELETE FROM " & comun & ".empresa_actividades WHERE id=" & ID,
-                           "INSERT INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, provincia, pais, telefono, telefono2, fax, email, provinciaregistro, reg_industrial, modeloFactura) " &
-                           "VALUES (" & ID & ", 'B12345678', 'Extintores Ñandú SL', '', '', 'CL', 'Mayor', '1', '', '', '', '28001', 'Madrid', 'Madrid', 'ESPAÑA', '910000000', '', '', '', '', '', '')",
-                           "INSERT INTO " & comun & ".empresa_actividades (id, idempresa, seriefactura, digitosNumFactura) VALUES (" & ID & ", " & ID & ", 'F', 4)",
-                           "INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2) VALUES (101, '12345678Z', 'Ana', 'Núñez', 'Gil'), (102, 'B87654321', 'Hostal Peña', '', '')"}
-            PruebasBd.Sql(orden)
+    Private Sub Poner(modulo As String, campo As String, valor As Object)
+        If Not previos.ContainsKey(modulo & "." & campo) Then previos(modulo & "." & campo) = Miembro(modulo, campo)
+        Fijar(modulo, campo, valor)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p In previos
+            Fijar(p.Key.Split("."c)(0), p.Key.Split("."c)(1), p.Value)
         Next
-        Fijar("modComunes", "RWEMPRESA", Consultar("SELECT * FROM empresas WHERE id=" & ID, comun).Rows(0))
+    End Sub
+
+    ' La empresa activa «ID», con su actividad y dos clientes, en bases creadas por el programa (una
+    ' vez por clase); RWEMPRESA como la lee.
+    Private Sub EmpresaDelPrograma()
+        Dim comun = Usuario & "_god_comun", bd = Usuario & "_god_emp_pruebas_documentos"
+        Poner("modConexionServer", "bdEmpresaServer", Miembro("modConexionServer", "bdEmpresaServer"))
+        If Not creada Then
+            PruebasBd.Empresa("documentos")
+            Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
+            Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", bd, 0.0, Nothing, True)
+            For Each orden In {"DELETE FROM " & comun & ".empresas WHERE id=" & ID, "DELETE FROM " & comun & ".empresa_actividades WHERE id=" & ID,
+                               "INSERT INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, provincia, pais, telefono, telefono2, fax, email, provinciaregistro, reg_industrial, modeloFactura) " &
+                               "VALUES (" & ID & ", 'B12345678', 'Extintores Ñandú SL', '', '', 'CL', 'Mayor', '1', '', '', '', '28001', 'Madrid', 'Madrid', 'ESPAÑA', '910000000', '', '', '', '', '', '')",
+                               "INSERT INTO " & comun & ".empresa_actividades (id, idempresa, digitosNumFactura) VALUES (" & ID & ", " & ID & ", 4)",
+                               "INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2) VALUES (101, '12345678Z', 'Ana', 'Núñez', 'Gil'), (102, 'B87654321', 'Hostal Peña', '', '')"}
+                PruebasBd.Sql(orden)
+            Next
+            creada = True
+        End If
+        Poner("modConexionServer", "bdEmpresaServer", bd)
+        Poner("modComunes", "IDEMPRESAACTIVA", ID)
+        Poner("modComunes", "RWEMPRESA", Consultar("SELECT * FROM empresas WHERE id=" & ID, comun).Rows(0))
     End Sub
 
     ' Cierra los avisos (MsgBox) que salgan mientras corre «accion».
