@@ -63,11 +63,11 @@ Namespace Global.Microsoft.Office.Interop.Word
                     doc.texto = String.Join(vbCr, From p In XDocument.Load(xml).Descendants(w + "p") Select String.Concat(From t In p.Descendants(w + "t") Select t.Value))
                 End Using
             ElseIf Path.GetExtension(ruta).ToLowerInvariant() = ".rtf" Then
-                ' The text of the RTF: the font table and control words go, \par ends a paragraph.
+                ' The text of the RTF: the font table and control words go, \par and \line end a paragraph.
                 Dim rtf = Regex.Replace(File.ReadAllText(ruta), "\{\\fonttbl(\{[^}]*\}|[^{}])*\}", "")
                 doc.texto = Regex.Replace(rtf, "\\u(-?\d+)\??|\\'([0-9a-f]{2})|\\(par|line|tab)\b ?|\\([\\{}])|\\[a-z]+-?\d* ?|[{}\r\n]",
-                    Function(m) If(m.Groups(1).Success, ChrW(CInt(m.Groups(1).Value) And &HFFFF).ToString, If(m.Groups(2).Success, Chr(Convert.ToInt32(m.Groups(2).Value, 16)).ToString,
-                        If(m.Groups(3).Success, If(m.Groups(3).Value = "tab", vbTab, If(m.Groups(3).Value = "par", vbCr, ChrW(11).ToString)), m.Groups(4).Value))), RegexOptions.IgnoreCase).TrimEnd(ChrW(13))
+                    Function(m) If(m.Groups(1).Success, ChrW(CInt(m.Groups(1).Value) And &HFFFF).ToString, If(m.Groups(2).Success, ChrW(Convert.ToInt32(m.Groups(2).Value, 16)).ToString,
+                        If(m.Groups(3).Success, If(m.Groups(3).Value = "tab", vbTab, vbCr), m.Groups(4).Value))), RegexOptions.IgnoreCase).TrimEnd(ChrW(13))
             Else
                 doc.texto = File.ReadAllText(ruta)
             End If
@@ -114,7 +114,7 @@ Namespace Global.Microsoft.Office.Interop.Word
                           Optional SaveAsAOCELetter As Object = Nothing, Optional Encoding As Object = Nothing, Optional InsertLineBreaks As Object = Nothing,
                           Optional AllowSubstitutions As Object = Nothing, Optional LineEnding As Object = Nothing, Optional AddBiDiMarks As Object = Nothing)
             FullName = Path.GetFullPath(CStr(FileName).Replace("\"c, Path.DirectorySeparatorChar))
-            If WdSaveFormat.wdFormatPDF.Equals(FileFormat) Then ElreLix.Stubs.TextoPdf.Escribir(FullName, texto.Split(ChrW(13), ChrW(11))) Else Save()
+            If WdSaveFormat.wdFormatPDF.Equals(FileFormat) Then ElreLix.Stubs.TextoPdf.Escribir(FullName, texto.Split({vbCrLf, vbCr, vbLf}, StringSplitOptions.None)) Else Save()
         End Sub
 
         Public Sub Close(Optional SaveChanges As Object = Nothing)
