@@ -91,9 +91,6 @@ Public Class DocumentosTests
     <Fact>
     Public Sub FacturasExportadasSeAgrupanEnUnPdfDeDosPaginas()
         EmpresaDelPrograma()
-        ' El esquema generado da a ing_facturas un digitosnumfactura propio que tapa el de la
-        ' actividad en la consulta de documentoFactura ('' > n falla): no es asunto de esta prueba.
-        PruebasBd.Sql("ALTER TABLE ing_facturas DROP COLUMN IF EXISTS digitosnumfactura")
         PruebasBd.Sql("INSERT INTO ing_facturas (id, numero, serie, fecha, idcliente, idactividad, origen) VALUES (11, '42', '', '2026-03-15', 101, " & ID & ", 'ingresos'), (12, '43', '', '2026-03-16', 102, " & ID & ", 'ingresos')")
         PruebasBd.Sql("INSERT INTO ing_facturaspartidas (idfactura, orden, concepto, cantidad, precio, subtotal, total, iva, cuotaiva) VALUES (11, 1, 'Revisión de extintores', 1, 100, 100, 100, 21, 21), (12, 1, 'Recarga de polvo', 2, 30, 60, 60, 21, 12.6)")
         Dim c = Carpeta(), emitidas As New DataTable
