@@ -763,6 +763,7 @@ Public Class frmEditarAlbaranExt
                 ' "Uds.".
                 modAlmacen.guardarProducto(referencia, concepto, detalle, formatoDecimalDb(precio), ivapartida, retApartida, CDate(txtFecha.Text + lbejercicio.Text), "Servicio", "Uds.")
             Next
+            inventario("Venta")
 
             ' The specifications text belongs to the company record, not to this note, so saving
             ' here changes it for every delivery note of the active company.

@@ -62,14 +62,13 @@ Module modAlmacen
         ' comprobación de nuevo producto o actualización
         Dim tablaCP As DataTable = consultar("SELECT * FROM alm_productos WHERE referencia='" & textoSql(referencia) & "'AND tipo='" & textoSql(tipo) & "' AND papelera=0", bdEmpresaServer)
         ' If no active row has this reference and type, a new product is inserted. Otherwise the
-        ' row is rewritten only when the company allows updating products, and the update matches
-        ' on reference alone.
+        ' row found is rewritten only when the company allows updating products.
         If tablaCP.Rows.Count = 0 Then
             execSql("INSERT INTO alm_productos (referencia, concepto, detalle, precio, tipoiva, tiporetencion, tipo, unidad) VALUES " &
                         "('" & textoSql(referencia) & "', '" & textoSql(concepto) & "', '" & textoSql(detalle) & "', '" & textoSql(precio) & "', '" & textoSql(ivastr) & "', '" & textoSql(retencionstr) & "', '" & textoSql(tipo) & "', '" & textoSql(unidad) & "')", bdEmpresaServer)
         ElseIf RWEMPRESA("actualizarProductos") Then
             execSql("UPDATE alm_productos SET referencia='" & textoSql(referencia) & "', concepto='" & textoSql(concepto) & "', detalle='" & textoSql(detalle) & "', precio='" & textoSql(precio) & "', tipoiva='" & textoSql(ivastr) & "', tiporetencion='" & textoSql(retencionstr) & "' " &
-            "WHERE referencia='" & textoSql(referencia) & "'", bdEmpresaServer)
+            "WHERE id=" & tablaCP.Rows(0)("id"), bdEmpresaServer)
         End If
     End Sub
 

@@ -42,20 +42,15 @@ Module modInventario
                     Next
 
                 Case "Compra"
-                    ' Same rule as in the project case: with no mark, where stays empty and every
-                    ' purchase is read.
-                    dat = consultar("SELECT MAX(sincronizadoCompras) sincronizado FROM alm_inventario", bdEmpresaServer)
-                    If dat.Rows.Count > 0 AndAlso Not IsDBNull(dat.Rows(0).Item("sincronizado")) Then
-                        where = "AND gast_compras.sincronizado > '" & formatoFechaHoraDb(CDate(dat.Rows(0).Item("sincronizado"))) & "'"
-                    End If
-                    ' Se suman solo las compras que no están en la papelera
+                    ' Se suman todas las compras del producto que no están en la papelera: el total
+                    ' sustituye al guardado, como en los otros casos.
                     Dim sql As String = "SELECT gast_compras_productos.idproducto, " &
                                         "SUM(CASE WHEN COALESCE(gast_compras.papelera, 0) = 0 THEN gast_compras_productos.cantidad ELSE 0 END) AS compras, " &
                                         "MAX(CASE WHEN COALESCE(gast_compras.papelera, 0) = 0 THEN gast_compras_productos.precio ELSE 0 END) AS precio, " &
                                         "gast_compras_productos.dto " &
                                         "FROM gast_compras_productos " &
                                         "JOIN gast_compras ON gast_compras_productos.idcompra = gast_compras.id " &
-                                        "WHERE gast_compras_productos.idproducto <> 0 " & where & " " &
+                                        "WHERE gast_compras_productos.idproducto <> 0 " &
                                         "GROUP BY gast_compras_productos.idproducto"
 
                     Dim dat2 As DataTable = consultar(sql, bdEmpresaServer)
