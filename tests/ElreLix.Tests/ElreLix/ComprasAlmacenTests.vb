@@ -1,0 +1,179 @@
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+
+' Compras, almacén y comerciales desde los listados de sus pestañas, sobre una empresa creada por el
+' programa con almacén y albarán extendido: dos materiales, un proveedor y un cliente.
+Public Class ComprasAlmacenTests
+    Implements IDisposable
+    Private Const ID As Integer = 916
+    Private Shared ReadOnly Globales As String() = {"modComunes.RWEMPRESA", "modComunes.IDEMPRESAACTIVA", "modLicencia.RWUSUARIOACTIVO", "modConexionServer.bdEmpresaServer"}
+    Private ReadOnly previos As New Dictionary(Of String, Object)
+    Private Shared comunCreada As Boolean
+
+    Public Sub New()
+        For Each g In Globales
+            previos(g) = Miembro(g.Split("."c)(0), g.Split("."c)(1))
+        Next
+        PruebasBd.Empresa("almacen")
+        Dim comun = Usuario & "_god_comun", bd = Usuario & "_god_emp_pruebas_almacen"
+        If Not comunCreada Then Llamar("modBaseServerComun", "actualizaBaseComunServer", 0.0) : comunCreada = True
+        Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", bd, 0.0, Nothing, True)
+        Fijar("modConexionServer", "bdEmpresaServer", bd)
+        Fijar("modComunes", "IDEMPRESAACTIVA", ID)
+        For Each orden In {"DELETE FROM " & comun & ".empresas WHERE id=" & ID, "DELETE FROM " & comun & ".empresa_actividades WHERE idempresa=" & ID,
+                           "INSERT INTO " & comun & ".empresas (id, cif, nombre, modIngAlbaranExt, actualizarProductos) VALUES (" & ID & ", 'B12345678', 'Talleres Ñandú SL', 1, 1)",
+                           "INSERT INTO " & comun & ".empresa_actividades (idempresa, epigrafe, descripcion, principal) VALUES (" & ID & ", '691', 'Taller', 1)",
+                           "INSERT INTO alm_productos (id, referencia, concepto, tipo, precio, tipoiva) VALUES (1, 'T1', 'Tornillo', 'Material', 10, 21), (2, 'T2', 'Tuerca', 'Material', 4, 21)",
+                           "INSERT INTO gast_proveedores (id, cif, nombre, apellido1, apellido2) VALUES (1, 'B22222222', 'Suministros', 'Gil', 'Sanz')",
+                           "INSERT INTO cont_subcuentas (subcuenta, concepto, idorigen) VALUES ('4000000001', 'Suministros', 1)",
+                           "INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2) VALUES (2, 'B33333333', 'Obras', 'Ruiz', 'Mora')",
+                           "INSERT INTO ing_clientes_locales (id, idcliente, nombrecomercial) VALUES (2, 2, 'Obras Ruiz')"}
+            PruebasBd.Sql(orden)
+        Next
+        Fijar("modComunes", "RWEMPRESA", Tabla("SELECT * FROM empresas WHERE id=" & ID, comun).Rows(0))
+        Dim usuarios = Tabla("SELECT * FROM usuarios WHERE id=0", comun)
+        Dim activo = usuarios.Rows.Add(0)
+        For Each c In usuarios.Columns.Cast(Of DataColumn).Where(Function(x) x.ColumnName.StartsWith("permiso"))
+            activo(c) = New String("7"c, 25)
+        Next
+        Fijar("modLicencia", "RWUSUARIOACTIVO", activo)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p In previos
+            Fijar(p.Key.Split("."c)(0), p.Key.Split("."c)(1), p.Value)
+        Next
+    End Sub
+
+    Private Shared Function Tabla(sql As String, Optional bd As String = Nothing) As DataTable
+        Return Llamar("modConexionServer", "consultar", sql, If(bd, Miembro("modConexionServer", "bdEmpresaServer")))
+    End Function
+
+    Private Shared Function Principal() As Form
+        Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Return formularios.GetType().GetProperty("frmPrincipal").GetValue(formularios)
+    End Function
+
+    ' WinForms en un hilo STA, como corre el programa, con la empresa activa en la ventana principal
+    ' de ese hilo (las instancias por defecto de My.Forms son de cada hilo).
+    Private Shared Sub EnSta(prueba As Action)
+        Dim fallo As Exception = Nothing
+        Dim hilo As New Thread(Sub()
+                                   Try
+                                       Control(Of Label)(Principal, "lbId").Text = ID
+                                       prueba()
+                                   Catch ex As Exception
+                                       fallo = ex
+                                   End Try
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.Start()
+        hilo.Join()
+        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
+    End Sub
+
+    ' Pulsa lo que abre el diálogo T; en un tic nuevo del reloj, en cuanto se ve, «dentro» lo rellena y lo cierra.
+    Private Shared Sub EnDialogo(Of T As Form)(abrir As Action, dentro As Action(Of T))
+        Dim fallo As Exception = Nothing
+        Dim reloj As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler reloj.Tick, Sub()
+                                   Dim aviso = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name.Contains("MessageBox"))
+                                   If aviso IsNot Nothing Then fallo = New Exception("Aviso: " & Miembro(aviso, "msgbox_text")) : aviso.Close() : Return
+                                   Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible)
+                                   If f Is Nothing Then Return
+                                   reloj.Stop()
+                                   Try
+                                       dentro(f)
+                                   Catch ex As Exception
+                                       fallo = ex
+                                       f.Dispose()
+                                   End Try
+                               End Sub
+        reloj.Start()
+        abrir()
+        reloj.Stop()
+        If fallo IsNot Nothing Then Throw New Exception("En " & GetType(T).Name, fallo)
+    End Sub
+
+    Private Shared Function Control(Of T)(f As Object, nombre As String) As T
+        Return CType(Miembro(f, nombre), T)
+    End Function
+
+    Private Shared Function Filas(lv As ListView, columna As Integer) As String()
+        Return lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(columna).Text).ToArray()
+    End Function
+
+    ' El almacén (clicbtnAlmacenStock): existencias de cada material por su concepto.
+    Private Shared Function Existencias() As String()
+        Dim listado As New ElreLix.frmListadoAlmacen
+        Control(Of Label)(listado, "lbDestino").Text = ""
+        Control(Of ComboBox)(listado, "txtEscasos").Text = "Todos"
+        Llamar("modAlmacen", "cargarComboAlmacenes", Control(Of ComboBox)(listado, "txtAlmacen"))
+        Llamar(listado, "cargarGrupos")
+        Llamar(listado, "cargarListado")
+        Dim lv = Control(Of ListView)(listado, "lvListado")
+        Dim r = lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(3).Text & " " & i.SubItems(8).Text).ToArray()
+        listado.Dispose()
+        Return r
+    End Function
+
+    ' Una compra nueva desde las compras de la pestaña Mecánica (frmEditarCompraMecanica), con sus
+    ' líneas {idproducto, referencia, concepto, cantidad, precio}; se guarda al cerrarla.
+    Private Shared Sub CompraMecanica(ParamArray lineas()() As Object)
+        Dim listado As New ElreLix.frmListadoCompras
+        Control(Of Label)(listado, "lbDestino").Text = "mecanica"
+        listado.Show()
+        EnDialogo(Of ElreLix.frmEditarCompraMecanica)(Sub() Llamar(listado, "btnAñadir_Click", listado, EventArgs.Empty),
+            Sub(f)
+                Control(Of TextBox)(f, "txtCif").Text = "B22222222"
+                Llamar(f, "cargarProveedor")
+                For Each l In lineas
+                    Llamar(f, "mostarFila", "", l(1), l(2), l(3), l(4), l(3) * l(4), 0, l(3) * l(4), 21, l(0))
+                Next
+                f.Close()
+            End Sub)
+        listado.Dispose()
+    End Sub
+
+    ' Un albarán nuevo desde el listado de albaranes, que abre frmEditarAlbaranExt con modIngAlbaranExt:
+    ' una línea por cantidad del material 1 vendido a 15.
+    Private Shared Sub AlbaranExt(ParamArray cantidades() As Double)
+        Dim listado As New ElreLix.frmListadoAlbaranes
+        listado.Show()
+        Control(Of NumericUpDown)(listado, "udEjercicio").Value = Now.Year
+        Llamar(listado, "fechasMes")
+        Llamar(listado, "cargarActividades")
+        EnDialogo(Of ElreLix.frmEditarAlbaranExt)(Sub() Llamar(listado, "btnAñadir_Click", listado, EventArgs.Empty),
+            Sub(f)
+                Control(Of TextBox)(f, "txtCif").Text = "B33333333"
+                Llamar(f, "cargarCliente")
+                For Each c In cantidades
+                    Llamar(f, "mostarFila", "", "T1", "Tornillo", "", c, 15, c * 15, 0, c * 15, 21, 0, 1)
+                Next
+                f.Close()
+            End Sub)
+        listado.Dispose()
+    End Sub
+
+    ' Un albarán del editor extendido con dos líneas del material baja sus existencias y deja su
+    ' precio; la referencia queda además como un servicio.
+    <Fact>
+    Public Sub AlbaranExtendidoBajaElAlmacenSinTocarElPrecio()
+        EnSta(Sub()
+                  AlbaranExt(4, 1)
+                  Assert.Equal({"Tornillo " & FormatNumber(-5), "Tuerca " & FormatNumber(0)}, Existencias())
+              End Sub)
+        Assert.Equal("10.0000 Material,15.0000 Servicio", Tabla("SELECT GROUP_CONCAT(precio, ' ', tipo ORDER BY id) FROM alm_productos WHERE referencia='T1'").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub ComprasDeUnMaterialYDeDosSeSumanEnElAlmacen()
+        EnSta(Sub()
+                  CompraMecanica({1, "T1", "Tornillo", 10, 2})
+                  CompraMecanica({1, "T1", "Tornillo", 5, 2})
+                  CompraMecanica({1, "T1", "Tornillo", 1, 2}, {2, "T2", "Tuerca", 3, 1})
+                  Assert.Equal({"Tornillo " & FormatNumber(16), "Tuerca " & FormatNumber(3)}, Existencias())
+              End Sub)
+    End Sub
+End Class
