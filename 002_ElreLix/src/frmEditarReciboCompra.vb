@@ -7,7 +7,7 @@ Public Class frmEditarReciboCompra
         Dim rwRecibo As DataRow
         Dim strSql As String
 
-        strSql = "SELECT gast_recibos.Id, CONCAT(gast_proveedores.cif, ' ', gast_proveedores.nombre, '  ', gast_proveedores.apellido1, ' ', gast_proveedores.apellido2) proveedor, gast_recibos.vencimiento, gast_recibos.importe, gast_recibos.concepto, gast_compras.formapago FROM (gast_proveedores INNER JOIN gast_compras ON gast_proveedores.id = gast_compras.idproveedor) INNER JOIN gast_recibos ON gast_compras.Id = gast_recibos.idcompra WHERE gast_recibos.Id=" & Me.lbidRecibo.Text & ""
+        strSql = "SELECT gast_recibos.Id, CONCAT(gast_proveedores.cif, ' ', gast_proveedores.nombre, '  ', gast_proveedores.apellido1, ' ', gast_proveedores.apellido2) proveedor, gast_recibos.vencimiento, gast_recibos.importe, gast_recibos.concepto, gast_gastos.formapago FROM (gast_proveedores INNER JOIN gast_gastos ON gast_proveedores.id = gast_gastos.idproveedor) INNER JOIN gast_recibos ON gast_gastos.Id = gast_recibos.idgasto WHERE gast_recibos.Id=" & Me.lbidRecibo.Text & ""
         rwRecibo = consultar(strSql, bdEmpresaServer).Rows(0)
 
         Me.lbProveedor.Text = rwRecibo("proveedor")

@@ -176,4 +176,45 @@ Public Class ComprasAlmacenTests
                   Assert.Equal({"Tornillo " & FormatNumber(16), "Tuerca " & FormatNumber(3)}, Existencias())
               End Sub)
     End Sub
+    ' Una factura de proveedor nueva desde las facturas de la pestaña Gastos (frmEditarGasto): 121 con
+    ' el 21 % y un solo vencimiento.
+    Private Shared Sub FacturaProveedor(numero As String)
+        Dim listado As New ElreLix.frmListadoGastos
+        listado.Show()
+        EnDialogo(Of ElreLix.frmEditarGasto)(Sub() Llamar(listado, "btnAñadir_Click", listado, EventArgs.Empty),
+            Sub(f)
+                Control(Of TextBox)(f, "txtCif").Text = "B22222222"
+                Llamar(f, "cargarProveedor")
+                Control(Of TextBox)(f, "txtNumero").Text = numero
+                Control(Of TextBox)(f, "txtTipoIva1").Text = "21"
+                Control(Of TextBox)(f, "txtTotal").Text = "121"
+                Llamar(f, "txtTotal_KeyUp", Nothing, New KeyEventArgs(Keys.D1))
+                Control(Of Button)(f, "btnAceptar").PerformClick()
+            End Sub)
+        listado.Dispose()
+    End Sub
+
+    ' Los recibos de dos facturas de proveedor salen en los recibos de la pestaña Gastos, y uno se paga
+    ' desde su ficha (frmEditarReciboCompra).
+    <Fact>
+    Public Sub RecibosDeFacturasDeProveedorSeListanYSePagan()
+        EnSta(Sub()
+                  FacturaProveedor("F-1")
+                  FacturaProveedor("F-2")
+                  Dim listado As New ElreLix.frmListadoRecibosCompra
+                  listado.Show()
+                  Dim lv = Control(Of ListView)(listado, "lvListado")
+                  Assert.Equal({"F-1", "F-2"}, Filas(lv, 2))
+                  lv.Items(0).Selected = True
+                  Llamar(listado, "lvListado_Click", lv, EventArgs.Empty)
+                  EnDialogo(Of ElreLix.frmEditarReciboCompra)(Sub() Llamar(listado, "modificarRecibo"),
+                      Sub(f)
+                          Control(Of Button)(f, "btnAñadirPago").PerformClick()
+                          Control(Of Button)(f, "btnAceptarPago").PerformClick()
+                          f.Close()
+                      End Sub)
+                  Assert.Equal({"Pagado", "Pte de pago"}, Filas(lv, 6))
+                  listado.Dispose()
+              End Sub)
+    End Sub
 End Class
