@@ -54,6 +54,7 @@ Partial Class frmEditarComercial
         Me.lbIdPatrocinador = New Label()
         Me.lbid = New Label()
         Me.btnAceptar = New Button()
+        Me.dgComisiones = New DataGridView()
         Me.SuspendLayout()
         Me.Label1.Location = New Point(8, 11)
         Me.Label1.Size = New Size(30, 22)
@@ -207,9 +208,16 @@ Partial Class frmEditarComercial
         Me.btnAceptar.Size = New Size(90, 22)
         Me.btnAceptar.Name = "btnAceptar"
         Me.btnAceptar.Text = "Aceptar"
+        ' Las comisiones del comercial: nivel (0 sus ventas, 1 el patrocinador...), concepto y porcentaje.
+        Me.dgComisiones.Location = New Point(8, 218)
+        Me.dgComisiones.Size = New Size(624, 76)
+        Me.dgComisiones.Name = "dgComisiones"
+        Me.dgComisiones.RowHeadersVisible = False
+        Me.dgComisiones.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
         Me.AutoScaleDimensions = New SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = AutoScaleMode.Font
         Me.ClientSize = New Size(640, 300)
+        Me.Controls.Add(Me.dgComisiones)
         Me.Controls.Add(Me.btnAceptar)
         Me.Controls.Add(Me.lbid)
         Me.Controls.Add(Me.lbIdPatrocinador)
@@ -256,6 +264,7 @@ Partial Class frmEditarComercial
 
     Friend WithEvents Label1 As Label
     Friend WithEvents txtCif As TextBox
+    Friend WithEvents dgComisiones As DataGridView
     Friend WithEvents Label2 As Label
     Friend WithEvents txtNombre As TextBox
     Friend WithEvents txtApellido1 As TextBox

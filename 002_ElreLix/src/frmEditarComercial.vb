@@ -25,6 +25,12 @@ Public Class frmEditarComercial
         lbNombrePatrocinador.Text = dr("patrocinador").ToString
     End Sub
 
+    ' Las comisiones del comercial tal como las leen las liquidaciones (frmEditarComisionesComerciales):
+    ' orden 0 sobre sus propias ventas, 1 la del patrocinador sobre ellas, y así hacia arriba.
+    Private Sub frmEditarComercial_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        dgComisiones.DataSource = consultar("SELECT cc.orden, c.concepto, cc.porcentaje FROM rrhh_comerciales_comisiones cc JOIN rrhh_comisiones c ON cc.idcomision=c.id WHERE cc.idcomercial=@p0 ORDER BY cc.orden", bdEmpresaServer, Val(lbid.Text))
+    End Sub
+
     ' Cada caja lleva en Tag la columna de rrhh_comerciales que guarda.
     Private Function cajas() As TextBox()
         Return {txtCif, txtNombre, txtApellido1, txtApellido2, txtVia, txtDireccion, txtNumero, txtEscalera, txtPiso, txtPuerta, txtCodigoPostal, txtPoblacion, txtProvincia, txtPais, txtIban, txtSerie}
@@ -43,10 +49,21 @@ Public Class frmEditarComercial
         columnas.Add("idPatrocinador=@p" & valores.Count) : valores.Add(Val(lbIdPatrocinador.Text))
         If lbid.Text = "" Then
             execSql("INSERT INTO rrhh_comerciales SET " & String.Join(", ", columnas), bdEmpresaServer, valores.ToArray)
+            lbid.Text = consultar("SELECT MAX(id) FROM rrhh_comerciales", bdEmpresaServer).Rows(0)(0)
         Else
             valores.Add(lbid.Text)
             execSql("UPDATE rrhh_comerciales SET " & String.Join(", ", columnas) & " WHERE id=@p" & (valores.Count - 1), bdEmpresaServer, valores.ToArray)
         End If
+        dgComisiones.EndEdit()
+        execSql("DELETE FROM rrhh_comerciales_comisiones WHERE idcomercial=@p0", bdEmpresaServer, lbid.Text)
+        For Each fila As DataRow In CType(dgComisiones.DataSource, DataTable).Select("concepto<>''")
+            Dim comision As DataTable = consultar("SELECT id FROM rrhh_comisiones WHERE concepto=@p0", bdEmpresaServer, fila("concepto"))
+            If comision.Rows.Count = 0 Then
+                execSql("INSERT INTO rrhh_comisiones (concepto) VALUES (@p0)", bdEmpresaServer, fila("concepto"))
+                comision = consultar("SELECT MAX(id) id FROM rrhh_comisiones", bdEmpresaServer)
+            End If
+            execSql("INSERT INTO rrhh_comerciales_comisiones (idcomercial, idcomision, orden, porcentaje) VALUES (@p0, @p1, @p2, @p3)", bdEmpresaServer, lbid.Text, comision.Rows(0)("id"), fila("orden"), fila("porcentaje"))
+        Next
         Me.Dispose()
     End Sub
 

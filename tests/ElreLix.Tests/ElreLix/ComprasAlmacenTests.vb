@@ -217,4 +217,43 @@ Public Class ComprasAlmacenTests
                   listado.Dispose()
               End Sub)
     End Sub
+    ' Un comercial nuevo de la pestaña Comerciales con el 10 % sobre sus ventas; su cliente tiene una
+    ' factura de 200. La liquidación nueva lo calcula, el listado lo muestra y se le hace su factura.
+    <Fact>
+    Public Sub ComisionDeUnComercialSobreLaFacturaDeSuClienteYSuFactura()
+        EnSta(Sub()
+                  Dim comerciales As New ElreLix.frmListadoComerciales
+                  Control(Of Label)(comerciales, "destino").Text = "principal"
+                  comerciales.Show()
+                  EnDialogo(Of ElreLix.frmEditarComercial)(Sub() Llamar(comerciales, "btnAñadir_Click", comerciales, EventArgs.Empty),
+                      Sub(f)
+                          Control(Of TextBox)(f, "txtCif").Text = "44444444A"
+                          Control(Of TextBox)(f, "txtNombre").Text = "Eva"
+                          Control(Of TextBox)(f, "txtSerie").Text = "C"
+                          CType(Control(Of DataGridView)(f, "dgComisiones").DataSource, DataTable).Rows.Add(0, "Venta directa", 10)
+                          Control(Of Button)(f, "btnAceptar").PerformClick()
+                      End Sub)
+                  comerciales.Dispose()
+                  PruebasBd.Sql("UPDATE ing_clientes SET idComercial=(SELECT MAX(id) FROM rrhh_comerciales) WHERE id=2")
+                  PruebasBd.Sql("INSERT INTO ing_facturas (fecha, numero, serie, idcliente, base, total) VALUES (CURDATE(), 1, 'A', 2, 200, 242)")
+                  Dim listado As New ElreLix.frmListadoComisionesComerciales
+                  Control(Of ComboBox)(listado, "txtSituacion").Text = "Todos"
+                  Control(Of Label)(listado, "lbDesdeEjercicio").Text = "/" & Now.Year
+                  Control(Of Label)(listado, "lbHastaEjercicio").Text = "/" & Now.Year
+                  listado.Show()
+                  EnDialogo(Of ElreLix.frmEditarComisionesComerciales)(Sub() Llamar(listado, "btnAñadir_Click", listado, EventArgs.Empty),
+                      Sub(f) Control(Of Button)(f, "btnAceptar").PerformClick())
+                  Dim lv = Control(Of ListView)(listado, "lvListado")
+                  Assert.Equal({"Eva " & FormatNumber(20)}, lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(3).Text.Trim & " " & i.SubItems(4).Text).ToArray())
+                  lv.Items(0).Selected = True
+                  EnDialogo(Of ElreLix.frmEditarComisionesComerciales)(Sub() Llamar(listado, "modificar"),
+                      Sub(f)
+                          Control(Of ListView)(f, "lvComerciales").Items(0).Selected = True
+                          EnDialogo(Of ElreLix.frmEditarFacturaComercial)(Sub() Control(Of ToolStripButton)(f, "btnAutofactura").PerformClick(), Sub(factura) factura.Close())
+                          f.Close()
+                      End Sub)
+                  listado.Dispose()
+              End Sub)
+        Assert.Equal("C 20.00 24.20", Tabla("SELECT CONCAT(serie, ' ', base, ' ', total) FROM rrhh_Comercialesfacturas").Rows(0)(0))
+    End Sub
 End Class
