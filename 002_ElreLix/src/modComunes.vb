@@ -302,7 +302,7 @@ Module modComunes
 
         Try
             Dim recortada As New Bitmap(areaRecorte.Width, areaRecorte.Height)
-            recortada.SetResolution(imagen.HorizontalResolution, imagen.VerticalResolution)
+            If imagen.HorizontalResolution > 0 Then recortada.SetResolution(imagen.HorizontalResolution, imagen.VerticalResolution)
 
             Using g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(recortada)
                 g.Clear(Color.White)

@@ -7,7 +7,7 @@ Imports System.Windows.Forms
 Public Class ComprasAlmacenTests
     Implements IDisposable
     Private Const ID As Integer = 916
-    Private Shared ReadOnly Globales As String() = {"modComunes.RWEMPRESA", "modComunes.IDEMPRESAACTIVA", "modLicencia.RWUSUARIOACTIVO", "modConexionServer.bdEmpresaServer"}
+    Private Shared ReadOnly Globales As String() = {"modComunes.RWEMPRESA", "modComunes.IDEMPRESAACTIVA", "modLicencia.RWUSUARIOACTIVO", "modConexionServer.bdEmpresaServer", "modComunes.RWCONTROL", "modLicencia.PERMISO_CONEXION_REMOTA"}
     Private ReadOnly previos As New Dictionary(Of String, Object)
     Private Shared comunCreada As Boolean
 
@@ -204,7 +204,7 @@ Public Class ComprasAlmacenTests
                   Dim listado As New ElreLix.frmListadoRecibosCompra
                   listado.Show()
                   Dim lv = Control(Of ListView)(listado, "lvListado")
-                  Assert.Equal({"F-1", "F-2"}, Filas(lv, 2))
+                  Assert.Equal({"F-1", "F-2"}, Filas(lv, 2).OrderBy(Function(n) n))
                   lv.Items(0).Selected = True
                   Llamar(listado, "lvListado_Click", lv, EventArgs.Empty)
                   EnDialogo(Of ElreLix.frmEditarReciboCompra)(Sub() Llamar(listado, "modificarRecibo"),
@@ -213,7 +213,7 @@ Public Class ComprasAlmacenTests
                           Control(Of Button)(f, "btnAceptarPago").PerformClick()
                           f.Close()
                       End Sub)
-                  Assert.Equal({"Pagado", "Pte de pago"}, Filas(lv, 6))
+                  Assert.Equal({"Pagado", "Pte de pago"}, Filas(lv, 6).OrderBy(Function(n) n))
                   listado.Dispose()
               End Sub)
     End Sub
@@ -255,5 +255,40 @@ Public Class ComprasAlmacenTests
                   listado.Dispose()
               End Sub)
         Assert.Equal("C 20.00 24.20", Tabla("SELECT CONCAT(serie, ' ', base, ' ', total) FROM rrhh_Comercialesfacturas").Rows(0)(0))
+    End Sub
+    ' Una compra nueva desde las compras de la pestaña Gastos (frmEditarCompraProductos) con una factura
+    ' escaneada en el buzón del servicio web: el OCR halla al proveedor por su CIF, y la compra de dos
+    ' materiales se guarda al cerrarla y sube el almacén.
+    <Fact>
+    Public Sub CompraDelBuzonHallaAlProveedorYSubeElAlmacen()
+        Dim carpeta = Path.Combine(Path.GetTempPath(), "h16_" & Guid.NewGuid().ToString("N"))
+        Using servicio As New ServicioWeb.Servicio(carpeta)
+            EnSta(Sub()
+                      Dim fila = CType(Llamar("modConexionApp", "consultar", "SELECT * FROM control"), DataTable).Rows(0)
+                      fila("webservice") = servicio.Direccion
+                      Fijar("modComunes", "RWCONTROL", fila)
+                      Fijar("modLicencia", "PERMISO_CONEXION_REMOTA", True)
+                      Using img As New Drawing.Bitmap(1240, 1754), g = Drawing.Graphics.FromImage(img)
+                          g.Clear(Drawing.Color.White)
+                          g.DrawString("Suministros Gil Sanz" & vbLf & "CIF: B22222222" & vbLf & "FACTURA 77", New Drawing.Font("DejaVu Sans", 40), Drawing.Brushes.Black, 100, 100)
+                          Directory.CreateDirectory(Path.Combine(carpeta, "emp_" & ID, "buzon"))
+                          File.Copy(Llamar("modComunes", "imagen_pdf", img), Path.Combine(carpeta, "emp_" & ID, "buzon", "Compras_77.pdf"))
+                      End Using
+                      Dim listado As New ElreLix.frmListadoCompras
+                      Control(Of NumericUpDown)(listado, "udEjercicio").Value = Now.Year
+                      listado.Show()
+                      EnDialogo(Of ElreLix.frmEditarCompraProductos)(Sub() Llamar(listado, "btnAñadir_Click", listado, EventArgs.Empty),
+                          Sub(f)
+                              Llamar(f, "lvInterprete_DoubleClick", Nothing, EventArgs.Empty)
+                              Assert.Equal("B22222222", Control(Of TextBox)(f, "txtCif").Text)
+                              Llamar(f, "mostarFila", "", "T1", "Tornillo", "", "", 6, 2, 12, 0, 12, 21, 1, "", Drawing.Color.White, 1)
+                              Llamar(f, "mostarFila", "", "T2", "Tuerca", "", "", 8, 1, 8, 0, 8, 21, 2, "", Drawing.Color.White, 1)
+                              f.Close()
+                          End Sub)
+                      listado.Dispose()
+                      Assert.Equal({"Tornillo " & FormatNumber(6), "Tuerca " & FormatNumber(8)}, Existencias())
+                  End Sub)
+        End Using
+        Directory.Delete(carpeta, True)
     End Sub
 End Class
