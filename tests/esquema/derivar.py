@@ -137,7 +137,7 @@ def estados(texto):
         # A read that the code makes only if the rows have the column (Columns.Contains) adds none.
         guardadas.update(x.lower() for x in re.findall(r'Columns\.Contains\(\s*"(\w+)"', crudo))
         filas[")"] = fuente(unir(piezas, vars_)[0].split("{,}")[:1], base)
-        # A read that sets a check box or stands alone as a condition marks a flag.
+        # Each read of a row's column by name, with how the code uses it (uso).
         lecturas = [(filas[v][0], t, c, "?" * (c.lower() in guardadas) + uso(crudo[:m.start()], crudo[m.end():], numericas))
                     for m in re.finditer(r'(\b\w+|\))(?:\.Rows\([^()]*\))?(?:(?:\.Item)?\(\s*"(\w+)"\s*\)|!(\w+))', crudo)
                     for v, c in [(m.group(1), m.group(2) or m.group(3))] if filas.get(v) and c.lower() not in filas[v][1]
@@ -274,7 +274,7 @@ def ficheros():
         if os.path.basename(f) != GENERADO:
             yield os.path.basename(f), estados(open(f, encoding="utf-8", errors="replace").read())
 
-def analizar(sql, base, cual, tablas, de_comun, escritas=set(), sombras=defaultdict(set)):
+def analizar(sql, base, cual, tablas, de_comun, escritas=None, sombras=None):
     if not re.search(r"\b(select|insert|update|delete)\b", sql, re.I) or re.match(r"\s*(create|alter|drop)\b", sql, re.I):
         return
     if cual == "comun":
@@ -284,6 +284,7 @@ def analizar(sql, base, cual, tablas, de_comun, escritas=set(), sombras=defaultd
                 tablas[m.group(1).lower()][m.group(2).lower()]
     if base != cual:
         return
+    escritas, sombras = set() if escritas is None else escritas, defaultdict(set) if sombras is None else sombras
     limpio = re.sub(r"(?i)\w*_god_comun\.\w+(\.\w+)?|\bon\s+duplicate\s+key\s+update\b.*|--[^\n]*", " ", sql)
     limpio = re.sub(r"\{[^{}]*\}_god_comun\.\w+(\.\w+)?", " ", limpio)
     alias = {}
