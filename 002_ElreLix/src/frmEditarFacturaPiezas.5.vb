@@ -161,7 +161,7 @@ Partial Public Class frmEditarFacturaPiezas
             Exit Sub
         End If
         Dim row = consultar("SELECT * FROM ing_facturasPiezas WHERE id=" & lbidfactura.Text & "", bdEmpresaServer).Rows(0)
-        If MsgBox("¿Seguro que deseas eliminar la factura numero " & row("numero") & " de " & row("cliente"), vbQuestion + vbYesNo, "Pregunta") = vbYes Then
+        If MsgBox("¿Seguro que deseas eliminar la factura numero " & row("numero") & " de " & txtNombreCliente.Text, vbQuestion + vbYesNo, "Pregunta") = vbYes Then
 
             execSql("UPDATE ing_facturasPiezas SET papelera=True, sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbidfactura.Text & "", bdEmpresaServer)
             execSql("DELETE FROM ing_recibos WHERE idfactura=" & lbidfactura.Text & "", bdEmpresaServer)
