@@ -440,9 +440,9 @@ Partial Module modBaseServerEmpresa
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinformeinspeccionpartidas INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinspeccionalarmas INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN na VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN no VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN si VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN na BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN no BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN si BOOLEAN DEFAULT False", version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -464,9 +464,9 @@ Partial Module modBaseServerEmpresa
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinformeinspeccionpartidas INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinspeccionbies INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN na VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN no VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN si VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN na BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN no BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN si BOOLEAN DEFAULT False", version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -489,9 +489,9 @@ Partial Module modBaseServerEmpresa
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinformeinspeccionpartidas INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinspeccionextintores INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN na VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN no VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN si VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN na BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN no BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN si BOOLEAN DEFAULT False", version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -514,9 +514,9 @@ Partial Module modBaseServerEmpresa
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinformeinspeccionpartidas INT(11) DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinspeccionsenalizacion INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN na VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN no VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN si VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN na BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN no BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN si BOOLEAN DEFAULT False", version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -1057,8 +1057,8 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN email BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN finvigencia DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idcliente INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN noficicadoemail VARCHAR(150) DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN noficicadowhatsapp VARCHAR(150) DEFAULT ''", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN noficicadoemail BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN noficicadowhatsapp BOOLEAN DEFAULT False", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN proximo DATE", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN recurencia VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN whatsapp BOOLEAN DEFAULT False", version)

@@ -142,9 +142,9 @@ def estados(texto):
                     for m in re.finditer(r'(\b\w+|\))(?:\.Rows\([^()]*\))?(?:(?:\.Item)?\(\s*"(\w+)"\s*\)|!(\w+))', crudo)
                     for v, c in [(m.group(1), m.group(2) or m.group(3))] if filas.get(v) and c.lower() not in filas[v][1]
                     for t in [filas[v][3].get(c.lower()) if filas[v][3] is not None else filas[v][2]] if t]
-        numericas.update(re.findall(r"(?i)\b(?:dim|private|public)\s+(\w+)\s+as\s+(integer|double|decimal|long|single)\b", codigo))
-        # A variable that holds a value formatted for the database, or that is declared as a number,
-        # counts as such a value where SQL writes it.
+        numericas.update(re.findall(r"(?i)\b(?:dim|private|public)\s+(\w+)\s+as\s+(integer|double|decimal|long|single|boolean)\b", codigo))
+        # A variable that holds a value formatted for the database, or that is declared as a number
+        # or a flag, counts as such a value where SQL writes it.
         m = re.match(r"(?i)(?:dim\s+)?(\w+)(?:\s+as\s+\w+)?\s*=\s*(formato\w+Db\(.*\))$", crudo.strip())
         if m:
             valores_[m.group(1)] = m.group(2)
@@ -205,7 +205,7 @@ def fuente(textos, base):
 
 def uso(antes, despues, numericas):
     """How the code uses a value that it reads from a row: as a flag (a check box, a bare
-    condition, CBool), a number (CDbl, FormatNumber..., a numeric variable), the name of a VAT or
+    condition, CBool, a Boolean variable), a number (CDbl, FormatNumber..., a numeric variable), the name of a VAT or
     withholding type (ivaValor, retencionValor), content such as an image or the boxes of a
     layout (Base64ToImage, mapearImagenInterprete), or tested for NULL."""
     if re.search(r"\.Checked\s*=\s*\(*\s*$|^\s*(If|ElseIf)\s+$", antes) and re.match(r"\)*\s*(Then\b|$)", despues) or re.search(r"\bCBool\(\s*$", antes):
@@ -216,8 +216,10 @@ def uso(antes, despues, numericas):
         return "nombre"
     if re.search(r"\b(Base64ToImage|mapearImagenInterprete)\(\s*$", antes):
         return "contenido"
-    m = re.search(r"(?i)(\b(CDbl|CDec|CInt|CLng|FormatNumber|FormatCurrency)\(\s*|\bas\s+(integer|double|decimal|long|single)\s*=\s*|\b(\w+)\s*=\s*)$", antes)
+    m = re.search(r"(?i)(\b(CDbl|CDec|CInt|CLng|FormatNumber|FormatCurrency)\(\s*|\bas\s+(integer|double|decimal|long|single|boolean)\s*=\s*|\b(\w+)\s*=\s*)$", antes)
     if m and (m.group(4) is None or m.group(4) in numericas):
+        if re.match(r"(?i)boolean", m.group(3) or numericas.get(m.group(4)) or ""):
+            return "=True"
         return "entero" if re.match(r"(?i)CInt|CLng|integer|long", m.group(2) or m.group(3) or numericas[m.group(4)]) else "numero"
     return ""
 
@@ -252,7 +254,7 @@ def tipo(col, valores):
     # A text box's own text, written as it is typed (not through a number or date formatter).
     entero = "entero" in usos or any(re.fullmatch(r"\s*\{\w+ As (Integer|Long)\}\s*", x) for x in valores)
     caja = not numero and not entero and re.search(r"'\{(?:textoSql\()?txt\w*\.Text\b[^{}]*\}'|\{sqlTexto\(txt\w*\.Text\)\}", v)
-    bandera = c in ("papelera", "contabilizado", "activo", "bloqueado", "cobrado", "pagado", "enviado", "facturado", "realizada", "realizado", "presentado", "predeterminado", "seleccionado", "leido", "firmado", "cerrado", "anulada", "anulado", "pdf", "revisar") or re.search(r"=\s*(True|False)\b", v) and not re.search(r"Dec2Sql|formatoDecimalDb|SqlValor", v) or any(re.fullmatch(r"\s*(True|False)\s*", x, re.I) for x in valores)
+    bandera = c in ("papelera", "contabilizado", "activo", "bloqueado", "cobrado", "pagado", "enviado", "facturado", "realizada", "realizado", "presentado", "predeterminado", "seleccionado", "leido", "firmado", "cerrado", "anulada", "anulado", "pdf", "revisar") or re.search(r"=\s*(True|False)\b", v) and not re.search(r"Dec2Sql|formatoDecimalDb|SqlValor", v) or any(re.fullmatch(r"\s*(True|False|'?\{\w+ As Boolean\}'?)\s*", x, re.I) for x in valores)
     if not caja and not bandera and (entero and not numero or c.startswith("id") or c.endswith("id") or c.startswith("num") and (numero or not c.startswith("numero")) or c in ("orden", "ejercicio", "anio", "año", "mes", "periodo_num", "copias")):
         return "INT(11) DEFAULT 0"
     if c == "fechaprecio":
