@@ -88,7 +88,7 @@ Public Class NominasTests
         Llamar("modContabilidad", "nomina", 1)
         Dim t = DirectCast(Llamar("modConexionServer", "consultar", "SELECT CONCAT(LEFT(s.subcuenta, 4), ' ', SUM(a.importe)) FROM cont_apuntes a JOIN cont_subcuentas s ON s.id=a.idsubcuenta GROUP BY LEFT(s.subcuenta, 4) ORDER BY 1",
                                         PruebasBd.Usuario & "_god_emp_pruebas_nominas"), DataTable)
-        Assert.Equal({"4650 -1535.7700", "4751 -311.4000", "4760 -896.0000", "6400 2000.0000", "6420 743.1700"}, t.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToArray())
+        Assert.Equal({"4650 -1535.77", "4751 -311.40", "4760 -896.00", "6400 2000.00", "6420 743.17"}, t.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToArray())
     End Sub
 
     Private Shared Function nomina(salario As Decimal, duracion As DuracionContrato) As ResultadoNomina
