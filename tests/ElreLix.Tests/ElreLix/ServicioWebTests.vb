@@ -120,6 +120,23 @@ Public Class ServicioWebTests
         Assert.Equal(vistos(0), vistos(1))
     End Sub
 
+    ' A company's card asks whether the web service keeps its electronic certificate: once the
+    ' program has uploaded one, the card shows it as stored.
+    <Fact>
+    Public Sub LaFichaDeLaEmpresaVeSuCertificadoGuardado()
+        Dim certificado = Copia("factura_ocr.png")
+        File.Move(certificado, certificado & ".p12")
+        Dim vistos = EnSta(Sub(notas)
+                               notas.Add(CStr(Task.Run(Function() CType(Llamar("modComunes", "subirCertificadoElectronico", EMPRESA, certificado & ".p12"), Task(Of Boolean))).Result))
+                               Dim ficha As New ElreLix.frmEditarEmpresa
+                               ficha.lbid.Text = EMPRESA.ToString()
+                               ficha.cargardatos()
+                               notas.Add(ficha.txtRutaCertificadoElectronico.Text)
+                               ficha.Dispose()
+                           End Sub)
+        Assert.Equal({"True", ">>>CERTIFICADO EXISTENTE<<<"}, vistos)
+    End Sub
+
     ' The communications tab's chat: the answer of the web service's ChatGPT relay shows in the
     ' conversation, and the relay notes the question.
     <Fact>
