@@ -14,13 +14,15 @@ Public Class ServicioWebTests
     Private Const EMPRESA As Integer = 1717, TODO As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
     Private ReadOnly raiz As String = Path.Combine(Path.GetTempPath(), "ElreLix.ServicioWeb." & Guid.NewGuid().ToString("N"))
     Private ReadOnly archivo As String = Path.Combine(raiz, "httpdocs", "archivo")
-    Private ReadOnly servicio As ServicioWeb.Servicio
+    Private ReadOnly servicio As Process, direccion As String
     Private ReadOnly previos As New Dictionary(Of FieldInfo, Object)
     Private ReadOnly controlPrevio As DataRow
     Private sshd As Process
 
     Public Sub New()
-        servicio = New ServicioWeb.Servicio(archivo)
+        ' The stand-in as a program of its own, as it runs by hand; it writes its address.
+        servicio = Process.Start(New ProcessStartInfo("mono", """" & GetType(ServicioWeb.Servicio).Assembly.Location & """ """ & archivo & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        direccion = servicio.StandardOutput.ReadLine()
         ConectarBaseApp()
         controlPrevio = Consultar("SELECT * FROM control").Rows(0)
         Llamar("modConexionServer", "conectar")
@@ -43,7 +45,7 @@ Public Class ServicioWebTests
         Dim columnas = Servidor("SELECT COLUMN_NAME, DATA_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA='" & comun & "' AND TABLE_NAME='empresas'", comun).Rows.Cast(Of DataRow)
         Servidor("UPDATE empresas SET " & String.Join(", ", columnas.Where(Function(c) c(1).ToString().Contains("char") OrElse c(1).ToString().Contains("text") OrElse c(1).ToString().Contains("int") OrElse c(1).ToString() = "decimal" OrElse c(1).ToString() = "double").Select(
             Function(c) "`" & c(0) & "`=" & If(c(0) = "modcontabilidad", "1", If(c(1).ToString().Contains("int") AndAlso c(0).ToString().StartsWith("mod"), "0", "COALESCE(`" & c(0) & "`, " & If(c(1).ToString().Contains("char") OrElse c(1).ToString().Contains("text"), "''", "0") & ")")))) & " WHERE id=" & EMPRESA, comun)
-        Llamar("modConexionApp", "execSql", "UPDATE control SET webservice=?, idempresa=?", New Object() {servicio.Direccion, EMPRESA})
+        Llamar("modConexionApp", "execSql", "UPDATE control SET webservice=?, idempresa=?", New Object() {direccion, EMPRESA})
         Guardar("modComunes", "RWCONTROL", Consultar("SELECT * FROM control").Rows(0))
         Guardar("modComunes", "IDEMPRESAACTIVA", EMPRESA)
         Guardar("modComunes", "RWEMPRESA", Servidor("SELECT * FROM empresas WHERE id=" & EMPRESA, comun).Rows(0))
@@ -59,7 +61,7 @@ Public Class ServicioWebTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If sshd IsNot Nothing AndAlso Not sshd.HasExited Then sshd.Kill()
-        servicio.Dispose()
+        servicio.Kill()
         Llamar("modConexionApp", "execSql", "UPDATE control SET webservice=?, idempresa=?", New Object() {controlPrevio("webservice"), controlPrevio("idempresa")})
         For Each p In previos
             p.Key.SetValue(Nothing, p.Value)
@@ -81,11 +83,11 @@ Public Class ServicioWebTests
                                        End Sub)
                                Dim principal = VentanaPrincipal()
                                Llamar(principal, "clicbtnComunicacionesDocumento", Nothing, EventArgs.Empty)
-                               ' What the window's notifications worker does, here on this thread: the
-                               ' worker's completion is posted to the thread that WinForms first saw.
-                               Dim trabajo As New System.ComponentModel.DoWorkEventArgs(Nothing)
-                               Llamar(principal, "bgwNotificaciones_DoWork", Nothing, trabajo)
-                               Llamar(principal, "bgwNotificaciones_RunWorkerCompleted", Nothing, New System.ComponentModel.RunWorkerCompletedEventArgs(trabajo.Result, Nothing, False))
+                               ' The window's notifications worker, started once the dialog closes.
+                               Dim trabajador = CType(Miembro(principal, "bgwNotificaciones"), System.ComponentModel.BackgroundWorker)
+                               While trabajador.IsBusy
+                                   Application.DoEvents()
+                               End While
                                Dim lista = CType(Miembro(principal, "lvNotificaciones"), ListView)
                                fallos.AddRange(lista.Items.Cast(Of ListViewItem).Where(Function(i) i.Text = "buzonGastos").Select(Function(i) i.SubItems(2).Text))
                            End Sub)
@@ -137,6 +139,34 @@ Public Class ServicioWebTests
         Assert.Equal({"True", ">>>CERTIFICADO EXISTENTE<<<"}, vistos)
     End Sub
 
+    ' The archive (frmArchivo, as the main window opens it): a document that the program stored in
+    ' the company's archive is listed over SFTP and downloaded from the web service.
+    <Fact>
+    Public Sub ElArchivoListaYDescargaUnDocumentoGuardado()
+        Dim documento = CStr(Llamar("modFunciones_comunes", "convertirImagenPdf", Copia("factura_ocr.png")))
+        Assert.True(CBool(Llamar("modComunicaciones", "publicarDocumentacion", documento, EMPRESA, "archivo", "contrato.pdf")))
+        IniciarSftp()
+        Dim vistos = EnSta(Sub(notas)
+                               Dim archivoForm As New ElreLix.frmArchivo
+                               archivoForm.txtOrigen.Text = "Archivo"
+                               notas.Add(String.Join(" ", archivoForm.lvInterprete.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text)))
+                               Despues(Sub()
+                                           archivoForm.lvInterprete.Items(0).Selected = True
+                                           archivoForm.DescargarToolStripMenuItem.PerformClick()
+                                       End Sub)
+                               ' The archive closes once the download's message has been seen.
+                               Cuando(Function() notas.Any(Function(n) n.Contains("Se descargaron")), AddressOf archivoForm.Close)
+                               archivoForm.ShowDialog()
+                           End Sub)
+        ' The listing, then the program's closing message, which names the folder that it chose.
+        Assert.Equal(2, vistos.Count)
+        Assert.Equal("contrato.pdf", vistos(0))
+        Dim descargado = Path.Combine(vistos(1).Split({vbLf}, StringSplitOptions.None)(1).Trim(), "contrato.pdf")
+        Assert.StartsWith("Descarga: Se descargaron 1 de 1 archivo(s) en:", vistos(1))
+        Assert.Equal(File.ReadAllBytes(documento), File.ReadAllBytes(descargado))
+        File.Delete(descargado)
+    End Sub
+
     ' The communications tab's chat: the answer of the web service's ChatGPT relay shows in the
     ' conversation, and the relay notes the question.
     <Fact>
@@ -145,17 +175,34 @@ Public Class ServicioWebTests
                                Dim principal = VentanaPrincipal()
                                Despues(Sub()
                                            Dim chat = Application.OpenForms.OfType(Of ElreLix.frmChatGpt).Single()
-                                           ' What the form's worker does with the message, here on this thread.
-                                           Dim trabajo As New System.ComponentModel.DoWorkEventArgs("¿Cuándo vence el 303?")
-                                           Llamar(chat, "bgwChat_DoWork", Nothing, trabajo)
-                                           Llamar(chat, "bgwChat_RunWorkerCompleted", Nothing, New System.ComponentModel.RunWorkerCompletedEventArgs(trabajo.Result, Nothing, False))
-                                           notas.AddRange(chat.dgvChat.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)))
-                                           chat.Close()
+                                           chat.txtMensaje.Text = "¿Cuándo vence el 303?"
+                                           chat.btnAceptar.PerformClick()
+                                           Cuando(Function() chat.dgvChat.Rows.Count = 2, Sub()
+                                                                                          notas.AddRange(chat.dgvChat.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(1).Value)))
+                                                                                          chat.Close()
+                                                                                      End Sub)
                                        End Sub)
                                Llamar(principal, "clicbtnComunicacionesChat", Nothing, EventArgs.Empty)
                            End Sub)
-        Assert.Equal({"Este servicio no enlaza con ChatGPT: la consulta «¿Cuándo vence el 303?» queda apuntada en registro/chatGpt.php.txt."}, vistos)
+        Assert.Equal({"¿Cuándo vence el 303?", "Este servicio no enlaza con ChatGPT: la consulta «¿Cuándo vence el 303?» queda apuntada en registro/chatGpt.php.txt."}, vistos)
         Assert.Contains("texto_usuario=¿Cuándo vence el 303?" & vbLf & "temperature=0.5", File.ReadAllText(Path.Combine(archivo, "registro", "chatGpt.php.txt")))
+    End Sub
+
+    ' Debian's openssh-server on port 22, where the archive reaches control.servidor, and the control
+    ' row's user and password as a system user whose home holds the stand-in's folder.
+    Private Sub IniciarSftp()
+        Dim orden = Process.Start("/bin/sh", "-c ""mkdir -p /run/sshd && ssh-keygen -A && (id -u " & Usuario & " >/dev/null 2>&1 || useradd -M -s /bin/sh " & Usuario & ") && usermod -d " & raiz & " " & Usuario & " && echo " & Usuario & ":" & Clave & " | chpasswd""")
+        orden.WaitForExit()
+        sshd = Process.Start("/usr/sbin/sshd", "-D -o ListenAddress=127.0.0.1:22")
+        For i = 1 To 50
+            Try
+                Using c As New Net.Sockets.TcpClient("127.0.0.1", 22)
+                End Using
+                Exit For
+            Catch
+                Thread.Sleep(100)
+            End Try
+        Next
     End Sub
 
     ' The main window of this thread (My.Forms is per thread) as it stands once the company is loaded.
@@ -173,11 +220,19 @@ Public Class ServicioWebTests
                                    Dim vigilante As New Windows.Forms.Timer With {.Interval = 300}
                                    AddHandler vigilante.Tick, Sub()
                                                                   For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not x.GetType().Namespace.StartsWith("ElreLix")).ToList()
+                                                                      ' The folder dialog is accepted on the folder that the program proposes.
+                                                                      If f.GetType().Name = "DialogForm" Then f.AcceptButton.PerformClick() : Continue For
                                                                       notas.Add(f.Text & ": " & String.Join(" ", f.GetType().GetFields(TODO).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(f))))
                                                                       f.Close()
                                                                   Next
                                                               End Sub
                                    vigilante.Start()
+                                   ' Mono's WinForms context posts to one control of the first thread that used
+                                   ' it in the process: here it is this thread's, as the main window's is.
+                                   Dim campo = GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.NonPublic Or BindingFlags.Static)
+                                   Dim previo = campo.GetValue(Nothing), propio As New Control()
+                                   propio.CreateControl()
+                                   campo.SetValue(Nothing, propio)
                                    Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
                                    AddHandler Application.ThreadException, Sub(s, e) notas.Add(e.Exception.ToString())
                                    Try
@@ -186,6 +241,7 @@ Public Class ServicioWebTests
                                        notas.Add(ex.ToString())
                                    End Try
                                    vigilante.Stop()
+                                   campo.SetValue(Nothing, previo)
                                End Sub)
         hilo.SetApartmentState(ApartmentState.STA)
         hilo.Start()
@@ -197,6 +253,17 @@ Public Class ServicioWebTests
     Private Shared Sub Despues(paso As Action)
         Dim t As New Windows.Forms.Timer With {.Interval = 500}
         AddHandler t.Tick, Sub()
+                               t.Stop()
+                               paso()
+                           End Sub
+        t.Start()
+    End Sub
+
+    ' A step run from a timer tick once the condition holds (or a minute has gone by).
+    Private Shared Sub Cuando(condicion As Func(Of Boolean), paso As Action)
+        Dim t As New Windows.Forms.Timer With {.Interval = 300}, limite = Date.Now.AddMinutes(1)
+        AddHandler t.Tick, Sub()
+                               If Not condicion() AndAlso Date.Now < limite Then Return
                                t.Stop()
                                paso()
                            End Sub
