@@ -1,4 +1,13 @@
 Imports System.ComponentModel
+Imports iText.IO.Font.Constants
+Imports iText.Kernel.Font
+Imports iText.Kernel.Geom
+Imports iText.Kernel.Pdf
+Imports iText.Layout
+Imports iText.Layout.Borders
+Imports iText.Layout.Element
+Imports iText.Layout.Properties
+Imports Excel = Microsoft.Office.Interop.Excel
 
 Public Class frmLegalicacion
     Private Sub btnBuscarRuta_Click(sender As Object, e As EventArgs) Handles btnBuscarRuta.Click
@@ -38,7 +47,7 @@ Public Class frmLegalicacion
     Private Sub bgwLegalizacion_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwLegalizacion.DoWork
         Select Case True
             Case rbPdf.Checked
-                generarLibrosPdf()
+                generarLibrosPdf(bgwLegalizacion)
             Case rbExcel.Checked
                 generarLibrosExcel(bgwLegalizacion)
             Case rbD2.Checked
@@ -76,7 +85,70 @@ Public Class frmLegalicacion
     End Sub
 #End Region
 #Region "Generar Libros PDF"
-    Private Sub generarLibrosPdf()
+    ''' <summary>
+    ''' The same books that generarLibrosExcel builds, written first to a temporary folder and then
+    ''' to PDF under the Excel names (DIARIO_2024.pdf, INVENT_CUENTAS_2024.pdf), one sheet after
+    ''' another.
+    ''' </summary>
+    Private Sub generarLibrosPdf(bgwLegalizacion As BackgroundWorker)
+        Dim temporal As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        IO.Directory.CreateDirectory(temporal)
+
+        If cbDiario.Checked Then
+            modLegalizaciones.generarDiarioExcel1(CInt(udEjercicio.Value), temporal, bgwLegalizacion)
+        End If
+        If cbBalanceSumasySaldos.Checked Or cbBalanceSituacion.Checked Or cbPerdidasyGanancias.Checked Or cpEcpn.Checked Then
+            modLegalizaciones.generarInventario1(cbBalanceSumasySaldos.Checked, cbBalanceSituacion.Checked, cbPerdidasyGanancias.Checked, cpEcpn.Checked, temporal, CInt(udEjercicio.Value), bgwLegalizacion)
+        End If
+
+        For Each libro As String In IO.Directory.GetFiles(temporal)
+            libroPdf(libro, txtRutaFichero.Text & "/" & IO.Path.GetFileNameWithoutExtension(libro) & ".pdf")
+        Next
+        IO.Directory.Delete(temporal, True)
+    End Sub
+
+    ''' <summary>
+    ''' Each sheet of the workbook starts a page with its name as title and its used cells, as the
+    ''' sheet shows them, in a table.
+    ''' </summary>
+    Private Sub libroPdf(rutaLibro As String, rutaPdf As String)
+        Dim app As New Excel.Application With {
+                .DisplayAlerts = False
+            }
+        Dim wb As Excel.Workbook = app.Workbooks.Open(rutaLibro)
+        Dim fNormal As PdfFont = PdfFontFactory.CreateFont(StandardFonts.HELVETICA, "Windows-1252")
+        Dim fNegrita As PdfFont = PdfFontFactory.CreateFont(StandardFonts.HELVETICA_BOLD, "Windows-1252")
+
+        Using w As New PdfWriter(rutaPdf)
+            Using pdf As New PdfDocument(w)
+                Using doc As New Document(pdf, PageSize.A4.Rotate())
+                    doc.SetMargins(28, 28, 28, 28)
+                    Dim primera As Boolean = True
+                    For Each hoja As Excel.Worksheet In wb.Worksheets
+                        If Not primera Then doc.Add(New AreaBreak(AreaBreakType.NEXT_PAGE))
+                        primera = False
+                        doc.Add(New Paragraph(hoja.Name).SetFont(fNegrita).SetFontSize(12).SetMarginBottom(6))
+
+                        Dim rango As Excel.Range = hoja.UsedRange
+                        Dim anchos(rango.Columns.Count - 1) As Single
+                        For c As Integer = 0 To anchos.Length - 1
+                            anchos(c) = 1
+                        Next
+                        Dim tabla As Table = New Table(UnitValue.CreatePercentArray(anchos)).UseAllAvailableWidth()
+                        For f As Integer = 1 To rango.Rows.Count
+                            For c As Integer = 1 To anchos.Length
+                                Dim texto As String = CStr(rango.Cells(f, c).Text)
+                                tabla.AddCell(New Cell(1, 1).Add(New Paragraph(texto).SetFont(fNormal).SetFontSize(7)).SetPadding(1).SetBorder(Border.NO_BORDER))
+                            Next
+                        Next
+                        doc.Add(tabla)
+                    Next
+                End Using
+            End Using
+        End Using
+
+        wb.Close(False)
+        app.Quit()
     End Sub
 #End Region
 

@@ -439,7 +439,21 @@ Partial Public Class frmPrincipal
 
     Private Sub ImformesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ImformesToolStripMenuItem.Click
         With frmListadoLibros
+            Select Case IDLICENCIA
+                Case 18
+                    .btnRequerimientoAeat.Visible = True
+                    .sii = RWEMPRESA("sii")
+                Case 73
+                    .btnRequerimientoAeat.Visible = True
+                    .btnIngresos.Visible = False
+                    .btnGastos.Visible = False
+                    .btnFacturasBienesInversion.Visible = False
+            End Select
             .udEjercicio.Value = udEjercicio.Value
+            .cargarActividades()
+            .filtradoMes = ""
+            .filtradoFechaDesde = udEjercicio.Value & "-01-01"
+            .filtradoFechaHasta = udEjercicio.Value & "-12-31"
             .ShowDialog()
         End With
     End Sub

@@ -265,10 +265,11 @@ Partial Module modLibros
                     .Range("M" & posicionIva + i).NumberFormat = "###0.00"
                 End With
             Next
+            n = Math.Max(n, posicionIva + tablaRetenciones.Rows.Count)
         End If
 
-        ' After the rate loop, n is the row just below the last rate row. That row becomes the
-        ' TOTAL row.
+        ' After the rate loops, n is the row just below the last VAT or withholding row. That row
+        ' becomes the TOTAL row.
         With ObjHojaExcel.Range("G" & n & ":M" & n & "").Borders(XlBordersIndex.xlEdgeTop)
             .LineStyle = Microsoft.Office.Interop.Excel.XlLineStyle.xlContinuous
             .Weight = Microsoft.Office.Interop.Excel.XlBorderWeight.xlThick
@@ -300,8 +301,8 @@ Partial Module modLibros
                 .NumberFormat = "###0.00"
             End With
             With .Range("N" & n)
-                ' H, J and L are blank on this row, so this adds up G + I + K + M.
-                .Value = "=SUM(G" & n & ":M" & n & ")"
+                ' Adds up G + I + K + M, leaving out the rate columns.
+                .Value = "=SUM(G" & n & ",I" & n & ",K" & n & ",M" & n & ")"
                 .NumberFormat = "###0.00"
                 .Font.Bold = True
             End With

@@ -262,6 +262,7 @@ Partial Module modLibros
                     .Range("L" & ftab + indice).NumberFormat = "###0.00"
                 End With
             Next
+            i = Math.Max(i, ftab + tablaRetenciones.Rows.Count)
         End If
         With hoja
             With DirectCast(.Range("F" & i & ":L" & i & ""), Excel.Range)
@@ -294,7 +295,7 @@ Partial Module modLibros
                 .NumberFormat = "###0.00"
             End With
             With .Range("M" & i)
-                .Value = "=SUM(F" & i & ":L" & i & ")"
+                .Value = "=SUM(F" & i & ",H" & i & ",J" & i & ",L" & i & ")"
                 .NumberFormat = "###0.00"
                 .Font.Bold = True
             End With

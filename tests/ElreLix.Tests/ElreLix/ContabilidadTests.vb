@@ -1,0 +1,197 @@
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+Imports OfficeOpenXml
+
+' Contabilidad e impuestos desde los formularios del programa, tras la licencia (el estado que deja:
+' licencia, conexión local y un usuario con todos los permisos), sobre una empresa que crea el
+' propio programa (como en ModelosTests). Las instancias por defecto de los formularios son de cada
+' hilo: lo que abre un diálogo corre entero en un hilo STA.
+Public Class ContabilidadTests
+    Implements IDisposable
+    Private Const TODO As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
+    Private ReadOnly previos As New Dictionary(Of FieldInfo, Object)
+
+    Private Sub Poner(modulo As String, campo As String, valor As Object)
+        Dim f = Programa.GetType("ElreLix." & modulo, True).GetField(campo, TODO)
+        If Not previos.ContainsKey(f) Then previos(f) = f.GetValue(Nothing)
+        f.SetValue(Nothing, valor)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p In previos
+            p.Key.SetValue(Nothing, p.Value)
+        Next
+    End Sub
+
+    Private Shared Function DeModelos(metodo As String, ParamArray args() As Object) As Object
+        Return GetType(ModelosTests).GetMethod(metodo, TODO).Invoke(Nothing, args)
+    End Function
+
+    Private Shared Function Consulta(texto As String) As DataTable
+        Return DirectCast(Llamar("modConexionServer", "consultar", texto, Miembro("modConexionServer", "bdEmpresaServer")), DataTable)
+    End Function
+
+    ' La empresa «id» del programa con su actividad principal, del mismo número, el proveedor 1 y el cliente 2, y las filas dadas.
+    Private Sub Preparar(nombre As String, id As Integer, ParamArray filas() As String)
+        Poner("modLicencia", "IDLICENCIA", 7)
+        Poner("modLicencia", "PERMISO_CONEXION_LOCAL", True)
+        Poner("modLicencia", "PERMISO_CONEXION_REMOTA", False)
+        DeModelos("empresaDelPrograma", nombre, id)
+        Dim u As New DataTable
+        For Each c In {"id", "permisoContabilidad", "permisoObligaciones"}
+            u.Columns.Add(c)
+        Next
+        Poner("modLicencia", "RWUSUARIOACTIVO", u.Rows.Add(1, New String("7"c, 25), New String("7"c, 25)))
+        Poner("modComunes", "RWCONTROL", DirectCast(Llamar("modConexionApp", "consultar", "SELECT * FROM control"), DataTable).Rows(0))
+        Dim comun = Usuario & "_god_comun"
+        For Each orden In {"DELETE FROM " & comun & ".empresa_actividades WHERE idempresa=" & id,
+                           "INSERT INTO " & comun & ".empresa_actividades (id, idempresa, epigrafe, descripcion, principal, regimen) VALUES (" & id & ", " & id & ", '691.2', 'Taller', 1, 'GENERAL')",
+                           "INSERT INTO gast_proveedores (id, cif, nombre, apellido1, apellido2, codigopostal) VALUES (1, 'B87654321', 'Asesores SL', '', '', '46002')",
+                           "INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2, codigopostal) VALUES (2, 'FR12345678901', 'Vins de Loire', '', '', '')"}.Concat(filas)
+            PruebasBd.Sql(orden)
+        Next
+        PruebasBd.Sql("UPDATE cont_subcuentas s JOIN cont_cuentas c ON c.cuenta=LEFT(s.subcuenta, 3) SET s.idcuenta=c.id")
+    End Sub
+
+    Private Shared Sub EnSta(prueba As Action)
+        Dim fallo As Exception = Nothing
+        Dim hilo As New Thread(Sub()
+                                   Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+                                   Try
+                                       prueba()
+                                   Catch ex As Exception
+                                       fallo = ex
+                                   End Try
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.Start()
+        hilo.Join()
+        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
+    End Sub
+
+    Private Shared Function Forms(nombre As String) As Object
+        Dim f = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Return f.GetType().GetProperty(nombre).GetValue(f)
+    End Function
+
+    ' Un formulario que aparece, tratado desde un tic nuevo del temporizador y cerrado después.
+    Private Shared Sub AlAbrirse(nombre As String, accion As Action(Of Form), fallos As List(Of Exception))
+        Dim t As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               Dim f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Name = nombre AndAlso x.Visible)
+                               If f Is Nothing Then Return
+                               t.Stop()
+                               Try
+                                   accion(f)
+                               Catch ex As Exception
+                                   fallos.Add(ex)
+                               End Try
+                               f.Close()
+                           End Sub
+        t.Start()
+    End Sub
+
+    ' Herramientas → Informes de la ventana principal en el ejercicio 2026, con «accion» sobre la ventana de libros.
+    Private Shared Sub Libros(id As Integer, accion As Action(Of Form))
+        EnSta(Sub()
+                  Dim principal As Object = Forms("frmPrincipal")
+                  Miembro(principal, "lbId").Text = id.ToString()
+                  Miembro(principal, "udEjercicio").Value = 2026
+                  Dim fallos As New List(Of Exception)
+                  AlAbrirse("frmListadoLibros", accion, fallos)
+                  Llamar(principal, "ImformesToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                  If fallos.Count > 0 Then Throw New Exception(fallos(0).ToString())
+              End Sub)
+    End Sub
+
+    Private Shared Function Pulsar(f As Form, boton As String) As ListView
+        DirectCast(Miembro(f, boton), Button).PerformClick()
+        Return DirectCast(Miembro(DirectCast(Miembro(f, "PnLibro"), Panel).Controls(0), "lvListado"), ListView)
+    End Function
+
+    ' Facturas recibidas de un profesional (1000 al 15 % y 500 al 7 % de retención) y una compra de
+    ' 5000, todas al 21 %; una venta de 2000 y otra del ejercicio anterior. El libro lee
+    ' cont_cuentas.codigo como número (lo arregla el issue del esquema de empresa).
+    Private Sub Facturas()
+        Preparar("libros", 1801, "UPDATE cont_cuentas SET codigo='0'", "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '60000000', 'Compras'), (2, '62300000', 'Servicios profesionales'), (3, '70000000', 'Ventas')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, idsujeto, idactividad, documento) VALUES (1, '2026-02-01', 'Fact. Recibida', 1, 1801, 'R-1'), (2, '2026-03-01', 'Fact. Recibida', 1, 1801, 'R-2'), " &
+                 "(3, '2026-04-01', 'Fact. Recibida', 1, 1801, 'R-3'), (4, '2026-05-01', 'Fact. Expedida', 2, 1801, 'F-1'), (5, '2025-05-01', 'Fact. Expedida', 2, 1801, 'F-0')",
+                 "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, re, ret, basecalculo, modelos, idtipooperacion) VALUES (1, 2, 1000, 21, 0, 15, 1, '303,111', 10), (2, 2, 500, 21, 0, 7, 1, '303,111', 10), " &
+                 "(3, 1, 5000, 21, 0, 0, 1, '303', 10), (4, 3, -2000, 21, 0, 0, 1, '303', 1), (5, 3, -999, 21, 0, 0, 1, '303', 1)")
+    End Sub
+
+    <Fact>
+    Public Sub InformesAbreLosLibrosDelEjercicio()
+        Facturas()
+        Dim filas As New List(Of Integer)
+        Libros(1801, Sub(f)
+                         filas.Add(Pulsar(f, "btnFacturasEmitidas").Items.Count)
+                         filas.Add(Pulsar(f, "btnFacturasRecibidas").Items.Count)
+                     End Sub)
+        Assert.Equal({1, 3}, filas)
+    End Sub
+
+    ' El resumen del Excel: una fila por tipo de IVA y otra por retención, y el TOTAL debajo de todas.
+    <Fact>
+    Public Sub ExcelDeFacturasRecibidasSumaElTotal()
+        Facturas()
+        Dim archivo = Path.Combine(Path.GetTempPath(), "Libro1.xlsx")
+        File.Delete(archivo)
+        Libros(1801, Sub(f)
+                         Pulsar(f, "btnFacturasRecibidas")
+                         DirectCast(Miembro(f, "btnExportarExcel"), ToolStripButton).PerformClick()
+                     End Sub)
+        Using libro As New ExcelPackage(New FileInfo(archivo))
+            Dim hoja = libro.Workbook.Worksheets(1)
+            Dim total = Enumerable.Range(1, hoja.Dimension.End.Row).First(Function(r) "TOTAL".Equals(hoja.Cells("F" & r).Value))
+            ' 6500 de base, 1365 de IVA y 185 retenidos.
+            Assert.Equal({6500.0, 1365.0, -185.0, 7680.0}, {"G", "I", "M", "N"}.Select(Function(c) Math.Round(CDbl(hoja.Cells(c & total).Value), 2)))
+            Assert.Null(hoja.Cells("L" & total).Value)
+        End Using
+    End Sub
+
+    ' Una venta intracomunitaria de 1500 en el primer trimestre va a la casilla 59 y a su fichero.
+    <Fact>
+    Public Sub Modelo303LlevaLasEntregasIntracomunitariasALaCasilla59()
+        Preparar("m303ic", 1802, "INSERT INTO cont_subcuentas (id, subcuenta) VALUES (1, '70000000')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, idsujeto) VALUES (1, '2026-02-10', 'Fact. Expedida', 2)",
+                 "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, basecalculo, modelos, idtipooperacion) VALUES (1, 1, -1500, 0, 1, '303,349', 5)")
+        DeModelos("ejercicio", "frmMod303_390", 2026)
+        Dim frm As Object = Activator.CreateInstance(Programa.GetType("ElreLix.frmModelo303"))
+        DeModelos("sinAvisos", New Action(Sub() Llamar(frm, "cargarDatos", "1T")))
+        Assert.Equal(1500D, CDec(DeModelos("casilla", Miembro(frm, "Declaracion"), "59")))
+        Dim f = CStr(DeModelos("ficheroConAvisos", "modModelo303", frm))
+        frm.Dispose()
+        Assert.Equal("00000000000150000", f.Substring(f.IndexOf("<T30303000>") + 11, 17))
+    End Sub
+
+    ' Legalización en PDF: el diario y el inventario, como los escribe en Excel.
+    <Fact>
+    Public Sub LegalizacionEscribeLosLibrosEnPdf()
+        Preparar("legal", 1803, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco Ñandú'), (2, '70000000', 'Ventas')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1)",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Cobro F-001', 1234.5, 1), (1, 1, 'Cobro F-001', -1234.5, 2)")
+        Poner("modComunes", "IDEMPRESAACTIVA", 1803)
+        Dim ruta = Path.Combine(Path.GetTempPath(), "legalizacion_pdf_" & Usuario)
+        If Directory.Exists(ruta) Then Directory.Delete(ruta, True)
+        Directory.CreateDirectory(ruta)
+        Dim frm As Object = Activator.CreateInstance(Programa.GetType("ElreLix.frmLegalicacion"))
+        For Each c In {"cbDiario", "cbBalanceSumasySaldos", "cbBalanceSituacion", "cbPerdidasyGanancias", "cpEcpn"}
+            Miembro(frm, c).Checked = c <> "cpEcpn"
+        Next
+        Miembro(frm, "udEjercicio").Value = 2026
+        Miembro(frm, "txtRutaFichero").Text = ruta
+        Llamar(frm, "generarLibrosPdf", Miembro(frm, "bgwLegalizacion"))
+        Dim texto = Function(n As String)
+                        Using d = UglyToad.PdfPig.PdfDocument.Open(Path.Combine(ruta, n))
+                            Return String.Join(" ", d.GetPages().SelectMany(Function(p) p.GetWords()).Select(Function(w) w.Text))
+                        End Using
+                    End Function
+        Assert.Contains("marzo Libro Diario", texto("DIARIO_2026.pdf"))
+        Assert.Contains("04/03/2026 1 57200000 Banco Ñandú Cobro F-001 1234,50", texto("DIARIO_2026.pdf"))
+        Dim inventario = texto("INVENT_CUENTAS_2026.pdf")
+        Assert.Contains("Balance de cierre", inventario)
+        Assert.Contains("Pérdidas y ganancias", inventario)
+    End Sub
+End Class
