@@ -472,6 +472,7 @@ Partial Public Class frmAsientoImpuestos
 
     Private Sub calcularPorTotal()
         Dim Total As Double, base1 As Double, tipoIva1 As Double, cuotaIva1 As Double, tipoRe1 As Double, cuotaRe1 As Double, tipoRet1 As Double, cuotaRet1 As Double
+        Dim modelos As Boolean
 
         Try
             If txtTotal.Text <> "" Then
@@ -507,7 +508,7 @@ Partial Public Class frmAsientoImpuestos
                         cuotaIva1 = base1 * tipoIva1
                         cuotaRe1 = base1 * tipoRe1
                         cuotaRet1 = base1 * tipoRet1
-                        asignarModelos()
+                        modelos = True
 
                     Case "Entregas intracomunitarias"
                         ' The whole total is taken as the base. The I.V.A. quota is computed on
@@ -531,7 +532,7 @@ Partial Public Class frmAsientoImpuestos
                         cuotaIva1 = base1 * tipoIva1
                         cuotaRe1 = base1 * tipoRe1
                         cuotaRet1 = base1 * tipoRet1
-                        asignarModelos()
+                        modelos = True
 
                     Case "I.V.A. no deducible"
                         ' The total is kept as the base with no I.V.A. or surcharge. Only the
@@ -574,7 +575,7 @@ Partial Public Class frmAsientoImpuestos
                         cuotaIva1 = base1 * tipoIva1
                         cuotaRe1 = base1 * tipoRe1
                         cuotaRet1 = base1 * tipoRet1
-                        asignarModelos()
+                        modelos = True
                     Case Else
                         base1 = Total / (1 + (tipoIva1 + tipoRe1) - tipoRet1)
                         cuotaIva1 = base1 * tipoIva1
@@ -590,6 +591,9 @@ Partial Public Class frmAsientoImpuestos
         If cuotaIva1 <> 0 Then txtCuotaIva1.Text = FormatNumber(cuotaIva1) Else txtCuotaIva1.Text = ""
         If cuotaRe1 <> 0 Then txtCuotaRe1.Text = FormatNumber(cuotaRe1) Else txtCuotaRe1.Text = ""
         If cuotaRet1 <> 0 Then txtCuotaRet1.Text = FormatNumber(cuotaRet1) Else txtCuotaRet1.Text = ""
+        ' The models are assigned once the base is written, since asignarModelos skips a line
+        ' with an empty base.
+        If modelos Then asignarModelos()
 
     End Sub
 

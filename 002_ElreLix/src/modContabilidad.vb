@@ -263,7 +263,7 @@ Module modContabilidad
     End Function
     Friend Sub operacionesFiscales(txtTipoOperacion As Windows.Forms.ComboBox, tipoDocumento As String, valor0 As Boolean)
         Dim Tabla As New DataTable("operaciones_fiscales")
-        Tabla.Columns.Add("id")
+        Tabla.Columns.Add("id", GetType(Integer))
         Tabla.Columns.Add("descripcion")
         Dim rwT As DataRow = Tabla.NewRow()
         If tipoDocumento = "" Then

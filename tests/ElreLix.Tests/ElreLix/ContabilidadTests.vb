@@ -151,6 +151,43 @@ Public Class ContabilidadTests
         End Using
     End Sub
 
+    ' Una compra a un profesional (21 % de IVA y 15 % de retención) y una venta al 21 %, escritas en
+    ' el formulario de impuestos desde su libro solo con el total: cuadran y llevan sus modelos.
+    <Fact>
+    Public Sub AsientoDeImpuestosPorElTotalCuadraYLlevaSusModelos()
+        Preparar("impuestos", 1804, "UPDATE cont_cuentas SET codigo='0'", "INSERT INTO cont_subcuentas (id, subcuenta, concepto, origen, idorigen, contrapartida, idtipooperacion, tipoiva, tiporetencion, modelos, recargo) VALUES " &
+                 "(1, '40000001', 'Asesores SL', 'proveedor', 1, '62300000', 10, 'GENERAL', 'PROFESIONALES', '347', 0), (2, '62300000', 'Servicios', '', 0, '', 0, '', '', '', 0), " &
+                 "(3, '43000002', 'Vins de Loire', 'cliente', 2, '70000000', 1, 'GENERAL', '', '347', 0), (4, '70000000', 'Ventas', '', 0, '', 0, '', '', '', 0), " &
+                 "(5, '47200000', 'IVA soportado', '', 0, '', 0, '', '', '', 0), (6, '47510000', 'Retenciones', '', 0, '', 0, '', '', '', 0), (7, '47700000', 'IVA repercutido', '', 0, '', 0, '', '', '', 0)")
+        For Each factura In {New String() {"btnFacturasRecibidas", "400.1", "1.060"}, New String() {"btnFacturasEmitidas", "430.2", "1.210"}}
+            Libros(1804, Sub(f)
+                             Dim fallos As New List(Of Exception)
+                             AlAbrirse("frmEditarAsiento", Sub(e)
+                                                               Dim a = DirectCast(Miembro(e, "PnAsiento"), Panel).Controls(0)
+                                                               Miembro(a, "txtSubcuenta").Text = factura(1)
+                                                               Llamar(a, "txtCuenta_LostFocus", Nothing, EventArgs.Empty)
+                                                               Miembro(a, "txtTotal").Text = factura(2)
+                                                               Llamar(a, "txtTotal_LostFocus", Nothing, EventArgs.Empty)
+                                                               ' Mono deshabilita el formulario incrustado al abrirse el diálogo: Aceptar por su manejador.
+                                                               Llamar(a, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                                           End Sub, fallos)
+                             Pulsar(f, factura(0))
+                             DirectCast(Miembro(f, "btnAñadir"), ToolStripButton).PerformClick()
+                             If fallos.Count > 0 Then Throw New Exception(fallos(0).ToString())
+                         End Sub)
+        Next
+        Dim asientos = Consulta("SELECT a.origen, SUM(ap.importe) saldo, GROUP_CONCAT(IF(ap.basecalculo, ap.modelos, NULL)) modelos FROM cont_asientos a JOIN cont_apuntes ap ON ap.idasiento=a.id GROUP BY a.id ORDER BY a.id")
+        Assert.Equal({"Fact. Recibida|0,00", "Fact. Expedida|0,00"}, asientos.Rows.Cast(Of DataRow).Select(Function(r) r("origen") & "|" & FormatNumber(r("saldo"))))
+        ' Bases del 21 % devengada y soportada en el 303, y la del profesional y su retención en el 111.
+        For Each m In {New String() {"frmModelo303", "frmMod303_390", "07", "28", "1000", "1000"}, New String() {"frmModelo111", "frmMod111_190", "08", "09", "1000", "150"}}
+            DeModelos("ejercicio", m(1), 2026)
+            Dim frm As Object = Activator.CreateInstance(Programa.GetType("ElreLix." & m(0)))
+            DeModelos("sinAvisos", New Action(Sub() Llamar(frm, "cargarDatos", "4T")))
+            Assert.Equal({CDec(m(4)), CDec(m(5))}, {m(2), m(3)}.Select(Function(n) CDec(DeModelos("casilla", Miembro(frm, "Declaracion"), n))))
+            frm.Dispose()
+        Next
+    End Sub
+
     ' Una venta intracomunitaria de 1500 en el primer trimestre va a la casilla 59 y a su fichero.
     <Fact>
     Public Sub Modelo303LlevaLasEntregasIntracomunitariasALaCasilla59()
