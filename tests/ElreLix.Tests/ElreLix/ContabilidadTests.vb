@@ -75,11 +75,11 @@ Public Class ContabilidadTests
         Return f.GetType().GetProperty(nombre).GetValue(f)
     End Function
 
-    ' Un formulario que aparece, tratado desde un tic nuevo del temporizador y cerrado después.
+    ' Un formulario que aparece (por su nombre o su clase), tratado desde un tic nuevo del temporizador y cerrado después con su ventana.
     Private Shared Sub AlAbrirse(nombre As String, accion As Action(Of Form), fallos As List(Of Exception))
         Dim t As New Windows.Forms.Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
-                               Dim f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Name = nombre AndAlso x.Visible)
+                               Dim f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) (x.Name = nombre OrElse x.GetType().Name = nombre) AndAlso x.Visible)
                                If f Is Nothing Then Return
                                t.Stop()
                                Try
@@ -87,7 +87,7 @@ Public Class ContabilidadTests
                                Catch ex As Exception
                                    fallos.Add(ex)
                                End Try
-                               f.Close()
+                               DirectCast(f.TopLevelControl, Form).Close()
                            End Sub
         t.Start()
     End Sub
@@ -104,6 +104,10 @@ Public Class ContabilidadTests
                   If fallos.Count > 0 Then Throw New Exception(fallos(0).ToString())
               End Sub)
     End Sub
+
+    Private Shared Function Controles(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(h) Controles(h).Prepend(h))
+    End Function
 
     Private Shared Function Pulsar(f As Form, boton As String) As ListView
         DirectCast(Miembro(f, boton), Button).PerformClick()
@@ -186,6 +190,44 @@ Public Class ContabilidadTests
             Assert.Equal({CDec(m(4)), CDec(m(5))}, {m(2), m(3)}.Select(Function(n) CDec(DeModelos("casilla", Miembro(frm, "Declaracion"), n))))
             frm.Dispose()
         Next
+    End Sub
+
+    ' Rendimientos del capital mobiliario sin perceptores: el aviso, el alta del perceptor (clave B,
+    ' cuenta de líquido 528 por defecto) y sus intereses de 1000 al 19 %, que van a los modelos 123 y 193.
+    <Fact>
+    Public Sub InteresesDeUnPerceptorNuevoVanAl123YAl193()
+        ' El plan contable común se carga de nuevo desde DatosComunes/pgc2008.xml.
+        PruebasBd.Sql("DROP TABLE IF EXISTS " & Usuario & "_god_comun.pgc2008")
+        Preparar("capital", 1805)
+        EnSta(Sub()
+                  Dim fallos As New List(Of Exception)
+                  Dim intereses = Sub(r As Form)
+                                      Miembro(r, "txtIntegro").Text = "1.000"
+                                      AlAbrirse("MessageBoxForm", Sub(m) fallos.Add(New Exception(CStr(Miembro(m, "msgbox_text")))), fallos)
+                                      Controles(r).OfType(Of Button).First(Function(b) b.Text = "1. Guardar y contabilizar").PerformClick()
+                                  End Sub
+                  AlAbrirse("MessageBoxForm", Sub(m) AlAbrirse("frmEditarPerceptor", Sub(p)
+                                                                                      Miembro(p, "txtCif").Text = "11111111H"
+                                                                                      Miembro(p, "txtNombre").Text = "Luis"
+                                                                                      Miembro(p, "txtApellido1").Text = "Sanz"
+                                                                                      Miembro(p, "txtCp").Text = "28001"
+                                                                                      AlAbrirse("frmRendimientosCapital", intereses, fallos)
+                                                                                      Miembro(p, "btnAceptar").PerformClick()
+                                                                                  End Sub, fallos), fallos)
+                  Llamar("modCapitalMobiliario", "RcmAbrirRendimientos", 2026, 0, 1805)
+                  If fallos.Count > 0 Then Throw New Exception(fallos(0).ToString())
+              End Sub)
+        Dim apuntes = Consulta("SELECT s.subcuenta, ap.importe FROM cont_apuntes ap JOIN cont_subcuentas s ON s.id=ap.idsubcuenta ORDER BY ap.importe")
+        Assert.Equal({"528|-810,00", "4751|-190,00", "662|1.000,00"}, apuntes.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString().Substring(0, If(r(0).ToString().StartsWith("4751"), 4, 3)) & "|" & FormatNumber(r(1))))
+        Dim m123 As Object = Activator.CreateInstance(Programa.GetType("ElreLix.frmModelo123"))
+        DeModelos("sinAvisos", New Action(Sub() Llamar(m123, "cargarDatos", "4T")))
+        Assert.Equal({1D, 1000D, 190D}, {"04", "05", "06"}.Select(Function(n) CDec(DeModelos("casilla", Miembro(m123, "Declaracion"), n))))
+        m123.Dispose()
+        Dim m193 As Object = Activator.CreateInstance(Programa.GetType("ElreLix.frmMod193"))
+        Llamar(m193, "cargarDatos")
+        Dim perceptor = DirectCast(Miembro(m193, "tabla"), DataTable).Rows(0)
+        Assert.Equal({"11111111H", "1000", "190"}, {perceptor(0), CDec(perceptor(6)).ToString("0.##"), CDec(perceptor(9)).ToString("0.##")})
+        m193.Dispose()
     End Sub
 
     ' Una venta intracomunitaria de 1500 en el primer trimestre va a la casilla 59 y a su fichero.
