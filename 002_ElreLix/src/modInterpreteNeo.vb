@@ -44,9 +44,35 @@ Module modInterpreteNeo
         Return If(valor Is Nothing, "", valor.ToString).Replace("\", "\\").Replace("'", "''")
     End Function
     Friend Sub cargarBuzon(tipoDocumento As String, lvInterprete As ListView)
-        ' The first permission that is True wins. With local permission, nothing is listed.
+        ' The first permission that is True wins. Locally the mailbox folder is read as
+        ' contenidoBuzon reads it.
         Select Case True
             Case PERMISO_CONEXION_LOCAL
+                Dim dir As String = My.Application.Info.DirectoryPath
+                If Not IsDBNull(RWCONTROL!almacenamiento_archivos) Then
+                    If RWCONTROL!almacenamiento_archivos <> "" Then
+                        dir = RWCONTROL!almacenamiento_archivos
+                    End If
+                End If
+                Dim dirEntidadDestino As String = dir & "\archivo" & "\emp_" & IDEMPRESAACTIVA & "\buzon"
+                Dim psPrefijo As String = "Gastos"
+                If tipoDocumento = "Fact. Expedida" Then psPrefijo = "Ingresos"
+
+                If IO.Directory.Exists(dirEntidadDestino) Then
+                    Dim contador As Int32 = 0
+                    For Each archivo As String In IO.Directory.GetFiles(dirEntidadDestino, psPrefijo & "*")
+                        Dim fichero As New IO.FileInfo(archivo)
+                        ' As on the server, only "Gastos_..." or "Ingresos_..." names are listed.
+                        If fichero.Name.Split("_")(0) = psPrefijo Then
+                            lvInterprete.Items.Add("")
+                            lvInterprete.Items(contador).SubItems.Add(fichero.LastWriteTime.ToShortDateString)
+                            lvInterprete.Items(contador).SubItems.Add(fichero.Name)
+                            lvInterprete.Items(contador).SubItems.Add("")
+                            lvInterprete.Items(contador).SubItems.Add("")
+                            contador += 1
+                        End If
+                    Next
+                End If
 
             Case PERMISO_CONEXION_REMOTA
                 Dim psServidor As String = RWCONTROL("servidor")

@@ -230,6 +230,36 @@ Public Class ContabilidadTests
         m193.Dispose()
     End Sub
 
+    ' El intérprete de asientos, preparado como los intérpretes del buzón, lista con la conexión local
+    ' los documentos de gastos del buzón de la empresa y abre el primero.
+    <Fact>
+    Public Sub InterpreteNeoAbreUnDocumentoDelBuzonLocal()
+        Preparar("buzon", 1806)
+        Dim dir = Path.Combine(Path.GetTempPath(), "buzon_" & Usuario)
+        Dim buzon = Path.Combine(dir, "archivo", "emp_1806", "buzon")
+        If Directory.Exists(dir) Then Directory.Delete(dir, True)
+        Directory.CreateDirectory(buzon)
+        File.WriteAllText(Path.Combine(buzon, "Ingresos_0001.pdf"), "")
+        Using w As New iText.Kernel.Pdf.PdfWriter(Path.Combine(buzon, "Gastos_0001_1806.pdf")), pdf As New iText.Kernel.Pdf.PdfDocument(w), d As New iText.Layout.Document(pdf, iText.Kernel.Geom.PageSize.A4)
+            d.Add(New iText.Layout.Element.Paragraph("Factura R-7"))
+        End Using
+        Dim control = DirectCast(Miembro("modComunes", "RWCONTROL"), DataRow).Table.Copy().Rows(0)
+        control("almacenamiento_archivos") = dir
+        Poner("modComunes", "RWCONTROL", control)
+        EnSta(Sub()
+                  Miembro(Forms("frmPrincipal"), "lbId").Text = "1806"
+                  Dim neo As Object = Forms("frmInterpreteAsientoNeo")
+                  Llamar(neo, "cargarActividades", 0)
+                  Miembro(neo, "txtTipoDocumento").Text = "Fact. Recibida"
+                  Miembro(neo, "lbejercicio").Text = "/2026"
+                  Llamar(neo, "cargarTipos_operacion")
+                  Llamar(neo, "cargarBuzon")
+                  Assert.Equal({"Gastos_0001_1806.pdf"}, DirectCast(Miembro(neo, "lvBuzon"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
+                  Assert.NotNull(Miembro(neo, "pbInterprete").Image)
+                  neo.Dispose()
+              End Sub)
+    End Sub
+
     ' Una venta intracomunitaria de 1500 en el primer trimestre va a la casilla 59 y a su fichero.
     <Fact>
     Public Sub Modelo303LlevaLasEntregasIntracomunitariasALaCasilla59()
