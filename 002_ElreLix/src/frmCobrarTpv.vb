@@ -262,7 +262,7 @@ Public Class frmCobrarTpv
     Private Sub frmCobrar_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         rwControl = modConexionApp.consultar("SELECT * FROM control").Rows(0)
         fecha = Date.Now.ToShortDateString
-        rwEmpresa = rwEmpresa
+        rwEmpresa = modComunes.RWEMPRESA
         tm.Start()
     End Sub
 

@@ -75,10 +75,10 @@ Public Class frmDividirFacturas
             ' Stored as a negative amount: total 100 at 15% gives -15.
             Dim cuotaRetencion As Double = -(total * retencion) / 100
 
-            Dim totalCuotaConImpuestos As Double = total + cuotaIva - cuotaRetencion
+            Dim totalCuotaConImpuestos As Double = total + cuotaIva + cuotaRetencion
             ' The limit is checked before the partida is added, so a partida whose taxed total
             ' alone exceeds the limit still goes onto an invoice by itself.
-            If totalBase + totalCuotaConImpuestos > importeLimite Then
+            If totalBase > 0 And totalBase + totalCuotaConImpuestos > importeLimite Then
                 'Añadimos a la que había
                 execSql("UPDATE ing_facturas SET " &
                         "base='" & formatoDecimalDb(totalSubtotal) & "', " &

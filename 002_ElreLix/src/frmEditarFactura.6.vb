@@ -117,7 +117,7 @@ Partial Public Class frmEditarFactura
                 Dim concepto As String = dtpAlbaranes.Rows(i)("concepto")
 
 
-                Dim cantidad As String = dtpAlbaranes.Rows(i)("cantidad")
+                Dim cantidad As String = formatoDecimalDb(dtpAlbaranes.Rows(i)("cantidad"))
                 ' Amounts, rates and quotas are copied as stored on the note. They are not
                 ' recalculated with the invoice's date or client.
                 Dim precio As String = formatoDecimalDb(dtpAlbaranes.Rows(i)("precio"))

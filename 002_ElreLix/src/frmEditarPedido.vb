@@ -290,7 +290,7 @@ Public Class frmEditarPedido
 
         gravarPedido()
 
-        Dim pidproducto As Integer = lbIdProducto.Text
+        Dim pidproducto As Integer = Val(lbIdProducto.Text)
         Dim preferencia As String = ref(0)
         Dim pconcepto As String = txtConceptoPartida.Text
 
@@ -597,7 +597,7 @@ Public Class frmEditarPedido
 
     ''' <summary>
     ''' Defaults the number to 1. Otherwise it takes the next number after the highest one in
-    ''' ing_albaranes for the order date's year with an empty series, excluding rows flagged as
+    ''' ing_pedidos for the order date's year with an empty series, excluding rows flagged as
     ''' papelera. When there are no such rows, MAX is NULL, the assignment throws, and the number
     ''' stays at 1.
     ''' </summary>
@@ -607,7 +607,7 @@ Public Class frmEditarPedido
 
         Try
             txtNumero.Text = consultar("SELECT MAX(numero)+1 maxNumero " &
-                                       "FROM ing_albaranes " &
+                                       "FROM ing_pedidos " &
                                        "WHERE fecha BETWEEN '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-01-1' AND '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-12-31' " &
                                        "AND serie='' " &
                                        " AND papelera=0", bdEmpresaServer).Rows(0)("maxNumero")

@@ -26,7 +26,7 @@ Public Class frmEditarPendiente
     Friend Sub modificar()
         Dim fila As DataRow = consultar("SELECT p.*, c.cif FROM ing_clientes_pendientes p JOIN ing_clientes c ON p.idcliente=c.id WHERE p.id=@p0", bdEmpresaServer, lbidpartida.Text).Rows(0)
         cargarIvasRetenciones()
-        txtActividad.SelectedValue = fila("idactividad").ToString
+        txtActividad.SelectedValue = fila("idactividad")
         txtFecha.Text = Format(fila("fecha"), "dd/MM/yyyy")
         txtCif.Text = fila("cif")
         cargarCliente()

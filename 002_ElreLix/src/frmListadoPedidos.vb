@@ -41,6 +41,8 @@ Public Class frmListadoPedidos
         With frmEditarPedido
             .cargarActividades(Val(txtActividad.SelectedValue & ""))
             .lbejercicio.Text = "/" & udEjercicio.Value
+            .txtFecha.Text = If(udEjercicio.Value = Date.Now.Year, Format(Date.Now, "dd/MM"), If(udEjercicio.Value < Date.Now.Year, "31/12", "01/01"))
+            .numeroPedido()
             .ShowDialog()
         End With
         cargarListado()

@@ -46,6 +46,7 @@ Public Class frmListadoPresupuestos
             .cargarActividades(txtActividad.SelectedValue)
             .lbejercicio.Text = "/" & udEjercicio.Value
             .txtFecha.Text = If(udEjercicio.Value = Date.Now.Year, Format(Date.Now, "dd/MM"), If(udEjercicio.Value < Date.Now.Year, "31/12", "01/01"))
+            .numeropresupuesto()
             .ShowDialog()
         End With
         cargarListado()

@@ -54,12 +54,14 @@ Public Class frmListadoProformas
     End Sub
 
     Private Sub btnAñadir_Click(sender As Object, e As EventArgs) Handles btnAñadir.Click
+        If Val(txtActividad.SelectedValue & "") = 0 Then MsgBox("Situese en una actividad", MsgBoxStyle.Information, "Aviso") : Exit Sub
         With frmEditarProforma
             .Text = "Nueva proforma"
             .lbejercicio.Text = "/" & udEjercicio.Value
             .txtFecha.Text = If(udEjercicio.Value = Date.Now.Year, Format(Date.Now, "dd/MM"), If(udEjercicio.Value < Date.Now.Year, "31/12", "01/01"))
             .cargarActividades(Val(txtActividad.SelectedValue & ""))
             .cargarSeries()
+            .numeroProforma()
             .ShowDialog()
         End With
         cargarListado()

@@ -308,6 +308,7 @@ Partial Public Class frmPrincipal
     ''' The parts reports of the custom tab keep their own listing.
     ''' </summary>
     Private Sub clicbtnIngresosListadoPartesTrabajo(sender As Object, e As EventArgs)
+        frmListadoPartesTrabajo.cargarActividades()
         frmListadoPartesTrabajo.ShowDialog()
         cargarNotificaciones()
     End Sub
