@@ -1,0 +1,219 @@
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+Imports MySql.Data.MySqlClient
+
+''' <summary>
+''' The sales tab (Ingresos) used as a person uses it: the main window behind the licence check
+''' (licence 18), signed in as a user with every permission, on company 38 with every module on and
+''' one activity, in this class's own server user's databases. Each job starts from the tab's own
+''' button; each step runs from a fresh timer tick once its form is the window on top.
+''' </summary>
+Public Class VentasTests
+    Implements IDisposable
+    Private Const EMPRESA As Integer = 38, USUARIO_APP As String = "pruebaV", CLAVE_APP As String = "claveV"
+    Private Shared ReadOnly BD As String = Usuario & "_god_emp" & EMPRESA
+    Private Shared ReadOnly previos As New Dictionary(Of FieldInfo, Object)
+    Private Shared comunPreparada As Boolean
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p In previos
+            p.Key.SetValue(Nothing, p.Value)
+        Next
+        previos.Clear()
+    End Sub
+
+    Private Shared Sub FijarGlobal(modulo As String, campo As String, valor As Object)
+        Dim f = Programa.GetType("ElreLix." & modulo, True).GetField(campo, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
+        If Not previos.ContainsKey(f) Then previos(f) = f.GetValue(Nothing)
+        f.SetValue(Nothing, valor)
+    End Sub
+
+    Private Shared Function Dato(sql As String) As Object
+        Return Llamar("modConexionServer", "consultar", sql, BD).Rows(0)(0)
+    End Function
+
+    ' Where the licence check leaves the program; the common database, the user, the company and
+    ' its activity, and a fresh company database with two clients and the given rows.
+    Private Shared Sub Preparar(version As String, ParamArray filas() As String)
+        Sql("DROP DATABASE IF EXISTS " & BD)
+        FijarGlobal("modLicencia", "IDLICENCIA", 18)
+        FijarGlobal("modLicencia", "PERMISO_CONEXION_REMOTA", True)
+        FijarGlobal("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
+        FijarGlobal("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
+        Llamar("modConexionApp", "conexionBdApp")
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor=?, contrasenaservidor=?, puertoservidor=3306, idempresa=?, version=?, ejercicio=?", New Object() {Usuario, Clave, EMPRESA, version, Date.Today.Year})
+        Llamar("modConexionServer", "reiniciarConfiguracion")
+        Llamar("modConexionServer", "conectar")
+        If Not comunPreparada Then Llamar("modBaseServerComun", "actualizaBaseComunServer", 0.0) : comunPreparada = True
+        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave & ";Database=" & Usuario & "_god_comun;Charset=utf8mb4")
+            cn.Open()
+            Dim ejecutar = Function(sql As String) As Object
+                               Using cmd As New MySqlCommand(sql, cn)
+                                   cmd.Parameters.AddWithValue("@e", EMPRESA)
+                                   cmd.Parameters.AddWithValue("@u", USUARIO_APP)
+                                   cmd.Parameters.AddWithValue("@c", CLAVE_APP)
+                                   Return cmd.ExecuteScalar()
+                               End Using
+                           End Function
+            For Each orden In {"DELETE FROM usuarios WHERE nombre=@u", "DELETE FROM empresas WHERE id=@e", "DELETE FROM empresa_actividades WHERE idempresa=@e",
+                               "INSERT INTO usuarios (idlicencia, nombre, clave) VALUES (18, @u, @c)", "INSERT INTO empresas (id, idlicencia, nombre, cif) VALUES (@e, 18, 'Empresa de prueba', 'B00000038')",
+                               "INSERT INTO empresa_actividades (idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (@e, '1', 'Ventas', '', 1, 1)"}
+                ejecutar(orden)
+            Next
+            ' Every permission at 7 (read and write), every module on, no other null.
+            For Each t In {"usuarios", "empresas"}
+                Dim columnas As New List(Of String)
+                For Each c As DataRow In Llamar("modConexionServer", "consultar", "SELECT COLUMN_NAME, DATA_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=DATABASE() AND TABLE_NAME='" & t & "' AND COLUMN_NAME<>'id'", Usuario & "_god_comun").Rows
+                    Dim n As String = c(0), tipo As String = c(1)
+                    If n.StartsWith("permiso") Then
+                        columnas.Add("`" & n & "`=REPEAT('7', 25)")
+                    ElseIf (n.StartsWith("mod") OrElse n.StartsWith("alm")) AndAlso tipo = "tinyint" Then
+                        columnas.Add("`" & n & "`=1")
+                    ElseIf tipo.Contains("char") OrElse tipo.Contains("text") Then
+                        columnas.Add("`" & n & "`=COALESCE(`" & n & "`, '')")
+                    ElseIf tipo.Contains("int") OrElse tipo = "decimal" OrElse tipo = "double" Then
+                        columnas.Add("`" & n & "`=COALESCE(`" & n & "`, 0)")
+                    End If
+                Next
+                ejecutar("UPDATE " & t & " SET " & String.Join(", ", columnas) & " WHERE " & If(t = "usuarios", "nombre=@u", "id=@e"))
+            Next
+            Llamar("modConexionApp", "execSql", "UPDATE control SET idusuario=?", New Object() {CInt(ejecutar("SELECT id FROM usuarios WHERE nombre=@u"))})
+            Dim empresas As New DataTable
+            Using da As New MySqlDataAdapter("SELECT * FROM empresas WHERE id=" & EMPRESA, cn)
+                da.Fill(empresas)
+            End Using
+            Llamar("modConexionServer", "conectar")
+            Fijar("modConexionServer", "bdEmpresaServer", BD)
+            Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", BD, Double.Parse(version, Globalization.CultureInfo.InvariantCulture), empresas.Rows(0), False)
+        End Using
+        For Each orden In {"INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2, formapago) VALUES (2, 'B11111111', 'Alfa', '', '', 'CONTADO'), (3, 'B22222222', 'Beta', '', '', 'CONTADO')",
+                          "INSERT INTO ing_clientes_locales (idcliente, nombrecomercial) VALUES (2, 'Alfa'), (3, 'Beta')"}.Concat(filas)
+            Llamar("modConexionServer", "execSql", orden, BD)
+        Next
+    End Sub
+
+    Private Shared Function Ctl(f As Object, nombre As String) As Object
+        Return Miembro(f, nombre)
+    End Function
+
+    Private Shared Sub Clic(f As Object, nombre As String)
+        CType(Miembro(f, nombre), Button).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Opens the main window, signs in, and does the steps (pairs of form name and action): each
+    ''' from a fresh one-shot timer tick once that form is on top. Then it closes every window as a
+    ''' person would and returns the errors and messages seen ("! " for an error).
+    ''' </summary>
+    Private Shared Function Usar(ParamArray pasos() As Object) As List(Of String)
+        Dim vistos As New List(Of String)
+        Dim hilo As New Thread(Sub()
+                                   Try
+                                       Usar(vistos, pasos)
+                                   Catch ex As Exception
+                                       vistos.Add("! " & ex.ToString())
+                                   End Try
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.Start()
+        hilo.Join()
+        Return vistos
+    End Function
+
+    Private Shared Sub Usar(vistos As List(Of String), pasos() As Object)
+                                   Try
+                                       Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
+                                   Catch
+                                   End Try
+                                   AddHandler Application.ThreadException, Sub(s, e) vistos.Add("! " & e.Exception.ToString())
+                                   Dim principal = CType(Instancia("frmPrincipal"), Form)
+                                   Preparar(principal.Controls.Find("lbVersion", True)(0).Text.Replace("Version:", "").Trim(), CType(pasos(0), String()))
+                                   Dim i = 1, limite = Date.Now.AddSeconds(40), cerrando = False
+                                   Dim vigilante As New Windows.Forms.Timer With {.Interval = 100}
+                                   AddHandler vigilante.Tick,
+                                       Sub()
+                                           ' The program is idle between a person's clicks.
+                                           Application.RaiseIdle(EventArgs.Empty)
+                                           Dim arriba = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso Not f.IsDisposed)
+                                           If arriba Is Nothing Then Exit Sub
+                                           Dim nombre = arriba.GetType().Name
+                                           If nombre = "frmlogin" Then
+                                               arriba.Controls.Find("txtClave", True)(0).Text = CLAVE_APP
+                                               CType(arriba.Controls.Find("btnAceptar", True)(0), Button).PerformClick()
+                                           ElseIf nombre.Contains("MessageBox") Then
+                                               vistos.Add(String.Join(" ", arriba.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(arriba))))
+                                               arriba.Close()
+                                           ElseIf Date.Now > limite OrElse i >= pasos.Length Then
+                                               If i < pasos.Length AndAlso Not cerrando Then vistos.Add("! paso " & i & " (" & pasos(i) & ") no llegó; arriba " & nombre)
+                                               cerrando = True
+                                               If arriba Is principal Then vigilante.Stop()
+                                               arriba.Close()
+                                           ElseIf nombre = pasos(i) Then
+                                               Dim paso = CType(pasos(i + 1), [Delegate])
+                                               i += 2
+                                               Dim una As New Windows.Forms.Timer With {.Interval = 10}
+                                               AddHandler una.Tick, Sub()
+                                                                        una.Stop()
+                                                                        Try
+                                                                            paso.DynamicInvoke(arriba)
+                                                                        Catch ex As Exception
+                                                                            vistos.Add("! " & If(ex.InnerException, ex).ToString())
+                                                                        End Try
+                                                                    End Sub
+                                               una.Start()
+                                           End If
+                                       End Sub
+                                   vigilante.Start()
+                                   Application.Run(principal)
+                                   principal.Dispose()
+    End Sub
+
+    ' The tab's button of the given form, pressed on the main window.
+    Private Shared Function Boton(indice As Integer) As Action(Of Object)
+        Return Sub(p)
+                   Dim tc = CType(p.Controls.Find("tcControles", True)(0), TabControl)
+                   tc.SelectedTab = tc.TabPages("tpIngresos")
+                   Dim b = tc.SelectedTab.Controls.OfType(Of Button)().ElementAt(indice)
+                   GetType(Button).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(b, {EventArgs.Empty})
+               End Sub
+    End Function
+
+    Private Shared Function Instancia(formulario As String) As Object
+        Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Nothing)
+        Return formularios.GetType().GetProperty(formulario).GetValue(formularios)
+    End Function
+
+    ' Budgets, proformas and orders: a new one opened from its listing takes the next number of its
+    ' year (the order, its date, so that a free-text line is saved).
+    <Fact>
+    Public Sub PresupuestoProformaYPedidoNumerados()
+        Dim anio = Date.Today.Year
+        Dim numeros As New List(Of String)
+        Dim leer = Sub(f As Object) numeros.Add(CType(Ctl(f, "txtNumero"), Control).Text)
+        Dim leerYCerrar = Sub(f As Object)
+                              leer(f)
+                              f.Close()
+                          End Sub
+        Dim vistos = Usar({"INSERT INTO ing_presupuestos (fecha, numero, serie, idcliente, idactividad, papelera) SELECT CURDATE(), '1', '', 1, id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
+                           "INSERT INTO ing_proformas (fecha, numero, serie, idcliente, idactividad, papelera) SELECT CURDATE(), '1', '', 1, id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"},
+                          "frmPrincipal", Boton(1), "frmListadoPresupuestos", Sub(f) Clic(f, "btnAñadir"), "frmEditarPresupuesto", leerYCerrar,
+                          "frmListadoPresupuestos", Sub(f) f.Close(),
+                          "frmPrincipal", Boton(6), "frmListadoProformas", Sub(f) Clic(f, "btnAñadir"), "frmEditarProforma", leerYCerrar,
+                          "frmListadoProformas", Sub(f) f.Close(),
+                          "frmPrincipal", Boton(2), "frmListadoPedidos", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarPedido", Sub(f)
+                                                 leer(f)
+                                                 CType(Ctl(f, "txtCif"), Control).Text = "B22222222"
+                                                 Llamar(f, "cargarCliente")
+                                                 CType(Ctl(f, "txtConceptoPartida"), Control).Text = "Portes"
+                                                 CType(Ctl(f, "txtCantidadPartida"), Control).Text = "1"
+                                                 CType(Ctl(f, "txtPrecioPartida"), Control).Text = "12"
+                                                 Llamar(f, "gravarPartida")
+                                                 f.Close()
+                                             End Sub)
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal({"2", "2", "1"}, numeros.ToArray())
+        Assert.Equal("Portes|1", Dato("SELECT CONCAT(p.concepto, '|', o.numero) FROM ing_pedidospartidas p JOIN ing_pedidos o ON o.id=p.idpedido"))
+    End Sub
+End Class
