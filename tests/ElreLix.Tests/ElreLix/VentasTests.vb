@@ -98,7 +98,7 @@ Public Class VentasTests
     End Function
 
     Private Shared Sub Clic(f As Object, nombre As String)
-        CType(Miembro(f, nombre), Button).PerformClick()
+        Miembro(f, nombre).PerformClick()
     End Sub
 
     ''' <summary>
@@ -215,5 +215,78 @@ Public Class VentasTests
         Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
         Assert.Equal({"2", "2", "1"}, numeros.ToArray())
         Assert.Equal("Portes|1", Dato("SELECT CONCAT(p.concepto, '|', o.numero) FROM ing_pedidospartidas p JOIN ing_pedidos o ON o.id=p.idpedido"))
+    End Sub
+
+    ' A line typed in the invoice editor's line panel and accepted.
+    Private Shared Sub Linea(f As Object, concepto As String, cantidad As String, precio As String, dto As String, ret As String)
+        Clic(f, "btnAñadirPartida")
+        Dim valores = {"txtConceptoPartida", concepto, "txtCantidadPartida", cantidad, "txtPrecioPartida", precio, "txtDtoPartida", dto, "txtIvaPartida", "21", "txtRetPartida", ret}
+        For n = 0 To valores.Length - 1 Step 2
+            Dim c = Ctl(f, valores(n))
+            If TypeOf c Is ComboBox Then
+                ' The rate lists are DropDownList combos of the rates in force.
+                CType(c, ComboBox).SelectedIndex = CType(c, ComboBox).Items.Cast(Of Object)().ToList().FindIndex(Function(x) x.ToString() = valores(n + 1) OrElse (x.ToString() <> "" AndAlso valores(n + 1) <> "" AndAlso CDbl(x) = CDbl(valores(n + 1))))
+            Else
+                c.Text = valores(n + 1)
+            End If
+        Next
+        Clic(f, "btnAceptarPartida")
+    End Sub
+
+    ' The invoice: 10 × 2,50 at 21 % and 3 × 40 less 10 % at 21 % with 15 % withholding: base
+    ' 25 + 108 = 133, VAT 27,93, withholding 15 % of 108 = -16,20, total 144,73. Sent by e-mail to
+    ' a local SMTP sink (port 587, as modEmail sends), its PDF attached; the receipt, once paid,
+    ' stays paid when the invoice is opened again from the listing.
+    <Fact>
+    Public Sub FacturaConRetencionEnviadaYReciboCobradoQueSigueCobrado()
+        Dim buzon As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 587), correo As New Text.StringBuilder
+        buzon.Start()
+        Dim sumidero As New Thread(Sub()
+                                       Using c = buzon.AcceptTcpClient(), s = c.GetStream(), r As New StreamReader(s), w As New StreamWriter(s) With {.AutoFlush = True, .NewLine = vbCrLf}
+                                           w.WriteLine("220 sumidero")
+                                           Dim linea = r.ReadLine(), datos = False
+                                           While linea IsNot Nothing
+                                               correo.AppendLine(linea)
+                                               If datos Then
+                                                   If linea = "." Then datos = False : w.WriteLine("250 ok")
+                                               ElseIf linea.StartsWith("DATA") Then
+                                                   datos = True : w.WriteLine("354 sigue")
+                                               ElseIf linea.StartsWith("QUIT") Then
+                                                   w.WriteLine("221 adios") : Exit While
+                                               Else
+                                                   w.WriteLine("250 ok")
+                                               End If
+                                               linea = r.ReadLine()
+                                           End While
+                                       End Using
+                                   End Sub) With {.IsBackground = True}
+        sumidero.Start()
+        Dim totales As String = Nothing
+        Dim vistos = Usar({"UPDATE ing_clientes SET email='alfa@cliente.test' WHERE id=2",
+                           "UPDATE " & Usuario & "_god_comun.empresas SET email='ventas@empresa.test', emailservidor='127.0.0.1', emailservidorImap='', emailclave='x', emailSsl=0 WHERE id=38"},
+                          "frmPrincipal", Boton(7), "frmListadoFacturas", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarFactura", Sub(f)
+                                                  CType(Ctl(f, "txtCif"), Control).Text = "B11111111"
+                                                  Llamar(f, "cargarCliente", False)
+                                                  Linea(f, "Tornillos", "10", "2,50", "", "")
+                                                  Linea(f, "Montaje", "3", "40", "10", "15")
+                                                  Clic(f, "btnEnviarEmail")
+                                                  f.Close()
+                                              End Sub,
+                          "frmListadoFacturas", Sub(f)
+                                                    totales = Dato("SELECT CONCAT_WS('|', numero, base, iva, retencion, total, enviado) FROM ing_facturas")
+                                                    ' The receipt is paid.
+                                                    Llamar("modConexionServer", "execSql", "UPDATE ing_recibos SET situacion='Cobrado'", BD)
+                                                    Llamar(f, "cargarListado")
+                                                    CType(Ctl(f, "lvListado"), ListView).Items(0).Selected = True
+                                                    Clic(f, "btnModificar")
+                                                End Sub,
+                          "frmEditarFactura", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("1|133.00|27.93|-16.20|144.73|1", totales)
+        Assert.Equal("Cobrado", Dato("SELECT GROUP_CONCAT(situacion) FROM ing_recibos"))
+        Assert.Contains("RCPT TO:<alfa@cliente.test>", correo.ToString())
+        Assert.Contains("Fact. 1.pdf", correo.ToString())
+        buzon.Stop()
     End Sub
 End Class
