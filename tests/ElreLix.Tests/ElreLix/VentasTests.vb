@@ -217,18 +217,23 @@ Public Class VentasTests
         Assert.Equal("Portes|1", Dato("SELECT CONCAT(p.concepto, '|', o.numero) FROM ing_pedidospartidas p JOIN ing_pedidos o ON o.id=p.idpedido"))
     End Sub
 
+    ' A box typed in, or a rate chosen from the list of the rates in force.
+    Private Shared Sub Escribir(f As Object, nombre As String, valor As String)
+        Dim c = Ctl(f, nombre)
+        Dim i = If(TypeOf c Is ComboBox, CType(c, ComboBox).Items.Cast(Of Object)().ToList().FindIndex(Function(x) x.ToString() = valor OrElse (IsNumeric(x) AndAlso IsNumeric(valor) AndAlso CDbl(x) = CDbl(valor))), -1)
+        If i >= 0 Then
+            CType(c, ComboBox).SelectedIndex = i
+        Else
+            c.Text = valor
+        End If
+    End Sub
+
     ' A line typed in the invoice editor's line panel and accepted.
     Private Shared Sub Linea(f As Object, concepto As String, cantidad As String, precio As String, dto As String, ret As String)
         Clic(f, "btnAñadirPartida")
         Dim valores = {"txtConceptoPartida", concepto, "txtCantidadPartida", cantidad, "txtPrecioPartida", precio, "txtDtoPartida", dto, "txtIvaPartida", "21", "txtRetPartida", ret}
         For n = 0 To valores.Length - 1 Step 2
-            Dim c = Ctl(f, valores(n))
-            If TypeOf c Is ComboBox Then
-                ' The rate lists are DropDownList combos of the rates in force.
-                CType(c, ComboBox).SelectedIndex = CType(c, ComboBox).Items.Cast(Of Object)().ToList().FindIndex(Function(x) x.ToString() = valores(n + 1) OrElse (x.ToString() <> "" AndAlso valores(n + 1) <> "" AndAlso CDbl(x) = CDbl(valores(n + 1))))
-            Else
-                c.Text = valores(n + 1)
-            End If
+            Escribir(f, valores(n), valores(n + 1))
         Next
         Clic(f, "btnAceptarPartida")
     End Sub
@@ -288,5 +293,44 @@ Public Class VentasTests
         Assert.Contains("RCPT TO:<alfa@cliente.test>", correo.ToString())
         Assert.Contains("Fact. 1.pdf", correo.ToString())
         buzon.Stop()
+    End Sub
+
+    ' A work report, new from its listing, saved when closed; a pending item saved, and edited
+    ' from its listing with its activity kept.
+    <Fact>
+    Public Sub ParteDeTrabajoGuardadoYPendienteEditado()
+        Dim vistos = Usar({"INSERT INTO rrhh_obreros (cif, nombre, apellido1, apellido2) VALUES ('11111111H', 'Ana', 'Gil', '')"},
+                          "frmPrincipal", Boton(3), "frmListadoPartesTrabajo", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarParteTrabajo", Sub(f)
+                                                       Escribir(f, "txtCifObrero", "11111111H")
+                                                       Llamar(f, "txtCifObrero_LostFocus", f, EventArgs.Empty)
+                                                       Escribir(f, "txtCif", "B22222222")
+                                                       Llamar(f, "cargarCliente")
+                                                       f.Close()
+                                                   End Sub,
+                          "frmListadoPartesTrabajo", Sub(f) f.Close(),
+                          "frmPrincipal", Boton(10), "frmListadoPendientes", Sub(f) Clic(f, "btnAñadirPartida"),
+                          "frmEditarPendiente", Sub(f)
+                                                    Escribir(f, "txtCif", "B11111111")
+                                                    Escribir(f, "txtConcepto", "Revisión")
+                                                    Escribir(f, "txtCantidad", "2")
+                                                    Escribir(f, "txtPrecio", "30")
+                                                    Escribir(f, "txtIva", "21")
+                                                    Clic(f, "btnAceptarPartida")
+                                                End Sub,
+                          "frmListadoPendientes", Sub(f)
+                                                      Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                                                      lv.Items(0).Selected = True
+                                                      Llamar(f, "lvListado_Click", lv, EventArgs.Empty)
+                                                      Clic(f, "btnModificarPartida")
+                                                  End Sub,
+                          "frmEditarPendiente", Sub(f)
+                                                    Escribir(f, "txtCantidad", "3")
+                                                    Clic(f, "btnAceptarPartida")
+                                                End Sub)
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Dim actividad = Dato("SELECT id FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38")
+        Assert.Equal("1|11111111H|" & actividad, Dato("SELECT CONCAT_WS('|', p.numero, o.cif, p.idactividad) FROM ing_partestrabajo p JOIN rrhh_obreros o ON o.id=p.idobrero"))
+        Assert.Equal("3.0000|90.00|GENERAL|" & actividad, Dato("SELECT CONCAT_WS('|', cantidad, total, iva, idactividad) FROM ing_clientes_pendientes"))
     End Sub
 End Class
