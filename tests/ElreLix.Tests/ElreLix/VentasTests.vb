@@ -333,4 +333,42 @@ Public Class VentasTests
         Assert.Equal("1|11111111H|" & actividad, Dato("SELECT CONCAT_WS('|', p.numero, o.cif, p.idactividad) FROM ing_partestrabajo p JOIN rrhh_obreros o ON o.id=p.idobrero"))
         Assert.Equal("3.0000|90.00|GENERAL|" & actividad, Dato("SELECT CONCAT_WS('|', cantidad, total, iva, idactividad) FROM ing_clientes_pendientes"))
     End Sub
+
+    ' An invoice of three lines (100 with 15 % withholding, 50 and 500, all at 21 %) split with a
+    ' limit of 50 that each line passes: three invoices of one line each, with the same totals.
+    ' Then a new invoice takes a delivery note of 2,5 × 12 through "importar partidas".
+    <Fact>
+    Public Sub FacturaDivididaYAlbaranImportado()
+        Dim comun = Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"
+        Dim vistos = Usar({"INSERT INTO ing_facturas (id, fecha, numero, serie, idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idExencionIva, idactividad, base, iva, retencion, total, papelera) " &
+                           "SELECT 1, CURDATE(), '5', '', 3, 'B22222222', 'Beta', '', 'CONTADO', 0, '', '', '', '', '', 0, 0, id, 650, 136.5, -15, 771.5, 0 FROM " & comun,
+                           "INSERT INTO ing_facturaspartidas (idfactura, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES " &
+                           "(1, 'A', 1, 100, 100, 0, 100, 21, 21, 15, -15), (1, 'B', 1, 50, 50, 0, 50, 21, 10.5, 0, 0), (1, 'C', 1, 500, 500, 0, 500, 21, 105, 0, 0)",
+                           "INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT 1, CURDATE(), '7', '', 'B11111111', 'Alfa', 2, 2, '', '', id, 0 FROM " & comun,
+                           "INSERT INTO ing_albaranespartidas (idalbaran, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, '', 'Arena', 2.5, 12, 30, 0, 30, 21, 6.3, 0, 0)"},
+                          "frmPrincipal", Boton(7), "frmListadoFacturas", Sub(f)
+                                                                              CType(Ctl(f, "lvListado"), ListView).Items(0).Selected = True
+                                                                              Clic(f, "btnDividir")
+                                                                          End Sub,
+                          "frmDividirFacturas", Sub(f)
+                                                    Escribir(f, "txtImporte", "50")
+                                                    Clic(f, "btnAceptar")
+                                                End Sub,
+                          "frmListadoFacturas", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarFactura", Sub(f)
+                                                  Escribir(f, "txtCif", "B11111111")
+                                                  Llamar(f, "cargarCliente", False)
+                                                  Clic(f, "btnImportarPartidas")
+                                              End Sub,
+                          "frmListadoAlbaranes", Sub(f)
+                                                     Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                                                     lv.Items(0).Selected = True
+                                                     Llamar(f, "lvListado_Click", lv, EventArgs.Empty)
+                                                     Clic(f, "btnAceptar")
+                                                 End Sub,
+                          "frmEditarFactura", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("3|50.00|650.00|136.50|-15.00|771.50", Dato("SELECT CONCAT_WS('|', COUNT(*), MIN(base), SUM(base), SUM(iva), SUM(retencion), SUM(total)) FROM ing_facturas WHERE idcliente=3 AND id>1"))
+        Assert.Equal("2.5000|30.00|FACTURADO", Dato("SELECT CONCAT_WS('|', p.cantidad, p.total, a.estado) FROM ing_facturaspartidas p JOIN ing_facturas f ON f.id=p.idfactura, ing_albaranes a WHERE f.idcliente=2 AND p.concepto='Arena'"))
+    End Sub
 End Class
