@@ -126,10 +126,16 @@ Public Class VentasTests
                                        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
                                    Catch
                                    End Try
+                                   ' Mono's WindowsFormsSynchronizationContext posts to a control of the first UI
+                                   ' thread of the process, gone once an earlier test ended: the program's
+                                   ' BackgroundWorkers report back to this thread, as to the program's only one.
+                                   Dim aqui As New Control
+                                   aqui.CreateControl()
+                                   GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.Static Or BindingFlags.NonPublic)?.SetValue(Nothing, aqui)
                                    AddHandler Application.ThreadException, Sub(s, e) vistos.Add("! " & e.Exception.ToString())
                                    Dim principal = CType(Instancia("frmPrincipal"), Form)
                                    Preparar(principal.Controls.Find("lbVersion", True)(0).Text.Replace("Version:", "").Trim(), CType(pasos(0), String()))
-                                   Dim i = 1, limite = Date.Now.AddSeconds(40), cerrando = False
+                                   Dim i = 1, limite = Date.Now.AddSeconds(60), cerrando = False
                                    Dim vigilante As New Windows.Forms.Timer With {.Interval = 100}
                                    AddHandler vigilante.Tick,
                                        Sub()
@@ -145,7 +151,7 @@ Public Class VentasTests
                                                vistos.Add(String.Join(" ", arriba.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(arriba))))
                                                arriba.Close()
                                            ElseIf Date.Now > limite OrElse i >= pasos.Length Then
-                                               If i < pasos.Length AndAlso Not cerrando Then vistos.Add("! paso " & i & " (" & pasos(i) & ") no llegó; arriba " & nombre)
+                                               If i < pasos.Length AndAlso Not cerrando Then vistos.Add("! paso " & i & " (" & pasos(i) & ") no llegó: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & If(f.Visible, "", "(oculto)"))))
                                                cerrando = True
                                                If arriba Is principal Then vigilante.Stop()
                                                arriba.Close()
@@ -370,5 +376,38 @@ Public Class VentasTests
         Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
         Assert.Equal("3|50.00|650.00|136.50|-15.00|771.50", Dato("SELECT CONCAT_WS('|', COUNT(*), MIN(base), SUM(base), SUM(iva), SUM(retencion), SUM(total)) FROM ing_facturas WHERE idcliente=3 AND id>1"))
         Assert.Equal("2.5000|30.00|FACTURADO", Dato("SELECT CONCAT_WS('|', p.cantidad, p.total, a.estado) FROM ing_facturaspartidas p JOIN ing_facturas f ON f.id=p.idfactura, ing_albaranes a WHERE f.idcliente=2 AND p.concepto='Arena'"))
+    End Sub
+
+    ' A saved delivery note reopened from its listing; at the point of sale, a ticket of the note
+    ' printed ("Cobrar") and an invoice made ("Facturar y cobrar") for a client.
+    <Fact>
+    Public Sub AlbaranReabiertoYTicketYFacturaDelTpv()
+        Dim carpeta = Path.Combine(Path.GetTempPath(), "ElreLix.Informes"), desde = Date.Now
+        Dim numero As String = Nothing
+        Dim venta = Sub(f As Object)
+                        Llamar(f, "cargarCliente", 2)
+                        Llamar(f, "addProducto", "TORN")
+                        Clic(f, "btnCobrar")
+                    End Sub
+        Dim vistos = Usar({"INSERT INTO ing_albaranes (fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT CURDATE(), '7', '', 'B11111111', 'Alfa', 2, 2, '', '', id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
+                           "INSERT INTO alm_productos (referencia, concepto, precio, dto, tipoiva, tiporetencion, peso, papelera) VALUES ('TORN', 'Tornillos', 2.5, 0, 'GENERAL', '', 0, 0)"},
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f)
+                                                                               Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                                                                               lv.Items(0).Selected = True
+                                                                               Llamar(f, "lvListado_Click", lv, EventArgs.Empty)
+                                                                               Llamar(f, "lvListado_DoubleClick", lv, EventArgs.Empty)
+                                                                           End Sub,
+                          "frmEditarAlbaranExt", Sub(f)
+                                                     numero = CType(Ctl(f, "txtNumero"), Control).Text
+                                                     f.Close()
+                                                 End Sub,
+                          "frmListadoAlbaranes", Sub(f) f.Close(),
+                          "frmPrincipal", Boton(4), "frmEditarTpv", venta, "frmCobrarTpv", Sub(f) Clic(f, "btnCobrar"),
+                          "frmEditarTpv", venta, "frmCobrarTpv", Sub(f) Clic(f, "btnFacturarCobrar"))
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("7", numero)
+        Assert.Equal("2|3.03", Dato("SELECT CONCAT_WS('|', idcliente, total) FROM ing_facturas"))
+        Dim impresos = Directory.GetFiles(carpeta, "*.impresion.txt").Where(Function(a) File.GetLastWriteTime(a) >= desde).Select(Function(a) Path.GetFileName(a).Split("."c)(0)).ToList()
+        Assert.Contains("rptTiketAlbaran80Barras", impresos)
     End Sub
 End Class
