@@ -122,57 +122,57 @@ Public Class VentasTests
     End Function
 
     Private Shared Sub Usar(vistos As List(Of String), pasos() As Object)
-                                   Try
-                                       Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
-                                   Catch
-                                   End Try
-                                   ' Mono's WindowsFormsSynchronizationContext posts to a control of the first UI
-                                   ' thread of the process, gone once an earlier test ended: the program's
-                                   ' BackgroundWorkers report back to this thread, as to the program's only one.
-                                   Dim aqui As New Control
-                                   aqui.CreateControl()
-                                   GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.Static Or BindingFlags.NonPublic)?.SetValue(Nothing, aqui)
-                                   AddHandler Application.ThreadException, Sub(s, e) vistos.Add("! " & e.Exception.ToString())
-                                   Dim principal = CType(Instancia("frmPrincipal"), Form)
-                                   Preparar(principal.Controls.Find("lbVersion", True)(0).Text.Replace("Version:", "").Trim(), CType(pasos(0), String()))
-                                   Dim i = 1, limite = Date.Now.AddSeconds(60), cerrando = False
-                                   Dim vigilante As New Windows.Forms.Timer With {.Interval = 100}
-                                   AddHandler vigilante.Tick,
-                                       Sub()
-                                           ' The program is idle between a person's clicks.
-                                           Application.RaiseIdle(EventArgs.Empty)
-                                           Dim arriba = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso Not f.IsDisposed)
-                                           If arriba Is Nothing Then Exit Sub
-                                           Dim nombre = arriba.GetType().Name
-                                           If nombre = "frmlogin" Then
-                                               arriba.Controls.Find("txtClave", True)(0).Text = CLAVE_APP
-                                               CType(arriba.Controls.Find("btnAceptar", True)(0), Button).PerformClick()
-                                           ElseIf nombre.Contains("MessageBox") Then
-                                               vistos.Add(String.Join(" ", arriba.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(arriba))))
-                                               arriba.Close()
-                                           ElseIf Date.Now > limite OrElse i >= pasos.Length Then
-                                               If i < pasos.Length AndAlso Not cerrando Then vistos.Add("! paso " & i & " (" & pasos(i) & ") no llegó: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & If(f.Visible, "", "(oculto)"))))
-                                               cerrando = True
-                                               If arriba Is principal Then vigilante.Stop()
-                                               arriba.Close()
-                                           ElseIf nombre = pasos(i) Then
-                                               Dim paso = CType(pasos(i + 1), [Delegate])
-                                               i += 2
-                                               Dim una As New Windows.Forms.Timer With {.Interval = 10}
-                                               AddHandler una.Tick, Sub()
-                                                                        una.Stop()
-                                                                        Try
-                                                                            paso.DynamicInvoke(arriba)
-                                                                        Catch ex As Exception
-                                                                            vistos.Add("! " & If(ex.InnerException, ex).ToString())
-                                                                        End Try
-                                                                    End Sub
-                                               una.Start()
-                                           End If
-                                       End Sub
-                                   vigilante.Start()
-                                   Application.Run(principal)
-                                   principal.Dispose()
+        Try
+            Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
+        Catch
+        End Try
+        ' Mono's WindowsFormsSynchronizationContext posts to a control of the first UI
+        ' thread of the process, gone once an earlier test ended: the program's
+        ' BackgroundWorkers report back to this thread, as to the program's only one.
+        Dim aqui As New Control
+        aqui.CreateControl()
+        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.Static Or BindingFlags.NonPublic)?.SetValue(Nothing, aqui)
+        AddHandler Application.ThreadException, Sub(s, e) vistos.Add("! " & e.Exception.ToString())
+        Dim principal = CType(Instancia("frmPrincipal"), Form)
+        Preparar(principal.Controls.Find("lbVersion", True)(0).Text.Replace("Version:", "").Trim(), CType(pasos(0), String()))
+        Dim i = 1, limite = Date.Now.AddSeconds(60), cerrando = False
+        Dim vigilante As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler vigilante.Tick,
+            Sub()
+                ' The program is idle between a person's clicks.
+                Application.RaiseIdle(EventArgs.Empty)
+                Dim arriba = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso Not f.IsDisposed)
+                If arriba Is Nothing Then Exit Sub
+                Dim nombre = arriba.GetType().Name
+                If nombre = "frmlogin" Then
+                    arriba.Controls.Find("txtClave", True)(0).Text = CLAVE_APP
+                    CType(arriba.Controls.Find("btnAceptar", True)(0), Button).PerformClick()
+                ElseIf nombre.Contains("MessageBox") Then
+                    vistos.Add(String.Join(" ", arriba.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(arriba))))
+                    arriba.Close()
+                ElseIf Date.Now > limite OrElse i >= pasos.Length Then
+                    If i < pasos.Length AndAlso Not cerrando Then vistos.Add("! paso " & i & " (" & pasos(i) & ") no llegó: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & If(f.Visible, "", "(oculto)"))))
+                    cerrando = True
+                    If arriba Is principal Then vigilante.Stop()
+                    arriba.Close()
+                ElseIf nombre = pasos(i) Then
+                    Dim paso = CType(pasos(i + 1), [Delegate])
+                    i += 2
+                    Dim una As New Windows.Forms.Timer With {.Interval = 10}
+                    AddHandler una.Tick, Sub()
+                                             una.Stop()
+                                             Try
+                                                 paso.DynamicInvoke(arriba)
+                                             Catch ex As Exception
+                                                 vistos.Add("! " & If(ex.InnerException, ex).ToString())
+                                             End Try
+                                         End Sub
+                    una.Start()
+                End If
+            End Sub
+        vigilante.Start()
+        Application.Run(principal)
+        principal.Dispose()
     End Sub
 
     ' The tab's button of the given form, pressed on the main window.
@@ -194,7 +194,6 @@ Public Class VentasTests
     ' year (the order, its date, so that a free-text line is saved).
     <Fact>
     Public Sub PresupuestoProformaYPedidoNumerados()
-        Dim anio = Date.Today.Year
         Dim numeros As New List(Of String)
         Dim leer = Sub(f As Object) numeros.Add(CType(Ctl(f, "txtNumero"), Control).Text)
         Dim leerYCerrar = Sub(f As Object)
