@@ -1,0 +1,412 @@
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+Imports MySql.Data.MySqlClient
+
+''' <summary>
+''' The sales tab (Ingresos) used as a person uses it: the main window behind the licence check
+''' (licence 18), signed in as a user with every permission, on company 38 with every module on and
+''' one activity, in this class's own server user's databases. Each job starts from the tab's own
+''' button; each step runs from a fresh timer tick once its form is the window on top.
+''' </summary>
+Public Class VentasTests
+    Implements IDisposable
+    Private Const EMPRESA As Integer = 38, USUARIO_APP As String = "pruebaV", CLAVE_APP As String = "claveV"
+    Private Shared ReadOnly BD As String = Usuario & "_god_emp" & EMPRESA
+    Private Shared ReadOnly previos As New Dictionary(Of FieldInfo, Object)
+    Private Shared comunPreparada As Boolean
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p In previos
+            p.Key.SetValue(Nothing, p.Value)
+        Next
+        previos.Clear()
+    End Sub
+
+    Private Shared Sub FijarGlobal(modulo As String, campo As String, valor As Object)
+        Dim f = Programa.GetType("ElreLix." & modulo, True).GetField(campo, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
+        If Not previos.ContainsKey(f) Then previos(f) = f.GetValue(Nothing)
+        f.SetValue(Nothing, valor)
+    End Sub
+
+    Private Shared Function Dato(sql As String) As Object
+        Return Llamar("modConexionServer", "consultar", sql, BD).Rows(0)(0)
+    End Function
+
+    ' Where the licence check leaves the program; the common database, the user, the company and
+    ' its activity, and a fresh company database with two clients and the given rows.
+    Private Shared Sub Preparar(version As String, ParamArray filas() As String)
+        Sql("DROP DATABASE IF EXISTS " & BD)
+        FijarGlobal("modLicencia", "IDLICENCIA", 18)
+        FijarGlobal("modLicencia", "PERMISO_CONEXION_REMOTA", True)
+        FijarGlobal("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
+        FijarGlobal("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
+        Llamar("modConexionApp", "conexionBdApp")
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor=?, contrasenaservidor=?, puertoservidor=3306, idempresa=?, version=?, ejercicio=?", New Object() {Usuario, Clave, EMPRESA, version, Date.Today.Year})
+        Llamar("modConexionServer", "reiniciarConfiguracion")
+        Llamar("modConexionServer", "conectar")
+        If Not comunPreparada Then Llamar("modBaseServerComun", "actualizaBaseComunServer", 0.0) : comunPreparada = True
+        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave & ";Database=" & Usuario & "_god_comun;Charset=utf8mb4")
+            cn.Open()
+            Dim ejecutar = Function(sql As String) As Object
+                               Using cmd As New MySqlCommand(sql, cn)
+                                   cmd.Parameters.AddWithValue("@e", EMPRESA)
+                                   cmd.Parameters.AddWithValue("@u", USUARIO_APP)
+                                   cmd.Parameters.AddWithValue("@c", CLAVE_APP)
+                                   Return cmd.ExecuteScalar()
+                               End Using
+                           End Function
+            For Each orden In {"DELETE FROM usuarios WHERE nombre=@u", "DELETE FROM empresas WHERE id=@e", "DELETE FROM empresa_actividades WHERE idempresa=@e",
+                               "INSERT INTO usuarios (idlicencia, nombre, clave) VALUES (18, @u, @c)", "INSERT INTO empresas (id, idlicencia, nombre, cif) VALUES (@e, 18, 'Empresa de prueba', 'B00000038')",
+                               "INSERT INTO empresa_actividades (idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (@e, '1', 'Ventas', '', 1, 1)"}
+                ejecutar(orden)
+            Next
+            ' Every permission at 7 (read and write), every module on, no other null.
+            For Each t In {"usuarios", "empresas"}
+                Dim columnas As New List(Of String)
+                For Each c As DataRow In Llamar("modConexionServer", "consultar", "SELECT COLUMN_NAME, DATA_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=DATABASE() AND TABLE_NAME='" & t & "' AND COLUMN_NAME<>'id'", Usuario & "_god_comun").Rows
+                    Dim n As String = c(0), tipo As String = c(1)
+                    If n.StartsWith("permiso") Then
+                        columnas.Add("`" & n & "`=REPEAT('7', 25)")
+                    ElseIf (n.StartsWith("mod") OrElse n.StartsWith("alm")) AndAlso tipo = "tinyint" Then
+                        columnas.Add("`" & n & "`=1")
+                    ElseIf tipo.Contains("char") OrElse tipo.Contains("text") Then
+                        columnas.Add("`" & n & "`=COALESCE(`" & n & "`, '')")
+                    ElseIf tipo.Contains("int") OrElse tipo = "decimal" OrElse tipo = "double" Then
+                        columnas.Add("`" & n & "`=COALESCE(`" & n & "`, 0)")
+                    End If
+                Next
+                ejecutar("UPDATE " & t & " SET " & String.Join(", ", columnas) & " WHERE " & If(t = "usuarios", "nombre=@u", "id=@e"))
+            Next
+            Llamar("modConexionApp", "execSql", "UPDATE control SET idusuario=?", New Object() {CInt(ejecutar("SELECT id FROM usuarios WHERE nombre=@u"))})
+            Dim empresas As New DataTable
+            Using da As New MySqlDataAdapter("SELECT * FROM empresas WHERE id=" & EMPRESA, cn)
+                da.Fill(empresas)
+            End Using
+            Llamar("modConexionServer", "conectar")
+            Fijar("modConexionServer", "bdEmpresaServer", BD)
+            Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", BD, Double.Parse(version, Globalization.CultureInfo.InvariantCulture), empresas.Rows(0), False)
+        End Using
+        For Each orden In {"INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2, formapago) VALUES (2, 'B11111111', 'Alfa', '', '', 'CONTADO'), (3, 'B22222222', 'Beta', '', '', 'CONTADO')",
+                          "INSERT INTO ing_clientes_locales (idcliente, nombrecomercial) VALUES (2, 'Alfa'), (3, 'Beta')"}.Concat(filas)
+            Llamar("modConexionServer", "execSql", orden, BD)
+        Next
+    End Sub
+
+    Private Shared Function Ctl(f As Object, nombre As String) As Object
+        Return Miembro(f, nombre)
+    End Function
+
+    Private Shared Sub Clic(f As Object, nombre As String)
+        Miembro(f, nombre).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Opens the main window, signs in, and does the steps (pairs of form name and action): each
+    ''' from a fresh one-shot timer tick once that form is on top. Then it closes every window as a
+    ''' person would and returns the errors and messages seen ("! " for an error).
+    ''' </summary>
+    Private Shared Function Usar(ParamArray pasos() As Object) As List(Of String)
+        Dim vistos As New List(Of String)
+        Dim hilo As New Thread(Sub()
+                                   Try
+                                       Usar(vistos, pasos)
+                                   Catch ex As Exception
+                                       vistos.Add("! " & ex.ToString())
+                                   End Try
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.Start()
+        hilo.Join()
+        Return vistos
+    End Function
+
+    Private Shared Sub Usar(vistos As List(Of String), pasos() As Object)
+        Try
+            Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
+        Catch
+        End Try
+        ' Mono's WindowsFormsSynchronizationContext posts to a control of the first UI
+        ' thread of the process, gone once an earlier test ended: the program's
+        ' BackgroundWorkers report back to this thread, as to the program's only one.
+        Dim aqui As New Control
+        aqui.CreateControl()
+        GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.Static Or BindingFlags.NonPublic)?.SetValue(Nothing, aqui)
+        AddHandler Application.ThreadException, Sub(s, e) vistos.Add("! " & e.Exception.ToString())
+        Dim principal = CType(Instancia("frmPrincipal"), Form)
+        Preparar(principal.Controls.Find("lbVersion", True)(0).Text.Replace("Version:", "").Trim(), CType(pasos(0), String()))
+        Dim i = 1, limite = Date.Now.AddSeconds(60), cerrando = False
+        Dim vigilante As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler vigilante.Tick,
+            Sub()
+                ' The program is idle between a person's clicks.
+                Application.RaiseIdle(EventArgs.Empty)
+                Dim arriba = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso Not f.IsDisposed)
+                If arriba Is Nothing Then Exit Sub
+                Dim nombre = arriba.GetType().Name
+                If nombre = "frmlogin" Then
+                    arriba.Controls.Find("txtClave", True)(0).Text = CLAVE_APP
+                    CType(arriba.Controls.Find("btnAceptar", True)(0), Button).PerformClick()
+                ElseIf nombre.Contains("MessageBox") Then
+                    vistos.Add(String.Join(" ", arriba.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(arriba))))
+                    arriba.Close()
+                ElseIf Date.Now > limite OrElse i >= pasos.Length Then
+                    If i < pasos.Length AndAlso Not cerrando Then vistos.Add("! paso " & i & " (" & pasos(i) & ") no llegó: " & String.Join(", ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Name & If(f.Visible, "", "(oculto)"))))
+                    cerrando = True
+                    If arriba Is principal Then vigilante.Stop()
+                    arriba.Close()
+                ElseIf nombre = pasos(i) Then
+                    Dim paso = CType(pasos(i + 1), [Delegate])
+                    i += 2
+                    Dim una As New Windows.Forms.Timer With {.Interval = 10}
+                    AddHandler una.Tick, Sub()
+                                             una.Stop()
+                                             Try
+                                                 paso.DynamicInvoke(arriba)
+                                             Catch ex As Exception
+                                                 vistos.Add("! " & If(ex.InnerException, ex).ToString())
+                                             End Try
+                                         End Sub
+                    una.Start()
+                End If
+            End Sub
+        vigilante.Start()
+        Application.Run(principal)
+        principal.Dispose()
+    End Sub
+
+    ' The tab's button of the given form, pressed on the main window.
+    Private Shared Function Boton(indice As Integer) As Action(Of Object)
+        Return Sub(p)
+                   Dim tc = CType(p.Controls.Find("tcControles", True)(0), TabControl)
+                   tc.SelectedTab = tc.TabPages("tpIngresos")
+                   Dim b = tc.SelectedTab.Controls.OfType(Of Button)().ElementAt(indice)
+                   GetType(Button).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(b, {EventArgs.Empty})
+               End Sub
+    End Function
+
+    Private Shared Function Instancia(formulario As String) As Object
+        Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Nothing)
+        Return formularios.GetType().GetProperty(formulario).GetValue(formularios)
+    End Function
+
+    ' Budgets, proformas and orders: a new one opened from its listing takes the next number of its
+    ' year (the order, its date, so that a free-text line is saved).
+    <Fact>
+    Public Sub PresupuestoProformaYPedidoNumerados()
+        Dim numeros As New List(Of String)
+        Dim leer = Sub(f As Object) numeros.Add(CType(Ctl(f, "txtNumero"), Control).Text)
+        Dim leerYCerrar = Sub(f As Object)
+                              leer(f)
+                              f.Close()
+                          End Sub
+        Dim vistos = Usar({"INSERT INTO ing_presupuestos (fecha, numero, serie, idcliente, idactividad, papelera) SELECT CURDATE(), '1', '', 1, id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
+                           "INSERT INTO ing_proformas (fecha, numero, serie, idcliente, idactividad, papelera) SELECT CURDATE(), '1', '', 1, id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"},
+                          "frmPrincipal", Boton(1), "frmListadoPresupuestos", Sub(f) Clic(f, "btnAñadir"), "frmEditarPresupuesto", leerYCerrar,
+                          "frmListadoPresupuestos", Sub(f) f.Close(),
+                          "frmPrincipal", Boton(6), "frmListadoProformas", Sub(f) Clic(f, "btnAñadir"), "frmEditarProforma", leerYCerrar,
+                          "frmListadoProformas", Sub(f) f.Close(),
+                          "frmPrincipal", Boton(2), "frmListadoPedidos", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarPedido", Sub(f)
+                                                 leer(f)
+                                                 CType(Ctl(f, "txtCif"), Control).Text = "B22222222"
+                                                 Llamar(f, "cargarCliente")
+                                                 CType(Ctl(f, "txtConceptoPartida"), Control).Text = "Portes"
+                                                 CType(Ctl(f, "txtCantidadPartida"), Control).Text = "1"
+                                                 CType(Ctl(f, "txtPrecioPartida"), Control).Text = "12"
+                                                 Llamar(f, "gravarPartida")
+                                                 f.Close()
+                                             End Sub)
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal({"2", "2", "1"}, numeros.ToArray())
+        Assert.Equal("Portes|1", Dato("SELECT CONCAT(p.concepto, '|', o.numero) FROM ing_pedidospartidas p JOIN ing_pedidos o ON o.id=p.idpedido"))
+    End Sub
+
+    ' A box typed in, or a rate chosen from the list of the rates in force.
+    Private Shared Sub Escribir(f As Object, nombre As String, valor As String)
+        Dim c = Ctl(f, nombre)
+        Dim i = If(TypeOf c Is ComboBox, CType(c, ComboBox).Items.Cast(Of Object)().ToList().FindIndex(Function(x) x.ToString() = valor OrElse (IsNumeric(x) AndAlso IsNumeric(valor) AndAlso CDbl(x) = CDbl(valor))), -1)
+        If i >= 0 Then
+            CType(c, ComboBox).SelectedIndex = i
+        Else
+            c.Text = valor
+        End If
+    End Sub
+
+    ' A line typed in the invoice editor's line panel and accepted.
+    Private Shared Sub Linea(f As Object, concepto As String, cantidad As String, precio As String, dto As String, ret As String)
+        Clic(f, "btnAñadirPartida")
+        Dim valores = {"txtConceptoPartida", concepto, "txtCantidadPartida", cantidad, "txtPrecioPartida", precio, "txtDtoPartida", dto, "txtIvaPartida", "21", "txtRetPartida", ret}
+        For n = 0 To valores.Length - 1 Step 2
+            Escribir(f, valores(n), valores(n + 1))
+        Next
+        Clic(f, "btnAceptarPartida")
+    End Sub
+
+    ' The invoice: 10 × 2,50 at 21 % and 3 × 40 less 10 % at 21 % with 15 % withholding: base
+    ' 25 + 108 = 133, VAT 27,93, withholding 15 % of 108 = -16,20, total 144,73. Sent by e-mail to
+    ' a local SMTP sink (port 587, as modEmail sends), its PDF attached; the receipt, once paid,
+    ' stays paid when the invoice is opened again from the listing.
+    <Fact>
+    Public Sub FacturaConRetencionEnviadaYReciboCobradoQueSigueCobrado()
+        Dim buzon As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 587), correo As New Text.StringBuilder
+        buzon.Start()
+        Dim sumidero As New Thread(Sub()
+                                       Using c = buzon.AcceptTcpClient(), s = c.GetStream(), r As New StreamReader(s), w As New StreamWriter(s) With {.AutoFlush = True, .NewLine = vbCrLf}
+                                           w.WriteLine("220 sumidero")
+                                           Dim linea = r.ReadLine(), datos = False
+                                           While linea IsNot Nothing
+                                               correo.AppendLine(linea)
+                                               If datos Then
+                                                   If linea = "." Then datos = False : w.WriteLine("250 ok")
+                                               ElseIf linea.StartsWith("DATA") Then
+                                                   datos = True : w.WriteLine("354 sigue")
+                                               ElseIf linea.StartsWith("QUIT") Then
+                                                   w.WriteLine("221 adios") : Exit While
+                                               Else
+                                                   w.WriteLine("250 ok")
+                                               End If
+                                               linea = r.ReadLine()
+                                           End While
+                                       End Using
+                                   End Sub) With {.IsBackground = True}
+        sumidero.Start()
+        Dim totales As String = Nothing
+        Dim vistos = Usar({"UPDATE ing_clientes SET email='alfa@cliente.test' WHERE id=2",
+                           "UPDATE " & Usuario & "_god_comun.empresas SET email='ventas@empresa.test', emailservidor='127.0.0.1', emailservidorImap='', emailclave='x', emailSsl=0 WHERE id=38"},
+                          "frmPrincipal", Boton(7), "frmListadoFacturas", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarFactura", Sub(f)
+                                                  CType(Ctl(f, "txtCif"), Control).Text = "B11111111"
+                                                  Llamar(f, "cargarCliente", False)
+                                                  Linea(f, "Tornillos", "10", "2,50", "", "")
+                                                  Linea(f, "Montaje", "3", "40", "10", "15")
+                                                  Clic(f, "btnEnviarEmail")
+                                                  f.Close()
+                                              End Sub,
+                          "frmListadoFacturas", Sub(f)
+                                                    totales = Dato("SELECT CONCAT_WS('|', numero, base, iva, retencion, total, enviado) FROM ing_facturas")
+                                                    ' The receipt is paid.
+                                                    Llamar("modConexionServer", "execSql", "UPDATE ing_recibos SET situacion='Cobrado'", BD)
+                                                    Llamar(f, "cargarListado")
+                                                    CType(Ctl(f, "lvListado"), ListView).Items(0).Selected = True
+                                                    Clic(f, "btnModificar")
+                                                End Sub,
+                          "frmEditarFactura", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("1|133.00|27.93|-16.20|144.73|1", totales)
+        Assert.Equal("Cobrado", Dato("SELECT GROUP_CONCAT(situacion) FROM ing_recibos"))
+        Assert.Contains("RCPT TO:<alfa@cliente.test>", correo.ToString())
+        Assert.Contains("Fact. 1.pdf", correo.ToString())
+        buzon.Stop()
+    End Sub
+
+    ' A work report, new from its listing, saved when closed; a pending item saved, and edited
+    ' from its listing with its activity kept.
+    <Fact>
+    Public Sub ParteDeTrabajoGuardadoYPendienteEditado()
+        Dim vistos = Usar({"INSERT INTO rrhh_obreros (cif, nombre, apellido1, apellido2) VALUES ('11111111H', 'Ana', 'Gil', '')"},
+                          "frmPrincipal", Boton(3), "frmListadoPartesTrabajo", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarParteTrabajo", Sub(f)
+                                                       Escribir(f, "txtCifObrero", "11111111H")
+                                                       Llamar(f, "txtCifObrero_LostFocus", f, EventArgs.Empty)
+                                                       Escribir(f, "txtCif", "B22222222")
+                                                       Llamar(f, "cargarCliente")
+                                                       f.Close()
+                                                   End Sub,
+                          "frmListadoPartesTrabajo", Sub(f) f.Close(),
+                          "frmPrincipal", Boton(10), "frmListadoPendientes", Sub(f) Clic(f, "btnAñadirPartida"),
+                          "frmEditarPendiente", Sub(f)
+                                                    Escribir(f, "txtCif", "B11111111")
+                                                    Escribir(f, "txtConcepto", "Revisión")
+                                                    Escribir(f, "txtCantidad", "2")
+                                                    Escribir(f, "txtPrecio", "30")
+                                                    Escribir(f, "txtIva", "21")
+                                                    Clic(f, "btnAceptarPartida")
+                                                End Sub,
+                          "frmListadoPendientes", Sub(f)
+                                                      Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                                                      lv.Items(0).Selected = True
+                                                      Llamar(f, "lvListado_Click", lv, EventArgs.Empty)
+                                                      Clic(f, "btnModificarPartida")
+                                                  End Sub,
+                          "frmEditarPendiente", Sub(f)
+                                                    Escribir(f, "txtCantidad", "3")
+                                                    Clic(f, "btnAceptarPartida")
+                                                End Sub)
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Dim actividad = Dato("SELECT id FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38")
+        Assert.Equal("1|11111111H|" & actividad, Dato("SELECT CONCAT_WS('|', p.numero, o.cif, p.idactividad) FROM ing_partestrabajo p JOIN rrhh_obreros o ON o.id=p.idobrero"))
+        Assert.Equal("3.0000|90.00|GENERAL|" & actividad, Dato("SELECT CONCAT_WS('|', cantidad, total, iva, idactividad) FROM ing_clientes_pendientes"))
+    End Sub
+
+    ' An invoice of three lines (100 with 15 % withholding, 50 and 500, all at 21 %) split with a
+    ' limit of 50 that each line passes: three invoices of one line each, with the same totals.
+    ' Then a new invoice takes a delivery note of 2,5 × 12 through "importar partidas".
+    <Fact>
+    Public Sub FacturaDivididaYAlbaranImportado()
+        Dim comun = Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"
+        Dim vistos = Usar({"INSERT INTO ing_facturas (id, fecha, numero, serie, idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idExencionIva, idactividad, base, iva, retencion, total, papelera) " &
+                           "SELECT 1, CURDATE(), '5', '', 3, 'B22222222', 'Beta', '', 'CONTADO', 0, '', '', '', '', '', 0, 0, id, 650, 136.5, -15, 771.5, 0 FROM " & comun,
+                           "INSERT INTO ing_facturaspartidas (idfactura, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES " &
+                           "(1, 'A', 1, 100, 100, 0, 100, 21, 21, 15, -15), (1, 'B', 1, 50, 50, 0, 50, 21, 10.5, 0, 0), (1, 'C', 1, 500, 500, 0, 500, 21, 105, 0, 0)",
+                           "INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT 1, CURDATE(), '7', '', 'B11111111', 'Alfa', 2, 2, '', '', id, 0 FROM " & comun,
+                           "INSERT INTO ing_albaranespartidas (idalbaran, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, '', 'Arena', 2.5, 12, 30, 0, 30, 21, 6.3, 0, 0)"},
+                          "frmPrincipal", Boton(7), "frmListadoFacturas", Sub(f)
+                                                                              CType(Ctl(f, "lvListado"), ListView).Items(0).Selected = True
+                                                                              Clic(f, "btnDividir")
+                                                                          End Sub,
+                          "frmDividirFacturas", Sub(f)
+                                                    Escribir(f, "txtImporte", "50")
+                                                    Clic(f, "btnAceptar")
+                                                End Sub,
+                          "frmListadoFacturas", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarFactura", Sub(f)
+                                                  Escribir(f, "txtCif", "B11111111")
+                                                  Llamar(f, "cargarCliente", False)
+                                                  Clic(f, "btnImportarPartidas")
+                                              End Sub,
+                          "frmListadoAlbaranes", Sub(f)
+                                                     Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                                                     lv.Items(0).Selected = True
+                                                     Llamar(f, "lvListado_Click", lv, EventArgs.Empty)
+                                                     Clic(f, "btnAceptar")
+                                                 End Sub,
+                          "frmEditarFactura", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("3|50.00|650.00|136.50|-15.00|771.50", Dato("SELECT CONCAT_WS('|', COUNT(*), MIN(base), SUM(base), SUM(iva), SUM(retencion), SUM(total)) FROM ing_facturas WHERE idcliente=3 AND id>1"))
+        Assert.Equal("2.5000|30.00|FACTURADO", Dato("SELECT CONCAT_WS('|', p.cantidad, p.total, a.estado) FROM ing_facturaspartidas p JOIN ing_facturas f ON f.id=p.idfactura, ing_albaranes a WHERE f.idcliente=2 AND p.concepto='Arena'"))
+    End Sub
+
+    ' A saved delivery note reopened from its listing; at the point of sale, a ticket of the note
+    ' printed ("Cobrar") and an invoice made ("Facturar y cobrar") for a client.
+    <Fact>
+    Public Sub AlbaranReabiertoYTicketYFacturaDelTpv()
+        Dim carpeta = Path.Combine(Path.GetTempPath(), "ElreLix.Informes"), desde = Date.Now
+        Dim numero As String = Nothing
+        Dim venta = Sub(f As Object)
+                        Llamar(f, "cargarCliente", 2)
+                        Llamar(f, "addProducto", "TORN")
+                        Clic(f, "btnCobrar")
+                    End Sub
+        Dim vistos = Usar({"INSERT INTO ing_albaranes (fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT CURDATE(), '7', '', 'B11111111', 'Alfa', 2, 2, '', '', id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
+                           "INSERT INTO alm_productos (referencia, concepto, precio, dto, tipoiva, tiporetencion, peso, papelera) VALUES ('TORN', 'Tornillos', 2.5, 0, 'GENERAL', '', 0, 0)"},
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f)
+                                                                               Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                                                                               lv.Items(0).Selected = True
+                                                                               Llamar(f, "lvListado_Click", lv, EventArgs.Empty)
+                                                                               Llamar(f, "lvListado_DoubleClick", lv, EventArgs.Empty)
+                                                                           End Sub,
+                          "frmEditarAlbaranExt", Sub(f)
+                                                     numero = CType(Ctl(f, "txtNumero"), Control).Text
+                                                     f.Close()
+                                                 End Sub,
+                          "frmListadoAlbaranes", Sub(f) f.Close(),
+                          "frmPrincipal", Boton(4), "frmEditarTpv", venta, "frmCobrarTpv", Sub(f) Clic(f, "btnCobrar"),
+                          "frmEditarTpv", venta, "frmCobrarTpv", Sub(f) Clic(f, "btnFacturarCobrar"))
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("7", numero)
+        Assert.Equal("2|3.03", Dato("SELECT CONCAT_WS('|', idcliente, total) FROM ing_facturas"))
+        Dim impresos = Directory.GetFiles(carpeta, "*.impresion.txt").Where(Function(a) File.GetLastWriteTime(a) >= desde).Select(Function(a) Path.GetFileName(a).Split("."c)(0)).ToList()
+        Assert.Contains("rptTiketAlbaran80Barras", impresos)
+    End Sub
+End Class
