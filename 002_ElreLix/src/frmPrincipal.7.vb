@@ -198,12 +198,29 @@ Partial Public Class frmPrincipal
         Dim botones As (Integer, Image, EventHandler)() = {
             (0, My.Resources.cuentas_64, AddressOf clicbtnContabilidadCuentas),
             (1, My.Resources.apuntes_64, AddressOf clicbtnContabilidadApuntes),
+            (1, My.Resources.btnInterpretarDocumentos_64, AddressOf clicbtnContabilidadInterprete),
             (1, My.Resources.recibos64, AddressOf clicbtnIngresosRecibosContabilidad),
             (2, My.Resources.pyg_64, AddressOf clicbtnContabilidadPyg),
             (3, My.Resources.ss_64, AddressOf clicbtnContabilidadSs),
             (4, My.Resources.bs_64, AddressOf clicbtnContabilidadBs)
         }
         añadirBotonesPermiso(tpContabilidad, CStr(RWUSUARIOACTIVO!permisoContabilidad), botones)
+    End Sub
+
+    ' The accounting interpreter opens the expenses mailbox as its notice (buzonGastos) opens the
+    ' mailbox interpreter.
+    Private Sub clicbtnContabilidadInterprete(sender As Object, e As EventArgs)
+        With frmInterpreteAsientoNeo
+            .cargarActividades(0)
+            .txtTipoDocumento.Text = "Fact. Recibida"
+            .lbejercicio.Text = "/" & udEjercicio.Value
+            If udEjercicio.Value < Date.Now.Year Then .txtFecha.Text = "31/12"
+            If udEjercicio.Value = Date.Now.Year Then .txtFecha.Text = Format(Date.Now, "dd/MM")
+            If udEjercicio.Value > Date.Now.Year Then .txtFecha.Text = "01/01"
+            .cargarTipos_operacion()
+            .cargarBuzon()
+            .ShowDialog()
+        End With
     End Sub
 
     ''' <summary>

@@ -230,8 +230,8 @@ Public Class ContabilidadTests
         m193.Dispose()
     End Sub
 
-    ' El intérprete de asientos, preparado como los intérpretes del buzón, lista con la conexión local
-    ' los documentos de gastos del buzón de la empresa y abre el primero.
+    ' El botón del intérprete de la pestaña de contabilidad lista, con la conexión local, los
+    ' documentos de gastos del buzón de la empresa y abre el primero.
     <Fact>
     Public Sub InterpreteNeoAbreUnDocumentoDelBuzonLocal()
         Preparar("buzon", 1806)
@@ -246,18 +246,21 @@ Public Class ContabilidadTests
         Dim control = DirectCast(Miembro("modComunes", "RWCONTROL"), DataRow).Table.Copy().Rows(0)
         control("almacenamiento_archivos") = dir
         Poner("modComunes", "RWCONTROL", control)
+        Dim listados As New List(Of String), imagen As Object = Nothing
         EnSta(Sub()
-                  Miembro(Forms("frmPrincipal"), "lbId").Text = "1806"
-                  Dim neo As Object = Forms("frmInterpreteAsientoNeo")
-                  Llamar(neo, "cargarActividades", 0)
-                  Miembro(neo, "txtTipoDocumento").Text = "Fact. Recibida"
-                  Miembro(neo, "lbejercicio").Text = "/2026"
-                  Llamar(neo, "cargarTipos_operacion")
-                  Llamar(neo, "cargarBuzon")
-                  Assert.Equal({"Gastos_0001_1806.pdf"}, DirectCast(Miembro(neo, "lvBuzon"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
-                  Assert.NotNull(Miembro(neo, "pbInterprete").Image)
-                  neo.Dispose()
+                  Dim principal As Object = Forms("frmPrincipal")
+                  Miembro(principal, "lbId").Text = "1806"
+                  Miembro(principal, "udEjercicio").Value = 2026
+                  Dim fallos As New List(Of Exception)
+                  AlAbrirse("frmInterpreteAsientoNeo", Sub(f)
+                                                           listados.AddRange(DirectCast(Miembro(f, "lvBuzon"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
+                                                           imagen = Miembro(f, "pbInterprete").Image
+                                                       End Sub, fallos)
+                  Llamar(principal, "clicbtnContabilidadInterprete", Nothing, EventArgs.Empty)
+                  If fallos.Count > 0 Then Throw New Exception(fallos(0).ToString())
               End Sub)
+        Assert.Equal({"Gastos_0001_1806.pdf"}, listados)
+        Assert.NotNull(imagen)
     End Sub
 
     ' Una venta intracomunitaria de 1500 en el primer trimestre va a la casilla 59 y a su fichero.

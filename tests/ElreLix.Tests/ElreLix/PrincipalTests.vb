@@ -63,7 +63,7 @@ Public Class PrincipalTests
         {"tpRrhh", {"frmListadoObreros", "frmCuadranteJornadas", "frmListadoJornadasTrabajadores", "frmListadoNominasVisor", "frmListadoNominas", "frmListadoRecibosNomina", "frmListadoRemesasNominas", "frmSolicitudContrato",
                     "frmContratosLaborales", "frmCalculoNominas", "frmProcesosIT", "frmConceptosSalariales", "frmConveniosLaborales", "frmParametrosLaborales", "frmFiniquitos", "frmAvisosLaborales", "frmResumenCotizacion", "frmVigilanciaConvenios", "frmResumenAnualLaboral"}},
         {"tpComerciales", {"frmListadoComerciales", "frmListadoComisionesComerciales", "frmListadoFacturaComerciales"}},
-        {"tpContabilidad", {"frmListadoSubCuentas", "frmListadoAsientos", "frmListadoRecibosIngresos_contabilidad", "frmInformePyg", "frmInformeSs", "frmInformBs"}},
+        {"tpContabilidad", {"frmListadoSubCuentas", "frmListadoAsientos", "frmInterpreteAsientoNeo", "frmListadoRecibosIngresos_contabilidad", "frmInformePyg", "frmInformeSs", "frmInformBs"}},
         {"tpObligaciones", {"frmMod111_190", "frmMod123_193", "frmMod115_180", "frmMod130", "frmContruccion", "frmMod303_390", "frmMod309", "frmMod349", "frmMod347", "frmLegalizacionNeo", "frmLegalicacion"}},
         {"tpComuncaciones", {"frmSubirDocumento", "frmChatGpt"}},
         {"tpPersonalizado", {"frmListadoParteTrabajoPiezas", "frmListadoAlbaranesPiezas", "frmListadoFacturasPiezas", "frmPiezasFabricadas"}}}
