@@ -53,6 +53,7 @@ Public Class frmEditarEjecucionProyecto
     End Sub
 
     Private Sub gravar()
+        If lbIdCliente.Text = "" Then Exit Sub
         Dim fecha As String = formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text))
         Dim numero As Integer = txtNumero.Text
         Dim inicio As String = fecha

@@ -262,7 +262,7 @@ WHERE alm_productos.referencia='" & Me.txtReferenciaMaterial.Text.Trim.Replace("
 
                 .lbidcliente.Text = Me.lbidcliente.Text
                 .cargarDatosCliente("id")
-                .txtVehiculo.Text = Me.txtVehiculo.Text
+                .txtVehiculo.SelectedValue = Me.txtVehiculo.SelectedValue
                 .txtKms.Text = Me.txtKilometros.Text
 
                 Dim TotalI As Integer

@@ -66,7 +66,7 @@ Partial Public Class frmEditarReserva
     ''' ArrayList stores Object, so items read back need a cast, and a wrong type fails only at run
     ''' time.
     ''' </summary>
-    Dim arrayHabitaciones As New ArrayList
+    Friend arrayHabitaciones As New ArrayList
     Dim grupo As Boolean = False
     Private activarBusqueda As Boolean = False
 

@@ -102,10 +102,21 @@ Public Class frmHospedajePlaning
                 .btnFacturar.Visible = True
                 .cargarDatos()
             Else
+                .txtFecha.Text = Format(Date.Today, "dd/MM")
+                .lbejercicio.Text = "/" & Date.Today.Year
+                .numeroReserva()
                 .dtpFechaEntrada.Value = primerDia.AddDays(e.ColumnIndex)
                 .dtpFechaSalida.Value = primerDia.AddDays(e.ColumnIndex + 1)
+                ' The room's type, then the form's own search of the free rooms of that type on
+                ' those dates: the room stays chosen only if it is free.
                 .lbIdHabitacion.Text = dgPlaning.Rows(e.RowIndex).Tag
                 .cargarHabitacion()
+                .lbIdHabitacion.Text = ""
+                .buscarHabitacionesDisponibles()
+                If .arrayHabitaciones.Contains(dgPlaning.Rows(e.RowIndex).Tag) Then
+                    .lbIdHabitacion.Text = dgPlaning.Rows(e.RowIndex).Tag
+                    .cargarHabitacion()
+                End If
             End If
             .ShowDialog()
         End With

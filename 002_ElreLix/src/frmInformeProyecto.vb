@@ -45,10 +45,10 @@ FROM (
     WHERE ing_facturas.id = " & idFactura & "
     UNION ALL
     -- LABORAL
-    SELECT 'LABORAL' AS concepto, -pyt_ejecucion_proyectos_tareas.costeTotal AS importe
+    SELECT 'LABORAL' AS concepto, -pyt_ejecucion_proyectos_tareas_manoObra.total AS importe
     FROM pyt_ejecucion_proyectos_tareas
-    JOIN pyt_proyectos_tareas_manoObra 
-      ON pyt_ejecucion_proyectos_tareas.id = pyt_proyectos_tareas_manoObra.idProyectoTarea
+    JOIN pyt_ejecucion_proyectos_tareas_manoObra 
+      ON pyt_ejecucion_proyectos_tareas.id = pyt_ejecucion_proyectos_tareas_manoObra.idproyectoejecucionTarea
     WHERE idproyectoejecucion = " & idProyecto & "
     UNION ALL
     -- EXTERNOS

@@ -33,6 +33,8 @@ Public Class frmListaHabitaciones
                 Dim id As String = idSeleccionado(lvListado)
                 If id = "" Then Exit Sub
                 With frmEditarHabitacion
+                    .cargarTipos()
+                    .cargarLocales()
                     .lbId.Text = id
                     .cargarDatos()
                     .ShowDialog()
@@ -42,6 +44,8 @@ Public Class frmListaHabitaciones
     End Sub
 
     Private Sub btnAñadir_Click(sender As Object, e As EventArgs) Handles btnAñadir.Click
+        frmEditarHabitacion.cargarTipos()
+        frmEditarHabitacion.cargarLocales()
         frmEditarHabitacion.ShowDialog()
         cargarListado()
     End Sub

@@ -32,8 +32,13 @@ Public Class frmListadoCertificadoOperaciones
     End Sub
 
     Private Sub btnAñadir_Click(sender As Object, e As EventArgs) Handles btnAñadir.Click
-        frmExtintoresEditarCertificadoOperaciones.cargarActividades(Val(txtActividad.SelectedValue & ""))
-        frmExtintoresEditarCertificadoOperaciones.ShowDialog()
+        With frmExtintoresEditarCertificadoOperaciones
+            .cargarActividades(Val(txtActividad.SelectedValue & ""))
+            .lbejercicio.Text = "/" & udEjercicio.Value
+            .txtFecha.Text = Format(Date.Now, "dd/MM")
+            .numeroCertificadoOperaciones()
+            .ShowDialog()
+        End With
         cargarListado()
     End Sub
 

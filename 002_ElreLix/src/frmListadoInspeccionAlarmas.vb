@@ -3,6 +3,7 @@ Public Class frmListadoInspeccionAlarmas
 
     Private Sub btnAñadir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAñadir.Click
         With frmEditarInspeccionAlarmas
+            .cargarActividades(Val(txtActividad.SelectedValue & ""))
             .cargarConfiguracion()
             .txtFechaPuestaMarcha.Text = Date.Now().ToShortDateString()
             .txtFechaRevision.Text = Date.Now().ToShortDateString()

@@ -33,8 +33,15 @@ Public Class frmListadoOrdenesTrabajo
     End Sub
 
     Private Sub btnAñadir_Click(sender As Object, e As EventArgs) Handles btnAñadir.Click
-        frmEditarOrdenTrabajoMecanica.cargarActividades(Val(txtActividad.SelectedValue & ""))
-        frmEditarOrdenTrabajoMecanica.ShowDialog()
+        With frmEditarOrdenTrabajoMecanica
+            .cargarActividades(Val(txtActividad.SelectedValue & ""))
+            .lbejercicio.Text = "/" & udEjercicio.Value
+            .txtFecha.Text = Format(Date.Now, "dd/MM")
+            CargarComboIvas(.txtIvaOrden, CDate(.txtFecha.Text & .lbejercicio.Text), "")
+            CargarComboIvas(.txtIvaMaterial, CDate(.txtFecha.Text & .lbejercicio.Text), "")
+            .numeroOrdenTrabajo()
+            .ShowDialog()
+        End With
         cargarListado(0)
     End Sub
 

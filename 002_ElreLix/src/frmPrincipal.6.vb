@@ -46,7 +46,7 @@ Partial Public Class frmPrincipal
                     ' then select one in txtLocal.
                     .lbOperacion.Text = "Alta"
                     .lbComunicacion.Text = "Reserva de hospedaje"
-                    .txtLocal.SelectedValue = lvNotificaciones.Items(lvNotificaciones.SelectedIndices(0)).SubItems(3).Text
+                    .txtLocal.SelectedValue = CInt(lvNotificaciones.Items(lvNotificaciones.SelectedIndices(0)).SubItems(3).Text)
                     .cargarDatos()
                     .ShowDialog()
                 End With
@@ -85,7 +85,7 @@ Partial Public Class frmPrincipal
                     .cargarLocales()
                     .lbOperacion.Text = "Alta"
                     .lbComunicacion.Text = "Parte de viajeros"
-                    .txtLocal.SelectedValue = lvNotificaciones.Items(lvNotificaciones.SelectedIndices(0)).SubItems(3).Text
+                    .txtLocal.SelectedValue = CInt(lvNotificaciones.Items(lvNotificaciones.SelectedIndices(0)).SubItems(3).Text)
                     .cargarDatos()
                     .ShowDialog()
                 End With

@@ -147,9 +147,9 @@ Public Class frmProyectoPresupuesto
         Dim rwSumas As DataRow = consultar("SELECT SUM(total) sumaBases, SUM(cuotaiva) sumaIvas, (SUM(total)+SUM(cuotaiva)) sumasTotal FROM ing_presupuestospartidas WHERE idpresupuesto=" & maxIdPresupuesto & "", bdEmpresaServer).Rows(0)
         '--update de totales
         execSql("UPDATE ing_presupuestos SET " &
-                " base='" & rwSumas("sumaBases") & "'" &
+                " base='" & formatoDecimalDb(rwSumas("sumaBases") & "") & "'" &
                 ", iva='" & IVAGENERAL & "'" &
-                ", total='" & rwSumas("sumasTotal") & "'" &
+                ", total='" & formatoDecimalDb(rwSumas("sumasTotal") & "") & "'" &
                 " WHERE id=" & maxIdPresupuesto & "", bdEmpresaServer)
 
         bgwPresupuesto.ReportProgress(6)

@@ -60,8 +60,20 @@ Partial Module modBaseServerEmpresa
 
     Private Sub cargarTablas(tabla As String)
         Dim dt As Data.DataTable
-        ' Only "pgc2008" loads anything; any other name does nothing.
+        ' Only "pgc2008" and the inspections' checklists load anything; any other name does nothing.
         Select Case tabla
+            Case "extintor_conf_informeinspeccion"
+                ' inspecciones.xml, beside the program: one informe per document, its partidas in order.
+                Dim xml As New Xml.XmlDocument With {.XmlResolver = Nothing}
+                xml.Load(My.Application.Info.DirectoryPath & "\inspecciones.xml")
+                For Each informe As Xml.XmlElement In xml.GetElementsByTagName("informe")
+                    modConexionServer.execSql("INSERT INTO extintor_conf_informeinspeccion (documento) VALUES (@p0)", modConexionServer.bdEmpresaServer, informe.GetAttribute("documento"))
+                    Dim idInforme = modConexionServer.consultar("SELECT MAX(id) FROM extintor_conf_informeinspeccion", modConexionServer.bdEmpresaServer).Rows(0)(0)
+                    For Each partida As Xml.XmlElement In informe.GetElementsByTagName("partida")
+                        modConexionServer.execSql("INSERT INTO extintor_conf_informeinspeccionpartidas (idinforme, periodicidad, concepto) VALUES (@p0, @p1, @p2)", modConexionServer.bdEmpresaServer, idInforme, partida.GetAttribute("periodicidad"), partida.InnerText)
+                    Next
+                Next
+
             Case "pgc2008"
 
                 dt = modConexionServer.consultar("SELECT * FROM pgc2008 ORDER BY id", modConexionServer.bdComunServer)

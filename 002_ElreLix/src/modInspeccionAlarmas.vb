@@ -26,17 +26,17 @@ Module modInspeccionAlarmas
         ' This is an inner join, so an inspection with no matching client location returns no row
         ' and Rows(0) throws.
         rwIf = consultar("SELECT * " & _
-                                            "FROM inf_inspeccionalarmas " & _
+                                            "FROM extintor_inspeccionalarmas " & _
                                                 "JOIN ing_clientes_locales " & _
-                                                    "ON inf_inspeccionalarmas.idclientelocal=ing_clientes_locales.id " & _
-                                                        "WHERE inf_inspeccionalarmas.id=" & idInforme & " ", bdEmpresaServer).Rows(0)
+                                                    "ON extintor_inspeccionalarmas.idclientelocal=ing_clientes_locales.id " & _
+                                                        "WHERE extintor_inspeccionalarmas.id=" & idInforme & " ", bdEmpresaServer).Rows(0)
 
         ' There is one row per checklist item of this inspection. With no items the report is
         ' still produced, with an empty list.
-        Dim dtPartidas As DataTable = consultar("SELECT conf_informeinspeccionpartidas.periodicidad, conf_informeinspeccionpartidas.concepto, inf_inspeccionalarmaspartidas.si, inf_inspeccionalarmaspartidas.na, inf_inspeccionalarmaspartidas.no " & _
-                                                "FROM inf_inspeccionalarmaspartidas " & _
-                                                    "JOIN conf_informeinspeccionpartidas " & _
-                                                        "ON inf_inspeccionalarmaspartidas.idinformeinspeccionpartidas=conf_informeinspeccionpartidas.id WHERE inf_inspeccionalarmaspartidas.idinspeccionalarmas=" & idInforme & "", bdEmpresaServer)
+        Dim dtPartidas As DataTable = consultar("SELECT extintor_conf_informeinspeccionpartidas.periodicidad, extintor_conf_informeinspeccionpartidas.concepto, extintor_inspeccionalarmaspartidas.si, extintor_inspeccionalarmaspartidas.na, extintor_inspeccionalarmaspartidas.no " & _
+                                                "FROM extintor_inspeccionalarmaspartidas " & _
+                                                    "JOIN extintor_conf_informeinspeccionpartidas " & _
+                                                        "ON extintor_inspeccionalarmaspartidas.idinformeinspeccionpartidas=extintor_conf_informeinspeccionpartidas.id WHERE extintor_inspeccionalarmaspartidas.idinspeccionalarmas=" & idInforme & "", bdEmpresaServer)
 
         'Comenzamos a crear el informe con todos los datos.
         Dim rpt As New rptInspeccionSeñalizacion()
@@ -192,9 +192,9 @@ Module modInspeccionAlarmas
         ' and goes straight into the SQL, and Rows(0) throws when either row is missing.
         rw = consultar("SELECT * FROM empresas WHERE id=" & frmPrincipal.lbId.Text & "", bdComunServer).Rows(0)
         Dim rwIf As DataRow
-        rwIf = consultar("SELECT * FROM inf_inspeccionalarmas JOIN ing_clientes_locales ON inf_inspeccionalarmas.idclientelocal=ing_clientes_locales.id WHERE inf_inspeccionalarmas.id=" & id & " ", bdEmpresaServer).Rows(0)
+        rwIf = consultar("SELECT * FROM extintor_inspeccionalarmas JOIN ing_clientes_locales ON extintor_inspeccionalarmas.idclientelocal=ing_clientes_locales.id WHERE extintor_inspeccionalarmas.id=" & id & " ", bdEmpresaServer).Rows(0)
 
-        Dim dtPartidas As DataTable = consultar("SELECT conf_informeinspeccionpartidas.periodicidad, conf_informeinspeccionpartidas.concepto, inf_inspeccionalarmaspartidas.si, inf_inspeccionalarmaspartidas.na, inf_inspeccionalarmaspartidas.no FROM inf_inspeccionalarmaspartidas JOIN conf_informeinspeccionpartidas ON inf_inspeccionalarmaspartidas.idinformeinspeccionpartidas=conf_informeinspeccionpartidas.id WHERE inf_inspeccionalarmaspartidas.idinspeccionalarmas=" & id & "", bdEmpresaServer)
+        Dim dtPartidas As DataTable = consultar("SELECT extintor_conf_informeinspeccionpartidas.periodicidad, extintor_conf_informeinspeccionpartidas.concepto, extintor_inspeccionalarmaspartidas.si, extintor_inspeccionalarmaspartidas.na, extintor_inspeccionalarmaspartidas.no FROM extintor_inspeccionalarmaspartidas JOIN extintor_conf_informeinspeccionpartidas ON extintor_inspeccionalarmaspartidas.idinformeinspeccionpartidas=extintor_conf_informeinspeccionpartidas.id WHERE extintor_inspeccionalarmaspartidas.idinspeccionalarmas=" & id & "", bdEmpresaServer)
 
         'Comenzamos a crear el informe con todos los datos.
         Dim rpt As New rptInspeccionAlarmas()

@@ -15,11 +15,11 @@ Module modInspeccionBies
         Dim dtEmpresa As DataRow = modConexionServer.consultar("SELECT * FROM empresas WHERE id=" & frmPrincipal.lbId.Text & "", bdComunServer).Rows(0)
         ' Inspection joined with the client site, so one row holds both the dates and the site's
         ' address columns used below.
-        Dim dtInjInspeccionBies As DataRow = modConexionServer.consultar("SELECT * FROM inf_inspeccionbies JOIN ing_clientes_locales ON inf_inspeccionbies.idclientelocal=ing_clientes_locales.id WHERE inf_inspeccionbies.id=" & id & " ", bdEmpresaServer).Rows(0)
+        Dim dtInjInspeccionBies As DataRow = modConexionServer.consultar("SELECT * FROM extintor_inspeccionbies JOIN ing_clientes_locales ON extintor_inspeccionbies.idclientelocal=ing_clientes_locales.id WHERE extintor_inspeccionbies.id=" & id & " ", bdEmpresaServer).Rows(0)
 
         ' These rows feed the report body. No matching rows gives a report with no lines, not an
         ' error.
-        Dim dtInspeccionBiesPartidas As DataTable = modConexionServer.consultar("SELECT conf_informeinspeccionpartidas.periodicidad, conf_informeinspeccionpartidas.concepto, inf_inspeccionbiespartidas.si, inf_inspeccionbiespartidas.na, inf_inspeccionbiespartidas.no FROM inf_inspeccionbiespartidas JOIN conf_informeinspeccionpartidas ON inf_inspeccionbiespartidas.idinformeinspeccionpartidas=conf_informeinspeccionpartidas.id WHERE inf_inspeccionbiespartidas.idinspeccionbies=" & id & "", bdEmpresaServer)
+        Dim dtInspeccionBiesPartidas As DataTable = modConexionServer.consultar("SELECT extintor_conf_informeinspeccionpartidas.periodicidad, extintor_conf_informeinspeccionpartidas.concepto, extintor_inspeccionbiespartidas.si, extintor_inspeccionbiespartidas.na, extintor_inspeccionbiespartidas.no FROM extintor_inspeccionbiespartidas JOIN extintor_conf_informeinspeccionpartidas ON extintor_inspeccionbiespartidas.idinformeinspeccionpartidas=extintor_conf_informeinspeccionpartidas.id WHERE extintor_inspeccionbiespartidas.idinspeccionbies=" & id & "", bdEmpresaServer)
 
         Dim reporte As New rptInspeccionBies
         reporte.SetDataSource(dtInspeccionBiesPartidas)
@@ -175,9 +175,9 @@ Module modInspeccionBies
         Dim dtEmpresa As DataRow = modConexionServer.consultar("SELECT * FROM empresas WHERE id=" & frmPrincipal.lbId.Text & "", bdComunServer).Rows(0)
         ' Formatting with InvariantCulture keeps the id free of culture-specific group separators
         ' or minus signs inside the SQL.
-        Dim dtInjInspeccionBies As DataRow = modConexionServer.consultar("SELECT * FROM inf_inspeccionbies JOIN ing_clientes_locales ON inf_inspeccionbies.idclientelocal=ing_clientes_locales.id WHERE inf_inspeccionbies.id=" & idInforme.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ", bdEmpresaServer).Rows(0)
+        Dim dtInjInspeccionBies As DataRow = modConexionServer.consultar("SELECT * FROM extintor_inspeccionbies JOIN ing_clientes_locales ON extintor_inspeccionbies.idclientelocal=ing_clientes_locales.id WHERE extintor_inspeccionbies.id=" & idInforme.ToString(System.Globalization.CultureInfo.InvariantCulture) & " ", bdEmpresaServer).Rows(0)
 
-        Dim dtInspeccionBiesPartidas As DataTable = modConexionServer.consultar("SELECT conf_informeinspeccionpartidas.periodicidad, conf_informeinspeccionpartidas.concepto, inf_inspeccionbiespartidas.si, inf_inspeccionbiespartidas.na, inf_inspeccionbiespartidas.no FROM inf_inspeccionbiespartidas JOIN conf_informeinspeccionpartidas ON inf_inspeccionbiespartidas.idinformeinspeccionpartidas=conf_informeinspeccionpartidas.id WHERE inf_inspeccionbiespartidas.idinspeccionbies=" & idInforme.ToString(System.Globalization.CultureInfo.InvariantCulture) & "", bdEmpresaServer)
+        Dim dtInspeccionBiesPartidas As DataTable = modConexionServer.consultar("SELECT extintor_conf_informeinspeccionpartidas.periodicidad, extintor_conf_informeinspeccionpartidas.concepto, extintor_inspeccionbiespartidas.si, extintor_inspeccionbiespartidas.na, extintor_inspeccionbiespartidas.no FROM extintor_inspeccionbiespartidas JOIN extintor_conf_informeinspeccionpartidas ON extintor_inspeccionbiespartidas.idinformeinspeccionpartidas=extintor_conf_informeinspeccionpartidas.id WHERE extintor_inspeccionbiespartidas.idinspeccionbies=" & idInforme.ToString(System.Globalization.CultureInfo.InvariantCulture) & "", bdEmpresaServer)
 
         Dim reporte As New rptInspeccionBies
         reporte.SetDataSource(dtInspeccionBiesPartidas)

@@ -20,11 +20,11 @@ Module modInspeccionSeñalizacion
         dr = consultar("SELECT * FROM empresas WHERE id=" & Integer.Parse(frmPrincipal.lbId.Text) & "", bdComunServer).Rows(0)
         ' The join puts site columns (address, dates, observations) on the same row as the
         ' inspection. Rows(0) throws if the inspection id does not exist.
-        drLocal = consultar("SELECT * FROM inf_inspeccionsenalizacion JOIN ing_clientes_locales ON inf_inspeccionsenalizacion.idclientelocal=ing_clientes_locales.id WHERE inf_inspeccionsenalizacion.id=" & id & " ", bdEmpresaServer).Rows(0)
+        drLocal = consultar("SELECT * FROM extintor_inspeccionsenalizacion JOIN ing_clientes_locales ON extintor_inspeccionsenalizacion.idclientelocal=ing_clientes_locales.id WHERE extintor_inspeccionsenalizacion.id=" & id & " ", bdEmpresaServer).Rows(0)
 
         ' The checklist rows feed the report body. An inspection with no items gives an empty
         ' table, not an error.
-        dtPartidas = consultar("SELECT conf_informeinspeccionpartidas.periodicidad, conf_informeinspeccionpartidas.concepto, inf_inspeccionsenalizacionpartidas.si, inf_inspeccionsenalizacionpartidas.na, inf_inspeccionsenalizacionpartidas.no FROM inf_inspeccionsenalizacionpartidas JOIN conf_informeinspeccionpartidas ON inf_inspeccionsenalizacionpartidas.idinformeinspeccionpartidas=conf_informeinspeccionpartidas.id WHERE inf_inspeccionsenalizacionpartidas.idinspeccionsenalizacion=" & id & "", bdEmpresaServer)
+        dtPartidas = consultar("SELECT extintor_conf_informeinspeccionpartidas.periodicidad, extintor_conf_informeinspeccionpartidas.concepto, extintor_inspeccionsenalizacionpartidas.si, extintor_inspeccionsenalizacionpartidas.na, extintor_inspeccionsenalizacionpartidas.no FROM extintor_inspeccionsenalizacionpartidas JOIN extintor_conf_informeinspeccionpartidas ON extintor_inspeccionsenalizacionpartidas.idinformeinspeccionpartidas=extintor_conf_informeinspeccionpartidas.id WHERE extintor_inspeccionsenalizacionpartidas.idinspeccionsenalizacion=" & id & "", bdEmpresaServer)
 
         Dim informeInspeccionSeñalizacion As New rptInspeccionSeñalizacion
 
@@ -134,9 +134,9 @@ Module modInspeccionSeñalizacion
         Dim idInspeccion As Integer = Integer.Parse(id)
 
         drEmpresa = consultar("SELECT * FROM empresas WHERE id=" & Integer.Parse(frmPrincipal.lbId.Text) & "", bdComunServer).Rows(0)
-        drLocal = consultar("SELECT * FROM inf_inspeccionsenalizacion JOIN ing_clientes_locales ON inf_inspeccionsenalizacion.idclientelocal=ing_clientes_locales.id WHERE inf_inspeccionsenalizacion.id=" & idInspeccion & " ", bdEmpresaServer).Rows(0)
+        drLocal = consultar("SELECT * FROM extintor_inspeccionsenalizacion JOIN ing_clientes_locales ON extintor_inspeccionsenalizacion.idclientelocal=ing_clientes_locales.id WHERE extintor_inspeccionsenalizacion.id=" & idInspeccion & " ", bdEmpresaServer).Rows(0)
 
-        dtPartidas = consultar("SELECT conf_informeinspeccionpartidas.periodicidad, conf_informeinspeccionpartidas.concepto, inf_inspeccionsenalizacionpartidas.si, inf_inspeccionsenalizacionpartidas.na, inf_inspeccionsenalizacionpartidas.no FROM inf_inspeccionsenalizacionpartidas JOIN conf_informeinspeccionpartidas ON inf_inspeccionsenalizacionpartidas.idinformeinspeccionpartidas=conf_informeinspeccionpartidas.id WHERE inf_inspeccionsenalizacionpartidas.idinspeccionsenalizacion=" & idInspeccion & "", bdEmpresaServer)
+        dtPartidas = consultar("SELECT extintor_conf_informeinspeccionpartidas.periodicidad, extintor_conf_informeinspeccionpartidas.concepto, extintor_inspeccionsenalizacionpartidas.si, extintor_inspeccionsenalizacionpartidas.na, extintor_inspeccionsenalizacionpartidas.no FROM extintor_inspeccionsenalizacionpartidas JOIN extintor_conf_informeinspeccionpartidas ON extintor_inspeccionsenalizacionpartidas.idinformeinspeccionpartidas=extintor_conf_informeinspeccionpartidas.id WHERE extintor_inspeccionsenalizacionpartidas.idinspeccionsenalizacion=" & idInspeccion & "", bdEmpresaServer)
 
         Dim informeInspeccionSeñalizacion As New rptInspeccionSeñalizacion
 

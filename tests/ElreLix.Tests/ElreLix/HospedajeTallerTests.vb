@@ -1,0 +1,138 @@
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+
+' Hospedaje, extinción, taller y proyectos desde los listados de sus pestañas, sobre una empresa
+' creada por el programa (la 19, con dos locales) y sus formularios, pulsados como un usuario.
+Public Class HospedajeTallerTests
+    Private Shared bd As String
+
+    Private Shared Sub empresa(nombre As String)
+        PruebasBd.Empresa(nombre)
+        bd = PruebasBd.Usuario & "_god_emp_pruebas_" & nombre
+        Dim comun = PruebasBd.Usuario & "_god_comun"
+        Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
+        Llamar("modConexionServer", "conectar")
+        Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", bd, 0.0, Nothing, True)
+        Fijar("modConexionServer", "bdEmpresaServer", bd)
+        For Each orden In {"DELETE FROM " & comun & ".empresas WHERE id=19", "DELETE FROM " & comun & ".empresa_locales WHERE idempresa=19", "DELETE FROM " & comun & ".empresa_actividades WHERE idempresa=19",
+                           "INSERT INTO " & comun & ".empresas (id, cif, nombre, via, modHospedaje) VALUES (19, 'B19191919', 'Hostal Ñandú SL', '', 1)",
+                           "INSERT INTO " & comun & ".empresa_actividades (idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (19, '1', 'Hostal', '', 1, 1)",
+                           "INSERT INTO " & comun & ".empresa_locales (idempresa, nombrecomercial) VALUES (19, 'Centro'), (19, 'Playa')"}
+            PruebasBd.Sql(orden)
+        Next
+        Fijar("modComunes", "RWEMPRESA", Tabla("SELECT * FROM " & comun & ".empresas WHERE id=19").Rows(0))
+    End Sub
+
+    Private Shared Function Tabla(sql As String) As DataTable
+        Return CType(Llamar("modConexionServer", "consultar", sql, bd), DataTable)
+    End Function
+
+    Private Shared Function Filas(sql As String) As String()
+        Return Tabla(sql).Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray)).ToArray()
+    End Function
+
+    Private Shared Function Principal() As Form
+        Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Return CType(formularios.GetType().GetProperty("frmPrincipal").GetValue(formularios), Form)
+    End Function
+
+    Private Shared Function C(Of T)(f As Object, nombre As String) As T
+        Return CType(Miembro(f, nombre), T)
+    End Function
+
+    ' Formularios en un hilo STA, como los corre el programa, con la empresa abierta en la ventana
+    ' principal (la instancia por defecto es de cada hilo).
+    Private Shared Sub EnSta(prueba As Action)
+        Dim fallo As Exception = Nothing
+        Dim hilo As New Thread(Sub()
+                                   Try
+                                       CType(Miembro(Principal(), "lbId"), Label).Text = "19"
+                                       prueba()
+                                   Catch ex As Exception
+                                       fallo = ex
+                                   End Try
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.Start()
+        hilo.Join()
+        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
+    End Sub
+
+    ' Abre un diálogo modal con abrir y, cuando se muestra, hace en él lo que haría el usuario
+    ' desde un tic nuevo del temporizador (los botones que cierran el diálogo así le devuelven).
+    Private Shared Sub Dialogo(nombre As String, usuario As Action(Of Form), abrir As Action)
+        Dim reloj As New Windows.Forms.Timer With {.Interval = 50}, fallo As Exception = Nothing
+        AddHandler reloj.Tick, Sub()
+                                   Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Name = nombre AndAlso x.Visible)
+                                   If f Is Nothing Then Exit Sub
+                                   reloj.Stop()
+                                   Try
+                                       usuario(f)
+                                   Catch ex As Exception
+                                       fallo = ex
+                                       f.Close()
+                                   End Try
+                               End Sub
+        reloj.Start()
+        abrir()
+        reloj.Stop()
+        If fallo IsNot Nothing Then Throw fallo
+    End Sub
+
+    Private Shared Sub Pulsar(f As Form, boton As String)
+        CType(f.Controls.Find(boton, True)(0), Button).PerformClick()
+    End Sub
+
+    ' Dos habitaciones nuevas desde su listado, cada una con su tipo y su local.
+    <Fact>
+    Public Sub HabitacionesNuevasConTipoYLocal()
+        empresa("hpd_habitaciones")
+        PruebasBd.Sql("INSERT INTO hpd_tipos (tipo) VALUES ('Doble'), ('Individual')")
+        EnSta(Sub()
+                  Dim listado As New ElreLix.frmListaHabitaciones
+                  listado.Show()
+                  Dialogo("frmEditarHabitacion", Sub(f)
+                                                     For Each n In {"101", "102"}
+                                                         C(Of TextBox)(f, "txtNombre").Text = n
+                                                         C(Of ComboBox)(f, "txtLocal").SelectedIndex = 1
+                                                         Pulsar(f, "btnAceptar")
+                                                     Next
+                                                     f.Close()
+                                                 End Sub, Sub() Pulsar(listado, "btnAñadir"))
+                  listado.Dispose()
+              End Sub)
+        Assert.Equal({"101|Doble|Playa", "102|Doble|Playa"}, Filas("SELECT h.nombre, t.tipo, l.nombrecomercial FROM hpd_habitaciones h JOIN hpd_tipos t ON t.id=h.idtipo JOIN " & PruebasBd.Usuario & "_god_comun.empresa_locales l ON l.id=h.idLocal ORDER BY 1"))
+    End Sub
+
+    ' Una reserva nueva desde un hueco del planning, con su fecha y su número; otra sobre la misma
+    ' habitación, ya ocupada esas noches por otra reserva que el planning aún no pinta, no la
+    ' deja elegida.
+    <Fact>
+    Public Sub ReservaDesdeElPlaningYOtraEncimaRechazada()
+        empresa("hpd_reservas")
+        PruebasBd.Sql("INSERT INTO hpd_tipos (id, tipo) VALUES (1, 'Doble')")
+        PruebasBd.Sql("INSERT INTO hpd_habitaciones (nombre, idtipo, adultos, idLocal) VALUES ('101', 1, 2, 1)")
+        Dim habitacion = ""
+        EnSta(Sub()
+                  Dim planing As New ElreLix.frmHospedajePlaning
+                  Llamar(planing, "cargardias", Date.Today)
+                  planing.Show()
+                  Dim dg = C(Of DataGridView)(planing, "dgPlaning")
+                  Dim doble = Sub(columna As Integer) dg.GetType().GetMethod("OnCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dg, {New DataGridViewCellEventArgs(columna, 0)})
+                  Dialogo("frmEditarReserva", Sub(f)
+                                                  C(Of Label)(f, "txtCliente").Text = "Ana Gil"
+                                                  C(Of NumericUpDown)(f, "udHuespedes").Value = 1
+                                                  Pulsar(f, "btnAceptar")
+                                              End Sub, Sub() doble(2))
+                  PruebasBd.Sql("INSERT INTO hpd_reservas (fecha, numero, entrada, salida, idhabitacion, cliente, idcliente, papelera, idVinculo) VALUES (CURDATE(), 2, CURDATE() + INTERVAL 3 DAY, CURDATE() + INTERVAL 5 DAY, 1, 'Luis', 1, 0, 0)")
+                  Dialogo("frmEditarReserva", Sub(f)
+                                                  habitacion = C(Of Label)(f, "lbIdHabitacion").Text & C(Of TextBox)(f, "txtHabitacion").Text
+                                                  f.Close()
+                                              End Sub, Sub() doble(4))
+                  planing.Dispose()
+              End Sub)
+        Assert.Equal({"1|1|2|3|1"}, Filas("SELECT fecha=CURDATE(), numero, DATEDIFF(entrada, CURDATE()), DATEDIFF(salida, CURDATE()), idhabitacion FROM hpd_reservas WHERE cliente='Ana Gil'"))
+        Assert.Equal("Hay 0 habitaciones disponibles", habitacion)
+    End Sub
+End Class
