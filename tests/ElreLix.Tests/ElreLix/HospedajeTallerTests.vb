@@ -64,7 +64,7 @@ Public Class HospedajeTallerTests
     Private Shared Sub Dialogo(nombre As String, usuario As Action(Of Form), abrir As Action)
         Dim reloj As New Windows.Forms.Timer With {.Interval = 50}, fallo As Exception = Nothing
         AddHandler reloj.Tick, Sub()
-                                   Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Name = nombre AndAlso x.Visible)
+                                   Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = nombre AndAlso x.Visible)
                                    If f Is Nothing Then Exit Sub
                                    reloj.Stop()
                                    Try
@@ -134,5 +134,43 @@ Public Class HospedajeTallerTests
               End Sub)
         Assert.Equal({"1|1|2|3|1"}, Filas("SELECT fecha=CURDATE(), numero, DATEDIFF(entrada, CURDATE()), DATEDIFF(salida, CURDATE()), idhabitacion FROM hpd_reservas WHERE cliente='Ana Gil'"))
         Assert.Equal("Hay 0 habitaciones disponibles", habitacion)
+    End Sub
+
+    ' Un huésped entrado y no comunicado: las avisos de la ventana principal traen el parte de
+    ' viajeros al ministerio, que se abre con las entradas de su local, y el de frmEditarParteViajeros.
+    <Fact>
+    Public Sub PartesDeViajerosDesdeSusAvisos()
+        empresa("hpd_partes")
+        PruebasBd.Sql("INSERT INTO hpd_tipos (id, tipo) VALUES (1, 'Doble')")
+        PruebasBd.Sql("INSERT INTO hpd_habitaciones (id, nombre, idtipo, adultos, idLocal) SELECT 1, '101', 1, 2, MAX(id) FROM " & PruebasBd.Usuario & "_god_comun.empresa_locales WHERE idempresa=19")
+        PruebasBd.Sql("INSERT INTO hpd_reservas (id, fecha, numero, entrada, salida, idhabitacion, cliente, idcliente, checkin, checkout, papelera, idVinculo, loteComunicacionReserva, loteComunicacionParteViajeros) VALUES (1, CURDATE(), 1, CURDATE(), CURDATE() + INTERVAL 2 DAY, 1, 'Ana Gil', 1, NOW(), '0001-01-01 00:00:00', 0, 0, '', '')")
+        PruebasBd.Sql("INSERT INTO hpd_huespedes (idreserva, idcliente, nombre) VALUES (1, 1, 'Ana')")
+        Dim usuario As New DataTable
+        usuario.Columns.Add("permisoContabilidad")
+        usuario.Columns.Add("permisoAlmacen", GetType(Boolean))
+        Fijar("modLicencia", "RWUSUARIOACTIVO", usuario.Rows.Add("0", False))
+        Dim vistos As New List(Of String)
+        EnSta(Sub()
+                  Dim ventana = Principal()
+                  Dim avisos As New System.ComponentModel.DoWorkEventArgs(Nothing)
+                  Llamar(ventana, "bgwNotificaciones_DoWork", Nothing, avisos)
+                  Llamar(ventana, "bgwNotificaciones_RunWorkerCompleted", Nothing, New System.ComponentModel.RunWorkerCompletedEventArgs(avisos.Result, Nothing, False))
+                  Dim lv = C(Of ListView)(ventana, "lvNotificaciones")
+                  ' La lista se ve (sin la ventana entera, que pediría el inicio de sesión).
+                  Dim vista As New Form
+                  vista.Controls.Add(lv)
+                  vista.Show()
+                  For Each aviso In {"hpdMinisterioParteViajero|frmEditarParteMinisterio", "hpdGuardiacivil|frmEditarParteViajeros"}
+                      Dim p = aviso.Split("|"c)
+                      For Each i As ListViewItem In lv.Items
+                          i.Selected = i.Text = p(0)
+                      Next
+                      Dialogo(p(1), Sub(f)
+                                        vistos.Add(If(p(0) = "hpdGuardiacivil", "", C(Of ComboBox)(f, "txtLocal").Text & " ") & C(Of ListView)(f, "lvListado").Items.Count)
+                                        f.Close()
+                                    End Sub, Sub() Llamar(ventana, "lvNotificaciones_DoubleClick", lv, EventArgs.Empty))
+                  Next
+              End Sub)
+        Assert.Equal({"Playa 1", "1"}, vistos.ToArray())
     End Sub
 End Class
