@@ -16,7 +16,7 @@ Public Class HospedajeTallerTests
         Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", bd, 0.0, Nothing, True)
         Fijar("modConexionServer", "bdEmpresaServer", bd)
         For Each orden In {"DELETE FROM " & comun & ".empresas WHERE id=19", "DELETE FROM " & comun & ".empresa_locales WHERE idempresa=19", "DELETE FROM " & comun & ".empresa_actividades WHERE idempresa=19",
-                           "INSERT INTO " & comun & ".empresas (id, cif, nombre, via, modHospedaje) VALUES (19, 'B19191919', 'Hostal Ñandú SL', '', 1)",
+                           "INSERT INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, provincia, pais, telefono, telefono2, fax, email, modHospedaje) VALUES (19, 'B19191919', 'Hostal Ñandú SL', '', '', 'CL', 'Mayor', '1', '', '', '', '28001', 'Madrid', 'Madrid', '', '', '', '', '', 1)",
                            "INSERT INTO " & comun & ".empresa_actividades (idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (19, '1', 'Hostal', '', 1, 1)",
                            "INSERT INTO " & comun & ".empresa_locales (idempresa, nombrecomercial) VALUES (19, 'Centro'), (19, 'Playa')"}
             PruebasBd.Sql(orden)
@@ -48,6 +48,7 @@ Public Class HospedajeTallerTests
         Dim hilo As New Thread(Sub()
                                    Try
                                        CType(Miembro(Principal(), "lbId"), Label).Text = "19"
+                                       CType(Miembro(Principal(), "udEjercicio"), NumericUpDown).Value = Date.Today.Year
                                        prueba()
                                    Catch ex As Exception
                                        fallo = ex
@@ -77,11 +78,32 @@ Public Class HospedajeTallerTests
         reloj.Start()
         abrir()
         reloj.Stop()
-        If fallo IsNot Nothing Then Throw fallo
+        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
     End Sub
 
     Private Shared Sub Pulsar(f As Form, boton As String)
-        CType(f.Controls.Find(boton, True)(0), Button).PerformClick()
+        CallByName(Miembro(f, boton), "PerformClick", CallType.Method)
+    End Sub
+
+    ' Desde el botón de la pestaña (un manejador de la ventana principal), su listado, y en él
+    ' «Nuevo», que abre el editor en que trabaja el usuario.
+    Private Shared Sub Nuevo(manejador As String, editor As String, usuario As Action(Of Form))
+        Dialogo(editor.Split("|"c)(0), Sub(l)
+                                           Dialogo(editor.Split("|"c)(1), usuario, Sub() Pulsar(l, "btnAñadir"))
+                                           l.Close()
+                                       End Sub, Sub() Llamar(Principal(), manejador, Nothing, EventArgs.Empty))
+    End Sub
+
+    ' El texto de la última impresión de la plantilla (sin impresora, el informe la deja en la
+    ' carpeta de sus trabajos).
+    Private Shared Function Impreso(plantilla As String) As String
+        Return File.ReadAllText(New DirectoryInfo(Path.Combine(Path.GetTempPath(), "ElreLix.Informes")).GetFiles(plantilla & "*.impresion.txt").OrderBy(Function(a) a.LastWriteTime).Last().FullName)
+    End Function
+
+    Private Shared Sub ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO ing_clientes (id, cif, nombre, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, provincia, pais) VALUES (7, 'B07070707', 'Naves Ñandú SL', '', 'Mayor', '1', '', '', '', '28001', 'Madrid', 'Madrid', '')")
+        PruebasBd.Sql("INSERT INTO ing_clientes_locales (idcliente, nombrecomercial) VALUES (7, 'Nave Norte')")
+        PruebasBd.Sql("INSERT INTO rrhh_obreros (id, nombre, apellido1, apellido2, cif) VALUES (3, 'Íñigo', 'Peña', 'Ruiz', '22222222J')")
     End Sub
 
     ' Dos habitaciones nuevas desde su listado, cada una con su tipo y su local.
@@ -172,5 +194,45 @@ Public Class HospedajeTallerTests
                   Next
               End Sub)
         Assert.Equal({"Playa 1", "1"}, vistos.ToArray())
+    End Sub
+
+    ' Un certificado de operaciones nuevo desde su listado, guardado e impreso con su técnico.
+    <Fact>
+    Public Sub CertificadoDeOperacionesConSuTecnico()
+        empresa("ext_certificados")
+        ClienteYTecnico()
+        EnSta(Sub() Nuevo("clicbtnCertificadoOperaciones", "frmListadoCertificadoOperaciones|frmExtintoresEditarCertificadoOperaciones",
+                          Sub(f)
+                              C(Of TextBox)(f, "txtCif").Text = "B07070707"
+                              Llamar(f, "cargarCliente")
+                              C(Of Label)(f, "lbIdTecnico").Text = "3"
+                              Pulsar(f, "btmImprimir")
+                              f.Close()
+                          End Sub))
+        Assert.Equal({"1|1|3|Nave Norte"}, Filas("SELECT c.fecha=CURDATE(), c.numero, c.idtecnico, l.nombrecomercial FROM extintor_certificadoOperaciones c JOIN ing_clientes_locales l ON l.id=c.idclientelocal"))
+        Assert.Contains("Íñigo Peña Ruiz 22222222J", Impreso("rptCertificadoOperaciones"))
+    End Sub
+
+    ' Una inspección de BIE, una de señalización y una de alarmas, cada una desde su listado con
+    ' la lista de comprobaciones que trae el programa, guardadas e impresas.
+    <Fact>
+    Public Sub InspeccionesGuardadasEImpresas()
+        empresa("ext_inspecciones")
+        ClienteYTecnico()
+        If Tabla("SELECT id FROM extintor_conf_informeinspeccion").Rows.Count = 0 Then Llamar("modBaseServerEmpresa", "cargarTablas", "extintor_conf_informeinspeccion")
+        Dim impresos As New List(Of String)
+        For Each i In {"Bies|Bies|bies|manómetro", "Señalizacion|Señalizacion|senalizacion|fotoluminiscentes", "Alarmas|Alarmas|alarmas|pulsadores"}
+            Dim p = i.Split("|"c)
+            EnSta(Sub() Nuevo("clicbtnInspeccion" & p(0), "frmListadoInspeccion" & p(0) & "|frmEditarInspeccion" & p(1),
+                              Sub(f)
+                                  C(Of TextBox)(f, "txtCif").Text = "B07070707"
+                                  Llamar(f, "cargarCliente")
+                                  Pulsar(f, "btmImprimir")
+                                  f.Close()
+                              End Sub))
+            Assert.Equal({"Nave Norte|" & Tabla("SELECT COUNT(*) FROM extintor_conf_informeinspeccionpartidas p JOIN extintor_conf_informeinspeccion i ON i.id=p.idinforme WHERE i.documento='informe_" & p(2) & "'").Rows(0)(0)},
+                         Filas("SELECT l.nombrecomercial, (SELECT COUNT(*) FROM extintor_inspeccion" & p(2) & "partidas) FROM extintor_inspeccion" & p(2) & " x JOIN ing_clientes_locales l ON l.id=x.idclientelocal"))
+            Assert.Contains(p(3), Impreso("rptInspeccion" & p(1)))
+        Next
     End Sub
 End Class
