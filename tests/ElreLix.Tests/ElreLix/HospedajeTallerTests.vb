@@ -22,6 +22,10 @@ Public Class HospedajeTallerTests
             PruebasBd.Sql(orden)
         Next
         Fijar("modComunes", "RWEMPRESA", Tabla("SELECT * FROM " & comun & ".empresas WHERE id=19").Rows(0))
+        Dim usuario As New DataTable
+        usuario.Columns.Add("permisoContabilidad")
+        usuario.Columns.Add("permisoAlmacen", GetType(Boolean))
+        Fijar("modLicencia", "RWUSUARIOACTIVO", usuario.Rows.Add("0", False))
     End Sub
 
     Private Shared Function Tabla(sql As String) As DataTable
@@ -167,10 +171,6 @@ Public Class HospedajeTallerTests
         PruebasBd.Sql("INSERT INTO hpd_habitaciones (id, nombre, idtipo, adultos, idLocal) SELECT 1, '101', 1, 2, MAX(id) FROM " & PruebasBd.Usuario & "_god_comun.empresa_locales WHERE idempresa=19")
         PruebasBd.Sql("INSERT INTO hpd_reservas (id, fecha, numero, entrada, salida, idhabitacion, cliente, idcliente, checkin, checkout, papelera, idVinculo, loteComunicacionReserva, loteComunicacionParteViajeros) VALUES (1, CURDATE(), 1, CURDATE(), CURDATE() + INTERVAL 2 DAY, 1, 'Ana Gil', 1, NOW(), '0001-01-01 00:00:00', 0, 0, '', '')")
         PruebasBd.Sql("INSERT INTO hpd_huespedes (idreserva, idcliente, nombre) VALUES (1, 1, 'Ana')")
-        Dim usuario As New DataTable
-        usuario.Columns.Add("permisoContabilidad")
-        usuario.Columns.Add("permisoAlmacen", GetType(Boolean))
-        Fijar("modLicencia", "RWUSUARIOACTIVO", usuario.Rows.Add("0", False))
         Dim vistos As New List(Of String)
         EnSta(Sub()
                   Dim ventana = Principal()
@@ -234,5 +234,42 @@ Public Class HospedajeTallerTests
                          Filas("SELECT l.nombrecomercial, (SELECT COUNT(*) FROM extintor_inspeccion" & p(2) & "partidas) FROM extintor_inspeccion" & p(2) & " x JOIN ing_clientes_locales l ON l.id=x.idclientelocal"))
             Assert.Contains(p(3), Impreso("rptInspeccion" & p(1)))
         Next
+    End Sub
+
+    ' Una orden de trabajo nueva desde su listado, para el segundo vehículo del cliente, con mano
+    ' de obra y una pieza con su IVA; el albarán que se genera de ella lleva ese vehículo.
+    <Fact>
+    Public Sub OrdenDeTrabajoYSuAlbaranEnElVehiculoDeLaOrden()
+        empresa("mec_ordenes")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO ing_clientes_vehiculos (id, idcliente, matricula, marca, modelo, papelera) VALUES (1, 7, '1111AAA', 'Seat', 'Ibiza', 0), (2, 7, '2222BBB', 'Seat', 'León', 0)")
+        Dim escribir = Sub(f As Form, valores As String)
+                           For Each v In valores.Split(";"c)
+                               C(Of TextBox)(f, v.Split("="c)(0)).Text = v.Split("="c)(1)
+                           Next
+                       End Sub
+        EnSta(Sub()
+                  C(Of Label)(Principal(), "lbTipoIva").Text = "GENERAL"
+                  Nuevo("clicbtnMecanicaOrdenesTrabajo", "frmListadoOrdenesTrabajo|frmEditarOrdenTrabajoMecanica",
+                        Sub(f)
+                            C(Of TextBox)(f, "txtCif").Text = "B07070707"
+                            Llamar(f, "cargarDatosCliente", "cif")
+                            C(Of ComboBox)(f, "txtVehiculo").SelectedIndex = 1
+                            Pulsar(f, "btnAñadirOrden")
+                            escribir(f, "txtConceptoOrden=Mano de obra;txtCantidadOrden=2;txtPrecioOrden=30")
+                            Pulsar(f, "btnAceptarOrden")
+                            Dim piezas = C(Of TabPage)(f, "TabPage2")
+                            CType(piezas.Parent, TabControl).SelectedTab = piezas
+                            Pulsar(f, "btnAñadirMaterial")
+                            escribir(f, "txtConceptoMaterial=Filtro de aceite;txtCantidadMaterial=1;txtPrecioMaterial=12,5")
+                            Llamar(f, "calcularMaterial")
+                            Pulsar(f, "btnAceptarMaterial")
+                            Dialogo("frmEditarAlbaranMecanica", Sub(a) a.Close(), Sub() Dialogo("MessageBoxForm", Sub(m) m.DialogResult = DialogResult.Yes, Sub() Pulsar(f, "btnGenerarAlbaran")))
+                            f.Close()
+                        End Sub)
+              End Sub)
+        Assert.Equal({"2|1|87.7300"}, Filas("SELECT idVehiculo, numero, CAST(total AS CHAR) FROM ing_ordenestrabajo"))
+        Assert.Equal({"Mano de obra 21.0000", "Filtro de aceite 21.0000"}, Filas("SELECT CONCAT(concepto, ' ', iva) FROM ing_ordenestrabajoOrden UNION ALL SELECT CONCAT(concepto, ' ', iva) FROM ing_ordenestrabajoMateriales"))
+        Assert.Equal({"2"}, Filas("SELECT idVehiculo FROM ing_albaranes"))
     End Sub
 End Class
