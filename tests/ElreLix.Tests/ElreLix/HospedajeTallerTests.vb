@@ -272,4 +272,31 @@ Public Class HospedajeTallerTests
         Assert.Equal({"Mano de obra 21.0000", "Filtro de aceite 21.0000"}, Filas("SELECT CONCAT(concepto, ' ', iva) FROM ing_ordenestrabajoOrden UNION ALL SELECT CONCAT(concepto, ' ', iva) FROM ing_ordenestrabajoMateriales"))
         Assert.Equal({"2"}, Filas("SELECT idVehiculo FROM ing_albaranes"))
     End Sub
+
+    ' Del estudio de un proyecto con una tarea de 83 de coste, su presupuesto con el 50 % de margen:
+    ' 124,50 de base más el 21 % de IVA.
+    <Fact>
+    Public Sub PresupuestoDelProyecto()
+        empresa("pyt_presupuesto")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO pyt_proyectos (id, fecha, numero, nombre, inicio, fin, idactividad, idPresupuesto, papelera) SELECT 1, CURDATE(), 1, 'Reforma', CURDATE(), CURDATE(), MAX(id), 0, 0 FROM " & PruebasBd.Usuario & "_god_comun.empresa_actividades WHERE idempresa=19")
+        PruebasBd.Sql("INSERT INTO pyt_proyectos_tareas (idProyecto, nombre, inicio, fin, costeTotal) VALUES (1, 'Tabiques', CURDATE(), CURDATE(), 83)")
+        ' Desde el listado de estudios, el estudio y su botón «Presupuestar»; el presupuesto lo hace
+        ' el trabajo en segundo plano del formulario, aquí en su hilo.
+        EnSta(Sub() Dialogo("frmListadoProyectos", Sub(l)
+                                                        Dim lv = C(Of ListView)(l, "lvListado")
+                                                        lv.Items(0).Selected = True
+                                                        Dialogo("frmEditarProyecto", Sub(p)
+                                                                                         Dialogo("frmProyectoPresupuesto", Sub(f)
+                                                                                                                               C(Of Label)(f, "lbIdClienteLocal").Text = Tabla("SELECT MAX(id) FROM ing_clientes_locales").Rows(0)(0).ToString()
+                                                                                                                               C(Of TextBox)(f, "txtNombreCliente").Text = "Naves Ñandú SL"
+                                                                                                                               Llamar(f, "bgwPresupuesto_DoWork", Miembro(f, "bgwPresupuesto"), New System.ComponentModel.DoWorkEventArgs(Nothing))
+                                                                                                                               f.Close()
+                                                                                                                           End Sub, Sub() Pulsar(p, "btnPresupuestar"))
+                                                                                         p.Close()
+                                                                                     End Sub, Sub() Llamar(l, "lvListado_DoubleClick", lv, EventArgs.Empty))
+                                                        l.Close()
+                                                    End Sub, Sub() Llamar(Principal(), "clicbtnProyectosProyectos", Nothing, EventArgs.Empty)))
+        Assert.Equal({"124.5000|21.0000|150.6450"}, Filas("SELECT CAST(base AS CHAR), CAST(iva AS CHAR), CAST(total AS CHAR) FROM ing_presupuestos"))
+    End Sub
 End Class
