@@ -17,7 +17,7 @@ Public Class HospedajeTallerTests
         Fijar("modConexionServer", "bdEmpresaServer", bd)
         For Each orden In {"DELETE FROM " & comun & ".empresas WHERE id=19", "DELETE FROM " & comun & ".empresa_locales WHERE idempresa=19", "DELETE FROM " & comun & ".empresa_actividades WHERE idempresa=19",
                            "INSERT INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, provincia, pais, telefono, telefono2, fax, email, modHospedaje) VALUES (19, 'B19191919', 'Hostal Ñandú SL', '', '', 'CL', 'Mayor', '1', '', '', '', '28001', 'Madrid', 'Madrid', '', '', '', '', '', 1)",
-                           "INSERT INTO " & comun & ".empresa_actividades (idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (19, '1', 'Hostal', '', 1, 1)",
+                           "INSERT INTO " & comun & ".empresa_actividades (id, idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (19, 19, '1', 'Hostal', '', 1, 1)",
                            "INSERT INTO " & comun & ".empresa_locales (idempresa, nombrecomercial) VALUES (19, 'Centro'), (19, 'Playa')"}
             PruebasBd.Sql(orden)
         Next
@@ -298,5 +298,33 @@ Public Class HospedajeTallerTests
                                                         l.Close()
                                                     End Sub, Sub() Llamar(Principal(), "clicbtnProyectosProyectos", Nothing, EventArgs.Empty)))
         Assert.Equal({"124.5000|21.0000|150.6450"}, Filas("SELECT CAST(base AS CHAR), CAST(iva AS CHAR), CAST(total AS CHAR) FROM ing_presupuestos"))
+    End Sub
+
+    ' Una ejecución nueva cerrada sin cliente no se guarda; el balance de otra, desde los informes
+    ' de proyectos, lleva su mano de obra (120) aparte de sus compras (40).
+    <Fact>
+    Public Sub EjecucionSinClienteYBalanceConSuManoDeObra()
+        empresa("pyt_ejecucion")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO ing_presupuestos (id, fecha, numero) VALUES (1, CURDATE(), 1)")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos (id, fecha, numero, inicio, fin, nombre, idCliente, idactividad, idFactura, idPresupuesto) SELECT 1, CURDATE(), 1, CURDATE(), CURDATE(), 'Reforma', 7, MAX(id), 0, 1 FROM " & PruebasBd.Usuario & "_god_comun.empresa_actividades WHERE idempresa=19")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas (id, idproyectoejecucion, nombre, inicio, fin, costeManoObra, costeMateriales, costeExternos, costeTotal) VALUES (1, 1, 'Tabiques', CURDATE(), CURDATE(), 120, 40, 0, 160)")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas_manoObra (idproyectoejecucionTarea, idObrero, uds, precio, total) VALUES (1, 3, 8, 15, 120)")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas_Materiales (idproyectoejecucionTarea, total) VALUES (1, 40)")
+        Dim balance As String() = Nothing
+        EnSta(Sub()
+                  Nuevo("clicbtnGestionEjecucion", "frmListadoEjecucionProyectos|frmEditarEjecucionProyecto", Sub(f) f.Close())
+                  Dialogo("frmInformesProyectos", Sub(l)
+                                                      Dim lv = C(Of ListView)(l, "lvListado")
+                                                      lv.Items(0).Selected = True
+                                                      Dialogo("frmInformeProyecto", Sub(i)
+                                                                                        balance = C(Of ListView)(i, "lvBalance").Items.Cast(Of ListViewItem)().Select(Function(x) x.SubItems(1).Text & " " & x.SubItems(2).Text).ToArray()
+                                                                                        i.Close()
+                                                                                    End Sub, Sub() Llamar(l, "lvListado_DoubleClick", lv, EventArgs.Empty))
+                                                      l.Close()
+                                                  End Sub, Sub() Llamar(Principal(), "clicbtnProyectosInformes", Nothing, EventArgs.Empty))
+              End Sub)
+        Assert.Equal({"1"}, Filas("SELECT COUNT(*) FROM pyt_ejecucion_proyectos"))
+        Assert.Equal({"COMPRAS " & FormatNumber(-40), "LABORAL " & FormatNumber(-120)}, balance)
     End Sub
 End Class
