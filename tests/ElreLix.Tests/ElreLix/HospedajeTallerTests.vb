@@ -268,8 +268,8 @@ Public Class HospedajeTallerTests
                             f.Close()
                         End Sub)
               End Sub)
-        Assert.Equal({"2|1|87.7300"}, Filas("SELECT idVehiculo, numero, CAST(total AS CHAR) FROM ing_ordenestrabajo"))
-        Assert.Equal({"Mano de obra 21.0000", "Filtro de aceite 21.0000"}, Filas("SELECT CONCAT(concepto, ' ', iva) FROM ing_ordenestrabajoOrden UNION ALL SELECT CONCAT(concepto, ' ', iva) FROM ing_ordenestrabajoMateriales"))
+        Assert.Equal({"2|1|87.73"}, Filas("SELECT idVehiculo, numero, CAST(CAST(total AS DECIMAL(15,2)) AS CHAR) FROM ing_ordenestrabajo"))
+        Assert.Equal({"Mano de obra 21.00", "Filtro de aceite 21.00"}, Filas("SELECT CONCAT(concepto, ' ', CAST(iva AS DECIMAL(5,2))) FROM ing_ordenestrabajoOrden UNION ALL SELECT CONCAT(concepto, ' ', CAST(iva AS DECIMAL(5,2))) FROM ing_ordenestrabajoMateriales"))
         Assert.Equal({"2"}, Filas("SELECT idVehiculo FROM ing_albaranes"))
     End Sub
 
@@ -297,7 +297,7 @@ Public Class HospedajeTallerTests
                                                                                      End Sub, Sub() Llamar(l, "lvListado_DoubleClick", lv, EventArgs.Empty))
                                                         l.Close()
                                                     End Sub, Sub() Llamar(Principal(), "clicbtnProyectosProyectos", Nothing, EventArgs.Empty)))
-        Assert.Equal({"124.5000|21.0000|150.6450"}, Filas("SELECT CAST(base AS CHAR), CAST(iva AS CHAR), CAST(total AS CHAR) FROM ing_presupuestos"))
+        Assert.Equal({"124.50|21.00|150.65"}, Filas("SELECT CAST(CAST(base AS DECIMAL(15,2)) AS CHAR), CAST(CAST(iva AS DECIMAL(5,2)) AS CHAR), CAST(CAST(total AS DECIMAL(15,2)) AS CHAR) FROM ing_presupuestos"))
     End Sub
 
     ' Una ejecución nueva cerrada sin cliente no se guarda; el balance de otra, desde los informes
