@@ -21,7 +21,7 @@ Module modCertificadoOperaciones
         Dim orden As DataRow = consultar("SELECT extintor_certificadoOperaciones.fecha, extintor_certificadoOperaciones.idtecnico, extintor_certificadoOperaciones.idactividad, ing_clientes_locales.* FROM extintor_certificadoOperaciones JOIN ing_clientes_locales ON extintor_certificadoOperaciones.idclientelocal=ing_clientes_locales.id WHERE extintor_certificadoOperaciones.id=" & id & "", bdEmpresaServer).Rows(0)
         ' The technician is a worker of rrhh_obreros and may return no rows. The tecnico
         ' block below then leaves the name blank instead of failing.
-        Dim table22 As DataTable = consultar("SELECT TRIM(CONCAT(nombre,' ',apellido1,' ',apellido2)) nombretecnico, cif ciftecnico FROM rrhh_obreros WHERE id=" & orden("idtecnico") & " ", bdEmpresaServer)
+        Dim table22 As DataTable = consultar("SELECT TRIM(CONCAT(nombre,' ',apellido1,' ',apellido2)) AS nombretecnico, cif AS ciftecnico FROM rrhh_obreros WHERE id=" & orden("idtecnico") & " ", bdEmpresaServer)
         Dim cliente As DataRow = consultar("SELECT * FROM ing_clientes WHERE id=" & orden("idcliente") & "", bdEmpresaServer).Rows(0)
         ' Each partida is one unit. The literal "1 ud" column makes every line of the table show
         ' quantity 1.
@@ -231,7 +231,7 @@ Module modCertificadoOperaciones
 
         Dim empresa As DataRow = consultar("SELECT * FROM empresas WHERE id=" & frmPrincipal.lbId.Text & "", bdComunServer).Rows(0)
         Dim orden As DataRow = consultar("SELECT extintor_certificadoOperaciones.fecha, extintor_certificadoOperaciones.idtecnico, extintor_certificadoOperaciones.idactividad, ing_clientes_locales.* FROM extintor_certificadoOperaciones JOIN ing_clientes_locales ON extintor_certificadoOperaciones.idclientelocal=ing_clientes_locales.id WHERE extintor_certificadoOperaciones.id=" & id & "", bdEmpresaServer).Rows(0)
-        Dim table22 As DataTable = consultar("SELECT TRIM(CONCAT(nombre,' ',apellido1,' ',apellido2)) nombretecnico, cif ciftecnico FROM rrhh_obreros WHERE id=" & orden("idtecnico") & " ", bdEmpresaServer)
+        Dim table22 As DataTable = consultar("SELECT TRIM(CONCAT(nombre,' ',apellido1,' ',apellido2)) AS nombretecnico, cif AS ciftecnico FROM rrhh_obreros WHERE id=" & orden("idtecnico") & " ", bdEmpresaServer)
         Dim cliente As DataRow = consultar("SELECT * FROM ing_clientes WHERE id=" & orden("idcliente") & "", bdEmpresaServer).Rows(0)
         Dim table3 As DataTable = consultar($"SELECT alm_productos.concepto, 1 ud, alm_productos.marca, extintor_certificadoOperacionesPartidas.placa_ubicacion, extintor_certificadoOperacionesPartidas.fabricacion, alm_productos.agente, alm_productos.gas, alm_productos.kg, extintor_certificadoOperacionesPartidas.pph, extintor_certificadoOperacionesPartidas.accion, extintor_certificadoOperacionesPartidas.revision FROM extintor_certificadoOperacionesPartidas JOIN alm_productos ON extintor_certificadoOperacionesPartidas.idproducto=alm_productos.id WHERE extintor_certificadoOperacionesPartidas.idCertificadoOperacion={id}", bdEmpresaServer)
         Dim report As rptCertificadoOperaciones = New rptCertificadoOperaciones
