@@ -1,0 +1,330 @@
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+
+' Hospedaje, extinción, taller y proyectos desde los listados de sus pestañas, sobre una empresa
+' creada por el programa (la 19, con dos locales) y sus formularios, pulsados como un usuario.
+Public Class HospedajeTallerTests
+    Private Shared bd As String
+
+    Private Shared Sub empresa(nombre As String)
+        PruebasBd.Empresa(nombre)
+        bd = PruebasBd.Usuario & "_god_emp_pruebas_" & nombre
+        Dim comun = PruebasBd.Usuario & "_god_comun"
+        Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
+        Llamar("modConexionServer", "conectar")
+        Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", bd, 0.0, Nothing, True)
+        Fijar("modConexionServer", "bdEmpresaServer", bd)
+        For Each orden In {"DELETE FROM " & comun & ".empresas WHERE id=19", "DELETE FROM " & comun & ".empresa_locales WHERE idempresa=19", "DELETE FROM " & comun & ".empresa_actividades WHERE idempresa=19",
+                           "INSERT INTO " & comun & ".empresas (id, cif, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, provincia, pais, telefono, telefono2, fax, email, modHospedaje) VALUES (19, 'B19191919', 'Hostal Ñandú SL', '', '', 'CL', 'Mayor', '1', '', '', '', '28001', 'Madrid', 'Madrid', '', '', '', '', '', 1)",
+                           "INSERT INTO " & comun & ".empresa_actividades (id, idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (19, 19, '1', 'Hostal', '', 1, 1)",
+                           "INSERT INTO " & comun & ".empresa_locales (idempresa, nombrecomercial) VALUES (19, 'Centro'), (19, 'Playa')"}
+            PruebasBd.Sql(orden)
+        Next
+        Fijar("modComunes", "RWEMPRESA", Tabla("SELECT * FROM " & comun & ".empresas WHERE id=19").Rows(0))
+        Dim usuario As New DataTable
+        usuario.Columns.Add("permisoContabilidad")
+        usuario.Columns.Add("permisoAlmacen", GetType(Boolean))
+        Fijar("modLicencia", "RWUSUARIOACTIVO", usuario.Rows.Add("0", False))
+    End Sub
+
+    Private Shared Function Tabla(sql As String) As DataTable
+        Return CType(Llamar("modConexionServer", "consultar", sql, bd), DataTable)
+    End Function
+
+    Private Shared Function Filas(sql As String) As String()
+        Return Tabla(sql).Rows.Cast(Of DataRow)().Select(Function(r) String.Join("|", r.ItemArray)).ToArray()
+    End Function
+
+    Private Shared Function Principal() As Form
+        Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Return CType(formularios.GetType().GetProperty("frmPrincipal").GetValue(formularios), Form)
+    End Function
+
+    Private Shared Function C(Of T)(f As Object, nombre As String) As T
+        Return CType(Miembro(f, nombre), T)
+    End Function
+
+    ' Formularios en un hilo STA, como los corre el programa, con la empresa abierta en la ventana
+    ' principal (la instancia por defecto es de cada hilo).
+    Private Shared Sub EnSta(prueba As Action)
+        Dim fallo As Exception = Nothing
+        Dim hilo As New Thread(Sub()
+                                   Try
+                                       CType(Miembro(Principal(), "lbId"), Label).Text = "19"
+                                       CType(Miembro(Principal(), "udEjercicio"), NumericUpDown).Value = Date.Today.Year
+                                       prueba()
+                                   Catch ex As Exception
+                                       fallo = ex
+                                   End Try
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.Start()
+        hilo.Join()
+        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
+    End Sub
+
+    ' Abre un diálogo modal con abrir y, cuando se muestra, hace en él lo que haría el usuario
+    ' desde un tic nuevo del temporizador (los botones que cierran el diálogo así le devuelven).
+    Private Shared Sub Dialogo(nombre As String, usuario As Action(Of Form), abrir As Action)
+        Dim reloj As New Windows.Forms.Timer With {.Interval = 50}, fallo As Exception = Nothing
+        AddHandler reloj.Tick, Sub()
+                                   Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = nombre AndAlso x.Visible)
+                                   If f Is Nothing Then Exit Sub
+                                   reloj.Stop()
+                                   Try
+                                       usuario(f)
+                                   Catch ex As Exception
+                                       fallo = ex
+                                       f.Close()
+                                   End Try
+                               End Sub
+        reloj.Start()
+        abrir()
+        reloj.Stop()
+        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
+    End Sub
+
+    Private Shared Sub Pulsar(f As Form, boton As String)
+        CallByName(Miembro(f, boton), "PerformClick", CallType.Method)
+    End Sub
+
+    ' Desde el botón de la pestaña (un manejador de la ventana principal), su listado, y en él
+    ' «Nuevo», que abre el editor en que trabaja el usuario.
+    Private Shared Sub Nuevo(manejador As String, editor As String, usuario As Action(Of Form))
+        Dialogo(editor.Split("|"c)(0), Sub(l)
+                                           Dialogo(editor.Split("|"c)(1), usuario, Sub() Pulsar(l, "btnAñadir"))
+                                           l.Close()
+                                       End Sub, Sub() Llamar(Principal(), manejador, Nothing, EventArgs.Empty))
+    End Sub
+
+    ' El texto de la última impresión de la plantilla (sin impresora, el informe la deja en la
+    ' carpeta de sus trabajos).
+    Private Shared Function Impreso(plantilla As String) As String
+        Return File.ReadAllText(New DirectoryInfo(Path.Combine(Path.GetTempPath(), "ElreLix.Informes")).GetFiles(plantilla & "*.impresion.txt").OrderBy(Function(a) a.LastWriteTime).Last().FullName)
+    End Function
+
+    Private Shared Sub ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO ing_clientes (id, cif, nombre, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, provincia, pais) VALUES (7, 'B07070707', 'Naves Ñandú SL', '', 'Mayor', '1', '', '', '', '28001', 'Madrid', 'Madrid', '')")
+        PruebasBd.Sql("INSERT INTO ing_clientes_locales (idcliente, nombrecomercial) VALUES (7, 'Nave Norte')")
+        PruebasBd.Sql("INSERT INTO rrhh_obreros (id, nombre, apellido1, apellido2, cif) VALUES (3, 'Íñigo', 'Peña', 'Ruiz', '22222222J')")
+    End Sub
+
+    ' Dos habitaciones nuevas desde su listado, cada una con su tipo y su local.
+    <Fact>
+    Public Sub HabitacionesNuevasConTipoYLocal()
+        empresa("hpd_habitaciones")
+        PruebasBd.Sql("INSERT INTO hpd_tipos (tipo) VALUES ('Doble'), ('Individual')")
+        EnSta(Sub()
+                  Dim listado As New ElreLix.frmListaHabitaciones
+                  listado.Show()
+                  Dialogo("frmEditarHabitacion", Sub(f)
+                                                     For Each n In {"101", "102"}
+                                                         C(Of TextBox)(f, "txtNombre").Text = n
+                                                         C(Of ComboBox)(f, "txtLocal").SelectedIndex = 1
+                                                         Pulsar(f, "btnAceptar")
+                                                     Next
+                                                     f.Close()
+                                                 End Sub, Sub() Pulsar(listado, "btnAñadir"))
+                  listado.Dispose()
+              End Sub)
+        Assert.Equal({"101|Doble|Playa", "102|Doble|Playa"}, Filas("SELECT h.nombre, t.tipo, l.nombrecomercial FROM hpd_habitaciones h JOIN hpd_tipos t ON t.id=h.idtipo JOIN " & PruebasBd.Usuario & "_god_comun.empresa_locales l ON l.id=h.idLocal ORDER BY 1"))
+    End Sub
+
+    ' Una reserva nueva desde un hueco del planning, con su fecha y su número; otra sobre la misma
+    ' habitación, ya ocupada esas noches por otra reserva que el planning aún no pinta, no la
+    ' deja elegida.
+    <Fact>
+    Public Sub ReservaDesdeElPlaningYOtraEncimaRechazada()
+        empresa("hpd_reservas")
+        PruebasBd.Sql("INSERT INTO hpd_tipos (id, tipo) VALUES (1, 'Doble')")
+        PruebasBd.Sql("INSERT INTO hpd_habitaciones (nombre, idtipo, adultos, idLocal) VALUES ('101', 1, 2, 1)")
+        Dim habitacion = ""
+        EnSta(Sub()
+                  Dim planing As New ElreLix.frmHospedajePlaning
+                  Llamar(planing, "cargardias", Date.Today)
+                  planing.Show()
+                  Dim dg = C(Of DataGridView)(planing, "dgPlaning")
+                  Dim doble = Sub(columna As Integer) dg.GetType().GetMethod("OnCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dg, {New DataGridViewCellEventArgs(columna, 0)})
+                  Dialogo("frmEditarReserva", Sub(f)
+                                                  C(Of Label)(f, "txtCliente").Text = "Ana Gil"
+                                                  C(Of NumericUpDown)(f, "udHuespedes").Value = 1
+                                                  Pulsar(f, "btnAceptar")
+                                              End Sub, Sub() doble(2))
+                  PruebasBd.Sql("INSERT INTO hpd_reservas (fecha, numero, entrada, salida, idhabitacion, cliente, idcliente, papelera, idVinculo) VALUES (CURDATE(), 2, CURDATE() + INTERVAL 3 DAY, CURDATE() + INTERVAL 5 DAY, 1, 'Luis', 1, 0, 0)")
+                  Dialogo("frmEditarReserva", Sub(f)
+                                                  habitacion = C(Of Label)(f, "lbIdHabitacion").Text & C(Of TextBox)(f, "txtHabitacion").Text
+                                                  f.Close()
+                                              End Sub, Sub() doble(4))
+                  planing.Dispose()
+              End Sub)
+        Assert.Equal({"1|1|2|3|1"}, Filas("SELECT fecha=CURDATE(), numero, DATEDIFF(entrada, CURDATE()), DATEDIFF(salida, CURDATE()), idhabitacion FROM hpd_reservas WHERE cliente='Ana Gil'"))
+        Assert.Equal("Hay 0 habitaciones disponibles", habitacion)
+    End Sub
+
+    ' Un huésped entrado y no comunicado: las avisos de la ventana principal traen el parte de
+    ' viajeros al ministerio, que se abre con las entradas de su local, y el de frmEditarParteViajeros.
+    <Fact>
+    Public Sub PartesDeViajerosDesdeSusAvisos()
+        empresa("hpd_partes")
+        PruebasBd.Sql("INSERT INTO hpd_tipos (id, tipo) VALUES (1, 'Doble')")
+        PruebasBd.Sql("INSERT INTO hpd_habitaciones (id, nombre, idtipo, adultos, idLocal) SELECT 1, '101', 1, 2, MAX(id) FROM " & PruebasBd.Usuario & "_god_comun.empresa_locales WHERE idempresa=19")
+        PruebasBd.Sql("INSERT INTO hpd_reservas (id, fecha, numero, entrada, salida, idhabitacion, cliente, idcliente, checkin, checkout, papelera, idVinculo, loteComunicacionReserva, loteComunicacionParteViajeros) VALUES (1, CURDATE(), 1, CURDATE(), CURDATE() + INTERVAL 2 DAY, 1, 'Ana Gil', 1, NOW(), '0001-01-01 00:00:00', 0, 0, '', '')")
+        PruebasBd.Sql("INSERT INTO hpd_huespedes (idreserva, idcliente, nombre) VALUES (1, 1, 'Ana')")
+        Dim vistos As New List(Of String)
+        EnSta(Sub()
+                  Dim ventana = Principal()
+                  Dim avisos As New System.ComponentModel.DoWorkEventArgs(Nothing)
+                  Llamar(ventana, "bgwNotificaciones_DoWork", Nothing, avisos)
+                  Llamar(ventana, "bgwNotificaciones_RunWorkerCompleted", Nothing, New System.ComponentModel.RunWorkerCompletedEventArgs(avisos.Result, Nothing, False))
+                  Dim lv = C(Of ListView)(ventana, "lvNotificaciones")
+                  ' La lista se ve (sin la ventana entera, que pediría el inicio de sesión).
+                  Dim vista As New Form
+                  vista.Controls.Add(lv)
+                  vista.Show()
+                  For Each aviso In {"hpdMinisterioParteViajero|frmEditarParteMinisterio", "hpdGuardiacivil|frmEditarParteViajeros"}
+                      Dim p = aviso.Split("|"c)
+                      For Each i As ListViewItem In lv.Items
+                          i.Selected = i.Text = p(0)
+                      Next
+                      Dialogo(p(1), Sub(f)
+                                        vistos.Add(If(p(0) = "hpdGuardiacivil", "", C(Of ComboBox)(f, "txtLocal").Text & " ") & C(Of ListView)(f, "lvListado").Items.Count)
+                                        f.Close()
+                                    End Sub, Sub() Llamar(ventana, "lvNotificaciones_DoubleClick", lv, EventArgs.Empty))
+                  Next
+              End Sub)
+        Assert.Equal({"Playa 1", "1"}, vistos.ToArray())
+    End Sub
+
+    ' Un certificado de operaciones nuevo desde su listado, guardado e impreso con su técnico.
+    <Fact>
+    Public Sub CertificadoDeOperacionesConSuTecnico()
+        empresa("ext_certificados")
+        ClienteYTecnico()
+        EnSta(Sub() Nuevo("clicbtnCertificadoOperaciones", "frmListadoCertificadoOperaciones|frmExtintoresEditarCertificadoOperaciones",
+                          Sub(f)
+                              C(Of TextBox)(f, "txtCif").Text = "B07070707"
+                              Llamar(f, "cargarCliente")
+                              C(Of Label)(f, "lbIdTecnico").Text = "3"
+                              Pulsar(f, "btmImprimir")
+                              f.Close()
+                          End Sub))
+        Assert.Equal({"1|1|3|Nave Norte"}, Filas("SELECT c.fecha=CURDATE(), c.numero, c.idtecnico, l.nombrecomercial FROM extintor_certificadoOperaciones c JOIN ing_clientes_locales l ON l.id=c.idclientelocal"))
+        Assert.Contains("Íñigo Peña Ruiz 22222222J", Impreso("rptCertificadoOperaciones"))
+    End Sub
+
+    ' Una inspección de BIE, una de señalización y una de alarmas, cada una desde su listado con
+    ' la lista de comprobaciones que trae el programa, guardadas e impresas.
+    <Fact>
+    Public Sub InspeccionesGuardadasEImpresas()
+        empresa("ext_inspecciones")
+        ClienteYTecnico()
+        If Tabla("SELECT id FROM extintor_conf_informeinspeccion").Rows.Count = 0 Then Llamar("modBaseServerEmpresa", "cargarTablas", "extintor_conf_informeinspeccion")
+        Dim impresos As New List(Of String)
+        For Each i In {"Bies|Bies|bies|manómetro", "Señalizacion|Señalizacion|senalizacion|fotoluminiscentes", "Alarmas|Alarmas|alarmas|pulsadores"}
+            Dim p = i.Split("|"c)
+            EnSta(Sub() Nuevo("clicbtnInspeccion" & p(0), "frmListadoInspeccion" & p(0) & "|frmEditarInspeccion" & p(1),
+                              Sub(f)
+                                  C(Of TextBox)(f, "txtCif").Text = "B07070707"
+                                  Llamar(f, "cargarCliente")
+                                  Pulsar(f, "btmImprimir")
+                                  f.Close()
+                              End Sub))
+            Assert.Equal({"Nave Norte|" & Tabla("SELECT COUNT(*) FROM extintor_conf_informeinspeccionpartidas p JOIN extintor_conf_informeinspeccion i ON i.id=p.idinforme WHERE i.documento='informe_" & p(2) & "'").Rows(0)(0)},
+                         Filas("SELECT l.nombrecomercial, (SELECT COUNT(*) FROM extintor_inspeccion" & p(2) & "partidas) FROM extintor_inspeccion" & p(2) & " x JOIN ing_clientes_locales l ON l.id=x.idclientelocal"))
+            Assert.Contains(p(3), Impreso("rptInspeccion" & p(1)))
+        Next
+    End Sub
+
+    ' Una orden de trabajo nueva desde su listado, para el segundo vehículo del cliente, con mano
+    ' de obra y una pieza con su IVA; el albarán que se genera de ella lleva ese vehículo.
+    <Fact>
+    Public Sub OrdenDeTrabajoYSuAlbaranEnElVehiculoDeLaOrden()
+        empresa("mec_ordenes")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO ing_clientes_vehiculos (id, idcliente, matricula, marca, modelo, papelera) VALUES (1, 7, '1111AAA', 'Seat', 'Ibiza', 0), (2, 7, '2222BBB', 'Seat', 'León', 0)")
+        Dim escribir = Sub(f As Form, valores As String)
+                           For Each v In valores.Split(";"c)
+                               C(Of TextBox)(f, v.Split("="c)(0)).Text = v.Split("="c)(1)
+                           Next
+                       End Sub
+        EnSta(Sub()
+                  C(Of Label)(Principal(), "lbTipoIva").Text = "GENERAL"
+                  Nuevo("clicbtnMecanicaOrdenesTrabajo", "frmListadoOrdenesTrabajo|frmEditarOrdenTrabajoMecanica",
+                        Sub(f)
+                            C(Of TextBox)(f, "txtCif").Text = "B07070707"
+                            Llamar(f, "cargarDatosCliente", "cif")
+                            C(Of ComboBox)(f, "txtVehiculo").SelectedIndex = 1
+                            Pulsar(f, "btnAñadirOrden")
+                            escribir(f, "txtConceptoOrden=Mano de obra;txtCantidadOrden=2;txtPrecioOrden=30")
+                            Pulsar(f, "btnAceptarOrden")
+                            Dim piezas = C(Of TabPage)(f, "TabPage2")
+                            CType(piezas.Parent, TabControl).SelectedTab = piezas
+                            Pulsar(f, "btnAñadirMaterial")
+                            escribir(f, "txtConceptoMaterial=Filtro de aceite;txtCantidadMaterial=1;txtPrecioMaterial=12,5")
+                            Llamar(f, "calcularMaterial")
+                            Pulsar(f, "btnAceptarMaterial")
+                            Dialogo("frmEditarAlbaranMecanica", Sub(a) a.Close(), Sub() Dialogo("MessageBoxForm", Sub(m) m.DialogResult = DialogResult.Yes, Sub() Pulsar(f, "btnGenerarAlbaran")))
+                            f.Close()
+                        End Sub)
+              End Sub)
+        Assert.Equal({"2|1|87.73"}, Filas("SELECT idVehiculo, numero, CAST(CAST(total AS DECIMAL(15,2)) AS CHAR) FROM ing_ordenestrabajo"))
+        Assert.Equal({"Mano de obra 21.00", "Filtro de aceite 21.00"}, Filas("SELECT CONCAT(concepto, ' ', CAST(iva AS DECIMAL(5,2))) FROM ing_ordenestrabajoOrden UNION ALL SELECT CONCAT(concepto, ' ', CAST(iva AS DECIMAL(5,2))) FROM ing_ordenestrabajoMateriales"))
+        Assert.Equal({"2"}, Filas("SELECT idVehiculo FROM ing_albaranes"))
+    End Sub
+
+    ' Del estudio de un proyecto con una tarea de 83 de coste, su presupuesto con el 50 % de margen:
+    ' 124,50 de base más el 21 % de IVA.
+    <Fact>
+    Public Sub PresupuestoDelProyecto()
+        empresa("pyt_presupuesto")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO pyt_proyectos (id, fecha, numero, nombre, inicio, fin, idactividad, idPresupuesto, papelera) SELECT 1, CURDATE(), 1, 'Reforma', CURDATE(), CURDATE(), MAX(id), 0, 0 FROM " & PruebasBd.Usuario & "_god_comun.empresa_actividades WHERE idempresa=19")
+        PruebasBd.Sql("INSERT INTO pyt_proyectos_tareas (idProyecto, nombre, inicio, fin, costeTotal) VALUES (1, 'Tabiques', CURDATE(), CURDATE(), 83)")
+        ' Desde el listado de estudios, el estudio y su botón «Presupuestar»; el presupuesto lo hace
+        ' el trabajo en segundo plano del formulario, aquí en su hilo.
+        EnSta(Sub() Dialogo("frmListadoProyectos", Sub(l)
+                                                        Dim lv = C(Of ListView)(l, "lvListado")
+                                                        lv.Items(0).Selected = True
+                                                        Dialogo("frmEditarProyecto", Sub(p)
+                                                                                         Dialogo("frmProyectoPresupuesto", Sub(f)
+                                                                                                                               C(Of Label)(f, "lbIdClienteLocal").Text = Tabla("SELECT MAX(id) FROM ing_clientes_locales").Rows(0)(0).ToString()
+                                                                                                                               C(Of TextBox)(f, "txtNombreCliente").Text = "Naves Ñandú SL"
+                                                                                                                               Llamar(f, "bgwPresupuesto_DoWork", Miembro(f, "bgwPresupuesto"), New System.ComponentModel.DoWorkEventArgs(Nothing))
+                                                                                                                               f.Close()
+                                                                                                                           End Sub, Sub() Pulsar(p, "btnPresupuestar"))
+                                                                                         p.Close()
+                                                                                     End Sub, Sub() Llamar(l, "lvListado_DoubleClick", lv, EventArgs.Empty))
+                                                        l.Close()
+                                                    End Sub, Sub() Llamar(Principal(), "clicbtnProyectosProyectos", Nothing, EventArgs.Empty)))
+        Assert.Equal({"124.50|21.00|150.65"}, Filas("SELECT CAST(CAST(base AS DECIMAL(15,2)) AS CHAR), CAST(CAST(iva AS DECIMAL(5,2)) AS CHAR), CAST(CAST(total AS DECIMAL(15,2)) AS CHAR) FROM ing_presupuestos"))
+    End Sub
+
+    ' Una ejecución nueva cerrada sin cliente no se guarda; el balance de otra, desde los informes
+    ' de proyectos, lleva su mano de obra (120) aparte de sus compras (40).
+    <Fact>
+    Public Sub EjecucionSinClienteYBalanceConSuManoDeObra()
+        empresa("pyt_ejecucion")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO ing_presupuestos (id, fecha, numero) VALUES (1, CURDATE(), 1)")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos (id, fecha, numero, inicio, fin, nombre, idCliente, idactividad, idFactura, idPresupuesto) SELECT 1, CURDATE(), 1, CURDATE(), CURDATE(), 'Reforma', 7, MAX(id), 0, 1 FROM " & PruebasBd.Usuario & "_god_comun.empresa_actividades WHERE idempresa=19")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas (id, idproyectoejecucion, nombre, inicio, fin, costeManoObra, costeMateriales, costeExternos, costeTotal) VALUES (1, 1, 'Tabiques', CURDATE(), CURDATE(), 120, 40, 0, 160)")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas_manoObra (idproyectoejecucionTarea, idObrero, uds, precio, total) VALUES (1, 3, 8, 15, 120)")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas_Materiales (idproyectoejecucionTarea, total) VALUES (1, 40)")
+        Dim balance As String() = Nothing
+        EnSta(Sub()
+                  Nuevo("clicbtnGestionEjecucion", "frmListadoEjecucionProyectos|frmEditarEjecucionProyecto", Sub(f) f.Close())
+                  Dialogo("frmInformesProyectos", Sub(l)
+                                                      Dim lv = C(Of ListView)(l, "lvListado")
+                                                      lv.Items(0).Selected = True
+                                                      Dialogo("frmInformeProyecto", Sub(i)
+                                                                                        balance = C(Of ListView)(i, "lvBalance").Items.Cast(Of ListViewItem)().Select(Function(x) x.SubItems(1).Text & " " & x.SubItems(2).Text).ToArray()
+                                                                                        i.Close()
+                                                                                    End Sub, Sub() Llamar(l, "lvListado_DoubleClick", lv, EventArgs.Empty))
+                                                      l.Close()
+                                                  End Sub, Sub() Llamar(Principal(), "clicbtnProyectosInformes", Nothing, EventArgs.Empty))
+              End Sub)
+        Assert.Equal({"1"}, Filas("SELECT COUNT(*) FROM pyt_ejecucion_proyectos"))
+        Assert.Equal({"COMPRAS " & FormatNumber(-40), "LABORAL " & FormatNumber(-120)}, balance)
+    End Sub
+End Class
