@@ -21,7 +21,7 @@ Partial Module modBaseServerEmpresa
         versionActual = 0
 
         frmProgreso.Show()
-        frmProgreso.pbProceso.Maximum = 144
+        frmProgreso.pbProceso.Maximum = 137
         Dim indice As Integer = 0
 
         crearBd(bdEmpresa)
@@ -150,13 +150,6 @@ Partial Module modBaseServerEmpresa
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN tipoproducto VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN tiporetencion VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN unidad VARCHAR(150) DEFAULT ''", version)
-
-        indice += 1
-        frmProgreso.progreso(indice)
-        tabla = "conf_informeinspeccionpartidas"
-        actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN concepto TEXT DEFAULT ''", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN periodicidad VARCHAR(150) DEFAULT ''", version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -812,45 +805,6 @@ Partial Module modBaseServerEmpresa
         tabla = "hpd_tipos"
         actualizartablas(tabla)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN tipo VARCHAR(150) DEFAULT ''", version)
-
-        indice += 1
-        frmProgreso.progreso(indice)
-        tabla = "inf_inspeccionalarmas"
-        actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idclientelocal INT(11) DEFAULT 0", version)
-
-        indice += 1
-        frmProgreso.progreso(indice)
-        tabla = "inf_inspeccionalarmaspartidas"
-        actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinformeinspeccionpartidas INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinspeccionalarmas INT(11) DEFAULT 0", version)
-
-        indice += 1
-        frmProgreso.progreso(indice)
-        tabla = "inf_inspeccionbies"
-        actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idclientelocal INT(11) DEFAULT 0", version)
-
-        indice += 1
-        frmProgreso.progreso(indice)
-        tabla = "inf_inspeccionbiespartidas"
-        actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinformeinspeccionpartidas INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinspeccionbies INT(11) DEFAULT 0", version)
-
-        indice += 1
-        frmProgreso.progreso(indice)
-        tabla = "inf_inspeccionsenalizacion"
-        actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idclientelocal INT(11) DEFAULT 0", version)
-
-        indice += 1
-        frmProgreso.progreso(indice)
-        tabla = "inf_inspeccionsenalizacionpartidas"
-        actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinformeinspeccionpartidas INT(11) DEFAULT 0", version)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN idinspeccionsenalizacion INT(11) DEFAULT 0", version)
 
         indice += 1
         frmProgreso.progreso(indice)
@@ -2222,6 +2176,10 @@ Partial Module modBaseServerEmpresa
         modBaseNominas.actualizarEmpresa(bdEmpresa, versionActual, ing_version)
         If consultarRegistros("SELECT id FROM cont_cuentas LIMIT 1").Rows.Count = 0 Then
             cargarTablas("pgc2008")
+        End If
+        ' The inspections' checklists, which no form writes (inspecciones.xml beside the program).
+        If consultarRegistros("SELECT id FROM extintor_conf_informeinspeccion LIMIT 1").Rows.Count = 0 Then
+            cargarTablas("extintor_conf_informeinspeccion")
         End If
         ' The walk-in customer "CLIENTES" that the TPV and the bookings take as theirs, and that the
         ' client list keeps from being edited or deleted.

@@ -428,6 +428,10 @@ PIE = """
         If consultarRegistros("SELECT id FROM cont_cuentas LIMIT 1").Rows.Count = 0 Then
             cargarTablas("pgc2008")
         End If
+        ' The inspections' checklists, which no form writes (inspecciones.xml beside the program).
+        If consultarRegistros("SELECT id FROM extintor_conf_informeinspeccion LIMIT 1").Rows.Count = 0 Then
+            cargarTablas("extintor_conf_informeinspeccion")
+        End If
         ' The walk-in customer "CLIENTES" that the TPV and the bookings take as theirs, and that the
         ' client list keeps from being edited or deleted.
         If consultarRegistros("SELECT id FROM ing_clientes WHERE nombre='CLIENTES'").Rows.Count = 0 Then
