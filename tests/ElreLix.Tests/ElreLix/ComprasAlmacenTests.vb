@@ -58,19 +58,10 @@ Public Class ComprasAlmacenTests
     ' WinForms en un hilo STA, como corre el programa, con la empresa activa en la ventana principal
     ' de ese hilo (las instancias por defecto de My.Forms son de cada hilo).
     Private Shared Sub EnSta(prueba As Action)
-        Dim fallo As Exception = Nothing
-        Dim hilo As New Thread(Sub()
-                                   Try
-                                       Control(Of Label)(Principal, "lbId").Text = ID
-                                       prueba()
-                                   Catch ex As Exception
-                                       fallo = ex
-                                   End Try
-                               End Sub)
-        hilo.SetApartmentState(ApartmentState.STA)
-        hilo.Start()
-        hilo.Join()
-        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
+        PruebasBd.EnSta(Sub()
+                            Control(Of Label)(Principal, "lbId").Text = ID
+                            prueba()
+                        End Sub)
     End Sub
 
     ' Pulsa lo que abre el diálogo T; en un tic nuevo del reloj, en cuanto se ve, «dentro» lo rellena y lo cierra.

@@ -55,19 +55,10 @@ Public Class ContabilidadTests
     End Sub
 
     Private Shared Sub EnSta(prueba As Action)
-        Dim fallo As Exception = Nothing
-        Dim hilo As New Thread(Sub()
-                                   Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
-                                   Try
-                                       prueba()
-                                   Catch ex As Exception
-                                       fallo = ex
-                                   End Try
-                               End Sub)
-        hilo.SetApartmentState(ApartmentState.STA)
-        hilo.Start()
-        hilo.Join()
-        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
+        PruebasBd.EnSta(Sub()
+                            Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+                            prueba()
+                        End Sub)
     End Sub
 
     Private Shared Function Forms(nombre As String) As Object

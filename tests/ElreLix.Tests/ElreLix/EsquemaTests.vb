@@ -12,21 +12,12 @@ Public Class EsquemaTests
         PruebasBd.Empresa("esquema")
         Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
         Dim bd As String = Miembro("modConexionServer", "bdEmpresaServer")
-        Dim fallo As Exception = Nothing
         ' frmProgreso shows while the database is built: WinForms on an STA thread.
-        Dim hilo As New Thread(Sub()
-                                   Try
-                                       Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", bd, 9.3, Nothing, True)
-                                       ' Then the program's own tables of capital gains, as modCapitalMobiliario makes them.
-                                       Llamar("modCapitalMobiliario", "RcmAsegurarTablas")
-                                   Catch ex As Exception
-                                       fallo = ex
-                                   End Try
-                               End Sub)
-        hilo.SetApartmentState(ApartmentState.STA)
-        hilo.Start()
-        hilo.Join()
-        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
+        EnSta(Sub()
+                  Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", bd, 9.3, Nothing, True)
+                  ' Then the program's own tables of capital gains, as modCapitalMobiliario makes them.
+                  Llamar("modCapitalMobiliario", "RcmAsegurarTablas")
+              End Sub)
 
         Dim tipos = DirectCast(Llamar("modConexionServer", "consultar", "SELECT LOWER(CONCAT(table_name, '.', column_name)), CONCAT(column_type, IF(IFNULL(column_default, 'NULL')='NULL', ' null', '')) FROM information_schema.columns WHERE table_schema='" & bd & "'", ""), DataTable).Rows.Cast(Of DataRow).ToDictionary(Function(f) CStr(f(0)), Function(f) CStr(f(1)))
         Dim esperados = {"alm_inventario.compras=decimal(15,2)", "alm_inventario.ventas=decimal(15,2)", "alm_inventario.sincronizadocompras=datetime null", "alm_inventario.sincronizadoventas=datetime null",

@@ -48,20 +48,11 @@ Public Class HospedajeTallerTests
     ' Formularios en un hilo STA, como los corre el programa, con la empresa abierta en la ventana
     ' principal (la instancia por defecto es de cada hilo).
     Private Shared Sub EnSta(prueba As Action)
-        Dim fallo As Exception = Nothing
-        Dim hilo As New Thread(Sub()
-                                   Try
-                                       CType(Miembro(Principal(), "lbId"), Label).Text = "19"
-                                       CType(Miembro(Principal(), "udEjercicio"), NumericUpDown).Value = Date.Today.Year
-                                       prueba()
-                                   Catch ex As Exception
-                                       fallo = ex
-                                   End Try
-                               End Sub)
-        hilo.SetApartmentState(ApartmentState.STA)
-        hilo.Start()
-        hilo.Join()
-        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
+        PruebasBd.EnSta(Sub()
+                            CType(Miembro(Principal(), "lbId"), Label).Text = "19"
+                            CType(Miembro(Principal(), "udEjercicio"), NumericUpDown).Value = Date.Today.Year
+                            prueba()
+                        End Sub)
     End Sub
 
     ' Abre un diálogo modal con abrir y, cuando se muestra, hace en él lo que haría el usuario

@@ -29,22 +29,6 @@ Public Class ListadosTests
         Fijar("modConexionServer", "bdComunServer", BD)
     End Sub
 
-    ' WinForms work on an STA thread, as the program runs it.
-    Private Shared Sub EnSta(prueba As Action)
-        Dim fallo As Exception = Nothing
-        Dim hilo As New Thread(Sub()
-                                   Try
-                                       prueba()
-                                   Catch ex As Exception
-                                       fallo = ex
-                                   End Try
-                               End Sub)
-        hilo.SetApartmentState(ApartmentState.STA)
-        hilo.Start()
-        hilo.Join()
-        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
-    End Sub
-
     Private Shared Function Filas(lv As ListView) As List(Of String)
         Return lv.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Skip(1).Select(Function(s) s.Text))).ToList()
     End Function

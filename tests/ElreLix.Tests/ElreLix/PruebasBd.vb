@@ -1,4 +1,5 @@
 Imports System.Reflection
+Imports System.Threading
 Imports MySql.Data.MySqlClient
 
 ' Lo que comparten las pruebas: las llamadas al programa por su nombre (sus módulos son Friend), su
@@ -57,5 +58,21 @@ Friend Module PruebasBd
                 cmd.ExecuteNonQuery()
             End Using
         End Using
+    End Sub
+
+    ' WinForms work on an STA thread, as the program runs it.
+    Friend Sub EnSta(prueba As Action)
+        Dim fallo As Exception = Nothing
+        Dim hilo As New Thread(Sub()
+                                   Try
+                                       prueba()
+                                   Catch ex As Exception
+                                       fallo = ex
+                                   End Try
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.Start()
+        hilo.Join()
+        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
     End Sub
 End Module
