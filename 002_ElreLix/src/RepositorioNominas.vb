@@ -317,13 +317,13 @@ Friend Module RepositorioNominas
         ' Si no estan prorrateadas, la paga solo se cobra en su mes, asi que se modela como concepto fijo eso sí con el mes de cobro para que solo entre la del mes en curso
         Dim tPe As DataTable = consultar($"SELECT * FROM rrhh_contrato_pagas WHERE idcontrato={idContrato}", bdEmpresaServer)
         For Each r As DataRow In tPe.Rows
-            d.Contrato.PagasExtra.Add(New PagaExtraordinaria() With {.Descripcion = CStr(r!descripcion), .Importe = CDec(r!importe)})
+            d.Contrato.PagasExtra.Add(New PagaExtraordinaria() With {.Descripcion = r!descripcion.ToString, .Importe = CDec(r!importe)})
             ' Every extra payment goes into PagasExtra. Only when they are not prorated, and
             ' only in the payment month, is the paga also added as a PEX concept line.
             If Not d.Contrato.PagasProrrateadas AndAlso CInt(r!mesPago) = mes Then
                 d.Conceptos.Add(New LineaConcepto() With {
                     .Codigo = "PEX",
-                    .Descripcion = CStr(r!descripcion),
+                    .Descripcion = r!descripcion.ToString,
                     .Importe = CDec(r!importe),
                     .EsPagaExtra = True,
                     .ProrrateaPorDias = False

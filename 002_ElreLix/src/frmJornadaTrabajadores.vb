@@ -26,6 +26,16 @@ Public Class frmJornadaTrabajadores
                             _celda.Style.BackColor = lbDiaLaborable.BackColor
 
                     End Select
+                    ' Encima, lo que guarda el cuadrante del trabajador para ese día.
+                    Dim _fila As DataRow() = tbJornadaTrabajador.Select("mes=" & _mes + 1)
+                    If _fila.Length > 0 Then
+                        Select Case Mid(_fila(0).Item("jornadas").ToString, _dia, 1)
+                            Case "V" : _celda.Style.BackColor = lbVacaciones.BackColor
+                            Case "P", "M", "N" : _celda.Style.BackColor = lbDiaPresente.BackColor
+                            Case "A" : _celda.Style.BackColor = lbDiaAusente.BackColor
+                            Case "F" : _celda.Style.BackColor = lbDiaFestivo.BackColor
+                        End Select
+                    End If
                 Else
                     dgwJornadas.Rows(_mes).Cells("dia" & _dia).Style.BackColor = Color.White
                 End If
@@ -101,6 +111,8 @@ Public Class frmJornadaTrabajadores
         frmProgreso.pbProceso.Maximum = 5
 
         actualizarCuadrante()
+        tbJornadaTrabajador = consultar("SELECT * FROM rrhh_jornadasTrabajador WHERE idobrero=@p0 AND ejercicio=@p1 ORDER BY mes", bdEmpresaServer, txtTrabajador.SelectedValue, udEjercicio.Value)
+        cargardiasJornada()
 
         frmProgreso.Close()
     End Sub

@@ -1,4 +1,4 @@
-Namespace Nominas
+﻿Namespace Nominas
 
     ' Los valores numéricos son los que guardan las columnas INT de las tablas rrhh_*.
 
@@ -55,13 +55,13 @@ Namespace Nominas
     End Enum
 
     Public Enum OrigenLinea
-        Devengo
-        PrestacionIT
-        ComplementoIT
-        DeduccionSS
-        DeduccionIRPF
-        DeduccionOtra
-        AportacionEmpresa
+        Devengo = 1
+        PrestacionIT = 2
+        ComplementoIT = 3
+        DeduccionSS = 4
+        DeduccionIRPF = 5
+        DeduccionOtra = 6
+        AportacionEmpresa = 7
     End Enum
 
 End Namespace
