@@ -2,6 +2,7 @@ Imports System.Security.Cryptography.X509Certificates
 Public Class frmCertificadosElectronicos
     Dim store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
     Friend Sub cargarDatos()
+        lvListado.Items.Clear()
         store.Open(OpenFlags.ReadOnly)
         Dim j As Integer = 0
         ' Counts every certificate in the store, including skipped ones, so the hidden "id" column

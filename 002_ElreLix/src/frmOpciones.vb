@@ -23,6 +23,7 @@ Public Class frmOpciones
                                                 "opcionespdf='" & Replace(txtOpcionesPdf.Text, "'", "''") & "', " &
                                                 "cambioSeparadorMiles=" & chSeparadorMiles.Checked
         execSql(mSqlStr)
+        RWCONTROL = consultar("SELECT * FROM control").Rows(0)
 
         ' End terminates the whole process once the message is closed, after the update has run.
         If reiniciarAplicacion = True Then

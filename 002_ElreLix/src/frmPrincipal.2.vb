@@ -433,6 +433,7 @@ Partial Public Class frmPrincipal
     Private Sub btnPlanGeneralContable_Click(sender As Object, e As EventArgs) Handles btnPlanGeneralContable.Click
         With frmListadoPlanGeneralContable
             .lbdestino.Text = "principal"
+            .cargarListado()
             .ShowDialog()
         End With
     End Sub
@@ -521,6 +522,41 @@ Partial Public Class frmPrincipal
             .ShowDialog()
         End With
         cargarNotificaciones()
+    End Sub
+
+    ''' <summary>
+    ''' La cita elegida se modifica como al hacer doble clic en ella, en frmEditarTarea.
+    ''' </summary>
+    Private Sub btnModificarCita_Click(sender As Object, e As EventArgs) Handles btnModificarCita.Click
+        If lvNotificaciones.SelectedItems.Count = 0 Then Exit Sub
+        lvNotificaciones_DoubleClick(sender, e)
+    End Sub
+
+    Private Sub btnEliminarCita_Click(sender As Object, e As EventArgs) Handles btnEliminarCita.Click
+        If lvNotificaciones.SelectedItems.Count = 0 Then Exit Sub
+        Dim cita As ListViewItem = lvNotificaciones.SelectedItems(0)
+        If MsgBox("¿Seguro que desea eliminar la cita seleccionada?", vbQuestion + vbYesNo, "Pregunta") = MsgBoxResult.Yes Then
+            ' Las citas "tarea" están en la base de la empresa y las "tareacomun" en la común.
+            execSql("DELETE FROM tareas WHERE id=@p0", If(cita.Text = "tarea", bdEmpresaServer, bdComunServer), cita.SubItems(3).Text)
+            cargarNotificaciones()
+        End If
+    End Sub
+
+    Private Sub lvNotificaciones_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lvNotificaciones.SelectedIndexChanged
+        Dim esCita As Boolean = lvNotificaciones.SelectedItems.Count > 0 AndAlso (lvNotificaciones.SelectedItems(0).Text = "tarea" OrElse lvNotificaciones.SelectedItems(0).Text = "tareacomun")
+        btnModificarCita.Enabled = esCita
+        btnEliminarCita.Enabled = esCita
+    End Sub
+
+    Private Sub btnProgramaciones_Click(sender As Object, e As EventArgs) Handles btnProgramaciones.Click
+        modProgramaciones.programar()
+    End Sub
+
+    ''' <summary>
+    ''' Los chats son los contactos que escriben, tal como los lista frmWhatsapp.
+    ''' </summary>
+    Private Sub tm500_Tick(sender As Object, e As EventArgs) Handles tm500.Tick
+        btnWhatsapp.Text = consultar("SELECT COUNT(DISTINCT wa_id) FROM mensajes_whatsapp WHERE origen = 'cliente'", bdComunServer).Rows(0)(0) & " chats"
     End Sub
 
     ''' <summary>

@@ -63,6 +63,12 @@ Partial Public Class frmPrincipal
     ''' InitializeComponent must run before anything touches a designer control. Until it does,
     ''' those fields are Nothing.
     ''' </summary>
+    Private Sub DeclaraciónResposableVerifactuToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DeclaraciónResposableVerifactuToolStripMenuItem.Click
+        Using declaracion As New frmDeclaracionResponsable(lbVersion.Text.Replace("Version:", "").Trim())
+            declaracion.ShowDialog()
+        End Using
+    End Sub
+
     Public Sub New()
         InitializeComponent()
     End Sub

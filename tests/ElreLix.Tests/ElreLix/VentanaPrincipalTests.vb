@@ -1,0 +1,304 @@
+Imports System.Reflection
+Imports System.Threading
+Imports System.Windows.Forms
+Imports MySql.Data.MySqlClient
+
+''' <summary>
+''' Trabajos de la ventana principal desde sus propios menús y botones, tras la comprobación de la
+''' licencia (licencia 18, conexión remota) y entrando por su formulario de acceso, con el usuario de
+''' MariaDB de la prueba como usuario del servidor.
+''' </summary>
+Public Class VentanaPrincipalTests
+    Implements IDisposable
+    Private Const EMPRESA As Integer = 2320, ACCESO As String = "pruebaV", CLAVE_ACCESO As String = "claveV"
+    Private Shared ReadOnly previos As New Dictionary(Of FieldInfo, Object)
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each p In previos
+            p.Key.SetValue(Nothing, p.Value)
+        Next
+        previos.Clear()
+    End Sub
+
+    Private Shared Sub FijarGlobal(modulo As String, campo As String, valor As Object)
+        Dim f = Programa.GetType("ElreLix." & modulo).GetField(campo, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
+        If Not previos.ContainsKey(f) Then previos(f) = f.GetValue(Nothing)
+        f.SetValue(Nothing, valor)
+    End Sub
+
+    Private Shared Function Ejecutar(sql As String, ParamArray valores() As Object) As Object
+        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave & ";Charset=utf8mb4")
+            cn.Open()
+            Using cmd As New MySqlCommand(sql, cn)
+                For i = 0 To valores.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, valores(i))
+                Next
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ' Lo que deja la comprobación de la licencia, base_app apuntando al servidor, y la empresa y el
+    ' usuario de la prueba con todos los permisos.
+    Private Shared Sub Preparar(version As String, contabilidad As Boolean)
+        FijarGlobal("modLicencia", "IDLICENCIA", 18)
+        FijarGlobal("modLicencia", "PERMISO_CONEXION_REMOTA", True)
+        FijarGlobal("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
+        FijarGlobal("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
+        PruebasBd.ConectarBaseApp(version)
+        Llamar("modConexionApp", "execSql", "UPDATE control SET idempresa=?", New Object() {EMPRESA})
+        Llamar("modConexionServer", "reiniciarConfiguracion")
+        Llamar("modConexionServer", "conectar")
+        Llamar("modBaseServerComun", "actualizaBaseComunServer", 0.0)
+        Dim comun = Usuario & "_god_comun."
+        Ejecutar("DELETE FROM " & comun & "usuarios WHERE idlicencia=18")
+        Ejecutar("DELETE FROM " & comun & "empresas WHERE idlicencia=18 OR id=@p0", EMPRESA)
+        Ejecutar("DELETE FROM " & comun & "tareas")
+        Ejecutar("DELETE FROM " & comun & "mensajes_whatsapp")
+        Ejecutar("INSERT INTO " & comun & "usuarios (idlicencia, nombre, clave) VALUES (18, @p0, @p1)", ACCESO, CLAVE_ACCESO)
+        Ejecutar("INSERT INTO " & comun & "empresas (id, idlicencia, nombre, cif) VALUES (@p0, 18, 'Empresa V', 'B23202320')", EMPRESA)
+        Ejecutar("DELETE FROM " & comun & "empresa_actividades WHERE idempresa=@p0", EMPRESA)
+        Ejecutar("INSERT INTO " & comun & "empresa_actividades (idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (@p0, '1', 'Prueba', '', 1, 1)", EMPRESA)
+        For Each nombreTabla In {"usuarios", "empresas"}
+            Dim columnas As New List(Of String)
+            Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave)
+                cn.Open()
+                Using cmd As New MySqlCommand("SELECT COLUMN_NAME, DATA_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=@p0 AND TABLE_NAME=@p1 AND COLUMN_NAME<>'id'", cn)
+                    cmd.Parameters.AddWithValue("@p0", Usuario & "_god_comun")
+                    cmd.Parameters.AddWithValue("@p1", nombreTabla)
+                    Using lector = cmd.ExecuteReader()
+                        While lector.Read()
+                            Dim c = lector.GetString(0), tipo = lector.GetString(1)
+                            If c.StartsWith("permiso") Then
+                                columnas.Add("`" & c & "`=REPEAT('7', 25)")
+                            ElseIf (c.StartsWith("mod") OrElse c.StartsWith("alm")) AndAlso tipo = "tinyint" Then
+                                columnas.Add("`" & c & "`=1")
+                            ElseIf tipo.Contains("char") OrElse tipo.Contains("text") Then
+                                columnas.Add("`" & c & "`=COALESCE(`" & c & "`, '')")
+                            ElseIf tipo.Contains("int") OrElse tipo = "decimal" OrElse tipo = "double" Then
+                                columnas.Add("`" & c & "`=COALESCE(`" & c & "`, 0)")
+                            End If
+                        End While
+                    End Using
+                End Using
+            End Using
+            Ejecutar("UPDATE " & comun & nombreTabla & " SET " & String.Join(", ", columnas) & " WHERE idlicencia=18")
+        Next
+        Ejecutar("UPDATE " & comun & "empresas SET modcontabilidad=@p0 WHERE id=@p1", contabilidad, EMPRESA)
+        Llamar("modConexionApp", "execSql", "UPDATE control SET idusuario=?", New Object() {CInt(Ejecutar("SELECT id FROM " & comun & "usuarios WHERE nombre=@p0", ACCESO))})
+    End Sub
+
+    ' La ventana principal abierta en un hilo STA tras el acceso; la acción actúa sobre ella y la
+    ' ventana se cierra con su propio menú Salir.
+    Private Shared Sub EnVentana(accion As Action(Of Form), Optional contabilidad As Boolean = True)
+        Dim fallo As Exception = Nothing
+        Dim hilo As New Thread(Sub()
+                                   Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
+                                   AddHandler Application.ThreadException, Sub(s, e) Console.WriteLine(e.Exception.Message)
+                                   Try
+                                       Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                                       Dim principal = CType(formularios.GetType().GetProperty("frmPrincipal").GetValue(formularios), Form)
+                                       Preparar(principal.Controls.Find("lbVersion", True)(0).Text.Replace("Version:", "").Trim(), contabilidad)
+                                       Pasos(("frmlogin", Sub(f)
+                                                              f.Controls.Find("txtClave", True)(0).Text = CLAVE_ACCESO
+                                                              CType(f.Controls.Find("btnAceptar", True)(0), Button).PerformClick()
+                                                          End Sub))
+                                       principal.Show()
+                                       Esperar(Function() principal.Visible)
+                                       Try
+                                           accion(principal)
+                                       Finally
+                                           Menu(principal, "SalirDeLaAplicaciónToolStripMenuItem")
+                                           Application.DoEvents()
+                                       End Try
+                                   Catch ex As Exception
+                                       fallo = ex
+                                   End Try
+                               End Sub)
+        hilo.SetApartmentState(ApartmentState.STA)
+        hilo.Start()
+        hilo.Join()
+        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
+    End Sub
+
+    Private Shared Sub Esperar(condicion As Func(Of Boolean))
+        Dim limite = Date.Now.AddSeconds(20)
+        Do Until condicion() OrElse Date.Now > limite
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ' Cada paso espera a que se vea su formulario y actúa sobre él en un tick nuevo de un
+    ' temporizador, como un clic de una persona.
+    Private Shared Sub Pasos(ParamArray pasos() As (formulario As String, accion As Action(Of Form)))
+        Dim siguiente As Action(Of Integer) = Nothing
+        siguiente = Sub(i)
+                        If i >= pasos.Length Then Return
+                        Dim t As New Windows.Forms.Timer With {.Interval = 100}
+                        AddHandler t.Tick, Sub()
+                                               Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = pasos(i).formulario)
+                                               If f Is Nothing Then Return
+                                               t.Stop()
+                                               siguiente(i + 1)
+                                               pasos(i).accion(f)
+                                           End Sub
+                        t.Start()
+                    End Sub
+        siguiente(0)
+    End Sub
+
+    Private Shared Sub Pulsar(f As Form, boton As String)
+        ' El programa vuelve a estar ocioso antes del siguiente clic de una persona.
+        Application.RaiseIdle(EventArgs.Empty)
+        CType(f.Controls.Find(boton, True)(0), Button).PerformClick()
+    End Sub
+
+    Private Shared Sub Menu(principal As Form, nombre As String)
+        Dim buscar As Func(Of ToolStripItemCollection, ToolStripItem) = Nothing
+        buscar = Function(items) items.Cast(Of ToolStripItem)().Select(Function(t) If(t.Name = nombre, t, If(TypeOf t Is ToolStripDropDownItem, buscar(CType(t, ToolStripDropDownItem).DropDownItems), Nothing))).FirstOrDefault(Function(t) t IsNot Nothing)
+        principal.Controls.OfType(Of ToolStrip)().Select(Function(b) buscar(b.Items)).First(Function(t) t IsNot Nothing).PerformClick()
+    End Sub
+
+    Private Shared Function Lista(f As Form) As ListView
+        Return CType(f.Controls.Find("lvListado", True)(0), ListView)
+    End Function
+
+    <Fact>
+    Public Sub PeriodoDeIvaSeAñadeYSeLista()
+        Dim filas As String() = Nothing
+        EnVentana(Sub(principal)
+                      Ejecutar("DELETE FROM " & Usuario & "_god_comun.ivas WHERE desde='2030-01-01'")
+                      Ejecutar("UPDATE " & Usuario & "_god_comun.ivas SET hasta='2099-12-31' WHERE desde='2012-09-01'")
+                      Pasos(("frmListadoIvas", Sub(f)
+                                                   Pulsar(f, "btnAñadir")
+                                                   f.Controls.Find("txtFechaDesde", True)(0).Text = "01/01/2030"
+                                                   f.Controls.Find("txtIvaNormal", True)(0).Text = "22"
+                                                   Pulsar(f, "btnAceptar")
+                                                   filas = Lista(f).Items.Cast(Of ListViewItem)().Select(Function(x) x.SubItems(1).Text & " " & x.SubItems(2).Text).ToArray()
+                                                   f.Close()
+                                               End Sub))
+                      Menu(principal, "IVAToolStripMenuItem")
+                  End Sub)
+        Assert.Equal("01/01/2030 22,00", filas.Last())
+        Assert.Equal("2029-12-31", CDate(Ejecutar("SELECT hasta FROM " & Usuario & "_god_comun.ivas WHERE desde='2012-09-01'")).ToString("yyyy-MM-dd"))
+    End Sub
+
+    <Fact>
+    Public Sub PlanContableSeListaAlAbrir()
+        Dim filas As Integer
+        EnVentana(Sub(principal)
+                      Pasos(("frmListadoPlanGeneralContable", Sub(f)
+                                                                  filas = Lista(f).Items.Count
+                                                                  f.Close()
+                                                              End Sub))
+                      Menu(principal, "btnPlanGeneralContable")
+                  End Sub)
+        Assert.True(filas > 0)
+    End Sub
+
+    <Fact>
+    Public Sub OpcionCambiadaSeVeAlReabrir()
+        Dim visto As String = ""
+        Llamar("modConexionApp", "conexionBdApp")
+        Llamar("modConexionApp", "execSql", "UPDATE control SET opcionespdf='Guardar'", New Object() {})
+        EnVentana(Sub(principal)
+                      Pasos(("frmOpciones", Sub(f)
+                                                f.Controls.Find("txtOpcionesPdf", True)(0).Text = "Abrir"
+                                                Pulsar(f, "btnAceptar")
+                                            End Sub))
+                      Menu(principal, "mnOpciones")
+                      Pasos(("frmOpciones", Sub(f)
+                                                visto = f.Controls.Find("txtOpcionesPdf", True)(0).Text
+                                                f.Close()
+                                            End Sub))
+                      Menu(principal, "mnOpciones")
+                  End Sub)
+        Assert.Equal("Abrir", visto)
+    End Sub
+
+    <Fact>
+    Public Sub DeclaracionResponsableVerifactu()
+        Dim texto As String = ""
+        EnVentana(Sub(principal)
+                      Pasos(("frmDeclaracionResponsable", Sub(f)
+                                                              texto = f.Controls(0).Text
+                                                              f.Close()
+                                                          End Sub))
+                      Menu(principal, "DeclaraciónResposableVerifactuToolStripMenuItem")
+                  End Sub)
+        Assert.Contains("Sistema informático: ElreLix", texto)
+        Assert.Contains("Empresa V, NIF B23202320", texto)
+    End Sub
+
+    <Fact>
+    Public Sub CertificadosIgualesAlReabrir()
+        Dim ruta = IO.Path.GetTempFileName()
+        Process.Start(New ProcessStartInfo("openssl", "req -x509 -newkey rsa:2048 -nodes -keyout /dev/null -subj /C=ES/CN=PRUEBAH20 -outform DER -out " & ruta) With {.UseShellExecute = False, .RedirectStandardError = True}).WaitForExit()
+        Dim certificado As New Security.Cryptography.X509Certificates.X509Certificate2(ruta)
+        Dim almacen As New Security.Cryptography.X509Certificates.X509Store(Security.Cryptography.X509Certificates.StoreName.My, Security.Cryptography.X509Certificates.StoreLocation.CurrentUser)
+        almacen.Open(Security.Cryptography.X509Certificates.OpenFlags.ReadWrite)
+        almacen.Add(certificado)
+        Dim vistas As New List(Of Integer)
+        Try
+            EnVentana(Sub(principal)
+                          For i = 1 To 2
+                              Pasos(("frmCertificadosElectronicos", Sub(f)
+                                                                        vistas.Add(Lista(f).Items.Count)
+                                                                        f.Close()
+                                                                    End Sub))
+                              Menu(principal, "CertificadosElectronicosToolStripMenuItem")
+                          Next
+                      End Sub)
+        Finally
+            almacen.Remove(certificado)
+            almacen.Close()
+        End Try
+        Assert.True(vistas(0) > 0)
+        Assert.Equal(vistas(0), vistas(1))
+    End Sub
+
+    <Fact>
+    Public Sub BotonDeChatsCuentaLosChats()
+        Dim texto As String = ""
+        EnVentana(Sub(principal)
+                      Ejecutar("INSERT INTO " & Usuario & "_god_comun.mensajes_whatsapp (wa_id, nombre, mensaje, fecha, origen) VALUES ('34600000001', 'Ana', 'Hola', NOW(), 'cliente'), ('34600000001', 'Ana', '¿Sigue?', NOW(), 'cliente'), ('34600000002', 'Luis', 'Buenas', NOW(), 'cliente')")
+                      Dim boton = principal.Controls.Find("btnWhatsapp", True)(0)
+                      Esperar(Function() boton.Text = "2 chats")
+                      texto = boton.Text
+                  End Sub)
+        Assert.Equal("2 chats", texto)
+    End Sub
+
+    ' Sin contabilidad, pues con ella las notificaciones piden el buzón a un servicio web que aquí no hay.
+    <Fact>
+    Public Sub CitaSeModificaYSeElimina()
+        Dim modificada As Object = Nothing, restantes As Object = Nothing
+        EnVentana(Sub(principal)
+                      Dim bd = Usuario & "_god_emp" & EMPRESA & ".tareas"
+                      Ejecutar("DELETE FROM " & bd)
+                      Ejecutar("INSERT INTO " & bd & " (fecha, descripcion, notas, origen, idorigen, realizada) VALUES (CURDATE(), 'Cita H20', '', 'tarea', 0, 0)")
+                      Dim lv = CType(principal.Controls.Find("lvNotificaciones", True)(0), ListView)
+                      Dim cita = Function() lv.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(x) x.SubItems(2).Text = "Cita H20" OrElse x.SubItems(2).Text = "Cita H20 cambiada")
+                      ' Las notificaciones se cargan en segundo plano: se piden hasta que la cita sale.
+                      Esperar(Function()
+                                  Llamar(principal, "cargarNotificaciones")
+                                  Return cita() IsNot Nothing
+                              End Function)
+                      cita().Selected = True
+                      Pasos(("frmEditarTarea", Sub(f)
+                                                   f.Controls.Find("txtDescripcion", True)(0).Text = "Cita H20 cambiada"
+                                                   Pulsar(f, "btnAceptar")
+                                               End Sub))
+                      Pulsar(principal, "btnModificarCita")
+                      modificada = Ejecutar("SELECT descripcion FROM " & bd & " WHERE realizada=0")
+                      Esperar(Function() cita() IsNot Nothing AndAlso cita().SubItems(2).Text = "Cita H20 cambiada")
+                      cita().Selected = True
+                      Pasos(("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes))
+                      Pulsar(principal, "btnEliminarCita")
+                      restantes = Ejecutar("SELECT COUNT(*) FROM " & bd)
+                  End Sub, contabilidad:=False)
+        Assert.Equal("Cita H20 cambiada", modificada)
+        Assert.Equal(0L, restantes)
+    End Sub
+End Class
