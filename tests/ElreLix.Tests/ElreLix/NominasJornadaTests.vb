@@ -80,6 +80,7 @@ Public Class NominasJornadaTests
             Dim conceptos = CType(Miembro(resumen, "tbConceptos"), DataTable)
             Assert.Equal(cuotas, CDec(conceptos.Rows(conceptos.Rows.Count - 1)("total")))
         Finally
+            PruebasBd.Sql("DELETE FROM " & PruebasBd.Usuario & "_god_comun.empresas WHERE id=9020")
             Fijar("modComunes", "IDEMPRESAACTIVA", previo)
         End Try
     End Sub

@@ -275,11 +275,14 @@ Public Class VentanaPrincipalTests
     Public Sub CitaSeModificaYSeElimina()
         Dim modificada As Object = Nothing, restantes As Object = Nothing
         EnVentana(Sub(principal)
-                      Dim bd = Usuario & "_god_emp" & EMPRESA & ".tareas"
+                      ' La base de la empresa activa, tal como la ha abierto la ventana.
+                      Dim bd = Miembro("modConexionServer", "bdEmpresaServer") & ".tareas"
                       Ejecutar("DELETE FROM " & bd)
                       Ejecutar("INSERT INTO " & bd & " (fecha, descripcion, notas, origen, idorigen, realizada) VALUES (CURDATE(), 'Cita H20', '', 'tarea', 0, 0)")
                       Dim lv = CType(principal.Controls.Find("lvNotificaciones", True)(0), ListView)
-                      Dim cita = Function() lv.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(x) x.SubItems(2).Text = "Cita H20" OrElse x.SubItems(2).Text = "Cita H20 cambiada")
+                      ' La cita recién puesta, por su id, no la que pudiera quedar listada de antes.
+                      Dim id = Ejecutar("SELECT MAX(id) FROM " & bd).ToString()
+                      Dim cita = Function() lv.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(x) x.SubItems(3).Text = id)
                       ' Las notificaciones se cargan en segundo plano: se piden hasta que la cita sale.
                       Esperar(Function()
                                   Llamar(principal, "cargarNotificaciones")
@@ -292,6 +295,7 @@ Public Class VentanaPrincipalTests
                                                End Sub))
                       Pulsar(principal, "btnModificarCita")
                       modificada = Ejecutar("SELECT descripcion FROM " & bd & " WHERE realizada=0")
+                      id = Ejecutar("SELECT MAX(id) FROM " & bd).ToString()
                       Esperar(Function() cita() IsNot Nothing AndAlso cita().SubItems(2).Text = "Cita H20 cambiada")
                       cita().Selected = True
                       Pasos(("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes))
