@@ -60,15 +60,22 @@ Friend Module PruebasBd
         End Using
     End Sub
 
-    ' WinForms work on an STA thread, as the program runs it.
+    ' WinForms work on an STA thread, as the program runs it. Mono's WinForms context posts to one
+    ' control of the first thread that used it in the process, gone once an earlier test ended:
+    ' here the program's BackgroundWorkers report back to this thread, as to its only one.
     Friend Sub EnSta(prueba As Action)
         Dim fallo As Exception = Nothing
         Dim hilo As New Thread(Sub()
+                                   Dim campo = GetType(Windows.Forms.WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.NonPublic Or BindingFlags.Static)
+                                   Dim previo = campo.GetValue(Nothing), propio As New Windows.Forms.Control()
+                                   propio.CreateControl()
+                                   campo.SetValue(Nothing, propio)
                                    Try
                                        prueba()
                                    Catch ex As Exception
                                        fallo = ex
                                    End Try
+                                   campo.SetValue(Nothing, previo)
                                End Sub)
         hilo.SetApartmentState(ApartmentState.STA)
         hilo.Start()

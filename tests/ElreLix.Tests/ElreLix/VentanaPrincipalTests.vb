@@ -91,34 +91,25 @@ Public Class VentanaPrincipalTests
     ' La ventana principal abierta en un hilo STA tras el acceso; la acción actúa sobre ella y la
     ' ventana se cierra con su propio menú Salir.
     Private Shared Sub EnVentana(accion As Action(Of Form), Optional contabilidad As Boolean = True)
-        Dim fallo As Exception = Nothing
-        Dim hilo As New Thread(Sub()
-                                   Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
-                                   AddHandler Application.ThreadException, Sub(s, e) Console.WriteLine(e.Exception.Message)
-                                   Try
-                                       Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-                                       Dim principal = CType(formularios.GetType().GetProperty("frmPrincipal").GetValue(formularios), Form)
-                                       Preparar(principal.Controls.Find("lbVersion", True)(0).Text.Replace("Version:", "").Trim(), contabilidad)
-                                       Pasos(("frmlogin", Sub(f)
-                                                              f.Controls.Find("txtClave", True)(0).Text = CLAVE_ACCESO
-                                                              CType(f.Controls.Find("btnAceptar", True)(0), Button).PerformClick()
-                                                          End Sub))
-                                       principal.Show()
-                                       Esperar(Function() principal.Visible)
-                                       Try
-                                           accion(principal)
-                                       Finally
-                                           Menu(principal, "SalirDeLaAplicaciónToolStripMenuItem")
-                                           Application.DoEvents()
-                                       End Try
-                                   Catch ex As Exception
-                                       fallo = ex
-                                   End Try
-                               End Sub)
-        hilo.SetApartmentState(ApartmentState.STA)
-        hilo.Start()
-        hilo.Join()
-        If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
+        EnSta(Sub()
+                  Application.SetUnhandledExceptionMode(UnhandledExceptionMode.CatchException)
+                  AddHandler Application.ThreadException, Sub(s, e) Console.WriteLine(e.Exception.Message)
+                  Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                  Dim principal = CType(formularios.GetType().GetProperty("frmPrincipal").GetValue(formularios), Form)
+                  Preparar(principal.Controls.Find("lbVersion", True)(0).Text.Replace("Version:", "").Trim(), contabilidad)
+                  Pasos(("frmlogin", Sub(f)
+                                         f.Controls.Find("txtClave", True)(0).Text = CLAVE_ACCESO
+                                         CType(f.Controls.Find("btnAceptar", True)(0), Button).PerformClick()
+                                     End Sub))
+                  principal.Show()
+                  Esperar(Function() principal.Visible)
+                  Try
+                      accion(principal)
+                  Finally
+                      Menu(principal, "SalirDeLaAplicaciónToolStripMenuItem")
+                      Application.DoEvents()
+                  End Try
+              End Sub)
     End Sub
 
     Private Shared Sub Esperar(condicion As Func(Of Boolean))
