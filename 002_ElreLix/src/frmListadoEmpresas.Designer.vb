@@ -23,6 +23,7 @@ Partial Class frmListadoEmpresas
         Me.lbdestino = New Label()
         Me.lbIdUsuario = New Label()
         Me.lvListado = New ListView()
+        Me.btnAñadir = New Button()
         Me.ColumnHeader1 = New ColumnHeader()
         Me.ColumnHeader2 = New ColumnHeader()
         Me.ColumnHeader3 = New ColumnHeader()
@@ -52,6 +53,10 @@ Partial Class frmListadoEmpresas
         Me.lbIdUsuario.Location = New Point(494, 8)
         Me.lbIdUsuario.Size = New Size(10, 22)
         Me.lbIdUsuario.Name = "lbIdUsuario"
+        Me.btnAñadir.Image = My.Resources.Resources.list_add_5
+        Me.btnAñadir.Location = New Point(813, 6)
+        Me.btnAñadir.Size = New Size(23, 23)
+        Me.btnAñadir.Name = "btnAñadir"
         Me.lvListado.Location = New Point(8, 34)
         Me.lvListado.Size = New Size(828, 458)
         Me.lvListado.Anchor = CType(15, AnchorStyles)
@@ -74,6 +79,7 @@ Partial Class frmListadoEmpresas
         Me.AutoScaleDimensions = New SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = AutoScaleMode.Font
         Me.ClientSize = New Size(860, 540)
+        Me.Controls.Add(Me.btnAñadir)
         Me.Controls.Add(Me.lvListado)
         Me.Controls.Add(Me.lbIdUsuario)
         Me.Controls.Add(Me.lbdestino)
@@ -94,6 +100,7 @@ Partial Class frmListadoEmpresas
     Friend WithEvents lbdestino As Label
     Friend WithEvents lbIdUsuario As Label
     Friend WithEvents lvListado As ListView
+    Friend WithEvents btnAñadir As Button
     Friend WithEvents ColumnHeader1 As ColumnHeader
     Friend WithEvents ColumnHeader2 As ColumnHeader
     Friend WithEvents ColumnHeader3 As ColumnHeader

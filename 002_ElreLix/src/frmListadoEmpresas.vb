@@ -33,6 +33,27 @@ Public Class frmListadoEmpresas
         Me.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' Empresa nueva, preparada como la prepara btnEmpresas; guardada, se crea su base de datos
+    ''' como al cambiar a ella (cargarEmpresa).
+    ''' </summary>
+    Private Sub btnAñadir_Click(sender As Object, e As EventArgs) Handles btnAñadir.Click
+        Dim editor As frmEditarEmpresa = frmEditarEmpresa
+        With editor
+            .cargarVias()
+            .cargarPaises()
+            .lbid.Text = ""
+            .Text = "Nueva Empresa"
+            .ShowDialog()
+        End With
+        If editor.lbid.Text <> "" Then
+            Dim version As Double = 1
+            Double.TryParse(RWCONTROL("version").ToString.Trim, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, version)
+            actualizaBaseEmpresaServer(USUARIOSERVIDOR & "_god_emp" & editor.lbid.Text, version, consultar("SELECT * FROM empresas WHERE id=@p0", bdComunServer, CInt(editor.lbid.Text)).Rows(0), False)
+        End If
+        cargarListado()
+    End Sub
+
     Private Sub lvListado_DoubleClick(sender As Object, e As EventArgs) Handles lvListado.DoubleClick
         enviarDatos()
     End Sub

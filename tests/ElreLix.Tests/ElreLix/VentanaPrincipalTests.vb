@@ -108,6 +108,7 @@ Public Class VentanaPrincipalTests
                   Finally
                       Menu(principal, "SalirDeLaAplicaciónToolStripMenuItem")
                       Application.DoEvents()
+                      principal.Dispose()
                   End Try
               End Sub)
     End Sub
@@ -120,7 +121,7 @@ Public Class VentanaPrincipalTests
         Loop
     End Sub
 
-    ' Cada paso espera a que se vea su formulario y actúa sobre él en un tick nuevo de un
+    ' Cada paso espera a que se vea su formulario, ya sin otro diálogo encima, y actúa sobre él en un tick nuevo de un
     ' temporizador, como un clic de una persona.
     Private Shared Sub Pasos(ParamArray pasos() As (formulario As String, accion As Action(Of Form)))
         Dim siguiente As Action(Of Integer) = Nothing
@@ -128,11 +129,17 @@ Public Class VentanaPrincipalTests
                         If i >= pasos.Length Then Return
                         Dim t As New Windows.Forms.Timer With {.Interval = 100}
                         AddHandler t.Tick, Sub()
-                                               Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = pasos(i).formulario)
+                                               Dim f = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Visible AndAlso x.Enabled AndAlso x.GetType().Name = pasos(i).formulario)
                                                If f Is Nothing Then Return
                                                t.Stop()
                                                siguiente(i + 1)
-                                               pasos(i).accion(f)
+                                               Try
+                                                   pasos(i).accion(f)
+                                               Catch ex As Exception
+                                                   ' Un paso que falla cierra su diálogo para que la prueba acabe y falle.
+                                                   Console.WriteLine(ex.Message)
+                                                   f.Close()
+                                               End Try
                                            End Sub
                         t.Start()
                     End Sub
@@ -142,7 +149,10 @@ Public Class VentanaPrincipalTests
     Private Shared Sub Pulsar(f As Form, boton As String)
         ' El programa vuelve a estar ocioso antes del siguiente clic de una persona.
         Application.RaiseIdle(EventArgs.Empty)
-        CType(f.Controls.Find(boton, True)(0), Button).PerformClick()
+        Dim b = CType(f.Controls.Find(boton, True)(0), Button)
+        ' Como una persona, abre antes la pestaña en que está el botón.
+        If TypeOf b.Parent Is TabPage Then CType(b.Parent.Parent, TabControl).SelectedTab = CType(b.Parent, TabPage)
+        b.PerformClick()
     End Sub
 
     Private Shared Sub Menu(principal As Form, nombre As String)
@@ -295,5 +305,41 @@ Public Class VentanaPrincipalTests
                   End Sub, contabilidad:=False)
         Assert.Equal("Cita H20 cambiada", modificada)
         Assert.Equal(0L, restantes)
+    End Sub
+
+    ' Al guardar, la empresa pide al servicio web, que aquí no hay, que quite su certificado: el
+    ' programa avisa de que no conecta y sigue.
+    <Fact>
+    Public Sub EmpresaNuevaConLocalYSuBase()
+        Dim listadas As String() = Nothing
+        EnVentana(Sub(principal)
+                      Ejecutar("DELETE FROM " & Usuario & "_god_comun.empresa_locales WHERE direccion='Mayor'")
+                      Pasos(("frmListadoEmpresas", Sub(f) Pulsar(f, "btnAñadir")),
+                            ("frmEditarEmpresa", Sub(f)
+                                                     f.Controls.Find("txtCif", True)(0).Text = "B23212321"
+                                                     f.Controls.Find("txtNombre", True)(0).Text = "Nueva V"
+                                                     Pulsar(f, "btnAñadirActividad")
+                                                 End Sub),
+                            ("frmEditarActividadEmpresa", Sub(f)
+                                                              f.Controls.Find("txtEpigrafe", True)(0).Text = "659"
+                                                              Pulsar(f, "btnAceptarPartida")
+                                                          End Sub),
+                            ("frmEditarEmpresa", Sub(f) Pulsar(f, "btnAñadirReparto")),
+                            ("frmEditarLocalEmpresa", Sub(f)
+                                                          f.Controls.Find("txtDireccion", True)(0).Text = "Mayor"
+                                                          Pulsar(f, "btnAceptar")
+                                                      End Sub),
+                            ("frmEditarEmpresa", Sub(f) Pulsar(f, "btnAceptar")),
+                            ("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.OK),
+                            ("frmListadoEmpresas", Sub(f)
+                                                       listadas = Lista(f).Items.Cast(Of ListViewItem)().Select(Function(x) x.SubItems(1).Text).ToArray()
+                                                       f.Close()
+                                                   End Sub))
+                      Menu(principal, "EmpresasToolStripMenuItem")
+                  End Sub)
+        Assert.Contains("Nueva V", listadas)
+        Assert.Equal(1L, Ejecutar("SELECT COUNT(*) FROM " & Usuario & "_god_comun.empresa_locales WHERE direccion='Mayor'"))
+        Dim id = Ejecutar("SELECT id FROM " & Usuario & "_god_comun.empresas WHERE cif='B23212321'")
+        Assert.Equal(1L, Ejecutar("SELECT COUNT(*) FROM information_schema.SCHEMATA WHERE SCHEMA_NAME=@p0", Usuario & "_god_emp" & id))
     End Sub
 End Class
