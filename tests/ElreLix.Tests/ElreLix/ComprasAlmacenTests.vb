@@ -206,6 +206,12 @@ Public Class ComprasAlmacenTests
                       End Sub)
                   Assert.Equal({"Pagado", "Pte de pago"}, Filas(lv, 6).OrderBy(Function(n) n))
                   listado.Dispose()
+                  ' El asiento del pago lo escribe un hilo del recibo: la prueba lo espera antes de acabar.
+                  Dim limite = Date.Now.AddSeconds(30)
+                  Do While Tabla("SELECT a.id FROM cont_asientos a JOIN cont_apuntes p ON p.idasiento=a.id WHERE a.origen='Pago recibo'").Rows.Count < 2 AndAlso Date.Now < limite
+                      Threading.Thread.Sleep(200)
+                  Loop
+                  Assert.Equal(2, Tabla("SELECT a.id FROM cont_asientos a JOIN cont_apuntes p ON p.idasiento=a.id WHERE a.origen='Pago recibo'").Rows.Count)
               End Sub)
     End Sub
     ' Un comercial nuevo de la pestaña Comerciales con el 10 % sobre sus ventas; su cliente tiene una
