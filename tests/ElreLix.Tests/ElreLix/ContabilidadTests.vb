@@ -177,7 +177,7 @@ Public Class ContabilidadTests
         For Each m In {New String() {"frmModelo303", "frmMod303_390", "07", "28", "1000", "1000"}, New String() {"frmModelo111", "frmMod111_190", "08", "09", "1000", "150"}}
             DeModelos("ejercicio", m(1), 2026)
             Dim frm As Object = Activator.CreateInstance(Programa.GetType("ElreLix." & m(0)))
-            DeModelos("sinAvisos", New Action(Sub() Llamar(frm, "cargarDatos", "4T")))
+            SinAvisos(Sub() Llamar(frm, "cargarDatos", "4T"))
             Assert.Equal({CDec(m(4)), CDec(m(5))}, {m(2), m(3)}.Select(Function(n) CDec(DeModelos("casilla", Miembro(frm, "Declaracion"), n))))
             frm.Dispose()
         Next
@@ -211,7 +211,7 @@ Public Class ContabilidadTests
         Dim apuntes = Consulta("SELECT s.subcuenta, ap.importe FROM cont_apuntes ap JOIN cont_subcuentas s ON s.id=ap.idsubcuenta ORDER BY ap.importe")
         Assert.Equal({"528|-810,00", "4751|-190,00", "662|1.000,00"}, apuntes.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString().Substring(0, If(r(0).ToString().StartsWith("4751"), 4, 3)) & "|" & FormatNumber(r(1))))
         Dim m123 As Object = Activator.CreateInstance(Programa.GetType("ElreLix.frmModelo123"))
-        DeModelos("sinAvisos", New Action(Sub() Llamar(m123, "cargarDatos", "4T")))
+        SinAvisos(Sub() Llamar(m123, "cargarDatos", "4T"))
         Assert.Equal({1D, 1000D, 190D}, {"04", "05", "06"}.Select(Function(n) CDec(DeModelos("casilla", Miembro(m123, "Declaracion"), n))))
         m123.Dispose()
         Dim m193 As Object = Activator.CreateInstance(Programa.GetType("ElreLix.frmMod193"))
@@ -262,7 +262,7 @@ Public Class ContabilidadTests
                  "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, basecalculo, modelos, idtipooperacion) VALUES (1, 1, -1500, 0, 1, '303,349', 5)")
         DeModelos("ejercicio", "frmMod303_390", 2026)
         Dim frm As Object = Activator.CreateInstance(Programa.GetType("ElreLix.frmModelo303"))
-        DeModelos("sinAvisos", New Action(Sub() Llamar(frm, "cargarDatos", "1T")))
+        SinAvisos(Sub() Llamar(frm, "cargarDatos", "1T"))
         Assert.Equal(1500D, CDec(DeModelos("casilla", Miembro(frm, "Declaracion"), "59")))
         Dim f = CStr(DeModelos("ficheroConAvisos", "modModelo303", frm))
         frm.Dispose()

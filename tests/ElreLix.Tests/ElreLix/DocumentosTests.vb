@@ -49,19 +49,6 @@ Public Class DocumentosTests
         Poner("modComunes", "RWEMPRESA", Consultar("SELECT * FROM empresas WHERE id=" & ID, comun).Rows(0))
     End Sub
 
-    ' Cierra los avisos (MsgBox) que salgan mientras corre «accion».
-    Private Shared Sub SinAvisos(accion As Action)
-        Using t As New Windows.Forms.Timer With {.Interval = 300}
-            AddHandler t.Tick, Sub()
-                                   For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToArray()
-                                       f.Close()
-                                   Next
-                               End Sub
-            t.Start()
-            accion()
-        End Using
-    End Sub
-
     ' El texto de un .docx: el de sus párrafos, seguido.
     Private Shared Function TextoDocx(ruta As String) As String
         Dim zip = Activator.CreateInstance(Type.GetType("System.IO.Compression.ZipArchive, System.IO.Compression, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089", True), File.OpenRead(ruta))

@@ -141,19 +141,6 @@ Public Class ModelosTests
                        End Function)
     End Function
 
-    ' Cierra los avisos (MsgBox) que muestre el formulario mientras corre «accion».
-    Private Shared Sub sinAvisos(accion As Action)
-        Using t As New Windows.Forms.Timer With {.Interval = 300}
-            AddHandler t.Tick, Sub()
-                                   For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToArray()
-                                       f.Close()
-                                   Next
-                               End Sub
-            t.Start()
-            accion()
-        End Using
-    End Sub
-
     ' Liquidaciones de capital mobiliario de 2026 con su asiento: dos a un perceptor (clave A) y
     ' una a otro (clave B); una cuarta sin asiento queda fuera. Declarante sin naturaleza «S».
     <Fact>

@@ -247,27 +247,8 @@ Public Class PrincipalTests
             Llamar("modSolicitudesContrato", "asegurarTabla")
             ejecutar("DELETE FROM rrhh_solicitudes_contrato WHERE idempresa=@e")
             ejecutar("INSERT INTO rrhh_solicitudes_contrato (idempresa, fechaSolicitud, trabajador, estado) VALUES (@e, NOW(), @u, 0)")
-            ' Every permission slot at 7 (read and write), every module and store on, no other null.
             For Each nombreTabla In {"usuarios", "empresas"}
-                Dim columnas As New List(Of String)
-                Using cmd As New MySqlCommand("SELECT COLUMN_NAME, DATA_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=DATABASE() AND TABLE_NAME=@t AND COLUMN_NAME<>'id'", cn)
-                    cmd.Parameters.AddWithValue("@t", nombreTabla)
-                    Using lector = cmd.ExecuteReader()
-                        While lector.Read()
-                            Dim c = lector.GetString(0), tipo = lector.GetString(1)
-                            If c.StartsWith("permiso") Then
-                                columnas.Add("`" & c & "`=REPEAT('7', 25)")
-                            ElseIf (c.StartsWith("mod") OrElse c.StartsWith("alm")) AndAlso tipo = "tinyint" Then
-                                columnas.Add("`" & c & "`=1")
-                            ElseIf tipo.Contains("char") OrElse tipo.Contains("text") Then
-                                columnas.Add("`" & c & "`=COALESCE(`" & c & "`, '')")
-                            ElseIf tipo.Contains("int") OrElse tipo = "decimal" OrElse tipo = "double" Then
-                                columnas.Add("`" & c & "`=COALESCE(`" & c & "`, 0)")
-                            End If
-                        End While
-                    End Using
-                End Using
-                ejecutar("UPDATE " & nombreTabla & " SET " & String.Join(", ", columnas) & " WHERE " & If(nombreTabla = "usuarios", "nombre=@u", "id=@e"))
+                ejecutar("UPDATE " & nombreTabla & " SET " & TodoPermitido(SERVIDOR & "_god_comun", nombreTabla) & " WHERE " & If(nombreTabla = "usuarios", "nombre=@u", "id=@e"))
             Next
             Llamar("modConexionApp", "execSql", "UPDATE control SET idusuario=?", New Object() {CInt(idUsuario)})
             ' The company's own database, as the program leaves it once the company exists.

@@ -82,4 +82,45 @@ Friend Module PruebasBd
         hilo.Join()
         If fallo IsNot Nothing Then Throw New Exception(fallo.ToString())
     End Sub
+
+    ' Every permission slot at 7 (read and write), every module and store on, no other null: the SET
+    ' list for a row of «tabla» of the common database «comun».
+    Friend Function TodoPermitido(comun As String, tabla As String) As String
+        Dim columnas As New List(Of String)
+        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave)
+            cn.Open()
+            Using cmd As New MySqlCommand("SELECT COLUMN_NAME, DATA_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=@b AND TABLE_NAME=@t AND COLUMN_NAME<>'id'", cn)
+                cmd.Parameters.AddWithValue("@b", comun)
+                cmd.Parameters.AddWithValue("@t", tabla)
+                Using lector = cmd.ExecuteReader()
+                    While lector.Read()
+                        Dim c = lector.GetString(0), tipo = lector.GetString(1)
+                        If c.StartsWith("permiso") Then
+                            columnas.Add("`" & c & "`=REPEAT('7', 25)")
+                        ElseIf (c.StartsWith("mod") OrElse c.StartsWith("alm")) AndAlso tipo = "tinyint" Then
+                            columnas.Add("`" & c & "`=1")
+                        ElseIf tipo.Contains("char") OrElse tipo.Contains("text") Then
+                            columnas.Add("`" & c & "`=COALESCE(`" & c & "`, '')")
+                        ElseIf tipo.Contains("int") OrElse tipo = "decimal" OrElse tipo = "double" Then
+                            columnas.Add("`" & c & "`=COALESCE(`" & c & "`, 0)")
+                        End If
+                    End While
+                End Using
+            End Using
+        End Using
+        Return String.Join(", ", columnas)
+    End Function
+
+    ' Cierra los avisos (MsgBox) que salgan mientras corre «accion».
+    Friend Sub SinAvisos(accion As Action)
+        Using t As New Windows.Forms.Timer With {.Interval = 300}
+            AddHandler t.Tick, Sub()
+                                   For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToArray()
+                                       f.Close()
+                                   Next
+                               End Sub
+            t.Start()
+            accion()
+        End Using
+    End Sub
 End Module

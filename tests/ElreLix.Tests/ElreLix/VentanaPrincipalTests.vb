@@ -60,29 +60,7 @@ Public Class VentanaPrincipalTests
         Ejecutar("DELETE FROM " & comun & "empresa_actividades WHERE idempresa=@p0", EMPRESA)
         Ejecutar("INSERT INTO " & comun & "empresa_actividades (idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (@p0, '1', 'Prueba', '', 1, 1)", EMPRESA)
         For Each nombreTabla In {"usuarios", "empresas"}
-            Dim columnas As New List(Of String)
-            Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave)
-                cn.Open()
-                Using cmd As New MySqlCommand("SELECT COLUMN_NAME, DATA_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=@p0 AND TABLE_NAME=@p1 AND COLUMN_NAME<>'id'", cn)
-                    cmd.Parameters.AddWithValue("@p0", Usuario & "_god_comun")
-                    cmd.Parameters.AddWithValue("@p1", nombreTabla)
-                    Using lector = cmd.ExecuteReader()
-                        While lector.Read()
-                            Dim c = lector.GetString(0), tipo = lector.GetString(1)
-                            If c.StartsWith("permiso") Then
-                                columnas.Add("`" & c & "`=REPEAT('7', 25)")
-                            ElseIf (c.StartsWith("mod") OrElse c.StartsWith("alm")) AndAlso tipo = "tinyint" Then
-                                columnas.Add("`" & c & "`=1")
-                            ElseIf tipo.Contains("char") OrElse tipo.Contains("text") Then
-                                columnas.Add("`" & c & "`=COALESCE(`" & c & "`, '')")
-                            ElseIf tipo.Contains("int") OrElse tipo = "decimal" OrElse tipo = "double" Then
-                                columnas.Add("`" & c & "`=COALESCE(`" & c & "`, 0)")
-                            End If
-                        End While
-                    End Using
-                End Using
-            End Using
-            Ejecutar("UPDATE " & comun & nombreTabla & " SET " & String.Join(", ", columnas) & " WHERE idlicencia=18")
+            Ejecutar("UPDATE " & comun & nombreTabla & " SET " & TodoPermitido(Usuario & "_god_comun", nombreTabla) & " WHERE idlicencia=18")
         Next
         Ejecutar("UPDATE " & comun & "empresas SET modcontabilidad=@p0 WHERE id=@p1", contabilidad, EMPRESA)
         Llamar("modConexionApp", "execSql", "UPDATE control SET idusuario=?", New Object() {CInt(Ejecutar("SELECT id FROM " & comun & "usuarios WHERE nombre=@p0", ACCESO))})

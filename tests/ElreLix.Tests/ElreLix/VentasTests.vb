@@ -61,22 +61,8 @@ Public Class VentasTests
                                "INSERT INTO empresa_actividades (idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (@e, '1', 'Ventas', '', 1, 1)"}
                 ejecutar(orden)
             Next
-            ' Every permission at 7 (read and write), every module on, no other null.
             For Each t In {"usuarios", "empresas"}
-                Dim columnas As New List(Of String)
-                For Each c As DataRow In Llamar("modConexionServer", "consultar", "SELECT COLUMN_NAME, DATA_TYPE FROM information_schema.COLUMNS WHERE TABLE_SCHEMA=DATABASE() AND TABLE_NAME='" & t & "' AND COLUMN_NAME<>'id'", Usuario & "_god_comun").Rows
-                    Dim n As String = c(0), tipo As String = c(1)
-                    If n.StartsWith("permiso") Then
-                        columnas.Add("`" & n & "`=REPEAT('7', 25)")
-                    ElseIf (n.StartsWith("mod") OrElse n.StartsWith("alm")) AndAlso tipo = "tinyint" Then
-                        columnas.Add("`" & n & "`=1")
-                    ElseIf tipo.Contains("char") OrElse tipo.Contains("text") Then
-                        columnas.Add("`" & n & "`=COALESCE(`" & n & "`, '')")
-                    ElseIf tipo.Contains("int") OrElse tipo = "decimal" OrElse tipo = "double" Then
-                        columnas.Add("`" & n & "`=COALESCE(`" & n & "`, 0)")
-                    End If
-                Next
-                ejecutar("UPDATE " & t & " SET " & String.Join(", ", columnas) & " WHERE " & If(t = "usuarios", "nombre=@u", "id=@e"))
+                ejecutar("UPDATE " & t & " SET " & TodoPermitido(Usuario & "_god_comun", t) & " WHERE " & If(t = "usuarios", "nombre=@u", "id=@e"))
             Next
             Llamar("modConexionApp", "execSql", "UPDATE control SET idusuario=?", New Object() {CInt(ejecutar("SELECT id FROM usuarios WHERE nombre=@u"))})
             Dim empresas As New DataTable
