@@ -20,6 +20,8 @@ Partial Class frmListaUsuarios
         Me.txtbusca = New TextBox()
         Me.lbDestino = New Label()
         Me.lvListado = New ListView()
+        Me.btnAñadir = New Button()
+        Me.btnModificar = New Button()
         Me.ColumnHeader1 = New ColumnHeader()
         Me.ColumnHeader2 = New ColumnHeader()
         Me.ColumnHeader3 = New ColumnHeader()
@@ -36,6 +38,14 @@ Partial Class frmListaUsuarios
         Me.lbDestino.Location = New Point(318, 8)
         Me.lbDestino.Size = New Size(10, 22)
         Me.lbDestino.Name = "lbDestino"
+        Me.btnAñadir.Image = My.Resources.Resources.list_add_5
+        Me.btnAñadir.Location = New Point(564, 6)
+        Me.btnAñadir.Size = New Size(23, 23)
+        Me.btnAñadir.Name = "btnAñadir"
+        Me.btnModificar.Image = My.Resources.Resources.document_quick_restart
+        Me.btnModificar.Location = New Point(593, 6)
+        Me.btnModificar.Size = New Size(23, 23)
+        Me.btnModificar.Name = "btnModificar"
         Me.lvListado.Location = New Point(8, 34)
         Me.lvListado.Size = New Size(608, 378)
         Me.lvListado.Anchor = CType(15, AnchorStyles)
@@ -56,6 +66,8 @@ Partial Class frmListaUsuarios
         Me.AutoScaleDimensions = New SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = AutoScaleMode.Font
         Me.ClientSize = New Size(640, 460)
+        Me.Controls.Add(Me.btnModificar)
+        Me.Controls.Add(Me.btnAñadir)
         Me.Controls.Add(Me.lvListado)
         Me.Controls.Add(Me.lbDestino)
         Me.Controls.Add(Me.txtbusca)
@@ -70,6 +82,8 @@ Partial Class frmListaUsuarios
     Friend WithEvents txtbusca As TextBox
     Friend WithEvents lbDestino As Label
     Friend WithEvents lvListado As ListView
+    Friend WithEvents btnAñadir As Button
+    Friend WithEvents btnModificar As Button
     Friend WithEvents ColumnHeader1 As ColumnHeader
     Friend WithEvents ColumnHeader2 As ColumnHeader
     Friend WithEvents ColumnHeader3 As ColumnHeader
