@@ -11,7 +11,7 @@ Public Class frmInformeProyecto
         ' Expects the project row to exist; Rows(0) reads the first match, so an unknown id leaves
         ' nothing to read.
         rwProyecto = consultar("SELECT ep.id, actividades.id idactividad, CONCAT('(',actividades.epigrafe,') ',actividades.descripcion) actividad, ep.fecha, ep.numero, ep.nombre, CONCAT(cl.cif,' - ', cl.nombrecomercial) cliente, ep.idFactura
-FROM pyt_ejecucion_proyectos ep JOIN " & USUARIOSERVIDOR & "_god_comun.actividades actividades ON ep.idactividad=actividades.id JOIN ing_clientes cl ON ep.idCliente=cl.id WHERE ep.id=" & idActividad & "", bdEmpresaServer).Rows(0)
+FROM pyt_ejecucion_proyectos ep JOIN " & USUARIOSERVIDOR & "_god_comun.empresa_actividades actividades ON ep.idactividad=actividades.id JOIN ing_clientes cl ON ep.idCliente=cl.id WHERE ep.id=" & idActividad & "", bdEmpresaServer).Rows(0)
 
         lbActividad.Text = rwProyecto("actividad")
         lbFecha.Text = rwProyecto("fecha")

@@ -302,7 +302,7 @@ Public Class HospedajeTallerTests
         PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas (id, idproyectoejecucion, nombre, inicio, fin, costeManoObra, costeMateriales, costeExternos, costeTotal) VALUES (1, 1, 'Tabiques', CURDATE(), CURDATE(), 120, 40, 0, 160)")
         PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas_manoObra (idproyectoejecucionTarea, idObrero, uds, precio, total) VALUES (1, 3, 8, 15, 120)")
         PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas_Materiales (idproyectoejecucionTarea, total) VALUES (1, 40)")
-        Dim balance As String() = Nothing
+        Dim balance As String() = Nothing, actividad = ""
         EnSta(Sub()
                   Nuevo("clicbtnGestionEjecucion", "frmListadoEjecucionProyectos|frmEditarEjecucionProyecto", Sub(f) f.Close())
                   Dialogo("frmInformesProyectos", Sub(l)
@@ -310,6 +310,7 @@ Public Class HospedajeTallerTests
                                                       lv.Items(0).Selected = True
                                                       Dialogo("frmInformeProyecto", Sub(i)
                                                                                         balance = C(Of ListView)(i, "lvBalance").Items.Cast(Of ListViewItem)().Select(Function(x) x.SubItems(1).Text & " " & x.SubItems(2).Text).ToArray()
+                                                                                        actividad = C(Of Label)(i, "lbActividad").Text
                                                                                         i.Close()
                                                                                     End Sub, Sub() Llamar(l, "lvListado_DoubleClick", lv, EventArgs.Empty))
                                                       l.Close()
@@ -317,5 +318,6 @@ Public Class HospedajeTallerTests
               End Sub)
         Assert.Equal({"1"}, Filas("SELECT COUNT(*) FROM pyt_ejecucion_proyectos"))
         Assert.Equal({"COMPRAS " & FormatNumber(-40), "LABORAL " & FormatNumber(-120)}, balance)
+        Assert.Equal("(1) Hostal", actividad)
     End Sub
 End Class
