@@ -71,6 +71,20 @@ Public Class frmListadoIvas
         cargarListado()
     End Sub
 
+    ''' <summary>
+    ''' El periodo anterior al borrado pasa a acabar donde acababa este.
+    ''' </summary>
+    Private Sub btnEliminar_Click(sender As Object, e As EventArgs) Handles btnEliminar.Click
+        Dim id As String = idSeleccionado(lvListado)
+        If id = "" Then Exit Sub
+        If MsgBox("¿Seguro que deseas eliminar el periodo seleccionado?", vbQuestion + vbYesNo, "Pregunta") = vbYes Then
+            Dim r As DataRow = consultar("SELECT desde, hasta FROM ivas WHERE id=@p0", bdComunServer, id).Rows(0)
+            execSql("UPDATE ivas SET hasta=@p0 WHERE hasta=@p1", bdComunServer, r("hasta"), CDate(r("desde")).AddDays(-1))
+            execSql("DELETE FROM ivas WHERE id=@p0", bdComunServer, id)
+        End If
+        cargarListado()
+    End Sub
+
     Private Sub btnCancelar_Click(sender As Object, e As EventArgs) Handles btnCancelar.Click
         pnEditarPartida.Visible = False
     End Sub

@@ -144,23 +144,35 @@ Public Class VentanaPrincipalTests
     End Function
 
     <Fact>
-    Public Sub PeriodoDeIvaSeAñadeYSeLista()
-        Dim filas As String() = Nothing
+    Public Sub PeriodoDeIvaSeAñadeYSeElimina()
+        Dim filas As String() = Nothing, quedan As String() = Nothing, hasta As String = "", iva As Object = Nothing
+        Dim hastaPrevio = Function() CDate(Ejecutar("SELECT hasta FROM " & Usuario & "_god_comun.ivas WHERE desde='2012-09-01'")).ToString("yyyy-MM-dd")
         EnVentana(Sub(principal)
                       Ejecutar("DELETE FROM " & Usuario & "_god_comun.ivas WHERE desde='2030-01-01'")
                       Ejecutar("UPDATE " & Usuario & "_god_comun.ivas SET hasta='2099-12-31' WHERE desde='2012-09-01'")
+                      Dim listadas = Function(f As Form) Lista(f).Items.Cast(Of ListViewItem)().Select(Function(x) x.SubItems(1).Text & " " & x.SubItems(2).Text).ToArray()
                       Pasos(("frmListadoIvas", Sub(f)
                                                    Pulsar(f, "btnAñadir")
                                                    f.Controls.Find("txtFechaDesde", True)(0).Text = "01/01/2030"
                                                    f.Controls.Find("txtIvaNormal", True)(0).Text = "22"
                                                    Pulsar(f, "btnAceptar")
-                                                   filas = Lista(f).Items.Cast(Of ListViewItem)().Select(Function(x) x.SubItems(1).Text & " " & x.SubItems(2).Text).ToArray()
+                                                   filas = listadas(f)
+                                                   hasta = hastaPrevio()
+                                                   Lista(f).SelectedItems.Clear()
+                                                   Lista(f).Items.Cast(Of ListViewItem)().Last().Selected = True
+                                                   Pasos(("MessageBoxForm", Sub(m) m.DialogResult = DialogResult.Yes))
+                                                   Pulsar(f, "btnEliminar")
+                                                   quedan = listadas(f)
                                                    f.Close()
                                                End Sub))
                       Menu(principal, "IVAToolStripMenuItem")
+                      iva = Llamar("modEjecuciones", "ivaValor", "GENERAL", "15/06/2030")
                   End Sub)
         Assert.Equal("01/01/2030 22,00", filas.Last())
-        Assert.Equal("2029-12-31", CDate(Ejecutar("SELECT hasta FROM " & Usuario & "_god_comun.ivas WHERE desde='2012-09-01'")).ToString("yyyy-MM-dd"))
+        Assert.Equal("2029-12-31", hasta)
+        Assert.DoesNotContain("01/01/2030 22,00", quedan)
+        Assert.Equal("2099-12-31", hastaPrevio())
+        Assert.Equal(21D, CDec(iva))
     End Sub
 
     <Fact>
