@@ -16,6 +16,9 @@ Partial Module modConexionServer
         Using conexionLocal As MySql.Data.MySqlClient.MySqlConnection = abrirConexion(baseDatos)
             comandoParametros(sql, conexionLocal, valores).ExecuteNonQuery()
         End Using
+        If sql.IndexOf("ivas", StringComparison.OrdinalIgnoreCase) >= 0 Then
+            vaciarCacheDatos()
+        End If
     End Sub
 
     Private Function comandoParametros(sql As String, conexionLocal As MySql.Data.MySqlClient.MySqlConnection, valores() As Object) As MySql.Data.MySqlClient.MySqlCommand

@@ -145,7 +145,7 @@ Public Class VentanaPrincipalTests
 
     <Fact>
     Public Sub PeriodoDeIvaSeAñadeYSeElimina()
-        Dim filas As String() = Nothing, quedan As String() = Nothing, hasta As String = "", iva As Object = Nothing
+        Dim filas As String() = Nothing, quedan As String() = Nothing, hasta As String = "", ivaAñadido As Object = Nothing, iva As Object = Nothing
         Dim hastaPrevio = Function() CDate(Ejecutar("SELECT hasta FROM " & Usuario & "_god_comun.ivas WHERE desde='2012-09-01'")).ToString("yyyy-MM-dd")
         EnVentana(Sub(principal)
                       Ejecutar("DELETE FROM " & Usuario & "_god_comun.ivas WHERE desde='2030-01-01'")
@@ -158,6 +158,7 @@ Public Class VentanaPrincipalTests
                                                    Pulsar(f, "btnAceptar")
                                                    filas = listadas(f)
                                                    hasta = hastaPrevio()
+                                                   ivaAñadido = Llamar("modEjecuciones", "ivaValor", "GENERAL", "15/06/2030")
                                                    Lista(f).SelectedItems.Clear()
                                                    Lista(f).Items.Cast(Of ListViewItem)().Last().Selected = True
                                                    Pasos(("MessageBoxForm", Sub(m) m.DialogResult = DialogResult.Yes))
@@ -170,6 +171,7 @@ Public Class VentanaPrincipalTests
                   End Sub)
         Assert.Equal("01/01/2030 22,00", filas.Last())
         Assert.Equal("2029-12-31", hasta)
+        Assert.Equal(22D, CDec(ivaAñadido))
         Assert.DoesNotContain("01/01/2030 22,00", quedan)
         Assert.Equal("2099-12-31", hastaPrevio())
         Assert.Equal(21D, CDec(iva))
