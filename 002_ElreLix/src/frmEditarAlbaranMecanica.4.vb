@@ -174,7 +174,7 @@ Partial Public Class frmEditarAlbaranMecanica
     End Sub
 
     Private Sub txtCif_LostFocus(sender As Object, e As EventArgs) Handles txtCif.LostFocus
-        If txtCif.Text <> "" Then cargarDatosCliente("cif")
+        If txtCif.Text <> "" AndAlso txtCif.Text <> lbCif.Text Then cargarDatosCliente("cif")
     End Sub
 
     Private Sub lbCif_Click(sender As Object, e As EventArgs) Handles lbCif.Click

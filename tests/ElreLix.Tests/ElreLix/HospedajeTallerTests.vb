@@ -228,11 +228,14 @@ Public Class HospedajeTallerTests
     End Sub
 
     ' Una orden de trabajo nueva desde su listado, para el segundo vehículo del cliente, con mano
-    ' de obra y una pieza con su IVA; el albarán que se genera de ella lleva ese vehículo.
+    ' de obra y una pieza con su IVA; el albarán que se genera de ella y la factura de este llevan
+    ' ese vehículo, aunque el CIF del albarán pierda el foco.
     <Fact>
     Public Sub OrdenDeTrabajoYSuAlbaranEnElVehiculoDeLaOrden()
         empresa("mec_ordenes")
         ClienteYTecnico()
+        CType(Miembro("modLicencia", "RWUSUARIOACTIVO"), DataRow).Table.Columns.Add("id", GetType(Integer), "1")
+        Fijar("modComunes", "IDEMPRESAACTIVA", 19)
         PruebasBd.Sql("INSERT INTO ing_clientes_vehiculos (id, idcliente, matricula, marca, modelo, papelera) VALUES (1, 7, '1111AAA', 'Seat', 'Ibiza', 0), (2, 7, '2222BBB', 'Seat', 'León', 0)")
         Dim escribir = Sub(f As Form, valores As String)
                            For Each v In valores.Split(";"c)
@@ -255,13 +258,18 @@ Public Class HospedajeTallerTests
                             escribir(f, "txtConceptoMaterial=Filtro de aceite;txtCantidadMaterial=1;txtPrecioMaterial=12,5")
                             Llamar(f, "calcularMaterial")
                             Pulsar(f, "btnAceptarMaterial")
-                            Dialogo("frmEditarAlbaranMecanica", Sub(a) a.Close(), Sub() Dialogo("MessageBoxForm", Sub(m) m.DialogResult = DialogResult.Yes, Sub() Pulsar(f, "btnGenerarAlbaran")))
+                            Dialogo("frmEditarAlbaranMecanica", Sub(a)
+                                                                    C(Of TextBox)(a, "txtCif").Focus()
+                                                                    C(Of TextBox)(a, "txtKms").Focus()
+                                                                    Dialogo("frmEditarFactura", Sub(fa) fa.Close(), Sub() Dialogo("MessageBoxForm", Sub(m) m.DialogResult = DialogResult.Yes, Sub() Pulsar(a, "btnGenerarFactura")))
+                                                                    a.Close()
+                                                                End Sub, Sub() Dialogo("MessageBoxForm", Sub(m) m.DialogResult = DialogResult.Yes, Sub() Pulsar(f, "btnGenerarAlbaran")))
                             f.Close()
                         End Sub)
               End Sub)
         Assert.Equal({"2|1|87.73"}, Filas("SELECT idVehiculo, numero, CAST(CAST(total AS DECIMAL(15,2)) AS CHAR) FROM ing_ordenestrabajo"))
         Assert.Equal({"Mano de obra 21.00", "Filtro de aceite 21.00"}, Filas("SELECT CONCAT(concepto, ' ', CAST(iva AS DECIMAL(5,2))) FROM ing_ordenestrabajoOrden UNION ALL SELECT CONCAT(concepto, ' ', CAST(iva AS DECIMAL(5,2))) FROM ing_ordenestrabajoMateriales"))
-        Assert.Equal({"2"}, Filas("SELECT idVehiculo FROM ing_albaranes"))
+        Assert.Equal({"2", "2"}, Filas("SELECT idVehiculo FROM ing_albaranes UNION ALL SELECT idVehiculo FROM ing_facturas"))
     End Sub
 
     ' Del estudio de un proyecto con una tarea de 83 de coste, su presupuesto con el 50 % de margen:
