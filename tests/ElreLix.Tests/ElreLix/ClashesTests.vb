@@ -5,18 +5,10 @@ Imports System.Reflection
 Public Class ClashesTests
     Implements IDisposable
     ' The program's database names as they were before this class pointed them at its own.
-    Private ReadOnly previos As New Dictionary(Of String, Object)
-
-    Private Sub Fijar(campo As String, valor As Object)
-        Dim f = Programa.GetType("ElreLix.modConexionServer").GetField(campo)
-        If Not previos.ContainsKey(campo) Then previos(campo) = f.GetValue(Nothing)
-        f.SetValue(Nothing, valor)
-    End Sub
+    Private ReadOnly globales As New GlobalesPrevias
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each p In previos
-            Fijar(p.Key, p.Value)
-        Next
+        globales.Devolver()
     End Sub
 
     Private Shared Function Sql(bd As String, texto As String) As DataTable
@@ -30,9 +22,9 @@ Public Class ClashesTests
     Private Sub Preparar(ParamArray tablas() As String)
         ConectarBaseApp()
         Llamar("modConexionServer", "conectar")
-        Fijar("USUARIOSERVIDOR", "clashes")
-        Fijar("bdComunServer", "clashes_god_comun")
-        Fijar("bdEmpresaServer", "clashes_god_emp")
+        globales.Poner("modConexionServer", "USUARIOSERVIDOR", "clashes")
+        globales.Poner("modConexionServer", "bdComunServer", "clashes_god_comun")
+        globales.Poner("modConexionServer", "bdEmpresaServer", "clashes_god_emp")
         For Each bd In {"clashes_god_comun", "clashes_god_emp"}
             Llamar("modConexionServer", "execSql", "DROP DATABASE IF EXISTS " & bd, "")
             Llamar("modConexionServer", "execSql", "CREATE DATABASE " & bd & " CHARACTER SET utf8mb4", "")

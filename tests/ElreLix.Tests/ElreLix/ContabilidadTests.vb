@@ -10,18 +10,10 @@ Imports OfficeOpenXml
 Public Class ContabilidadTests
     Implements IDisposable
     Private Const TODO As BindingFlags = BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance
-    Private ReadOnly previos As New Dictionary(Of FieldInfo, Object)
-
-    Private Sub Poner(modulo As String, campo As String, valor As Object)
-        Dim f = Programa.GetType("ElreLix." & modulo, True).GetField(campo, TODO)
-        If Not previos.ContainsKey(f) Then previos(f) = f.GetValue(Nothing)
-        f.SetValue(Nothing, valor)
-    End Sub
+    Private ReadOnly globales As New GlobalesPrevias
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each p In previos
-            p.Key.SetValue(Nothing, p.Value)
-        Next
+        globales.Devolver()
     End Sub
 
     Private Shared Function DeModelos(metodo As String, ParamArray args() As Object) As Object
@@ -34,16 +26,16 @@ Public Class ContabilidadTests
 
     ' La empresa «id» del programa con su actividad principal, del mismo número, el proveedor 1 y el cliente 2, y las filas dadas.
     Private Sub Preparar(nombre As String, id As Integer, ParamArray filas() As String)
-        Poner("modLicencia", "IDLICENCIA", 7)
-        Poner("modLicencia", "PERMISO_CONEXION_LOCAL", True)
-        Poner("modLicencia", "PERMISO_CONEXION_REMOTA", False)
+        globales.Poner("modLicencia", "IDLICENCIA", 7)
+        globales.Poner("modLicencia", "PERMISO_CONEXION_LOCAL", True)
+        globales.Poner("modLicencia", "PERMISO_CONEXION_REMOTA", False)
         DeModelos("empresaDelPrograma", nombre, id)
         Dim u As New DataTable
         For Each c In {"id", "permisoContabilidad", "permisoObligaciones"}
             u.Columns.Add(c)
         Next
-        Poner("modLicencia", "RWUSUARIOACTIVO", u.Rows.Add(1, New String("7"c, 25), New String("7"c, 25)))
-        Poner("modComunes", "RWCONTROL", DirectCast(Llamar("modConexionApp", "consultar", "SELECT * FROM control"), DataTable).Rows(0))
+        globales.Poner("modLicencia", "RWUSUARIOACTIVO", u.Rows.Add(1, New String("7"c, 25), New String("7"c, 25)))
+        globales.Poner("modComunes", "RWCONTROL", DirectCast(Llamar("modConexionApp", "consultar", "SELECT * FROM control"), DataTable).Rows(0))
         Dim comun = Usuario & "_god_comun"
         For Each orden In {"DELETE FROM " & comun & ".empresa_actividades WHERE idempresa=" & id,
                            "INSERT INTO " & comun & ".empresa_actividades (id, idempresa, epigrafe, descripcion, principal, regimen) VALUES (" & id & ", " & id & ", '691.2', 'Taller', 1, 'GENERAL')",
@@ -236,7 +228,7 @@ Public Class ContabilidadTests
         End Using
         Dim control = DirectCast(Miembro("modComunes", "RWCONTROL"), DataRow).Table.Copy().Rows(0)
         control("almacenamiento_archivos") = dir
-        Poner("modComunes", "RWCONTROL", control)
+        globales.Poner("modComunes", "RWCONTROL", control)
         Dim listados As New List(Of String), imagen As Object = Nothing
         EnSta(Sub()
                   Dim principal As Object = Forms("frmPrincipal")
@@ -275,7 +267,7 @@ Public Class ContabilidadTests
         Preparar("legal", 1803, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco Ñandú'), (2, '70000000', 'Ventas')",
                  "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1)",
                  "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Cobro F-001', 1234.5, 1), (1, 1, 'Cobro F-001', -1234.5, 2)")
-        Poner("modComunes", "IDEMPRESAACTIVA", 1803)
+        globales.Poner("modComunes", "IDEMPRESAACTIVA", 1803)
         Dim ruta = Path.Combine(Path.GetTempPath(), "legalizacion_pdf_" & Usuario)
         If Directory.Exists(ruta) Then Directory.Delete(ruta, True)
         Directory.CreateDirectory(ruta)

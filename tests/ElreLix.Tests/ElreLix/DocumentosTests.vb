@@ -13,24 +13,17 @@ Public Class DocumentosTests
 
     Private Shared creada As Boolean
     ' Las globales del programa como estaban antes de la prueba, que Dispose devuelve.
-    Private ReadOnly previos As New Dictionary(Of String, Object)
-
-    Private Sub Poner(modulo As String, campo As String, valor As Object)
-        If Not previos.ContainsKey(modulo & "." & campo) Then previos(modulo & "." & campo) = Miembro(modulo, campo)
-        Fijar(modulo, campo, valor)
-    End Sub
+    Private ReadOnly globales As New GlobalesPrevias
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each p In previos
-            Fijar(p.Key.Split("."c)(0), p.Key.Split("."c)(1), p.Value)
-        Next
+        globales.Devolver()
     End Sub
 
     ' La empresa activa «ID», con su actividad y dos clientes, en bases creadas por el programa (una
     ' vez por clase); RWEMPRESA como la lee.
     Private Sub EmpresaDelPrograma()
         Dim comun = Usuario & "_god_comun", bd = Usuario & "_god_emp_pruebas_documentos"
-        Poner("modConexionServer", "bdEmpresaServer", Miembro("modConexionServer", "bdEmpresaServer"))
+        globales.Poner("modConexionServer", "bdEmpresaServer", Miembro("modConexionServer", "bdEmpresaServer"))
         If Not creada Then
             PruebasBd.Empresa("documentos")
             Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
@@ -44,9 +37,9 @@ Public Class DocumentosTests
             Next
             creada = True
         End If
-        Poner("modConexionServer", "bdEmpresaServer", bd)
-        Poner("modComunes", "IDEMPRESAACTIVA", ID)
-        Poner("modComunes", "RWEMPRESA", Consultar("SELECT * FROM empresas WHERE id=" & ID, comun).Rows(0))
+        globales.Poner("modConexionServer", "bdEmpresaServer", bd)
+        globales.Poner("modComunes", "IDEMPRESAACTIVA", ID)
+        globales.Poner("modComunes", "RWEMPRESA", Consultar("SELECT * FROM empresas WHERE id=" & ID, comun).Rows(0))
     End Sub
 
     ' El texto de un .docx: el de sus párrafos, seguido.

@@ -40,13 +40,10 @@ Public Class PrincipalTests
         {"frmListadoSubCuentas", {"btnLiquidar", "frmLiquidarCuenta"}}}
 
     ' The program's globals as they were before this class set them, restored once it ends.
-    Private Shared ReadOnly previos As New Dictionary(Of FieldInfo, Object)
+    Private Shared ReadOnly globales As New GlobalesPrevias
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each p In previos
-            p.Key.SetValue(Nothing, p.Value)
-        Next
-        previos.Clear()
+        globales.Devolver()
     End Sub
 
     ' Each tab's buttons, in the order its builder adds them.
@@ -215,10 +212,10 @@ Public Class PrincipalTests
                 End Using
             Next
         End Using
-        Fijar("modLicencia", "IDLICENCIA", 18)
-        Fijar("modLicencia", "PERMISO_CONEXION_REMOTA", True)
-        Fijar("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
-        Fijar("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
+        globales.Poner("modLicencia", "IDLICENCIA", 18)
+        globales.Poner("modLicencia", "PERMISO_CONEXION_REMOTA", True)
+        globales.Poner("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
+        globales.Poner("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
         Llamar("modConexionApp", "conexionBdApp")
         Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor=?, contrasenaservidor=?, puertoservidor=3306, idempresa=?, version=?", New Object() {SERVIDOR, SERVIDOR, EMPRESA, version})
         Llamar("modConexionServer", "reiniciarConfiguracion")
@@ -243,7 +240,7 @@ Public Class PrincipalTests
             ejecutar("INSERT INTO empresas (id, idlicencia, nombre, cif) VALUES (@e, 18, 'Empresa de prueba', 'B00000038')")
             ejecutar("INSERT INTO empresa_obligaciones (idempresa, mod_303) VALUES (@e, 'Trimestral')")
             ' The module remembers a table that it checked in another common database.
-            Fijar("modSolicitudesContrato", "tablaComprobada", False)
+            globales.Poner("modSolicitudesContrato", "tablaComprobada", False)
             Llamar("modSolicitudesContrato", "asegurarTabla")
             ejecutar("DELETE FROM rrhh_solicitudes_contrato WHERE idempresa=@e")
             ejecutar("INSERT INTO rrhh_solicitudes_contrato (idempresa, fechaSolicitud, trabajador, estado) VALUES (@e, NOW(), @u, 0)")
@@ -258,7 +255,7 @@ Public Class PrincipalTests
                 da.Fill(empresas)
             End Using
             Llamar("modConexionServer", "conectar")
-            Fijar("modConexionServer", "bdEmpresaServer", SERVIDOR & "_god_emp" & EMPRESA)
+            globales.Poner("modConexionServer", "bdEmpresaServer", SERVIDOR & "_god_emp" & EMPRESA)
             Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", SERVIDOR & "_god_emp" & EMPRESA, Double.Parse(version, Globalization.CultureInfo.InvariantCulture), empresas.Rows(0), False)
             ' An activity, a room blocked for tonight and an invoice of today, for the listings' joins.
             Dim bd = SERVIDOR & "_god_emp" & EMPRESA & "."
@@ -277,12 +274,6 @@ Public Class PrincipalTests
     Private Shared Function Modulo(nombre As String) As Type
         Return GetType(Global.ElreLix.frmPrincipal).Assembly.GetType("ElreLix." & nombre, True)
     End Function
-
-    Private Shared Sub Fijar(nombre As String, campo As String, valor As Object)
-        Dim f = Modulo(nombre).GetField(campo, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
-        If Not previos.ContainsKey(f) Then previos(f) = f.GetValue(Nothing)
-        f.SetValue(Nothing, valor)
-    End Sub
 
     ''' <summary>
     ''' The form's default instance (My.Forms), the one the program's own code refers to.

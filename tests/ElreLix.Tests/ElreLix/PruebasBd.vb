@@ -111,6 +111,25 @@ Friend Module PruebasBd
         Return String.Join(", ", columnas)
     End Function
 
+    ' Las globales del programa que pone una clase de pruebas, con sus valores de antes, que
+    ' Devolver vuelve a poner (en el Dispose de la clase).
+    Friend Class GlobalesPrevias
+        Private ReadOnly previos As New Dictionary(Of FieldInfo, Object)
+
+        Friend Sub Poner(modulo As String, campo As String, valor As Object)
+            Dim f = Programa.GetType("ElreLix." & modulo, True).GetField(campo, TODO)
+            If Not previos.ContainsKey(f) Then previos(f) = f.GetValue(Nothing)
+            f.SetValue(Nothing, valor)
+        End Sub
+
+        Friend Sub Devolver()
+            For Each p In previos
+                p.Key.SetValue(Nothing, p.Value)
+            Next
+            previos.Clear()
+        End Sub
+    End Class
+
     ' Cierra los avisos (MsgBox) que salgan mientras corre «accion».
     Friend Sub SinAvisos(accion As Action)
         Using t As New Windows.Forms.Timer With {.Interval = 300}

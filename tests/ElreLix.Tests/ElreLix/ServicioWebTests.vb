@@ -15,7 +15,7 @@ Public Class ServicioWebTests
     Private ReadOnly raiz As String = Path.Combine(Path.GetTempPath(), "ElreLix.ServicioWeb." & Guid.NewGuid().ToString("N"))
     Private ReadOnly archivo As String = Path.Combine(raiz, "httpdocs", "archivo")
     Private ReadOnly servicio As Process, direccion As String
-    Private ReadOnly previos As New Dictionary(Of FieldInfo, Object)
+    Private ReadOnly globales As New GlobalesPrevias
     Private ReadOnly controlPrevio As DataRow
     Private sshd As Process
 
@@ -27,13 +27,13 @@ Public Class ServicioWebTests
         controlPrevio = Consultar("SELECT * FROM control").Rows(0)
         Llamar("modConexionServer", "conectar")
         ' The company's database by the program's own name for it.
-        Guardar("modConexionServer", "bdEmpresaServer", Usuario & "_god_emp" & EMPRESA)
+        globales.Poner("modConexionServer", "bdEmpresaServer", Usuario & "_god_emp" & EMPRESA)
         For Each orden In {"CREATE DATABASE IF NOT EXISTS " & Usuario & "_god_comun", "DROP DATABASE IF EXISTS " & Usuario & "_god_emp" & EMPRESA, "CREATE DATABASE " & Usuario & "_god_emp" & EMPRESA}
             Servidor(orden, "")
         Next
-        Guardar("modLicencia", "IDLICENCIA", 18)
-        Guardar("modLicencia", "PERMISO_CONEXION_REMOTA", True)
-        Guardar("modLicencia", "PERMISO_CONEXION_LOCAL", False)
+        globales.Poner("modLicencia", "IDLICENCIA", 18)
+        globales.Poner("modLicencia", "PERMISO_CONEXION_REMOTA", True)
+        globales.Poner("modLicencia", "PERMISO_CONEXION_LOCAL", False)
         Llamar("modBaseServerComun", "actualizaBaseComunServer", 0.0)
         Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", Miembro("modConexionServer", "bdEmpresaServer"), 0.0, Nothing, True)
         ' The company (every module off but accounting, no other null) with one main activity.
@@ -46,9 +46,9 @@ Public Class ServicioWebTests
         Servidor("UPDATE empresas SET " & String.Join(", ", columnas.Where(Function(c) c(1).ToString().Contains("char") OrElse c(1).ToString().Contains("text") OrElse c(1).ToString().Contains("int") OrElse c(1).ToString() = "decimal" OrElse c(1).ToString() = "double").Select(
             Function(c) "`" & c(0) & "`=" & If(c(0) = "modcontabilidad", "1", If(c(1).ToString().Contains("int") AndAlso c(0).ToString().StartsWith("mod"), "0", "COALESCE(`" & c(0) & "`, " & If(c(1).ToString().Contains("char") OrElse c(1).ToString().Contains("text"), "''", "0") & ")")))) & " WHERE id=" & EMPRESA, comun)
         Llamar("modConexionApp", "execSql", "UPDATE control SET webservice=?, idempresa=?", New Object() {direccion, EMPRESA})
-        Guardar("modComunes", "RWCONTROL", Consultar("SELECT * FROM control").Rows(0))
-        Guardar("modComunes", "IDEMPRESAACTIVA", EMPRESA)
-        Guardar("modComunes", "RWEMPRESA", Servidor("SELECT * FROM empresas WHERE id=" & EMPRESA, comun).Rows(0))
+        globales.Poner("modComunes", "RWCONTROL", Consultar("SELECT * FROM control").Rows(0))
+        globales.Poner("modComunes", "IDEMPRESAACTIVA", EMPRESA)
+        globales.Poner("modComunes", "RWEMPRESA", Servidor("SELECT * FROM empresas WHERE id=" & EMPRESA, comun).Rows(0))
         ' The user signed in: every permission at 7 (read and write).
         Dim usuarios = Servidor("SELECT * FROM usuarios WHERE id=0", comun)
         Dim activo = usuarios.Rows.Add(0)
@@ -56,16 +56,14 @@ Public Class ServicioWebTests
         For Each c In usuarios.Columns.Cast(Of DataColumn).Where(Function(x) x.ColumnName.StartsWith("permiso"))
             activo(c) = New String("7"c, 25)
         Next
-        Guardar("modLicencia", "RWUSUARIOACTIVO", activo)
+        globales.Poner("modLicencia", "RWUSUARIOACTIVO", activo)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If sshd IsNot Nothing AndAlso Not sshd.HasExited Then sshd.Kill()
         servicio.Kill()
         Llamar("modConexionApp", "execSql", "UPDATE control SET webservice=?, idempresa=?", New Object() {controlPrevio("webservice"), controlPrevio("idempresa")})
-        For Each p In previos
-            p.Key.SetValue(Nothing, p.Value)
-        Next
+        globales.Devolver()
         If Directory.Exists(raiz) Then Directory.Delete(raiz, True)
     End Sub
 
@@ -276,12 +274,6 @@ Public Class ServicioWebTests
         File.Copy(Path.Combine(Path.GetDirectoryName(fuente), "Datos", dato), ruta)
         Return ruta
     End Function
-
-    Private Sub Guardar(modulo As String, campo As String, valor As Object)
-        Dim f = Programa.GetType("ElreLix." & modulo, True).GetField(campo, TODO)
-        If Not previos.ContainsKey(f) Then previos(f) = f.GetValue(Nothing)
-        f.SetValue(Nothing, valor)
-    End Sub
 
     Private Shared Function Consultar(sql As String) As DataTable
         Return CType(Llamar("modConexionApp", "consultar", sql), DataTable)

@@ -11,20 +11,12 @@ Imports MySql.Data.MySqlClient
 Public Class VentanaPrincipalTests
     Implements IDisposable
     Private Const EMPRESA As Integer = 2320, ACCESO As String = "pruebaV", CLAVE_ACCESO As String = "claveV"
-    Private Shared ReadOnly previos As New Dictionary(Of FieldInfo, Object)
+    Private Shared ReadOnly globales As New GlobalesPrevias
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each p In previos
-            p.Key.SetValue(Nothing, p.Value)
-        Next
-        previos.Clear()
+        globales.Devolver()
     End Sub
 
-    Private Shared Sub FijarGlobal(modulo As String, campo As String, valor As Object)
-        Dim f = Programa.GetType("ElreLix." & modulo).GetField(campo, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
-        If Not previos.ContainsKey(f) Then previos(f) = f.GetValue(Nothing)
-        f.SetValue(Nothing, valor)
-    End Sub
 
     Private Shared Function Ejecutar(sql As String, ParamArray valores() As Object) As Object
         Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave & ";Charset=utf8mb4")
@@ -41,10 +33,10 @@ Public Class VentanaPrincipalTests
     ' Lo que deja la comprobación de la licencia, base_app apuntando al servidor, y la empresa y el
     ' usuario de la prueba con todos los permisos.
     Private Shared Sub Preparar(version As String, contabilidad As Boolean)
-        FijarGlobal("modLicencia", "IDLICENCIA", 18)
-        FijarGlobal("modLicencia", "PERMISO_CONEXION_REMOTA", True)
-        FijarGlobal("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
-        FijarGlobal("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
+        globales.Poner("modLicencia", "IDLICENCIA", 18)
+        globales.Poner("modLicencia", "PERMISO_CONEXION_REMOTA", True)
+        globales.Poner("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
+        globales.Poner("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
         PruebasBd.ConectarBaseApp(version)
         Llamar("modConexionApp", "execSql", "UPDATE control SET idempresa=?", New Object() {EMPRESA})
         Llamar("modConexionServer", "reiniciarConfiguracion")

@@ -13,21 +13,13 @@ Public Class VentasTests
     Implements IDisposable
     Private Const EMPRESA As Integer = 38, USUARIO_APP As String = "pruebaV", CLAVE_APP As String = "claveV"
     Private Shared ReadOnly BD As String = Usuario & "_god_emp" & EMPRESA
-    Private Shared ReadOnly previos As New Dictionary(Of FieldInfo, Object)
+    Private Shared ReadOnly globales As New GlobalesPrevias
     Private Shared comunPreparada As Boolean
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each p In previos
-            p.Key.SetValue(Nothing, p.Value)
-        Next
-        previos.Clear()
+        globales.Devolver()
     End Sub
 
-    Private Shared Sub FijarGlobal(modulo As String, campo As String, valor As Object)
-        Dim f = Programa.GetType("ElreLix." & modulo, True).GetField(campo, BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
-        If Not previos.ContainsKey(f) Then previos(f) = f.GetValue(Nothing)
-        f.SetValue(Nothing, valor)
-    End Sub
 
     Private Shared Function Dato(sql As String) As Object
         Return Llamar("modConexionServer", "consultar", sql, BD).Rows(0)(0)
@@ -37,10 +29,10 @@ Public Class VentasTests
     ' its activity, and a fresh company database with two clients and the given rows.
     Private Shared Sub Preparar(version As String, ParamArray filas() As String)
         Sql("DROP DATABASE IF EXISTS " & BD)
-        FijarGlobal("modLicencia", "IDLICENCIA", 18)
-        FijarGlobal("modLicencia", "PERMISO_CONEXION_REMOTA", True)
-        FijarGlobal("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
-        FijarGlobal("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
+        globales.Poner("modLicencia", "IDLICENCIA", 18)
+        globales.Poner("modLicencia", "PERMISO_CONEXION_REMOTA", True)
+        globales.Poner("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
+        globales.Poner("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
         Llamar("modConexionApp", "conexionBdApp")
         Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor=?, contrasenaservidor=?, puertoservidor=3306, idempresa=?, version=?, ejercicio=?", New Object() {Usuario, Clave, EMPRESA, version, Date.Today.Year})
         Llamar("modConexionServer", "reiniciarConfiguracion")
