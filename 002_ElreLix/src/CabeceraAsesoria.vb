@@ -97,6 +97,7 @@ Public Class CabeceraAsesoria
         End Get
         Set(value As Boolean)
             _MostrarEmpresa = value
+            Invalidate()
         End Set
     End Property
 
