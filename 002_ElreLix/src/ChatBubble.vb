@@ -30,6 +30,7 @@ Public Class ChatBubble
         ' Rounding runs on SizeChanged because AutoSize resizes the label as text wraps at the
         ' 400-pixel width limit. The 0 height in MaximumSize leaves the height unbounded.
         AddHandler mensajeLabel.SizeChanged, AddressOf RedondearLabel
+        RedondearLabel(mensajeLabel, EventArgs.Empty)
 
         ' Hora debajo del mensaje
         horaLabel = New Label() With {
@@ -108,7 +109,10 @@ Public Class ChatBubble
         path.AddArc(r.X, r.Bottom - b, b, b, 90, 90)
         path.CloseFigure()
 
+        Dim regionAnterior = lbl.Region
         lbl.Region = New Region(path)
+        path.Dispose()
+        If regionAnterior IsNot Nothing Then regionAnterior.Dispose()
     End Sub
 
 End Class
