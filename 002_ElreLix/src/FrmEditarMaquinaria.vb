@@ -15,7 +15,7 @@ Public Class frmEditarMaquinaria
 
         Dim garantyaDias As Double = dr.Item("garantiaDias") / 365
         If garantyaDias > 0 Then
-            txtGarantia.Text = FormatNumber(garantyaDias)
+            txtGarantia.Text = CStr(garantyaDias)
         End If
 
         txtPrecio.Text = FormatNumber(dr.Item("precio"))
