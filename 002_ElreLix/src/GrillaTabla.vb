@@ -231,7 +231,7 @@ Public Class GrillaTabla
         Dim nuevos As DataTable = tbDatos.GetChanges()
         If nuevos Is Nothing Then Return True
         Try
-            For Each nuevo As DataRow In nuevos.Rows
+            For Each nuevo As DataRow In tbDatos.Select(Nothing, Nothing, DataViewRowState.Added Or DataViewRowState.ModifiedCurrent Or DataViewRowState.Deleted)
                 Select Case nuevo.RowState
                     Case DataRowState.Deleted
                         execSql("DELETE FROM " & Tabla & " WHERE id=" & CInt(nuevo("id", DataRowVersion.Original)), BaseDatos)
@@ -252,6 +252,7 @@ Public Class GrillaTabla
                         Next
                         execSql("UPDATE " & Tabla & " SET " & String.Join(", ", sets) & " WHERE id=" & CInt(nuevo("id")), BaseDatos)
                 End Select
+                nuevo.AcceptChanges()
             Next
         Catch ex As Exception
             MsgBox("No se han podido guardar los cambios: " & ex.Message, MsgBoxStyle.Exclamation, "Aviso")
