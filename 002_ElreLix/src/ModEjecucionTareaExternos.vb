@@ -119,9 +119,9 @@ Module modEjecucionTareaExternos
                 Exit Sub
             End If
 
-            ' Units become an Integer, so a fractional entry is rounded to a whole number before
+            ' Units become a Decimal, so a fractional entry is kept as entered when
             ' it is shown and used for days.
-            Dim unidad As Integer = .txtUdExterno.Text
+            Dim unidad As Decimal = .txtUdExterno.Text
             If .lbFilaExterno.Text = "" Then
 
                 Dim fila As Integer = .lvExterno.Items.Count
