@@ -109,7 +109,7 @@ Module modEjecucionTareaMaterial
                 .lvMaterial.Items(fila).SubItems.Add(FormatNumber(.txtTotalMaterial.Text))
                 limpiarPartidaMaterial()
                 ' Focus returns to the search button to begin the next line.
-                .btnBuscarTrajador.Select()
+                .btnBucarMaterial.Select()
             Else
 
                 ' Updates the row chosen in modificarMaterial. The list stays disabled meanwhile,
@@ -178,10 +178,14 @@ Module modEjecucionTareaMaterial
                 .txtPrecioMaterial.Text = FormatNumber(consulta.Rows(0).Item("precio"))
             End With
         Else
-            ' Clears the whole line, including the typed reference, lbIdMaterial and
-            ' lbFilaMaterial. After that, accept adds a new row instead of updating the one being
-            ' edited.
-            limpiarPartidaMaterial()
+            ' Clears the product data and lbIdMaterial but keeps the typed reference and
+            ' lbFilaMaterial, so accept still updates the row being edited.
+            With frmEjecucionProyectoEditarTarea
+                .lbIdMaterial.Text = ""
+                .txtConceptoMaterial.Text = ""
+                .txtPrecioMaterial.Text = ""
+                .txtTotalMaterial.Text = ""
+            End With
         End If
     End Sub
     Friend Sub txtReferenciaMaterial_KeyUp()
