@@ -700,8 +700,8 @@ Partial Module modRegistroLibros
 
         ' The A total goes into row 4, above every subsection it adds up. It works only because
         ' the subsection subtotals are formulas in their heading rows.
-        If Not IsNothing(Formula2) Then exHoja2Aux.Range("H" & filaA).Value = Formula2
-        If Not IsNothing(Formula2Aux) Then exHoja2Aux.Range("I" & filaA).Value = Formula2Aux
+        If Formula2 <> "=" Then exHoja2Aux.Range("H" & filaA).Value = Formula2
+        If Formula2Aux <> "=" Then exHoja2Aux.Range("I" & filaA).Value = Formula2Aux
 
         ' Only the alias is cleared. exHoja stays in use for section B.
         exHoja2Aux = Nothing
@@ -1160,8 +1160,8 @@ Partial Module modRegistroLibros
 
         ' Worked example: with items 1 at row 20 and 3 at row 27, the III row gets "=H20+H27" and
         ' "=I20+I27".
-        If Not IsNothing(Formula2) Then exHoja2Aux.Range("H" & filaBIII).Value = Formula2
-        If Not IsNothing(Formula2Aux) Then exHoja2Aux.Range("I" & filaBIII).Value = Formula2Aux
+        If Formula2 <> "=" Then exHoja2Aux.Range("H" & filaBIII).Value = Formula2
+        If Formula2Aux <> "=" Then exHoja2Aux.Range("I" & filaBIII).Value = Formula2Aux
 
         exHoja2Aux = Nothing
 #End Region
@@ -1221,15 +1221,14 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            ' Unlike every other subsection, only positive amounts are written
-                            ' here. Zero or negative amounts leave the cell blank, but the row
-                            ' still falls inside the SUM range and so adds nothing.
-                            If dtDatos.Rows(fila).Item("ejer_1") > 0 Then
+                            ' As in every other subsection, zero amounts leave the cell blank,
+                            ' but the row still falls inside the SUM range and so adds nothing.
+                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") > 0 Then
+                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
                             End If
