@@ -106,7 +106,10 @@ Public Class CalculadoraFiniquito
                 If pago < New Date(finDevengo.Year, finDevengo.Month, 1) Then pago = pago.AddYears(1)
                 ' A payment in the same month as the leaving date still counts as pending.
                 Dim pagada = pago < New Date(d.FechaBaja.Year, d.FechaBaja.Month, 1)
-                importe = If(pagada, 0D, p.Importe)
+                Dim desdeDevengo = If(d.FechaAntiguedad > inicio, d.FechaAntiguedad, inicio)
+                Dim diasTrabDevengo = Math.Max(0, CInt((finDevengo - desdeDevengo).TotalDays) + 1)
+                Dim diasPeriodoDevengo = CInt((finDevengo - inicio).TotalDays) + 1
+                importe = If(pagada, 0D, If(diasTrabDevengo >= diasPeriodoDevengo, p.Importe, Redondeo.R2(p.Importe * diasTrabDevengo / diasPeriodoDevengo)))
                 r.Detalle.Add($"{p.Descripcion}: periodo de devengo completo, {If(pagada, "ya pagada", "pendiente de pago")} → {importe:N2}")
             Else
                 Dim desde = If(d.FechaAntiguedad > inicio, d.FechaAntiguedad, inicio)
