@@ -204,9 +204,9 @@ Namespace Nominas
             ' Respeta los tipos mínimos.
             Select Case d.Relacion
                 Case RelacionIrpf.InferiorAnio
-                    resto = Math.Max(resto, p.TipoMinimoInferiorAnio)
+                    resto = Math.Max(resto, If(d.CeutaMelilla, 0.8D, p.TipoMinimoInferiorAnio))
                 Case RelacionIrpf.RelacionEspecial
-                    resto = Math.Max(resto, p.TipoMinimoRelacionEspecial)
+                    resto = Math.Max(resto, If(d.CeutaMelilla, 6D, p.TipoMinimoRelacionEspecial))
             End Select
             Return Math.Min(resto, p.TipoMaximo)
         End Function
