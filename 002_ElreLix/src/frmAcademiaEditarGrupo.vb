@@ -51,7 +51,7 @@ Public Class frmAcademiaEditarGrupo
 
     Friend Sub añadirAlumno(idAlumno As Integer)
         For i = 0 To lvAlumnos.Items.Count - 1
-            If CDbl(lvAlumnos.Items.Item(i).Text) = idAlumno Then
+            If CDbl(lvAlumnos.Items.Item(i).Text) = idAlumno AndAlso lvAlumnos.Items.Item(i).SubItems(1).Text <> "" Then
                 Exit Sub
             End If
         Next
@@ -78,7 +78,7 @@ Public Class frmAcademiaEditarGrupo
     End Sub
 
     Private Sub guardarGrupo()
-        If lvAlumnos.Items.Count = 0 Then
+        If lvAlumnos.Items.Count = 0 Or lbIdCurso.Text = "" Then
             Exit Sub
         End If
 
@@ -230,7 +230,7 @@ Public Class frmAcademiaEditarGrupo
 
 
         Dim altura As Integer = lvAlumnos.Items.Count
-        frmProgreso.pbProceso.Maximum = altura - 1
+        frmProgreso.pbProceso.Maximum = Math.Max(0, altura - 1)
 
         frmProgreso.Show()
 
