@@ -22,7 +22,7 @@ Public Class frmArchivo
         Dim password As String = filaControl.Item("contrasenaservidor")
 
         lvInterprete.Items.Clear()
-        Dim conn As New Renci.SshNet.SftpClient(servidor, 22, usuario, password)
+        Using conn As New Renci.SshNet.SftpClient(servidor, 22, usuario, password)
 
         Try
             conn.Connect()
@@ -48,6 +48,7 @@ Public Class frmArchivo
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
+        End Using
     End Sub
     Private Sub lvInterprete_DoubleClick(sender As Object, e As EventArgs) Handles lvInterprete.DoubleClick
         If lvInterprete.SelectedItems.Count = 0 Then Exit Sub
@@ -176,14 +177,16 @@ Public Class frmArchivo
 
         ' Counters are updated from the worker thread through Interlocked.
         Dim ok = 0, fail = 0, proc = 0
+        Dim origen As String = txtOrigen.Text
+        Dim nombres = items.ToDictionary(Function(x) x, Function(x) x.SubItems(2).Text)
 
         Await Task.Run(Sub()
                            For Each it In items
-                               Dim nombre = it.SubItems(2).Text
+                               Dim nombre = nombres(it)
                                Interlocked.Increment(proc)
 
                                ' Unlike the listing, this path has no "httpdocs/archivo" prefix.
-                               Dim dir = If(txtOrigen.Text = "Archivo", $"emp_{IDEMPRESAACTIVA}/archivo/{nombre}",
+                               Dim dir = If(origen = "Archivo", $"emp_{IDEMPRESAACTIVA}/archivo/{nombre}",
                                            $"emp_{IDEMPRESAACTIVA}/buzon/{nombre}")
 
                                Me.BeginInvoke(Sub() Me.Text = $"Eliminando [{proc}/{total}] {nombre}...")
