@@ -34,6 +34,10 @@ Partial Public Class frmAsientoImpuestos
     Private Sub bwImportacion_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwImportacion.RunWorkerCompleted
         ' The label carries the control state: "" saves the row, "1" skips it, and "0" from pause
         ' or stop leaves the row where it is.
+        If e.Cancelled AndAlso lbControlImportacion.Text = "" Then
+            bwImportacion.RunWorkerAsync()
+            Exit Sub
+        End If
         Select Case lbControlImportacion.Text
             Case ""
                 Dim lbIdSujetoLocal As String
@@ -109,7 +113,7 @@ Partial Public Class frmAsientoImpuestos
 
     Private Sub continuarImportacion()
         lbControlImportacion.Text = ""
-        bwImportacion.RunWorkerAsync()
+        If Not bwImportacion.IsBusy Then bwImportacion.RunWorkerAsync()
         btnContinuarImportacion.Enabled = False
     End Sub
 
@@ -129,10 +133,10 @@ Partial Public Class frmAsientoImpuestos
     End Sub
 
     Private Sub btnSaltarImportacion_Click(sender As Object, e As EventArgs) Handles btnSaltarImportacion.Click
-        ' The worker is started and cancelled at once so the completion handler runs the "1"
+        ' The worker is started if idle and cancelled at once so the completion handler runs the "1"
         ' branch straight away.
         lbControlImportacion.Text = 1
-        bwImportacion.RunWorkerAsync()
+        If Not bwImportacion.IsBusy Then bwImportacion.RunWorkerAsync()
         bwImportacion.CancelAsync()
         btnContinuarImportacion.Enabled = False
     End Sub
@@ -169,7 +173,9 @@ Partial Public Class frmAsientoImpuestos
         ' An empty field offers "347", and a filled one offers clearing.
         If txtModelosTotal.Text = "" Then
             tsm347.Visible = True
+            tsmBorrar.Visible = False
         Else
+            tsm347.Visible = False
             tsmBorrar.Visible = True
         End If
 
