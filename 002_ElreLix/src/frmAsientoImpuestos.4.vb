@@ -5,6 +5,7 @@ Imports MySql.Data.MySqlClient
 Partial Public Class frmAsientoImpuestos
     Inherits System.Windows.Forms.Form
 
+    Private calculoPorTotalValido As Boolean = True
 
     Private Sub txtTotal_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtTotal.KeyPress
         If e.KeyChar = Chr(13) Then
@@ -12,7 +13,7 @@ Partial Public Class frmAsientoImpuestos
             ' split amounts. While pnImportacion is visible, Enter neither calculates nor saves.
             If pnImportacion.Visible = False Then
                 calcularPorTotal()
-                gravar()
+                If calculoPorTotalValido Then gravar()
             End If
             e.Handled = True
         End If
@@ -353,7 +354,7 @@ Partial Public Class frmAsientoImpuestos
                 ' Any digit key, on the top row (48 to 57) or the numeric keypad (96 to 105),
                 ' replaces the typed text with the value recargoValor returns for this line's
                 ' I.V.A. rate and date. So the surcharge rate is not kept as typed.
-                If e.KeyCode >= 48 And e.KeyCode <= 57 Or e.KeyCode >= 96 And e.KeyCode <= 105 Then
+                If (e.KeyCode >= 48 And e.KeyCode <= 57 Or e.KeyCode >= 96 And e.KeyCode <= 105) And txtTipoIva1.Text <> "" Then
                     txtTipoRe1.Text = ""
                     txtTipoRe1.Text = recargoValor(CDbl(txtTipoIva1.Text), formatoFechaDb(txtFecha.Text & lbejercicio.Text), a$)
                     e.Handled = True
@@ -386,7 +387,7 @@ Partial Public Class frmAsientoImpuestos
                     a$ = "1"
                 End If
 
-                If e.KeyCode >= 48 And e.KeyCode <= 57 Or e.KeyCode >= 96 And e.KeyCode <= 105 Then
+                If (e.KeyCode >= 48 And e.KeyCode <= 57 Or e.KeyCode >= 96 And e.KeyCode <= 105) And txtTipoIva2.Text <> "" Then
                     txtTipoRe2.Text = ""
                     txtTipoRe2.Text = recargoValor(CDbl(txtTipoIva2.Text), formatoFechaDb(txtFecha.Text & lbejercicio.Text), a$)
                     e.Handled = True
@@ -416,7 +417,7 @@ Partial Public Class frmAsientoImpuestos
                     a$ = "1"
                 End If
 
-                If e.KeyCode >= 48 And e.KeyCode <= 57 Or e.KeyCode >= 96 And e.KeyCode <= 105 Then
+                If (e.KeyCode >= 48 And e.KeyCode <= 57 Or e.KeyCode >= 96 And e.KeyCode <= 105) And txtTipoIva3.Text <> "" Then
                     txtTipoRe3.Text = ""
                     txtTipoRe3.Text = recargoValor(CDbl(txtTipoIva3.Text), formatoFechaDb(txtFecha.Text & lbejercicio.Text), a$)
                     e.Handled = True
@@ -440,7 +441,7 @@ Partial Public Class frmAsientoImpuestos
                 txtTipoRe4.Text = ""
                 e.Handled = True
             Case Else
-                If e.KeyCode >= 48 And e.KeyCode <= 57 Or e.KeyCode >= 96 And e.KeyCode <= 105 Then
+                If (e.KeyCode >= 48 And e.KeyCode <= 57 Or e.KeyCode >= 96 And e.KeyCode <= 105) And txtTipoIva4.Text <> "" Then
                     txtTipoRe4.Text = ""
                     txtTipoRe4.Text = recargoValor(CDbl(txtTipoIva4.Text), formatoFechaDb(txtFecha.Text & lbejercicio.Text), 0)
                     e.Handled = True
@@ -485,6 +486,7 @@ Partial Public Class frmAsientoImpuestos
         End Try
 
         Try
+            calculoPorTotalValido = True
             If txtTotal.Text <> "" Then Total = CDbl(txtTotal.Text) Else Total = 0
             ' Rates are typed as percentages, so dividing by 100 turns 21 into 0.21. An empty rate
             ' stays at 0.
@@ -493,6 +495,7 @@ Partial Public Class frmAsientoImpuestos
             If txtTipoRet1.Text <> "" Then tipoRet1 = CDbl(txtTipoRet1.Text) / 100
 
         Catch ex As Exception
+            calculoPorTotalValido = False
             Exit Sub
         End Try
 
