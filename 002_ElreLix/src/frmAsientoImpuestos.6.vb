@@ -53,7 +53,7 @@ Partial Public Class frmAsientoImpuestos
 
         End If
         'si el descuadre es superior a un euro saltará un aviso y no se guardara el registro.
-        If descuadre > CDbl("0.01") Then
+        If Math.Abs(descuadre) > CDbl("0.01") Then
             MsgBox("Existe un descuadre de " & FormatNumber(descuadre) & " y no se puede guardar el registro", MsgBoxStyle.Information, "Aviso")
             Exit Sub
         End If
@@ -166,6 +166,7 @@ Partial Public Class frmAsientoImpuestos
                 frmNInmovilizado.txtPeriodicidad.Text = "ANUAL"
                 AddOwnedForm(frmNInmovilizado)
                 frmNInmovilizado.ShowDialog()
+                frmNInmovilizado.Dispose()
             End If
         Else
             Dim frmInmovilizado As New frmEditarInmobilizado
@@ -177,6 +178,7 @@ Partial Public Class frmAsientoImpuestos
             frmInmovilizado.txtFecha.Text = txtFecha.Text & lbejercicio.Text
             AddOwnedForm(frmInmovilizado)
             frmInmovilizado.ShowDialog()
+            frmInmovilizado.Dispose()
         End If
 
     End Sub
