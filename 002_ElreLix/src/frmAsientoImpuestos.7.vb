@@ -43,6 +43,8 @@ Partial Public Class frmAsientoImpuestos
                                 ' this branch, so it can be passed as is.
                                 gravarLinea(tipoDocumento, idasiento, idsubcuenta, subcuenta, concepto, importe, idtipooperacion, baseCalculo, iva, cuotaiva, re, cuotaRe, ret, cuotaRet, modelos, linea, tipoOperacion, idBienInversion)
                                 Exit Sub
+                            Else
+                                Exit Sub
                             End If
                         End If
                     Else
@@ -110,6 +112,8 @@ Partial Public Class frmAsientoImpuestos
                                 End With
                                 gravarLinea(tipoDocumento, idasiento, idsubcuenta, subcuenta, concepto, importe, idtipooperacion, baseCalculo, iva, cuotaiva, re, cuotaRe, ret, cuotaRet, modelos, linea, tipoOperacion, idBienInversion)
                                 Exit Sub
+                            Else
+                                Exit Sub
                             End If
                         End If
                     Else
@@ -155,6 +159,7 @@ Partial Public Class frmAsientoImpuestos
         ' doubled first. The same escaped text is reused for every line of this row.
         Dim conceptoSql As String = Replace(Replace(concepto, "\", "\\"), "'", "''")
         execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & idsubcuenta & ", '" & conceptoSql & "', '" & formatoDecimalDb(importe) & "', '" & idtipooperacion & "', " & baseCalculo & ", '" & formatoDecimalDb(iva) & "', '" & formatoDecimalDb(re) & "', '" & formatoDecimalDb(ret) & "', '" & modelos & "', " & linea & ", " & idBienInversion & ") ", bdEmpresaServer)
+        Dim idCuentaRe As Integer = idCuentaIva
         ' This is a numeric comparison against the text, which is why empty VAT amounts were set
         ' to 0 above.
         If cuotaiva <> 0 Then
@@ -177,7 +182,10 @@ Partial Public Class frmAsientoImpuestos
                                 With frmEditarSubCuenta
                                     .txtSubCuenta.Text = formatoCuentaContable("477")
                                     .ShowDialog()
-                                    idCuentaIva = consultar("SELECT * FROM cont_subcuentas WHERE subcuenta LIKE '477%'", bdEmpresaServer).Rows(0)("id")
+                                    Dim tablaCreada As DataTable = consultar("SELECT * FROM cont_subcuentas WHERE subcuenta LIKE '477%'", bdEmpresaServer)
+                                    If tablaCreada.Rows.Count > 0 Then
+                                        idCuentaIva = tablaCreada.Rows(0)("id")
+                                    End If
                                 End With
                             End If
                         End If
@@ -190,7 +198,10 @@ Partial Public Class frmAsientoImpuestos
                                 With frmEditarSubCuenta
                                     .txtSubCuenta.Text = formatoCuentaContable("472")
                                     .ShowDialog()
-                                    idCuentaIva = consultar("SELECT * FROM cont_subcuentas WHERE subcuenta LIKE '472%'", bdEmpresaServer).Rows(0)("id")
+                                    Dim tablaCreada As DataTable = consultar("SELECT * FROM cont_subcuentas WHERE subcuenta LIKE '472%'", bdEmpresaServer)
+                                    If tablaCreada.Rows.Count > 0 Then
+                                        idCuentaIva = tablaCreada.Rows(0)("id")
+                                    End If
                                 End With
                             End If
                         End If
@@ -201,9 +212,9 @@ Partial Public Class frmAsientoImpuestos
         ' An empty cuotaRe was set to 0 above, which converts to the string "0". Any other text,
         ' including a zero written differently, still posts a line.
         If cuotaRe <> "0" Then
-            ' The surcharge is posted on the subaccount held in idCuentaIva, with VAT 0 and the
+            ' The surcharge is posted on the VAT subaccount found before any reversal, with VAT 0 and the
             ' surcharge rate.
-            execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, iva, re, ret, modelos, linea) VALUES (" & idasiento & ", " & idCuentaIva & ", '" & conceptoSql & "', '" & formatoDecimalDb(cuotaRe) & "', '" & idtipooperacion & "', '" & "0" & "', '" & formatoDecimalDb(re) & "', '" & "0" & "', '" & "303,390" & "', " & linea & ") ", bdEmpresaServer)
+            execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, iva, re, ret, modelos, linea) VALUES (" & idasiento & ", " & idCuentaRe & ", '" & conceptoSql & "', '" & formatoDecimalDb(cuotaRe) & "', '" & idtipooperacion & "', '" & "0" & "', '" & formatoDecimalDb(re) & "', '" & "0" & "', '" & "303,390" & "', " & linea & ") ", bdEmpresaServer)
         End If
         If cuotaRet <> "0" Then
             ' The withholding line drops the VAT return forms 303 and 390 from the list and keeps
