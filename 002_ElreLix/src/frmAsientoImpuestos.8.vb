@@ -234,6 +234,7 @@ Partial Public Class frmAsientoImpuestos
 
     Private Sub txtTipoOperacion2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles txtTipoOperacion2.SelectedIndexChanged
         If txtTipoOperacion2.Focused = True Then
+            txtTipoIva2.Text = ivaOperacion(txtTipoOperacion2.Text, txtTipoIva2.Text, txtFecha.Text & lbejercicio.Text)
             calcularLinea(txtTipoOperacion2.Text, txtBase2.Text, txtTipoIva2.Text, txtTipoRe2.Text, txtTipoRet2.Text, 2)
             asignarModelos()
         End If
@@ -317,11 +318,12 @@ Partial Public Class frmAsientoImpuestos
             .txtActividad.SelectedValue = 0
             .strCuenta = ""
             .cargarListado()
-            ' Owning the form keeps it above this one and ties its lifetime to this form.
+            ' Owning the form keeps it above this one while it is open.
             ' ShowDialog blocks until the user closes it.
             AddOwnedForm(form)
             .StartPosition = FormStartPosition.CenterParent
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
