@@ -29,6 +29,7 @@ Partial Public Class frmAsientoImpuestos
             Catch ex As Exception
 
             End Try
+            If IsNothing(cif) Then cif = ""
 
             ' Only these two document types set the account base, the party lookup and the
             ' operation text.
@@ -72,7 +73,7 @@ Partial Public Class frmAsientoImpuestos
                 ' The party is saved only when both the name and the cif cell are non-empty. The
                 ' concept is the name followed by whichever surnames are mapped and present,
                 ' separated by spaces.
-                If .Range(rwImportacion.Item("nombre") & filaImportacion).Value.ToString <> "" And .Range(rwImportacion.Item("cif") & filaImportacion).Value.ToString <> "" Then
+                If Not IsNothing(.Range(rwImportacion.Item("nombre") & filaImportacion).Value) AndAlso (.Range(rwImportacion.Item("nombre") & filaImportacion).Value.ToString <> "" And .Range(rwImportacion.Item("cif") & filaImportacion).Value.ToString <> "") Then
                     Dim concepto As String = .Range(rwImportacion.Item("nombre") & filaImportacion).Value.ToString
                     If rwImportacion.Item("apellido1") <> "" Then
                         If Not IsNothing(.Range(rwImportacion.Item("apellido1") & filaImportacion).Value) Then
@@ -223,7 +224,7 @@ Partial Public Class frmAsientoImpuestos
             End If
 
             calcularLinea(txtTipoOperacion1.Text, txtBase1.Text, txtTipoIva1.Text, txtTipoRe1.Text, txtTipoRet1.Text, 1)
-            If Not IsNothing(.Range(rwImportacion.Item("numerofactura") & filaImportacion + 1).Value) Then
+            If rwImportacion.Item("numerofactura") <> "" AndAlso Not IsNothing(.Range(rwImportacion.Item("numerofactura") & filaImportacion + 1).Value) Then
                 Dim cif2 As String = ""
                 Try
                     If Not IsNothing(.Range(rwImportacion.Item("cif") & filaImportacion + 1).Value) Then
@@ -251,7 +252,7 @@ Partial Public Class frmAsientoImpuestos
 
                 End If
             End If
-            If Not IsNothing(.Range(rwImportacion.Item("numerofactura") & filaImportacion + 1).Value) Then
+            If rwImportacion.Item("numerofactura") <> "" AndAlso Not IsNothing(.Range(rwImportacion.Item("numerofactura") & filaImportacion + 1).Value) Then
                 Dim cif3 As String = ""
                 Try
                     If Not IsNothing(.Range(rwImportacion.Item("cif") & filaImportacion + 1).Value) Then
