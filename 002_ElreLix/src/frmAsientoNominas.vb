@@ -205,8 +205,8 @@ Public Class frmAsientoNominas
                     ' credit.
                     Dim arr As String() = asistente(lvAsiento).Split("|")
                     txtSubcuenta.Text = arr(0)
-                    cargarSubCuenta()
                     txtConcepto.Text = arr(1)
+                    cargarSubCuenta()
                     txtDebe.Text = arr(2)
                     txtHaber.Text = arr(3)
                     txtSubcuenta.Focus()
@@ -488,6 +488,7 @@ Public Class frmAsientoNominas
         ' 6 is vbYes.
         If Resp = 6 Then
             lvAsiento.Items.RemoveAt(lvAsiento.SelectedIndices(0))
+            calcularDescuadre()
         End If
     End Sub
 
