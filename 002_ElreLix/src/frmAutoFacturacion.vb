@@ -161,7 +161,7 @@ Public Class frmAutoFacturacion
 
                         ' Example: cantidad 2, precio 50, IVA 21, retención 15 gives 100 + 21 − 15
                         ' = 106.
-                        totalLinea = totalLinea + tbVerCuotas.Rows(j).Item("cantidad") * tbVerCuotas.Rows(j).Item("precio") + tbVerCuotas.Rows(j).Item("cantidad") * tbVerCuotas.Rows(j).Item("precio") * porc_iva / 100 - tbVerCuotas.Rows(j).Item("cantidad") * tbVerCuotas.Rows(j).Item("precio") * retencion / 100
+                        totalLinea = totalLinea + tbVerCuotas.Rows(j).Item("cantidad") * tbVerCuotas.Rows(j).Item("precio") * (1 - tbVerCuotas.Rows(j).Item("dto") / 100) + tbVerCuotas.Rows(j).Item("cantidad") * tbVerCuotas.Rows(j).Item("precio") * (1 - tbVerCuotas.Rows(j).Item("dto") / 100) * porc_iva / 100 - tbVerCuotas.Rows(j).Item("cantidad") * tbVerCuotas.Rows(j).Item("precio") * (1 - tbVerCuotas.Rows(j).Item("dto") / 100) * retencion / 100
                         If tbVerCuotas.Rows(j).Item("periodicidad") = "MENSUAL" Then fecha1 = CDate(fecha1).AddMonths(1)
                         If tbVerCuotas.Rows(j).Item("periodicidad") = "BIMENSUAL" Then fecha1 = CDate(fecha1).AddMonths(2)
                         If tbVerCuotas.Rows(j).Item("periodicidad") = "TRIMESTRAL" Then fecha1 = CDate(fecha1).AddMonths(3)
@@ -390,7 +390,9 @@ Public Class frmAutoFacturacion
                             ' 180. With IVA 21, cuotaIva is 37.80. With retención 15,
                             ' cuotaRetencion is −27.
                             Dim total As Double = subtotal - (subtotal * dto / 100)
-                            Dim porc_iva As Double = ivaValor(tbVerCuotas.Rows(j).Item("iva"), formatoFechaDb(fechaFactura))
+                            Dim porc_iva As Double = 0
+                            Dim ivaSacado As String = ivaValor(tbVerCuotas.Rows(j).Item("iva"), formatoFechaDb(fechaFactura))
+                            If ivaSacado <> "" Then porc_iva = ivaSacado
                             Dim cuotaIva As Double = total * porc_iva / 100
                             Dim porc_retencion As Double = 0
                             ' An empty retencion code means 0 %.
@@ -435,7 +437,7 @@ Public Class frmAutoFacturacion
                     ' same client, date and activity filter is deleted, so none is invoiced twice.
                     For j As Integer = 0 To tbPendientes.Rows.Count - 1
 
-                        Dim porc_iva As Double, porc_retencion As Double
+                        Dim porc_iva As Double = 0, porc_retencion As Double = 0
                         If ivaValor(tbPendientes.Rows(j).Item("iva"), formatoFechaDb(fechaFactura)) <> "" Then porc_iva = ivaValor(tbPendientes.Rows(j).Item("iva"), formatoFechaDb(fechaFactura))
                         If retencionValor(tbPendientes.Rows(j).Item("retencion"), formatoFechaDb(fechaFactura)) <> "" Then porc_retencion = retencionValor(tbPendientes.Rows(j).Item("retencion"), formatoFechaDb(fechaFactura))
 
@@ -522,8 +524,8 @@ Public Class frmAutoFacturacion
                             conceptoRecibo = fp & "º pago de " & rwCliente.Item("numpagos") & " correspondiente a la factura " & NumFactura & " del " & Format(CDate(fechaFactura), "dddd, d 'de' MMMM 'de' yyyy")
                         End If
 
-                        execSql("INSERT INTO ing_recibos (idfactura, numero, localidad, importe, fecha, vencimiento,  concepto,  formapago, iban, idcliente, plazo, situacion)" &
-        "VALUES(" & idFactura & ", '" & nuevoNumRecibo & "', '" & textoSql(rwCliente.Item("poblacion")) & "', '" & formatoDecimalDb(importeLinea) & "', '" & textoSql(formatoFechaDb(fechaFactura)) & "', '" & textoSql(formatoFechaDb(fechaPago)) & "', '" & textoSql(conceptoRecibo) & "', '" & textoSql(rwCliente.Item("formapago")) & "', '" & textoSql(rwCliente.Item("iban")) & "', " & rwCliente.Item("id") & ", '" & fp & "', 'Pte de cobro')", bdEmpresaServer)
+                        execSql("INSERT INTO ing_recibos (idfactura, numero, localidad, importe, fecha, vencimiento,  concepto,  formapago, iban, idcliente, plazo, situacion, idactividad)" &
+        "VALUES(" & idFactura & ", '" & nuevoNumRecibo & "', '" & textoSql(rwCliente.Item("poblacion")) & "', '" & formatoDecimalDb(importeLinea) & "', '" & textoSql(formatoFechaDb(fechaFactura)) & "', '" & textoSql(formatoFechaDb(fechaPago)) & "', '" & textoSql(conceptoRecibo) & "', '" & textoSql(rwCliente.Item("formapago")) & "', '" & textoSql(rwCliente.Item("iban")) & "', " & rwCliente.Item("id") & ", '" & fp & "', 'Pte de cobro', " & actividad & ")", bdEmpresaServer)
                     Next
                 End If
 
