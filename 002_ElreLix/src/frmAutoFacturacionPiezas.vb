@@ -14,7 +14,7 @@ Public Class frmAutoFacturacionPiezas
         lvListado.Items.Clear()
         ' This returns one row per customer, summing the non-deleted notes ready to bill dated on
         ' or before the chosen date.
-        Dim tbCliente As DataTable = consultar("SELECT ing_albaranesPiezas.idcliente, ing_clientes.cif, CONCAT(ing_clientes.nombre,' ', ing_clientes.apellido1,' ', ing_clientes.apellido2) cliente, sum(ing_albaranesPiezas.total) totalFactura FROM ing_albaranesPiezas JOIN ing_clientes ON ing_albaranesPiezas.idcliente=ing_clientes.id WHERE ing_albaranesPiezas.estado='PREPARADO FACTURAR' AND ing_albaranesPiezas.fecha<='" & fecha & "' AND ing_albaranesPiezas.papelera=0 GROUP BY ing_albaranesPiezas.idcliente", bdEmpresaServer)
+        Dim tbCliente As DataTable = consultar("SELECT ing_albaranesPiezas.idcliente, ing_clientes.cif, CONCAT(ing_clientes.nombre,' ', ing_clientes.apellido1,' ', ing_clientes.apellido2) cliente, sum(ing_albaranesPiezas.total) totalFactura FROM ing_albaranesPiezas JOIN ing_clientes ON ing_albaranesPiezas.idcliente=ing_clientes.id WHERE ing_albaranesPiezas.estado='PREPARADO FACTURAR' AND ing_albaranesPiezas.fecha<='" & fecha & "' AND ing_albaranesPiezas.idactividad=" & Val(txtActividad.SelectedValue) & " AND ing_albaranesPiezas.papelera=0 GROUP BY ing_albaranesPiezas.idcliente", bdEmpresaServer)
 
         'Cargamos por defecto todos los clientes con el check
         For i As Integer = 0 To tbCliente.Rows.Count - 1 Step +1
@@ -109,15 +109,22 @@ Public Class frmAutoFacturacionPiezas
     End Sub
 
     Private Sub btnAceptar_Click(sender As Object, e As EventArgs) Handles btnAceptar.Click
+        If bgwFacturar.IsBusy Then Exit Sub
+        Dim clientesMarcados(lvListado.Items.Count - 1) As String
+        For i As Integer = 0 To lvListado.Items.Count - 1
+            If lvListado.Items(i).Checked = True Then clientesMarcados(i) = lvListado.Items(i).Text
+        Next
         frmProgreso.Show()
         frmProgreso.pbProceso.Maximum = lvListado.Items.Count
-        bgwFacturar.RunWorkerAsync()
+        bgwFacturar.RunWorkerAsync(New Object() {txtFecha.Text, txtActividad.SelectedValue, clientesMarcados})
     End Sub
 
     Private Sub bgwFacturar_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwFacturar.DoWork
-        Dim fechaFactura As Date = txtFecha.Text
+        Dim argumentos As Object() = e.Argument
+        Dim clientesMarcados As String() = argumentos(2)
+        Dim fechaFactura As Date = argumentos(0)
 
-        Dim idactividad As Integer = txtActividad.SelectedValue
+        Dim idactividad As Integer = argumentos(1)
         Dim maxdeNumero As Integer = 1
         Dim tbCamposCliente As DataRow
         Dim idfactura As Integer = 0
@@ -127,18 +134,18 @@ Public Class frmAutoFacturacionPiezas
         ' Underscores are removed from the activity's invoice series before it is stored.
         serieFactura = serieFactura.Replace("_", "")
 
-        For i As Integer = 0 To lvListado.Items.Count - 1 Step +1
-            If lvListado.Items(i).Checked = True Then
+        For i As Integer = 0 To clientesMarcados.Length - 1 Step +1
+            If clientesMarcados(i) IsNot Nothing Then
                 ' The invoice number is the highest number in the invoice's calendar year for this
                 ' activity plus one, for example 41 gives 42. It is queried again for each ticked
                 ' customer so it counts the invoice inserted for the previous customer. When
                 ' nothing matches, maxdeNumero keeps its current value, which is 1 on the first
                 ' customer.
-                Dim rwMaxdeNumero As DataRow = consultar("SELECT MAX(numero) MaxDenumero FROM ing_facturasPiezas WHERE " & " fecha BETWEEN '" & fechaFactura.Year & "-01-01' and '" & fechaFactura.Year & "-12-31' AND serie=''  AND ing_facturasPiezas.idactividad=" & idactividad & " AND papelera=0", bdEmpresaServer).Rows(0)
+                Dim rwMaxdeNumero As DataRow = consultar("SELECT MAX(numero) MaxDenumero FROM ing_facturasPiezas WHERE " & " fecha BETWEEN '" & fechaFactura.Year & "-01-01' and '" & fechaFactura.Year & "-12-31' AND serie='" & textoSql(serieFactura) & "'  AND ing_facturasPiezas.idactividad=" & idactividad & " AND papelera=0", bdEmpresaServer).Rows(0)
                 If IsDBNull(rwMaxdeNumero.Item("MaxDenumero")) = False Then
                     maxdeNumero = rwMaxdeNumero.Item("MaxDenumero") + 1
                 End If
-                Dim cliente As Integer = (lvListado.Items(i).Text)
+                Dim cliente As Integer = (clientesMarcados(i))
                 ' The payment fields of the new invoice are copied from this customer row.
                 tbCamposCliente = consultar("SELECT * FROM ing_clientes WHERE id=" & cliente & "", bdEmpresaServer).Rows(0)
                 execSql("INSERT INTO ing_facturasPiezas (fecha, numero, serie, idcliente, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idactividad, idusuario, sincronizado) " & "VALUES ('" & formatoFechaDb(fechaFactura) & "', '" & maxdeNumero & "', '" & textoSql(serieFactura) & "', '" & tbCamposCliente.Item("id") & "',  '" & textoSql(tbCamposCliente.Item("formapago")) & "',  " & tbCamposCliente.Item("numpagos") & ", '" & textoSql(tbCamposCliente.Item("pago1")) & "', '" & textoSql(tbCamposCliente.Item("pago2")) & "', '" & textoSql(tbCamposCliente.Item("pago3")) & "', '" & textoSql(tbCamposCliente.Item("pago4")) & "', '" & textoSql(tbCamposCliente.Item("iban")) & "', " & tbCamposCliente.Item("imprimircuentaempresa") & ",  " & idactividad & ",  " & RWUSUARIOACTIVO.Item("id") & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
@@ -216,6 +223,9 @@ Public Class frmAutoFacturacionPiezas
 
     Private Sub bgwFacturar_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwFacturar.RunWorkerCompleted
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation)
+        End If
         Me.Dispose()
     End Sub
 
