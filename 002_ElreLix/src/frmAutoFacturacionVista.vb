@@ -104,8 +104,10 @@ Public Class frmAutoFacturacionVista
                 Dim fecha1 As String = dtCuotas.Rows(i)("proximo")
                 ' Emits one line per due period, from proximo up to and including fecha. Example:
                 ' a MENSUAL fee due on day 15, three months before fecha, gives four lines. The
-                ' loop ends only when one of the periodicities below moves fecha1 past fecha.
+                ' loop ends when one of the periodicities below moves fecha1 past fecha, or after
+                ' one line when the periodicity is none of them.
                 While CDate(fecha1) <= fecha
+                    Dim fechaAnterior As String = fecha1
                     Dim idCuota As Integer = CInt(dtCuotas.Rows(i)("id"))
                     ' The concept uses each period's own date, so @M and @A name that period's
                     ' month and year.
@@ -150,6 +152,10 @@ Public Class frmAutoFacturacionVista
 
                     If dtCuotas.Rows(i)("periodicidad") = "ANUAL" Then
                         fecha1 = CDate(fecha1).AddYears(1)
+                    End If
+
+                    If fecha1 = fechaAnterior Then
+                        Exit While
                     End If
                 End While
             Next
