@@ -1,7 +1,8 @@
 Public Class frmBuscarReserva
     Dim tbReservas As DataTable
     Friend Sub cargarDatos()
-        ' CDate throws if a date box holds text it cannot parse, so nothing is reloaded.
+        ' If a date box holds text that is not a date, nothing is reloaded.
+        If Not IsDate(txtDesdeFecha.Text) OrElse Not IsDate(txtHastaFecha.Text) Then Exit Sub
         Dim desdeFechaDb As String = formatoFechaDb(CDate(txtDesdeFecha.Text))
         Dim hastaFechaDb As String = formatoFechaDb(CDate(txtHastaFecha.Text))
         ' Doubles backslashes and single quotes so the search text stays inside the quoted LIKE
