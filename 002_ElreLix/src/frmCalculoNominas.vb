@@ -426,19 +426,20 @@ Public Class frmCalculoNominas
                 Dim idNomina As Integer = RepositorioNominas.GuardarNomina(
                     CInt(dr("idnomina")), CInt(dr("idobrero")), CInt(dr("idcontrato")),
                     kv.Value.Datos, kv.Value.Resultado, formaPago, iban, idActividad)
+                dr("idnomina") = idNomina
 
                 ' An exception here goes to the outer Catch: the row shows an error and is not
                 ' counted, although GuardarNomina has already run.
                 generarRecibo(idNomina, kv.Value.Resultado.LiquidoPercibir, formaPago, iban, idActividad)
 
                 ' El asiento es accesorio: si falla, la nómina queda guardada igualmente.
+                dr("estado") = "Guardada"
                 Try
                     modContabilidad.nomina(idNomina)
                 Catch ex As Exception
                     dr("estado") = "Guardada (sin asiento: " & ex.Message & ")"
                 End Try
 
-                dr("idnomina") = idNomina
                 ' Keeps the "sin asiento" message set just above instead of overwriting it with
                 ' "Guardada".
                 If Not dr("estado").ToString().StartsWith("Guardada (sin") Then dr("estado") = "Guardada"
