@@ -8,6 +8,14 @@ Public Class frmCalendario
     Public Sub cargarMes()
         ' This also removes lbDestino from the panel, but the field still holds it, so its Text
         ' keeps choosing the click target.
+        For n As Integer = pnCalendario.Controls.Count - 1 To 0 Step -1
+            Dim c As Control = pnCalendario.Controls(n)
+            If TypeOf c Is Button Then
+                Dim f As Font = c.Font
+                c.Dispose()
+                f.Dispose()
+            End If
+        Next
         pnCalendario.Controls.Clear()
         'obtenemos el dia de la semana en el que comienza el mes actual
         Dim diasemana As Integer
