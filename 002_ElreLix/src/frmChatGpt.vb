@@ -11,7 +11,7 @@ Public Class frmChatGpt
 
     Private Sub añadirMensaje()
         Dim mensaje As String = txtMensaje.Text
-        If mensaje <> "" Then
+        If mensaje <> "" AndAlso Not bgwChat.IsBusy Then
             With dgvChat
                 ' Read the count before adding: with AllowUserToAddRows off it equals the new
                 ' row's index.
@@ -35,15 +35,18 @@ Public Class frmChatGpt
                 idAtv = dt.Rows.Item(i).Item("id")
                 Dim pathImg As String = RWCONTROL.Item("webservice") & "/archivo/"
                 Try
-                    Dim wc As New WebClient()
-                    Dim asegurarBytes = wc.DownloadData(pathImg & "emp_" & IDEMPRESAACTIVA & "/logo_atv" & idAtv)
-                    Dim ms As New MemoryStream(asegurarBytes)
-                    logoEmpresa = Image.FromStream(ms)
-                    Dim Ancho As Integer = 50
-                    Dim Alto As Integer = 50
-                    ' Scaled to 50x50 regardless of aspect ratio; the 30-wide column zooms it
-                    ' down.
-                    logoEmpresa = logoEmpresa.GetThumbnailImage(Ancho, Alto, Nothing, System.IntPtr.Zero)
+                    Using wc As New WebClient()
+                        Dim asegurarBytes = wc.DownloadData(pathImg & "emp_" & IDEMPRESAACTIVA & "/logo_atv" & idAtv)
+                        Using ms As New MemoryStream(asegurarBytes)
+                            Using original As Image = Image.FromStream(ms)
+                                Dim Ancho As Integer = 50
+                                Dim Alto As Integer = 50
+                                ' Scaled to 50x50 regardless of aspect ratio; the 30-wide column zooms it
+                                ' down.
+                                logoEmpresa = original.GetThumbnailImage(Ancho, Alto, Nothing, System.IntPtr.Zero)
+                            End Using
+                        End Using
+                    End Using
                 Catch ex As Exception
                 End Try
                 ' Only the first activity marked principal supplies the logo.
@@ -71,6 +74,7 @@ Public Class frmChatGpt
     ''' Runs on the UI thread, so the grid can be updated here.
     ''' </summary>
     Private Sub bgwChat_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bgwChat.RunWorkerCompleted
+        If Me.IsDisposed OrElse dgvChat.IsDisposed Then Exit Sub
         Dim respuesta As String = e.Result.ToString
         With dgvChat
             Dim i As Integer = .Rows.Count
