@@ -94,6 +94,9 @@ Public Class frmCobrarTpv
     End Sub
 
     Private Sub btn5e_Click(sender As Object, e As EventArgs) Handles btn5e.Click
+        If pnTarjeta.BackColor = Color.Blue Then
+            txtCobro.Text = ""
+        End If
         Dim importe As Double
         If txtCobro.Text <> "" Then importe = CDbl(txtCobro.Text)
         txtCobro.Text = FormatNumber(importe + CDbl("5,00"))
@@ -342,10 +345,10 @@ Public Class frmCobrarTpv
         i += 1
         bgwFacturar.ReportProgress(i)
         Dim rwCliente As DataRow = modConexionServer.consultar("Select * FROM ing_clientes WHERE id=" & (rwAlbaran("idcliente")) & "", bdEmpresaServer).Rows(0)
-        Dim nombreCliente As String = (rwCliente("nombre") & " " & rwCliente("apellido1") & " " & rwCliente("apellido1")).ToString.Trim
+        Dim nombreCliente As String = (rwCliente("nombre") & " " & rwCliente("apellido1") & " " & rwCliente("apellido2")).ToString.Trim
         i += 1
         bgwFacturar.ReportProgress(i)
-        execSql("INSERT INTO ing_facturas(fecha, numero, serie, idcliente, cif, cliente, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idactividad, idusuario, sincronizado)VALUES ('" & formatoFechaDb(fecha) & "', '" & numFactura & "', '" & serieAsignada & "', '" & rwCliente("id") & "', '" & rwCliente("cif") & "', '" & nombreCliente & "', 'EFECTIVO', 0, '', '', '', '', '', False, " & rwActividadTrabajo("id") & ", " & rwUsuarioActivo("id") & ", '" & formatoFechaHoraDb(DateTime.Now) & "')", bdEmpresaServer)
+        execSql("INSERT INTO ing_facturas(fecha, numero, serie, idcliente, cif, cliente, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idactividad, idusuario, sincronizado)VALUES ('" & formatoFechaDb(fecha) & "', '" & numFactura & "', '" & serieAsignada & "', '" & rwCliente("id") & "', '" & rwCliente("cif") & "', '" & nombreCliente.Replace("'", "''") & "', 'EFECTIVO', 0, '', '', '', '', '', False, " & rwActividadTrabajo("id") & ", " & rwUsuarioActivo("id") & ", '" & formatoFechaHoraDb(DateTime.Now) & "')", bdEmpresaServer)
         maxId = modConexionServer.consultar("SELECT Max(ing_facturas.id) AS MaxDeid FROM ing_facturas WHERE idusuario=" & rwUsuarioActivo("id") & "", bdEmpresaServer).Rows(0)("MaxDeid")
         i += 1
         bgwFacturar.ReportProgress(i)
@@ -362,7 +365,7 @@ Public Class frmCobrarTpv
                 End If
             End If
 
-            execSql("INSERT INTO ing_facturaspartidas (idfactura, referencia, concepto, detalle, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion, origen, idorigen) VALUES(" & maxId & ", '" & rwPartidas.Rows(r)("referencia") & "', '" & rwPartidas.Rows(r)("concepto") & strLote & "', '" & rwPartidas.Rows(r)("detalle") & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("cantidad")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("precio")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("subtotal")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("dto")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("total")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("iva")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("cuotaiva")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("retencion")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("cuotaretencion")) & "', 'ALBARAN', " & idAlbaran & ")", bdEmpresaServer)
+            execSql("INSERT INTO ing_facturaspartidas (idfactura, referencia, concepto, detalle, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion, origen, idorigen) VALUES(" & maxId & ", '" & rwPartidas.Rows(r)("referencia") & "', '" & (rwPartidas.Rows(r)("concepto") & strLote).ToString.Replace("'", "''") & "', '" & rwPartidas.Rows(r)("detalle") & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("cantidad")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("precio")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("subtotal")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("dto")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("total")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("iva")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("cuotaiva")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("retencion")) & "', '" & formatoDecimalDb(rwPartidas.Rows(r)("cuotaretencion")) & "', 'ALBARAN', " & idAlbaran & ")", bdEmpresaServer)
             'recargo sobre el total
             If Not IsDBNull(rwCliente("recargo")) Then
                 If rwCliente("recargo") = True Then
