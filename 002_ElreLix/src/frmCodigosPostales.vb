@@ -28,6 +28,7 @@ GROUP BY codigo, poblacion, provincia ORDER BY codigo, poblacion", bdComunServer
         ' Rows are read by index on demand, so the table and the list size must always be replaced
         ' together.
         lvListado.VirtualListSize = tbCodigosPostales.Rows.Count
+        lvListado.Invalidate()
     End Sub
 
     Private Sub lvListado_RetrieveVirtualItem(sender As Object, e As RetrieveVirtualItemEventArgs)
