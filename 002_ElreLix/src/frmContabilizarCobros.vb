@@ -36,7 +36,7 @@ order by ing_reciboscobros.fecha", bdEmpresaServer)
             lv.SubItems.Add(FormatNumber(f("importe"), -1))
             lv.SubItems.Add(f("nombrecomercial").ToString)
             lv.SubItems.Add(f("idactividad").ToString)
-            lv.SubItems.Add(f("idSubcuentaCliente"))
+            lv.SubItems.Add(f("idSubcuentaCliente").ToString)
 
             lvListado.Items.Add(lv)
         Next
@@ -48,14 +48,25 @@ order by ing_reciboscobros.fecha", bdEmpresaServer)
         frmProgreso.Show()
         Dim total As Integer = lvListado.Items.Count
         frmProgreso.pbProceso.Maximum = total
-        bgwContabilizar.RunWorkerAsync()
+        ' Unticked rows are kept as Nothing so that positions still match the row count.
+        Dim filas As New List(Of ListViewItem)
+        For index As Integer = 0 To total - 1
+            If lvListado.Items(index).Checked Then
+                filas.Add(lvListado.Items(index))
+            Else
+                filas.Add(Nothing)
+            End If
+        Next
+        btnContabilizar.Enabled = False
+        bgwContabilizar.RunWorkerAsync(filas)
     End Sub
 
     Private Sub bgwContabilizar_DoWork(sender As Object, e As DoWorkEventArgs) Handles bgwContabilizar.DoWork
-        For index As Integer = 0 To lvListado.Items.Count - 1
-            If lvListado.Items(index).Checked Then
-                Dim id As Integer = lvListado.Items(index).Text
-                contabilizar(lvListado.Items(index))
+        Dim filas As List(Of ListViewItem) = CType(e.Argument, List(Of ListViewItem))
+        For index As Integer = 0 To filas.Count - 1
+            If filas(index) IsNot Nothing Then
+                Dim id As Integer = filas(index).Text
+                contabilizar(filas(index))
             End If
             ' The value passed is the row index rather than a percentage, which matches the bar
             ' maximum set to the row count.
