@@ -31,12 +31,18 @@ Public Class frmContabilizarFactura
         ' every row. With 5 rows the worker reports 0 to 4.
         Dim maximo As Integer = lvListado.Items.Count
         frmProgreso.pbProceso.Maximum = maximo
-        bgwContabilizar.RunWorkerAsync()
+        ' Ticked rows carry their invoice id; unticked rows stay Nothing.
+        Dim ids(maximo - 1) As String
+        For i As Integer = 0 To maximo - 1
+            If lvListado.Items(i).Checked = True Then ids(i) = lvListado.Items(i).Text
+        Next
+        bgwContabilizar.RunWorkerAsync(ids)
     End Sub
     Private Sub bgwContabilizar_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwContabilizar.DoWork
-        For i As Integer = 0 To lvListado.Items.Count - 1
-            If lvListado.Items(i).Checked = True Then
-                Dim idfac As Integer = CInt(lvListado.Items(i).Text)
+        Dim ids As String() = DirectCast(e.Argument, String())
+        For i As Integer = 0 To ids.Length - 1
+            If ids(i) IsNot Nothing Then
+                Dim idfac As Integer = CInt(ids(i))
                 ' The flag is set only after facturaIngresos returns for that invoice.
                 facturaIngresos(idfac)
                 execSql("UPDATE ing_facturas SET contabilizado=1 WHERE id=" & idfac & " ", bdEmpresaServer)
@@ -48,6 +54,12 @@ Public Class frmContabilizarFactura
         frmProgreso.progreso(e.ProgressPercentage)
     End Sub
     Private Sub bgwContabilizar_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwContabilizar.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            frmProgreso.Close()
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation)
+            cargarListado()
+            Return
+        End If
         ' This reads the ticks, so it must run before Dispose.
         eliminarNotificacion()
         frmProgreso.Close()
