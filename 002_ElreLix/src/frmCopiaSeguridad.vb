@@ -21,7 +21,7 @@ Public Class frmCopiaSeguridad
         End If
         lvEmpresas.Items.Clear()
         ' The list is cleared first, so item f matches row f. Item text is the company id, which
-        ' DoWork reads back to build the database name.
+        ' is passed to DoWork to build the database name.
         For f As Integer = 0 To filtrado.Rows.Count - 1
             lvEmpresas.Items.Add(filtrado.Rows(f)("id"))
             lvEmpresas.Items(f).Checked = chTodos.Checked
@@ -48,14 +48,22 @@ Public Class frmCopiaSeguridad
     End Sub
 
     Private Sub btnAceptar_Click(sender As Object, e As EventArgs) Handles btnAceptar.Click
+        If bgwBackup.IsBusy Then Return
         frmProgreso.Show()
         Dim t As Integer = lvEmpresas.Items.Count
         frmProgreso.pbProceso.Maximum = t
-        bgwBackup.RunWorkerAsync()
+        Dim empresas As New List(Of Object())
+        For Each item As ListViewItem In lvEmpresas.Items
+            empresas.Add(New Object() {item.Checked, item.Text, item.SubItems.Item(2).Text})
+        Next
+        bgwBackup.RunWorkerAsync(New Object() {txtRuta.Text, empresas})
     End Sub
 
     Private Sub bgwBackup_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwBackup.DoWork
-        Dim rutaDestino As String = txtRuta.Text
+        Dim argumentos As Object() = CType(e.Argument, Object())
+        Dim rutaDestino As String = CStr(argumentos(0))
+        Dim empresas As List(Of Object()) = CType(argumentos(1), List(Of Object()))
+        Dim fallos As New List(Of String)
         Dim bd As String = USUARIOSERVIDOR & "_god_comun"
         ' The hour has no leading zero, so 9 AM gives 9mmss and 9 PM gives 21mmss.
         Dim nombreDir As String = Format(Date.Now(), "yyyy.MM.dd_Hmmss")
@@ -69,19 +77,20 @@ Public Class frmCopiaSeguridad
             copiaSeguridad(bd, directorio, bd)
         End If
 
-        For i As Integer = 0 To lvEmpresas.Items.Count - 1
-            If (lvEmpresas.Items(i).Checked = True) Then
-                Dim idEmpresa As Integer = lvEmpresas.Items(i).Text
+        For i As Integer = 0 To empresas.Count - 1
+            If (CBool(empresas(i)(0)) = True) Then
+                Dim idEmpresa As Integer = CInt(empresas(i)(1))
                 Dim bdEmpresa As String = USUARIOSERVIDOR & "_god_emp" & idEmpresa
                 ' The CIF from the third column (id, name, CIF) names the dump file.
-                Dim cifEmpresa As String = lvEmpresas.Items(i).SubItems.Item(2).Text
-                ' A failing company is only written to the console, and the loop goes on with the
-                ' next one.
+                Dim cifEmpresa As String = CStr(empresas(i)(2))
+                ' A failing company is recorded and reported when the job ends, and the loop goes
+                ' on with the next one.
                 Try
                     copiaSeguridad(bdEmpresa, directorio, cifEmpresa)
                     descargarDirectorioServidor(directorio, cifEmpresa)
                 Catch ex As Exception
                     Console.WriteLine(ex.Message)
+                    fallos.Add(cifEmpresa & ": " & ex.Message)
                 End Try
             End If
 
@@ -89,6 +98,7 @@ Public Class frmCopiaSeguridad
             ' item count. Unchecked rows also advance it.
             bgwBackup.ReportProgress(i)
         Next
+        e.Result = fallos
     End Sub
 
     Private Sub descargarDirectorioServidor(ByVal directorio As String, ByVal cifEmpresa As String)
@@ -120,5 +130,10 @@ Public Class frmCopiaSeguridad
         ' Runs whether the work ended normally or with an error, so the progress window always
         ' closes.
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then
+            MessageBox.Show("Error al realizar la copia de seguridad: " & e.Error.Message)
+        ElseIf e.Result IsNot Nothing AndAlso CType(e.Result, List(Of String)).Count > 0 Then
+            MessageBox.Show("No se pudo copiar: " & Environment.NewLine & String.Join(Environment.NewLine, CType(e.Result, List(Of String))))
+        End If
     End Sub
 End Class
