@@ -193,6 +193,7 @@ GROUP BY j.fecha ORDER BY j.fecha", bdEmpresaServer)
                     If columna = 0 Then Exit Select
                     Dim mes As Integer = e.RowIndex + 1
                     Dim ejercicio As Integer = udEjercicio.Value
+                    If columna > Date.DaysInMonth(ejercicio, mes) Then Exit Select
                     ' The column index is used directly as the day of the month.
                     fechaSeleccionada = New Date(ejercicio, mes, columna).ToShortDateString
                     cargarJornadasSeleccion()
@@ -298,6 +299,7 @@ GROUP BY j.fecha ORDER BY j.fecha", bdEmpresaServer)
             If celda.Style.BackColor = lbDiaLibre.BackColor Then Continue For
             Dim dia As Integer = celda.ColumnIndex
             Dim mes As Integer = celda.RowIndex + 1
+            If dia > Date.DaysInMonth(ejercicio, mes) Then Continue For
             celda.Style.BackColor = lbDiaVacaciones.BackColor
             Dim fecha As Date = New Date(ejercicio, mes, dia).ToShortDateString
             ' One row is inserted per selected cell, with the date taken from the cell's row and
@@ -315,12 +317,15 @@ GROUP BY j.fecha ORDER BY j.fecha", bdEmpresaServer)
             Dim dia As Integer = celda.ColumnIndex
             If dia = 0 Then Continue For
             Dim mes As Integer = celda.RowIndex + 1
+            If dia > Date.DaysInMonth(ejercicio, mes) Then Continue For
             Dim fecha As Date = New Date(ejercicio, mes, dia).ToShortDateString
             If celda.ColumnIndex = 0 Then Continue For
-            ' Only the holiday and absent colours trigger a delete, each from its own table. Any
+            ' Only the holiday, day-off and absent colours trigger a delete, each from its table. Any
             ' other colour is simply repainted as a working day.
             If celda.Style.BackColor = lbDiaLaborable.BackColor Then Continue For
             Select Case True
+                Case celda.Style.BackColor = lbDiaLibre.BackColor
+                    execSql("DELETE FROM rrhh_diasLibres WHERE idobrero=" & lid & " AND fecha='" & formatoFechaDb(fecha) & "'", bdEmpresaServer)
                 Case celda.Style.BackColor = lbDiaVacaciones.BackColor
                     execSql("DELETE FROM rrhh_diasLibres WHERE idobrero=" & lid & " AND fecha='" & formatoFechaDb(fecha) & "'", bdEmpresaServer)
                 Case celda.Style.BackColor = lbDiaAusente.BackColor
@@ -432,6 +437,7 @@ GROUP BY j.fecha ORDER BY j.fecha", bdEmpresaServer)
             If celda.Style.BackColor = lbDiaLibre.BackColor Then Continue For
             Dim dia As Integer = celda.ColumnIndex
             Dim mes As Integer = celda.RowIndex + 1
+            If dia > Date.DaysInMonth(ejercicio, mes) Then Continue For
             celda.Style.BackColor = lbDiaLibre.BackColor
             Dim fecha As Date = New Date(ejercicio, mes, dia).ToShortDateString
             execSql("INSERT INTO rrhh_diasLibres (idobrero, fecha, concepto, observaciones)
