@@ -33,6 +33,7 @@ Partial Public Class frmEditarAlbaran
                 txtNombreComercial.DisplayMember = "nombrecomercial"
                 lbCliente.Text = rowCliente("nombre") & " " & rowCliente("apellido1") & " " & rowCliente("apellido2")
 
+                lbdireccion.Text = ""
                 If rowCliente("via") <> "" Then
                     lbdireccion.Text = rowCliente("via")
                 End If
@@ -57,6 +58,7 @@ Partial Public Class frmEditarAlbaran
                     lbdireccion.Text += rowCliente("puerta")
                 End If
 
+                lbPoblacion.Text = ""
                 If rowCliente("codigopostal") <> "" Then
                     lbPoblacion.Text = rowCliente("codigopostal")
 
@@ -243,6 +245,8 @@ Partial Public Class frmEditarAlbaran
                 cantidad = CDbl(txtCantidadPartida.Text)
             End If
         Catch ex As Exception
+            MsgBox("La cantidad no es válida", MsgBoxStyle.Information, "Aviso")
+            txtCantidadPartida.Focus()
             Exit Sub
         End Try
 
