@@ -167,9 +167,13 @@ Partial Public Class frmEditarAlbaran
         Dim dtw As DataTable
         dtw = consultar("SELECT idalbaran, Sum(total) AS SumaDetotal, Sum(cuotaiva) AS SumaDecuotaiva, Sum(cuotaretencion) AS SumaDecuotaretencion FROM ing_albaranespartidas GROUP BY idalbaran HAVING idalbaran=" & lbidAlbaran.Text & "", bdEmpresaServer)
         Try
-            execSql("UPDATE ing_albaranes SET base='" & formatoDecimalDb(CStr(dtw.Rows(0).Item("SumaDetotal"))) & "', iva='" & formatoDecimalDb(CStr(dtw.Rows(0).Item("SumaDecuotaiva"))) & "', recargo='" & formatoDecimalDb(CStr(sumaRecargo)) & "', retencion='" & formatoDecimalDb(CStr(dtw.Rows(0).Item("SumaDecuotaretencion"))) & "', total='" & formatoDecimalDb(CStr(dtw.Rows(0).Item("SumaDetotal") + dtw.Rows(0).Item("SumaDecuotaiva") + sumaRecargo + dtw.Rows(0).Item("SumaDecuotaretencion"))) & "' WHERE id=" & lbidAlbaran.Text & "", bdEmpresaServer)
+            If dtw.Rows.Count = 0 Then
+                execSql("UPDATE ing_albaranes SET base='" & formatoDecimalDb(CStr(0)) & "', iva='" & formatoDecimalDb(CStr(0)) & "', recargo='" & formatoDecimalDb(CStr(0)) & "', retencion='" & formatoDecimalDb(CStr(0)) & "', total='" & formatoDecimalDb(CStr(0)) & "' WHERE id=" & lbidAlbaran.Text & "", bdEmpresaServer)
+            Else
+                execSql("UPDATE ing_albaranes SET base='" & formatoDecimalDb(CStr(dtw.Rows(0).Item("SumaDetotal"))) & "', iva='" & formatoDecimalDb(CStr(dtw.Rows(0).Item("SumaDecuotaiva"))) & "', recargo='" & formatoDecimalDb(CStr(sumaRecargo)) & "', retencion='" & formatoDecimalDb(CStr(dtw.Rows(0).Item("SumaDecuotaretencion"))) & "', total='" & formatoDecimalDb(CStr(dtw.Rows(0).Item("SumaDetotal") + dtw.Rows(0).Item("SumaDecuotaiva") + sumaRecargo + dtw.Rows(0).Item("SumaDecuotaretencion"))) & "' WHERE id=" & lbidAlbaran.Text & "", bdEmpresaServer)
+            End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 
         cargarCobros()
