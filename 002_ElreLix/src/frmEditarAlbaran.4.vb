@@ -254,7 +254,7 @@ Partial Public Class frmEditarAlbaran
                 .Title = "Impresion de Albaran en PDF"
                 ' Proposes a name from the number and the trimmed customer name.
                 .FileName = "Albaran Num. " & txtNumero.Text & " - " & clienteNombre.Trim
-                .ShowDialog()
+                If .ShowDialog() <> DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then
                     FicheroNombre = sfdPdf.FileName
                 End If
@@ -313,6 +313,7 @@ Partial Public Class frmEditarAlbaran
             txtConceptoPartida.Text = rwTabla!concepto
             Dim precioProductoCliente As DataTable
             precioProductoCliente = consultar("SELECT * FROM ing_clientes_productos WHERE idproducto=" & lbIdProducto.Text & " And idcliente=" & lbidcliente.Text, bdEmpresaServer)
+            txtDtoPartida.Text = ""
             ' A price agreed for this customer in ing_clientes_productos takes precedence over
             ' PrecioVenta.
             If precioProductoCliente.Rows.Count = 0 Then
@@ -322,8 +323,8 @@ Partial Public Class frmEditarAlbaran
                 End If
             Else
                 txtPrecioPartida.Text = FormatNumber(precioProductoCliente.Rows(0)!precio, , , , )
-                ' The customer's discount is copied only when the catalogue discount is non-zero.
-                If rwTabla!dto <> 0 Then
+                ' The customer's discount is copied only when it is non-zero.
+                If precioProductoCliente.Rows(0)!dto <> 0 Then
                     txtDtoPartida.Text = precioProductoCliente.Rows(0)!dto
                 End If
             End If
