@@ -79,6 +79,8 @@ Public Class frmEditarAlbaranExt
 
                 lbCliente.Text = tbl.Rows(0).Item("nombre") & " " & tbl.Rows(0).Item("apellido1") & " " & tbl.Rows(0).Item("apellido2")
 
+                lbdireccion.Text = ""
+                lbPoblacion.Text = ""
                 If tbl.Rows(0).Item("via") <> "" Then
                     lbdireccion.Text = tbl.Rows(0).Item("via")
                 End If
@@ -259,8 +261,8 @@ Public Class frmEditarAlbaranExt
 
         If IsDBNull(tbl.Item("idclientelocal")) = False Then txtNombreComercial.SelectedValue = tbl.Item("idclientelocal")
         If IsDBNull(tbl.Item("obra")) = False Then txtObra.Text = tbl.Item("obra")
-        ' The client's own surcharge flag stays unless the note's stored value is non-zero.
-        If tbl.Item("recargo") <> 0 Then chRecargo.Checked = True
+        ' The surcharge flag follows the note's stored value rather than the client's own flag.
+        chRecargo.Checked = (tbl.Item("recargo") <> 0)
 
         Dim tblPartidas = consultar("SELECT * FROM ing_albaranespartidas WHERE idalbaran=" & lbId.Text & " ORDER BY orden, id", bdEmpresaServer)
         lvListado.Items.Clear()
@@ -527,7 +529,7 @@ Public Class frmEditarAlbaranExt
         Else
             With txtEspecificaciones
                 Dim tblEmpresa = consultar("SELECT * FROM empresas WHERE id= " & IDEMPRESAACTIVA & "", bdComunServer).Rows(0)
-                txtEspecificaciones.Text = tblEmpresa.Item("escificacionalbaran")
+                If IsDBNull(tblEmpresa.Item("escificacionalbaran")) = False Then txtEspecificaciones.Text = tblEmpresa.Item("escificacionalbaran") Else txtEspecificaciones.Text = ""
                 .BorderStyle = BorderStyle.None
                 .BackColor = Me.BackColor
                 .ReadOnly = True
@@ -540,12 +542,14 @@ Public Class frmEditarAlbaranExt
 
     Private Sub btmImprimir_Click(sender As Object, e As EventArgs) Handles btmImprimir.Click
         If chBloqueo.Checked = False Then gravar()
+        If lbId.Text = "" Then Exit Sub
 
         albaranExt(CInt(lbId.Text), 1)
     End Sub
 
     Private Sub btnGuardarPdf_Click(sender As Object, e As EventArgs) Handles btnGuardarPdf.Click
         If chBloqueo.Checked = False Then gravar()
+        If lbId.Text = "" Then Exit Sub
 
 
         Dim opcionespdf As String = "Guardar"
@@ -565,7 +569,7 @@ Public Class frmEditarAlbaranExt
                 .Filter = ""
                 .Title = "Impresion de albaran en PDF"
                 .FileName = "Albaran Num. " & txtNumero.Text & " " & txtNombreComercial.Text
-                .ShowDialog()
+                If .ShowDialog() <> DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then
                     strNombreDoc = sfdPdf.FileName
                 End If
@@ -714,7 +718,7 @@ Public Class frmEditarAlbaranExt
                 Dim tblId = consultar("SELECT Max(ing_albaranes.id) AS Maxid FROM ing_albaranes", bdEmpresaServer).Rows(0)
                 lbId.Text = tblId("Maxid")
             Else
-                execSql("UPDATE ing_albaranes SET fecha='" & fecha & "', numero='" & textoSql(numero) & "', serie='" & textoSql(serie) & "', idcliente=" & idcliente & ", idclienteLocal=" & idclienteLocal & ", cif='" & textoSql(cif) & "', Cliente='" & textoSql(cliente) & "', obra='" & textoSql(obra) & "', base='" & formatoDecimalDb(base) & "', iva='" & formatoDecimalDb(iva) & "', recargo='" & formatoDecimalDb(recargo) & "', retencion='" & formatoDecimalDb(retencion) & "', total='" & formatoDecimalDb(total) & "', observaciones='', estado='PTE DE FACTURAR', idActividad=" & idActividad & ",  sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbId.Text & "", bdEmpresaServer)
+                execSql("UPDATE ing_albaranes SET fecha='" & fecha & "', numero='" & textoSql(numero) & "', serie='" & textoSql(serie) & "', idcliente=" & idcliente & ", idclienteLocal=" & idclienteLocal & ", cif='" & textoSql(cif) & "', Cliente='" & textoSql(cliente) & "', obra='" & textoSql(obra) & "', base='" & formatoDecimalDb(base) & "', iva='" & formatoDecimalDb(iva) & "', recargo='" & formatoDecimalDb(recargo) & "', retencion='" & formatoDecimalDb(retencion) & "', total='" & formatoDecimalDb(total) & "', observaciones='', estado='" & If(chFacturado.Checked, "FACTURADO", "PTE DE FACTURAR") & "', idActividad=" & idActividad & ",  sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbId.Text & "", bdEmpresaServer)
             End If
 
 
