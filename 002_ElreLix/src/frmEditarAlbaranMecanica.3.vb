@@ -78,7 +78,7 @@ Partial Public Class frmEditarAlbaranMecanica
             & " '" & sincronizado & "')"
             execSql(sql, bdEmpresaServer)
 
-            lbid.Text = consultar("SELECT MAX(id) FROM ing_albaranes", bdEmpresaServer).Rows(0).Item(0)
+            lbid.Text = consultar("SELECT MAX(id) FROM ing_albaranes WHERE numero='" & numero & "' AND serie='" & serie & "' AND idcliente=" & idcliente & " AND idclientelocal=" & idclienteLocal & " AND sincronizado='" & sincronizado & "'", bdEmpresaServer).Rows(0).Item(0)
         Else
             Dim sql As String
 
@@ -174,7 +174,11 @@ Partial Public Class frmEditarAlbaranMecanica
 
             actualizarEspecificacionAlbaran = False
             With txtEspecificaciones
-                txtEspecificaciones.Text = RWEMPRESA.Item("escificacionalbaran")
+                If Not IsDBNull(RWEMPRESA.Item("escificacionalbaran")) Then
+                    txtEspecificaciones.Text = RWEMPRESA.Item("escificacionalbaran")
+                Else
+                    txtEspecificaciones.Text = ""
+                End If
                 .BorderStyle = BorderStyle.None
                 .BackColor = Me.BackColor
                 .Enabled = False
