@@ -23,7 +23,7 @@ Partial Public Class frmEditarAlbaranMecanica
         Dim serie As String = consultar("SELECT * FROM empresa_actividades WHERE id=" & txtActividad.SelectedValue & "", bdComunServer).Rows(0).Item("seriefactura")
         serie = serie.Replace("_", "")
 
-        dr = consultar("SELECT Max(ing_facturas.numero) AS MaxDenumero FROM ing_facturas WHERE ing_facturas.serie='" & serie & "' AND ing_facturas.fecha Between '" & CDate(txtFecha.Text).Year & "-01-01' And '" & CDate(txtFecha.Text).Year & "-12-31' And ing_facturas.papelera=0", bdEmpresaServer).Rows(0)
+        dr = consultar("SELECT Max(ing_facturas.numero) AS MaxDenumero FROM ing_facturas WHERE ing_facturas.serie='" & serie & "' AND ing_facturas.fecha Between '" & fecha.Year & "-01-01' And '" & fecha.Year & "-12-31' And ing_facturas.papelera=0", bdEmpresaServer).Rows(0)
         If IsDBNull(dr.Item("MaxDenumero")) = False Then numero = Val(dr.Item("MaxDenumero")) + 1
         contador += 1
         frmProgreso.progreso(contador)
@@ -69,8 +69,8 @@ Partial Public Class frmEditarAlbaranMecanica
         frmProgreso.progreso(contador)
 
         dt = consultar("SELECT idfactura, Sum(total) AS SumaDetotal, Sum(cuotaiva) AS SumaDecuotaiva, Sum(cuotaretencion) AS SumaDecuotaretencion FROM ing_facturaspartidas GROUP BY idfactura HAVING idfactura=" & idfactura & "", bdEmpresaServer)
-        If Not IsDBNull(dt.Rows(0).Item("SumaDetotal")) Then base = dt.Rows(0).Item("SumaDetotal")
-        If Not IsDBNull(dt.Rows(0).Item("SumaDecuotaiva")) Then iva = dt.Rows(0).Item("SumaDecuotaiva")
+        If dt.Rows.Count > 0 AndAlso Not IsDBNull(dt.Rows(0).Item("SumaDetotal")) Then base = dt.Rows(0).Item("SumaDetotal")
+        If dt.Rows.Count > 0 AndAlso Not IsDBNull(dt.Rows(0).Item("SumaDecuotaiva")) Then iva = dt.Rows(0).Item("SumaDecuotaiva")
         total = base + iva
         execSql("UPDATE ing_facturas SET base='" & formatoDecimalDb(base) & "', iva='" & formatoDecimalDb(iva) & "', total='" & formatoDecimalDb(total) & "' WHERE id=" & idfactura & "", bdEmpresaServer)
         contador += 1
@@ -82,7 +82,7 @@ Partial Public Class frmEditarAlbaranMecanica
         Dim numeroRecibo As Integer = 1
         If dr.Item("numpagos") = 0 Then
             Try
-                numeroRecibo = Val(consultar("SELECT Max(numero) AS MaxDenumero FROM ing_recibos WHERE (((fecha) Between '01/01/" & Format(CDate(sfecha), "yyyy") & "' And '12/31/" & Format(CDate(sfecha), "yyyy") & "')) ORDER BY Max(numero)", bdEmpresaServer).Rows(0).Item("MaxDenumero")) + 1
+                numeroRecibo = Val(consultar("SELECT Max(numero) AS MaxDenumero FROM ing_recibos WHERE (((fecha) Between '" & Format(CDate(sfecha), "yyyy") & "-01-01' And '" & Format(CDate(sfecha), "yyyy") & "-12-31')) ORDER BY Max(numero)", bdEmpresaServer).Rows(0).Item("MaxDenumero")) + 1
             Catch ex As Exception
             End Try
             sConcepto = "Pago correspondiente a la factura " & numero & " del " & Format(CDate(sfecha), "dddd, d 'de' MMMM 'de' yyyy")
