@@ -60,6 +60,7 @@ Partial Public Class frmEditarAlbaranMecanica
             lbCliente.Text = dt.Rows(0).Item("nombre") & " " & dt.Rows(0).Item("apellido1") & " " & dt.Rows(0).Item("apellido2")
             ' The address is built piece by piece. A full one reads like "Via Name, 12 Esc:B -
             ' 3A".
+            lbdireccion.Text = ""
             If dt.Rows(0).Item("via") <> "" Then
                 lbdireccion.Text = dt.Rows(0).Item("via")
             End If
@@ -84,6 +85,7 @@ Partial Public Class frmEditarAlbaranMecanica
                     dt.Rows(0).Item("puerta")
             End If
 
+            lbPoblacion.Text = ""
             If dt.Rows(0).Item("codigopostal") <> "" Then
                 lbPoblacion.Text = dt.Rows(0).Item("codigopostal")
             End If
@@ -103,6 +105,7 @@ Partial Public Class frmEditarAlbaranMecanica
 
             lbCif.Text = dt.Rows(0).Item("cif")
 
+            lbTelefono.Text = ""
             If dt.Rows(0).Item("telefono") <> "" Then
                 lbTelefono.Text = "Tlf.: " & dt.Rows(0).Item("telefono")
             End If
