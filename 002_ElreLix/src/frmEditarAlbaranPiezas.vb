@@ -210,7 +210,7 @@ Public Class frmEditarAlbaranPiezas
             Case "FACTURADO"
                 chFacturado.Checked = True
                 chFacturado.Text = "Facturado"
-            Case "PTE DE FACTURAR"
+            Case "PTE DE FACTURAR", "PREPARADO FACTURAR"
                 chFacturado.Checked = False
                 chFacturado.Text = "Prep. facturar"
             Case Else
@@ -390,12 +390,12 @@ Public Class frmEditarAlbaranPiezas
             If txtPrecio.Text <> "" Then
                 precio = txtPrecio.Text
             End If
+            If txtDto.Text <> "" Then
+                dto = txtDto.Text
+            End If
         Catch ex As Exception
             Exit Sub
         End Try
-        If txtDto.Text <> "" Then
-            dto = txtDto.Text
-        End If
         st = cant * precio
         total = st - (st * dto / 100)
         If st <> 0 Then
@@ -467,6 +467,7 @@ Public Class frmEditarAlbaranPiezas
             execSql("UPDATE ing_albaranesPiezas SET fecha='" & formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', numero= '" & txtNumero.Text.Replace("'", "''") & "', serie='" & txtSerie.Text.Replace("'", "''") & "', idcliente='" & lbidcliente.Text & "', numPedido='" & txtNumPedido.Text.Replace("'", "''") & "',  base='" & formatoDecimalDb(base) & "', iva='" & formatoDecimalDb(cuotaiva) & "', total='" & formatoDecimalDb(txtTotalAlbaran.Text) & "', idactividad=" & txtActividad.SelectedValue & ",  idusuario=" & RWUSUARIOACTIVO.Item("id") & ",  sincronizado='" & formatoFechaHoraDb(Date.Now) & "'  WHERE id=" & Me.lbidAlbaran.Text & "", bdEmpresaServer)
         End If
 
+        execSql("UPDATE ing_partestrabajopiezas SET servidos=servidos-(SELECT SUM(cantidad) FROM ing_albaranespartidasPiezas WHERE idalbaran=" & lbidAlbaran.Text & " AND idPartidaParte=ing_partestrabajopiezas.id) WHERE id IN (SELECT idPartidaParte FROM ing_albaranespartidasPiezas WHERE idalbaran=" & lbidAlbaran.Text & ")", bdEmpresaServer)
         execSql("DELETE FROM ing_albaranespartidasPiezas WHERE idalbaran=" & lbidAlbaran.Text, bdEmpresaServer)
 
         '######INSERTAR PARTIDAS
