@@ -667,8 +667,7 @@ WHERE cont_asientos.id=" & idAsiento & "", bdEmpresaServer).Rows(0)
                 With ofdAnexarDocumento
                     .Filter = "Documentos PDF (*.pdf)|*.pdf"
                     .Title = "Anexar documento"
-                    .ShowDialog()
-                    If .FileName <> "" Then
+                    If .ShowDialog() = System.Windows.Forms.DialogResult.OK AndAlso .FileName <> "" Then
                         ' The folder and file name match what btnVistaPdf opens, so an attached
                         ' file is found by the viewer.
                         anexarDocumento(ofdAnexarDocumento.FileName, IDEMPRESAACTIVA, "/" & ejercicio & "/" & destino, "factura_" & idAsiento & ".pdf")
