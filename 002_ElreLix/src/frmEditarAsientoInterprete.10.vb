@@ -384,7 +384,7 @@ Partial Public Class frmEditarAsientoInterprete
             execSql("DELETE FROM cont_asientos WHERE id=" & idasiento & "", bdEmpresaServer)
 
             Dim ejercicio = CInt(lbejercicio.Text.Replace("/", ""))
-            eliminarArchivosServidor("emp_" & IDEMPRESAACTIVA & "/" & ejercicio & "/gastos/factura_" & idasiento & ".pdf")
+            eliminarArchivosServidor("emp_" & IDEMPRESAACTIVA & "/" & ejercicio & If(txtTipoDocumento.Text = "Fact. Expedida", "/ingresos", "/gastos") & "/factura_" & idasiento & ".pdf")
             'eliminamos la fila en la lista y cargamos el documento en la siguiente línea
             Dim fila = lvInterprete.SelectedIndices(0)
             With lvInterprete.Items(fila)
