@@ -29,13 +29,17 @@ Partial Public Class frmEditarAsientoInterprete
                     pbInterprete.Image.Dispose()
                     pbInterprete.Image = imagenPdf
                     Me.Refresh()
+                Else
+                    Exit Sub
                 End If
             Else
                 ' lbejercicio holds "/" followed by the year, so removing the slash leaves the
                 ' year used as the folder name.
                 Dim ejerdoc As Integer = lbejercicio.Text.Replace("/", "")
                 Dim nombreDoc As String = "factura_" & lbId.Text & ".pdf"
-                pbInterprete.Image = modComunes.pdf_imagen(ejerdoc & "/gastos", nombreDoc, True, npagina - 1, Me.Name)
+                Dim imagenPdf As Image = modComunes.pdf_imagen(ejerdoc & If(txtTipoDocumento.Text = "Fact. Expedida", "/ingresos", "/gastos"), nombreDoc, True, npagina - 1, Me.Name)
+                If Not IsNothing(pbInterprete.Image) Then pbInterprete.Image.Dispose()
+                pbInterprete.Image = imagenPdf
                 lbPagina.Text = npagina
                 Me.Refresh()
             End If
@@ -63,7 +67,9 @@ Partial Public Class frmEditarAsientoInterprete
                 Else
                     Dim ejerdoc As Integer = lbejercicio.Text.Replace("/", "")
                     Dim nombreDoc As String = "factura_" & lbId.Text & ".pdf"
-                    pbInterprete.Image = modComunes.pdf_imagen(ejerdoc & "/gastos", nombreDoc, True, npagina - 1, Me.Name)
+                    Dim imagenPdf As Image = modComunes.pdf_imagen(ejerdoc & If(txtTipoDocumento.Text = "Fact. Expedida", "/ingresos", "/gastos"), nombreDoc, True, npagina - 1, Me.Name)
+                    If Not IsNothing(pbInterprete.Image) Then pbInterprete.Image.Dispose()
+                    pbInterprete.Image = imagenPdf
                 End If
 
 
@@ -394,8 +400,10 @@ Partial Public Class frmEditarAsientoInterprete
         ' "347" is offered only while the field is empty, and "Borrar" only once it has a value.
         If txtModelosTotal.Text = "" Then
             tsm347.Visible = True
+            tsmBorrar.Visible = False
         Else
             tsmBorrar.Visible = True
+            tsm347.Visible = False
         End If
     End Sub
 
