@@ -106,7 +106,7 @@ Partial Public Class frmEditarAsientoInterprete
                             Me.txtTipoOperacion2.SelectedValue = idtipooperacion
                             modelos = modelos.Replace(",347", "")
                             If modelos = "347" Then modelos = ""
-                            Me.txtModelos1.Text = modelos
+                            Me.txtModelos2.Text = modelos
                             Me.lbIdBienInversion2.Text = idinmobilizado
                         End If
 
@@ -143,7 +143,7 @@ Partial Public Class frmEditarAsientoInterprete
                             Me.txtTipoOperacion2.SelectedValue = idtipooperacion
                             modelos = modelos.Replace(",347", "")
                             If modelos = "347" Then modelos = ""
-                            Me.txtModelos1.Text = modelos
+                            Me.txtModelos2.Text = modelos
                             Me.lbIdBienInversion2.Text = idinmobilizado
                         End If
                 End Select
@@ -159,7 +159,7 @@ Partial Public Class frmEditarAsientoInterprete
                             Me.txtTipoOperacion3.SelectedValue = idtipooperacion
                             modelos = modelos.Replace(",347", "")
                             If modelos = "347" Then modelos = ""
-                            Me.txtModelos1.Text = modelos
+                            Me.txtModelos3.Text = modelos
                             Me.lbIdBienInversion3.Text = idinmobilizado
                         End If
 
@@ -195,7 +195,7 @@ Partial Public Class frmEditarAsientoInterprete
                             Me.txtTipoOperacion3.SelectedValue = idtipooperacion
                             modelos = modelos.Replace(",347", "")
                             If modelos = "347" Then modelos = ""
-                            Me.txtModelos1.Text = modelos
+                            Me.txtModelos3.Text = modelos
                             Me.lbIdBienInversion3.Text = idinmobilizado
                         End If
                 End Select
@@ -211,7 +211,7 @@ Partial Public Class frmEditarAsientoInterprete
                             Me.txtTipoOperacion4.SelectedValue = idtipooperacion
                             modelos = modelos.Replace(",347", "")
                             If modelos = "347" Then modelos = ""
-                            Me.txtModelos1.Text = modelos
+                            Me.txtModelos4.Text = modelos
                             Me.lbIdBienInversion4.Text = idinmobilizado
                         End If
 
@@ -247,7 +247,7 @@ Partial Public Class frmEditarAsientoInterprete
                             Me.txtTipoOperacion4.SelectedValue = idtipooperacion
                             modelos = modelos.Replace(",347", "")
                             If modelos = "347" Then modelos = ""
-                            Me.txtModelos1.Text = modelos
+                            Me.txtModelos4.Text = modelos
                             Me.lbIdBienInversion4.Text = idinmobilizado
                         End If
                 End Select
@@ -317,7 +317,7 @@ Partial Public Class frmEditarAsientoInterprete
                         ' recognised invoices yields one row per invoice.
                         Dim datos As DataTable = consultar("SELECT " & _
                                 "gast_proveedores.nombrecomercial, " & _
-                                "CONCAT(gast_proveedores.nombre,' ',gast_proveedores.apellido1,' ', gast_proveedores.apellido1) AS sujeto, " & _
+                                "CONCAT(gast_proveedores.nombre,' ',gast_proveedores.apellido1,' ', gast_proveedores.apellido2) AS sujeto, " & _
                                 " gast_proveedores.cif, " & _
                                 "gast_proveedores.telefono, " & _
                                 "gast_proveedores.telefono2, " & _
