@@ -16,8 +16,8 @@ Partial Public Class frmEditarAsientoInterprete
                 txtConceptoSubcuenta.Text = oSubcuenta.ConceptoSubcuenta
                 txtTipoDocumento.Text = oSubcuenta.TipoDocumento
 
-                ' If the CIF lookup finds no row, the method leaves here. Defaults and the OCR
-                ' table are then not loaded.
+                ' If the CIF lookup finds no row, the CIF is left empty and loading carries on.
+                ' Defaults and the OCR table are still loaded.
                 Try
                     Select Case txtTipoDocumento.Text
                         Case "Fact. Recibida"
@@ -26,7 +26,7 @@ Partial Public Class frmEditarAsientoInterprete
                             lbCifSujeto.Text = consultar("SELECT ing_clientes.cif FROM cont_subcuentas JOIN ing_clientes ON cont_subcuentas.idorigen=ing_clientes.id WHERE cont_subcuentas.id=" & lbIdSubcuenta.Text & "", bdEmpresaServer).Rows(0).Item(0)
                     End Select
                 Catch ex As Exception
-                    Exit Sub
+                    lbCifSujeto.Text = ""
                 End Try
 
                 gbInterprete.Text = "Subcuenta"
