@@ -46,8 +46,7 @@ Partial Public Class frmEditarAsientoInterprete
             base = txtBase
         End If
         ' The rates are converted in the order IVA, RE, retention. A rate that fails to convert
-        ' leaves itself and every later rate at zero, with no message. For example, a non-numeric
-        ' RE rate keeps the IVA rate but zeroes RE and retention.
+        ' shows its message and the method returns, so no quota box or the total is touched.
         Try
             If txtTipoIva <> "" Then
                 iva = txtTipoIva
@@ -59,7 +58,8 @@ Partial Public Class frmEditarAsientoInterprete
                 ret = txtTipoRet
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbOKOnly + vbCritical, "Aviso")
+            Return
         End Try
 
         ' A document type other than these two leaves all three quotas at zero, so the line's
@@ -235,7 +235,7 @@ Partial Public Class frmEditarAsientoInterprete
         Dim l1 As Double, l2 As Double, l3 As Double, l4 As Double
 
         ' The boxes are read in this order. The first one that fails to convert shows its message,
-        ' and every value after it stays at zero for this total.
+        ' and Nothing is returned: the total box is emptied and gravar does not save.
         Try
 
             If txtBase1.Text <> "" Then
@@ -292,6 +292,7 @@ Partial Public Class frmEditarAsientoInterprete
         Catch ex As Exception
             Dim miError As Exception = ex
             MsgBox(miError.Message, vbOKOnly + vbCritical, "Aviso")
+            Return Nothing
         End Try
 
         l1 = sumarLInea(base1, cuotaIva1, cuotaRe1, cuotaRet1, txtTipoOperacion1.Text)
@@ -365,6 +366,10 @@ Partial Public Class frmEditarAsientoInterprete
                     ' The account is loaded again after the dialog closes, so it is found only if
                     ' it was saved there.
                     subCuentaCargada = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida1.Text)
+                    If Not IsNothing(subCuentaCargada) Then
+                        lbIdSubcuentaContrapartida1.Text = subCuentaCargada.Id
+                        txtConceptoCuentaContrapartida1.Text = subCuentaCargada.ConceptoSubcuenta
+                    End If
                 End If
             End If
         Else
@@ -389,6 +394,7 @@ Partial Public Class frmEditarAsientoInterprete
                 End If
             End If
             If Not IsNothing(subCuentaCargada) Then
+                lbIdSubcuentaContrapartida2.Text = subCuentaCargada.Id
                 txtConceptoCuentaContrapartida2.Text = subCuentaCargada.ConceptoSubcuenta
 
             End If
@@ -414,6 +420,7 @@ Partial Public Class frmEditarAsientoInterprete
                 End If
 
                 If Not IsNothing(subCuentaCargada) Then
+                    lbIdSubcuentaContrapartida3.Text = subCuentaCargada.Id
                     txtConceptoCuentaContrapartida3.Text = subCuentaCargada.ConceptoSubcuenta
                 End If
 
@@ -441,6 +448,7 @@ Partial Public Class frmEditarAsientoInterprete
                 End If
 
                 If Not IsNothing(subCuentaCargada) Then
+                    lbIdSubcuentaContrapartida4.Text = subCuentaCargada.Id
                     txtConceptoCuentaContrapartida4.Text = subCuentaCargada.ConceptoSubcuenta
                 End If
 
@@ -546,7 +554,7 @@ Partial Public Class frmEditarAsientoInterprete
         End Select
     End Sub
 
-    Private Sub txtSubcuentaContrapartida_LostFocus(sender As Object, e As EventArgs) Handles txtSubcuentaContrapartida3.LostFocus, txtSubcuentaContrapartida2.LostFocus, txtSubcuentaContrapartida1.LostFocus
+    Private Sub txtSubcuentaContrapartida_LostFocus(sender As Object, e As EventArgs) Handles txtSubcuentaContrapartida4.LostFocus, txtSubcuentaContrapartida3.LostFocus, txtSubcuentaContrapartida2.LostFocus, txtSubcuentaContrapartida1.LostFocus
         Dim obj As TextBox = CType(sender, TextBox)
         Dim linea As Integer = obj.Name.Replace("txtSubcuentaContrapartida", "")
         permitirContrapartida(txtTipoDocumento.Text, obj)

@@ -40,6 +40,7 @@ Partial Public Class frmEditarAsientoInterprete
         End If
         Dim descuadre As Double = 0
         Dim totales As String = calcular()
+        If IsNothing(totales) Then Exit Sub
         If totales <> "" Then
             descuadre = totales - txtTotal.Text
         End If
