@@ -44,7 +44,7 @@ Partial Public Class frmEditarAsientoInterprete
         If totales <> "" Then
             descuadre = totales - txtTotal.Text
         End If
-        If descuadre > "0.01" Then
+        If Math.Abs(descuadre) > "0.01" Then
             MsgBox("Existe un descuadre de " & FormatNumber(descuadre) & " y no se puede guardar el registro", MsgBoxStyle.Information + vbOKOnly, "Aviso")
             Exit Sub
         End If
