@@ -63,6 +63,7 @@ Partial Public Class frmEditarAsientoInterprete
         'Buscamos la contrapartida de Iva, Re y Retención
         Dim idConIva As Integer = 0
         Dim idConRet As Integer = 0
+        Dim cuotaivaOrig As String = cuotaiva, cuotaReOrig As String = cuotaRe, cuotaRetOrig As String = cuotaRet
         ' Signs are set by document type. A received invoice posts the total negative, the base
         ' and VAT positive and the withholding negative. An issued invoice reverses all of these.
         ' For example, a received invoice with base 100 and VAT 21 posts 472 +21, the base +100
@@ -114,8 +115,8 @@ Partial Public Class frmEditarAsientoInterprete
 
                     If ret = "" Then ret = 0
                     If cuotaRet <> "" Then
-                        ' The withholding is negated before the account lookup, so the value
-                        ' passed to the retry call below is already negated.
+                        ' The withholding is negated before the account lookup, so the retry
+                        ' call below passes the value as it was received.
                         cuotaRet = -CDbl(cuotaRet)
                         Dim tablaí As DataTable = consultar("SELECT * FROM cont_subcuentas WHERE subcuenta LIKE '4751%'", bdEmpresaServer)
                         If tablaí.Rows.Count > 0 Then
@@ -126,7 +127,7 @@ Partial Public Class frmEditarAsientoInterprete
                                     .txtSubCuenta.Text = formatoCuentaContable("4751")
                                     .ShowDialog()
                                 End With
-                                gravarLinea(tipoDocumento, idasiento, idsubcuenta, subcuenta, concepto, importe, idtipooperacion, baseCalculo, iva, cuotaiva, re, cuotaRe, ret, cuotaRet, modelos, linea, tipoOperacion, idBienInversion)
+                                gravarLinea(tipoDocumento, idasiento, idsubcuenta, subcuenta, concepto, importe, idtipooperacion, baseCalculo, iva, cuotaiva, re, cuotaRe, ret, cuotaRetOrig, modelos, linea, tipoOperacion, idBienInversion)
                                 Exit Sub
                             End If
                         End If
@@ -192,7 +193,7 @@ Partial Public Class frmEditarAsientoInterprete
                                     .txtSubCuenta.Text = formatoCuentaContable("473")
                                     .ShowDialog()
                                 End With
-                                gravarLinea(tipoDocumento, idasiento, idsubcuenta, subcuenta, concepto, importe, idtipooperacion, baseCalculo, iva, cuotaiva, re, cuotaRe, ret, cuotaRet, modelos, linea, tipoOperacion, idBienInversion)
+                                gravarLinea(tipoDocumento, idasiento, idsubcuenta, subcuenta, concepto, importe, idtipooperacion, baseCalculo, iva, cuotaivaOrig, re, cuotaReOrig, ret, cuotaRet, modelos, linea, tipoOperacion, idBienInversion)
                                 Exit Sub
                             End If
                         End If
@@ -207,6 +208,7 @@ Partial Public Class frmEditarAsientoInterprete
                     End If
                 End If
         End Select
+        Dim idConRe As Integer = idConIva
         ' Single quotes are doubled because both values are placed inside SQL string literals.
         Dim conceptoDb As String = Replace(concepto, "'", "''")
         Dim modelosDb As String = Replace(modelos, "'", "''")
@@ -233,7 +235,8 @@ Partial Public Class frmEditarAsientoInterprete
                                 End With
                                 ' No retry call here, because the first VAT row has already been
                                 ' inserted. Once the account exists, it is read again directly.
-                                idConIva = consultar("SELECT * FROM cont_subcuentas WHERE subcuenta LIKE '477%'", bdEmpresaServer).Rows(0).Item("id")
+                                tablaí = consultar("SELECT * FROM cont_subcuentas WHERE subcuenta LIKE '477%'", bdEmpresaServer)
+                                If tablaí.Rows.Count > 0 Then idConIva = tablaí.Rows(0).Item("id")
                             End If
                         End If
 
@@ -247,16 +250,17 @@ Partial Public Class frmEditarAsientoInterprete
                                     .txtSubCuenta.Text = formatoCuentaContable("472")
                                     .ShowDialog()
                                 End With
-                                idConIva = consultar("SELECT * FROM cont_subcuentas WHERE subcuenta LIKE '472%'", bdEmpresaServer).Rows(0).Item("id")
+                                tablaí = consultar("SELECT * FROM cont_subcuentas WHERE subcuenta LIKE '472%'", bdEmpresaServer)
+                                If tablaí.Rows.Count > 0 Then idConIva = tablaí.Rows(0).Item("id")
                             End If
                         End If
                 End Select
                 execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, iva, re, ret, modelos, linea) VALUES (" & idasiento & ", " & idConIva & ", '" & conceptoDb & "', '" & formatoDecimalDb(cuotaiva) & "', '" & idtipooperacion & "', '" & formatoDecimalDb(iva) & "', '0', '0', '303,390', " & linea & ") ", bdEmpresaServer)
             End If
         End If
-        ' The surcharge row uses idConIva, the VAT account found above, and has the same 303,390
+        ' The surcharge row uses idConRe, the VAT account found by document type, and has the same 303,390
         ' tagging. The comparison is against the text "0", which the empty case sets.
-        If cuotaRe <> "0" Then execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, iva, re, ret, modelos, linea) VALUES (" & idasiento & ", " & idConIva & ", '" & conceptoDb & "', '" & formatoDecimalDb(cuotaRe) & "', '" & idtipooperacion & "', '0', '" & formatoDecimalDb(re) & "', '0', '303,390', " & linea & ") ", bdEmpresaServer)
+        If cuotaRe <> "0" Then execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, iva, re, ret, modelos, linea) VALUES (" & idasiento & ", " & idConRe & ", '" & conceptoDb & "', '" & formatoDecimalDb(cuotaRe) & "', '" & idtipooperacion & "', '0', '" & formatoDecimalDb(re) & "', '0', '303,390', " & linea & ") ", bdEmpresaServer)
         If cuotaRet <> "0" Then
             ' The withholding row keeps the line's models but drops 303 and 390, since those
             ' belong to the VAT rows. For example, "303,390,115" becomes "115".
