@@ -255,6 +255,7 @@ Partial Public Class frmEditarAsientoInterprete
                                                   "LEFT JOIN gast_proveedores ON cont_asientos.idsujeto=gast_proveedores.id " &
                                                   "JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id " &
                                                   "WHERE cont_asientos.origen='Fact. Recibida' And cont_apuntes.basecalculo=true And cont_asientos.revisar=TRUE " &
+                                                  "GROUP BY cont_asientos.id " &
                                                   "ORDER BY cont_asientos.fecha ASC, cont_asientos.documento ASC", bdEmpresaServer)
                 For i As Integer = 0 To tbInterprete.Rows.Count - 1
                     lvInterprete.Items.Add(tbInterprete.Rows(i).Item("id"))
