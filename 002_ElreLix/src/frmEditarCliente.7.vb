@@ -131,7 +131,7 @@ Partial Public Class frmEditarCliente
                 tpSel = tpSel & "tpMaquinaria"
             End If
             .tabActivos(tpSel)
-            .tabActivos("tpMaquinaria")
+
 
             .cargarListado()
             .ShowDialog()
