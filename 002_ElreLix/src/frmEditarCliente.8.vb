@@ -136,7 +136,7 @@ Partial Public Class frmEditarCliente
         ' The duplicate warning applies only to a new client (lbid empty). When editing, or after
         ' answering Yes, the code goes on to the lookup below.
         If lbid.Text = "" AndAlso result.Rows.Count > 0 Then
-            If MsgBox("Ya existe un cliente con este mismo CIF, ¿Desea continuar?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "CIF duplicado") = MsgBoxResult.No Then
+            If MsgBox("Ya existe un cliente con este mismo CIF, ¿Desea continuar?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "CIF duplicado") = MsgBoxResult.No Then
                 txtCif.Text = ""
                 txtCif.Focus()
             End If
