@@ -17,6 +17,10 @@ Public Class frmEditarClienteProductos
     ''' replace the catalogue values.
     ''' </summary>
     Private Sub modificarProducto()
+        If lvProductos.SelectedIndices.Count = 0 Then
+            MsgBox("Debe seleccionar un producto", MsgBoxStyle.Information, "Aviso")
+            Exit Sub
+        End If
         lbAccionProducto.Text = "modificar"
         pnEditarproducto.Visible = True
         pnEditarproducto.Top = 0
@@ -48,6 +52,10 @@ Public Class frmEditarClienteProductos
     ''' copied to the customer form on close.
     ''' </summary>
     Private Sub btnEliminarProducto_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEliminarProducto.Click
+        If lvProductos.SelectedIndices.Count = 0 Then
+            MsgBox("Debe seleccionar un producto", MsgBoxStyle.Information, "Aviso")
+            Exit Sub
+        End If
         If MsgBox("Seguro que quieres eliminar el producto seleccionado", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Aviso") = MsgBoxResult.Yes Then
             With lvProductos
                 Dim n As Integer = .SelectedIndices(0)
