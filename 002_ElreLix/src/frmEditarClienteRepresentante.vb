@@ -120,32 +120,34 @@ Public Class frmEditarClienteRepresentante
                 Dim r As DataRow
                 Try
                     dt2 = consultar("SELECT * FROM datos WHERE cif='" & textoSql(txtCif.Text) & "'", bdComunServer)
+                    If dt2.Rows.Count = 0 Then Exit Sub
                     r = dt2.Rows(0)
-                    ' Stops at the first field that fails, such as a missing row or a null column.
-                    ' Fields already set keep their values, and the exception is swallowed.
-                    txtCif.Text = r("cif")
+                    ' Leaves the form untouched when no row is found. Null columns become empty text.
+                    ' Any other error is shown to the user.
+                    txtCif.Text = r("cif").ToString()
                     ' Empty surnames leave trailing spaces, for example "Ana" with no surnames
                     ' gives "Ana  ".
                     txtNombre.Text = r("nombre") & " " & r("apellido1") & " " & r("apellido2")
-                    txtVia.Text = r("via")
-                    txtDireccion.Text = r("direccion")
-                    txtNumero.Text = r("numero")
-                    txtEsc.Text = r("escalera")
-                    txtPiso.Text = r("piso")
-                    txtPuerta.Text = r("puerta")
+                    txtVia.Text = r("via").ToString()
+                    txtDireccion.Text = r("direccion").ToString()
+                    txtNumero.Text = r("numero").ToString()
+                    txtEsc.Text = r("escalera").ToString()
+                    txtPiso.Text = r("piso").ToString()
+                    txtPuerta.Text = r("puerta").ToString()
                     ' Setting the postal code fires txtCp_TextChanged and fills town and province
                     ' from the code lookup. The next two lines then overwrite them with the stored
                     ' record, so this line must come first.
-                    txtCp.Text = r("codigopostal")
-                    txtMunicipio.Text = r("poblacion")
-                    txtProvincia.Text = r("provincia")
-                    txtpais.Text = r("pais")
-                    txtCif.Text = r("cif")
-                    txtTelefono.Text = r("telefono")
-                    txtTelefono2.Text = r("telefono2")
-                    txtFax.Text = r("fax")
-                    txtEmail.Text = r("email")
+                    txtCp.Text = r("codigopostal").ToString()
+                    txtMunicipio.Text = r("poblacion").ToString()
+                    txtProvincia.Text = r("provincia").ToString()
+                    txtpais.Text = r("pais").ToString()
+                    txtCif.Text = r("cif").ToString()
+                    txtTelefono.Text = r("telefono").ToString()
+                    txtTelefono2.Text = r("telefono2").ToString()
+                    txtFax.Text = r("fax").ToString()
+                    txtEmail.Text = r("email").ToString()
                 Catch ex As Exception
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                 End Try
             Else
                 MsgBox("Ya existe un representante con este mismo CIF", MsgBoxStyle.Exclamation, "CIF duplicado")
