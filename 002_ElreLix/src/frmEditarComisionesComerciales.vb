@@ -55,10 +55,14 @@ Public Class frmEditarComisionesComerciales
         Next
 
 
-        ' When no agent has unpaid invoices up to the date, tbComercialesComisiones keeps the rows
-        ' it held before.
+        ' When no agent has unpaid invoices up to the date, tbComercialesComisiones is emptied and
+        ' the lines on screen are cleared.
         If consulta <> "" Then
             tbComercialesComisiones = consultar(consulta, bdEmpresaServer)
+        Else
+            tbComercialesComisiones = Nothing
+            lvComisiones.Items.Clear()
+            lbTotalComisiones.Text = FormatNumber(0, -1, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
         End If
 
         'Cargo las comisiones del primer comercial
@@ -275,8 +279,8 @@ WHERE ing_facturas.comisionado=0 AND ing_facturas.fecha<='" & fecha & "' AND ing
     End Sub
 
     ''' <summary>
-    ''' Every time the date box loses focus, all commissions are recalculated, and the lines on
-    ''' screen are replaced.
+    ''' Every time the date box loses focus on a settlement not yet saved, all commissions are
+    ''' recalculated, and the lines on screen are replaced.
     ''' </summary>
     Private Sub txtFecha_LostFocus(sender As Object, e As EventArgs) Handles txtFecha.LostFocus
         If txtFecha.Text = "" Then
@@ -285,7 +289,9 @@ WHERE ing_facturas.comisionado=0 AND ing_facturas.fecha<='" & fecha & "' AND ing
             ' A short date is completed with the current year.
             txtFecha.Text = formatoCortoFecha(txtFecha.Text, DateTime.Now.Year)
         End If
-        nuevasComisiones()
+        If lbId.Text = "" Then
+            nuevasComisiones()
+        End If
     End Sub
 
     Private Sub frmEditarComisionesComerciales_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
@@ -438,7 +444,7 @@ WHERE ing_facturas.comisionado=0 AND ing_facturas.fecha<='" & fecha & "' AND ing
         Dim n As Integer = lvComerciales.SelectedIndices(0)
         Dim idComercial As Integer = lvComerciales.Items.Item(n).Text
         Dim comercial As String = lvComerciales.Items.Item(n).SubItems.Item(1).Text
-        Dim idComisionComercial As Integer = lbId.Text
+        Dim idComisionComercial As Integer = If(lbId.Text = "", 0, CInt(lbId.Text))
 
         'Filtrar para sacar solo las de este comercial
         Dim dv As New DataView(tbComercialesComisiones)
@@ -452,8 +458,10 @@ WHERE ing_facturas.comisionado=0 AND ing_facturas.fecha<='" & fecha & "' AND ing
 
         imprimirComercialComisiones(comercial, tbAux, fecha)
         ' The lines are marked LST after printing and reloaded, so the agent shows in blue.
-        execSql("UPDATE rrhh_comisionesComercialespartidas SET situacion='LST' WHERE idComisionComercial=" & idComisionComercial & " AND idComercial=" & idComercial & "", bdEmpresaServer)
-        modificarComisiones(idComercial)
+        If lbId.Text <> "" Then
+            execSql("UPDATE rrhh_comisionesComercialespartidas SET situacion='LST' WHERE idComisionComercial=" & idComisionComercial & " AND idComercial=" & idComercial & "", bdEmpresaServer)
+            modificarComisiones(idComercial)
+        End If
     End Sub
 
     Private Sub btnGuardarPdf_Click(sender As Object, e As EventArgs) Handles btnGuardarPdf.Click
