@@ -140,20 +140,20 @@ Public Class frmEditarCompraMecanica
                 Dim referenciaLv As String = lvListado.Items(i).SubItems(1).Text
 
                 Dim cantidadlv As Double = 0
-                If lvListado.Items(i).SubItems(5).Text <> "" Then _
-                    cantidadlv = lvListado.Items(i).SubItems(5).Text
+                If lvListado.Items(i).SubItems(4).Text <> "" Then _
+                    cantidadlv = lvListado.Items(i).SubItems(4).Text
 
                 Dim dtolv As Double = 0
-                If lvListado.Items(i).SubItems(7).Text <> "" Then _
-                    dtolv = lvListado.Items(i).SubItems(7).Text
+                If lvListado.Items(i).SubItems(6).Text <> "" Then _
+                    dtolv = lvListado.Items(i).SubItems(6).Text
 
                 If referenciaLv.Trim = referencia And
                         FormatNumber(cantidadlv,,,,) = FormatNumber(precio,,,,) And
                         FormatNumber(dtolv,,,,) = FormatNumber(dto,,,,) Then
 
                     Dim cantidadNueva As Double = 0
-                    If lvListado.Items(i).SubItems(4).Text <> "" Then
-                        cantidadNueva = lvListado.Items(i).SubItems(4).Text
+                    If lvListado.Items(i).SubItems(3).Text <> "" Then
+                        cantidadNueva = lvListado.Items(i).SubItems(3).Text
                     End If
                     Dim cantidadTotal As Double = cantidadNueva + cantidad
 
@@ -164,29 +164,29 @@ Public Class frmEditarCompraMecanica
 
 
                     If cantidadTotal <> 0 Then
-                        lvListado.Items(i).SubItems(4).Text = FormatNumber(cantidadTotal,,,,)
+                        lvListado.Items(i).SubItems(3).Text = FormatNumber(cantidadTotal,,,,)
+                    Else
+                        lvListado.Items(i).SubItems(3).Text = ""
+                    End If
+                    If precioCalculo <> 0 Then
+                        lvListado.Items(i).SubItems(4).Text = FormatNumber(precioCalculo,,,,)
                     Else
                         lvListado.Items(i).SubItems(4).Text = ""
                     End If
-                    If precioCalculo <> 0 Then
-                        lvListado.Items(i).SubItems(5).Text = FormatNumber(precioCalculo,,,,)
+                    If subTotalCalculo <> 0 Then
+                        lvListado.Items(i).SubItems(5).Text = FormatNumber(subTotalCalculo,,,,)
                     Else
                         lvListado.Items(i).SubItems(5).Text = ""
                     End If
-                    If subTotalCalculo <> 0 Then
-                        lvListado.Items(i).SubItems(6).Text = FormatNumber(subtotal,,,,)
+                    If dtolv <> 0 Then
+                        lvListado.Items(i).SubItems(6).Text = FormatNumber(dtolv,,,,)
                     Else
                         lvListado.Items(i).SubItems(6).Text = ""
                     End If
-                    If dtolv <> 0 Then
-                        lvListado.Items(i).SubItems(7).Text = FormatNumber(dtolv,,,,)
+                    If totalCalculo <> 0 Then
+                        lvListado.Items(i).SubItems(7).Text = FormatNumber(totalCalculo,,,,)
                     Else
                         lvListado.Items(i).SubItems(7).Text = ""
-                    End If
-                    If totalCalculo <> 0 Then
-                        lvListado.Items(i).SubItems(8).Text = FormatNumber(totalCalculo,,,,)
-                    Else
-                        lvListado.Items(i).SubItems(8).Text = ""
                     End If
                     calcularTotal()
                     gb1.Refresh()
