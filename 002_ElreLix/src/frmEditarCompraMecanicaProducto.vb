@@ -13,7 +13,7 @@ Public Class frmEditarCompraMecanicaProducto
             ' The supplier filter sits in the join rather than in WHERE, so a product with no
             ' purchase from this supplier is still found. MySQL sorts NULL dates last under DESC,
             ' so LIMIT 1 keeps the row with the newest dated purchase.
-            Dim tRef As DataTable = consultar("SELECT alm_productos.id, alm_productos.referencia, alm_productos.concepto, alm_productos.tipoiva, gast_compras_productos.precio, gast_compras_productos.uds_conversion, gast_compras.idproveedor FROM alm_productos" &
+            Dim tRef As DataTable = consultar("SELECT alm_productos.id, alm_productos.referencia, alm_productos.concepto, alm_productos.tipoiva, IF(gast_compras.id IS NULL, NULL, gast_compras_productos.precio) AS precio, gast_compras_productos.uds_conversion, gast_compras.idproveedor FROM alm_productos" &
             " LEFT JOIN gast_compras_productos ON alm_productos.id=gast_compras_productos.idproducto" &
             " LEFT JOIN gast_compras ON gast_compras_productos.idcompra=gast_compras.id And gast_compras.idproveedor=" & idProveedor &
             " WHERE alm_productos.referencia='" & referenciaSql & "' AND alm_productos.papelera=0" &
@@ -49,13 +49,13 @@ Public Class frmEditarCompraMecanicaProducto
 
     Friend Sub calcularProducto()
         Dim cantidad As Double
-        If txtCantidad.Text <> "" Then cantidad = txtCantidad.Text
+        If txtCantidad.Text <> "" Then Double.TryParse(txtCantidad.Text, cantidad)
 
         Dim precio As Double
-        If txtPrecio.Text <> "" Then precio = txtPrecio.Text
+        If txtPrecio.Text <> "" Then Double.TryParse(txtPrecio.Text, precio)
 
         Dim dto As Double
-        If txtDto.Text <> "" Then dto = txtDto.Text
+        If txtDto.Text <> "" Then Double.TryParse(txtDto.Text, dto)
 
         Dim subtotal, total As Double
 
