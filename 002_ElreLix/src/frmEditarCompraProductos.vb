@@ -4,6 +4,7 @@ Imports Newtonsoft.Json.Linq
 
 Public Class frmEditarCompraProductos
     Dim rwActividad As DataRow
+    Dim cargandoCompra As Boolean
     Friend PBORIGEN_W As Double
     Friend PBORIGEN_H As Double
 
@@ -56,6 +57,7 @@ Public Class frmEditarCompraProductos
             frmProgreso.progreso(i)
         Next
         Thread.Sleep(1000)
+        lvBuzon.Items.Clear()
         cargarBuzon()
 
         ''confeccion de notificaciones
@@ -288,8 +290,9 @@ Public Class frmEditarCompraProductos
                 ' A new line with the same reference, price and discount is merged into the
                 ' existing one. Price and discount are compared after FormatNumber, so values
                 ' equal at display precision count as equal. Example: 2 units at 1,50 with 10%
-                ' plus 3 more give 5 units, subtotal 7,50, total 6,75.
-                If refP.Trim = referencia And FormatNumber(precioP) = FormatNumber(precio) And
+                ' plus 3 more give 5 units, subtotal 7,50, total 6,75. Lines loaded by cargarCompra
+                ' are not merged.
+                If Not cargandoCompra And refP.Trim = referencia And FormatNumber(precioP) = FormatNumber(precio) And
                     FormatNumber(dtoP) = FormatNumber(dto) Then
 
                     Dim cantidadP As Double = 0
@@ -464,8 +467,10 @@ Public Class frmEditarCompraProductos
 
         Dim idproducto As Integer, referencia As String, concepto As String, caducidad As String, lote As String
         Dim cantidad As Double, precio As Double, subtotal As Double, dto As Double, total As Double, iva As Double
+        cargandoCompra = True
         For i As Integer = 0 To tbP.Rows.Count - 1
             Dim rwP As DataRow = tbP.Rows(i)
+            cantidad = 0 : precio = 0 : subtotal = 0 : dto = 0 : total = 0 : iva = 0
             idproducto = rwP!idproducto
             referencia = rwP!referencia
             concepto = rwP!concepto
@@ -495,6 +500,7 @@ Public Class frmEditarCompraProductos
 
 
         Next
+        cargandoCompra = False
         Try
             lvListado.Items(lvListado.Items.Count - 1).EnsureVisible()
         Catch ex As Exception
@@ -747,6 +753,7 @@ Public Class frmEditarCompraProductos
     ''' </summary>
     Private Sub MoverSeleccion(ByVal validacion As Func(Of Int32, Boolean), operacion As Func(Of Int32, Int32))
         'variables necesarias para las operaciones
+        If lvListado.SelectedItems.Count = 0 Then Exit Sub
         Dim item As ListViewItem = lvListado.SelectedItems(0)
 
         'Si no me encuentro en el primer elemento en el caso de subir, o en el último elto en caso de bajar
@@ -869,7 +876,7 @@ Public Class frmEditarCompraProductos
                 ' Same rule as on load: only an orange line is saved as needing review.
                 Dim revisarprod As Boolean = lvListado.Items(i).BackColor = Color.Orange
 
-                execSql("INSERT INTO gast_compras_productos (orden, idcompra, idproducto, caducidad, lote,  cantidad, precio, subtotal, dto, total, iva, cuotaiva, coordenadas, uds_conversion, revisar) VALUES (" & i & ", " & lbId.Text & ", " & idproducto & ", " & fechaCadu & ", '" & lote & "', '" & formatoDecimalDb(cantidad) & "', '" & formatoDecimalDb(precio) & "', '" & formatoDecimalDb(subtotal) & "', '" & formatoDecimalDb(dto) & "', '" & formatoDecimalDb(total_prod) & "', '" & formatoDecimalDb(iva_prod) & "', '" & formatoDecimalDb(cuotaiva) & "', " & yh & ", '" & udsConversion & "', " & revisarprod & ")", bdEmpresaServer)
+                execSql("INSERT INTO gast_compras_productos (orden, idcompra, idproducto, caducidad, lote,  cantidad, precio, subtotal, dto, total, iva, cuotaiva, coordenadas, uds_conversion, revisar) VALUES (" & i & ", " & lbId.Text & ", " & idproducto & ", " & fechaCadu & ", '" & lote & "', '" & formatoDecimalDb(cantidad) & "', '" & formatoDecimalDb(precio) & "', '" & formatoDecimalDb(subtotal) & "', '" & formatoDecimalDb(dto) & "', '" & formatoDecimalDb(total_prod) & "', '" & formatoDecimalDb(iva_prod) & "', '" & formatoDecimalDb(cuotaiva) & "', " & yh & ", '" & formatoDecimalDb(udsConversion) & "', " & revisarprod & ")", bdEmpresaServer)
 
 
                 ' Every line updates the supplier's price and discount for the product. Sale
@@ -1045,7 +1052,10 @@ Public Class frmEditarCompraProductos
             Exit Sub
         End If
         gravar(False)
-        If lvBuzon.SelectedItems.Count = 0 Then Dispose()
+        If lvBuzon.SelectedItems.Count = 0 Then
+            Dispose()
+            Exit Sub
+        End If
 
         ' After saving, the form moves to the next inbox row and repeats the double-click
         ' sequence. Past the last row it is disposed.
@@ -1083,10 +1093,13 @@ Public Class frmEditarCompraProductos
                 eliminarDocumentoInterprete()
         End Select
     End Sub
+    Dim filaEliminada As Integer = -1
     Private Sub eliminarDocumentoInterprete()
+        filaEliminada = -1
         If lvBuzon.SelectedItems.Count = 0 Then Exit Sub
         If MsgBox("Seguro que desea eliminar este documento", vbYesNo + vbInformation, "Aviso") = vbYes Then
             Dim fila As Integer = lvBuzon.SelectedIndices(0)
+            filaEliminada = fila
             eliminarArchivosServidor("emp_" & IDEMPRESAACTIVA & "/buzon/" & lvBuzon.Items(fila).SubItems(2).Text)
             ' The row is blanked rather than removed, so row numbers in column 0 and lbFila stay
             ' valid.
@@ -1189,9 +1202,10 @@ Public Class frmEditarCompraProductos
 
     Private Sub btnEliminarDocumento_Click(sender As Object, e As EventArgs) Handles btnEliminarDocumento.Click
         eliminarDocumentoInterprete()
+        If filaEliminada < 0 Then Exit Sub
 
         If lbFila.Text <> "" Then
-            Dim fila As Integer = CInt(lbFila.Text)
+            Dim fila As Integer = filaEliminada
             fila = fila + 1
             If fila >= lvBuzon.Items.Count Then
                 Exit Sub
