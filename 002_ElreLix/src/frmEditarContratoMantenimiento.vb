@@ -236,7 +236,9 @@ Public Class frmEditarContratoMantenimiento
         If chBloqueo.Checked = False Then
             Call gravarContrato()
         End If
-        Call imprimirContratoMantenimiento(CInt(lbid.Text))
+        If lbid.Text <> "" Then
+            Call imprimirContratoMantenimiento(CInt(lbid.Text))
+        End If
     End Sub
     Private Sub btnGuardarPdf_Click(sender As Object, e As EventArgs)
     End Sub
@@ -272,12 +274,12 @@ Public Class frmEditarContratoMantenimiento
     End Sub
 
     ''' <summary>
-    ''' The representative is looked up by name alone, not by client, and the first matching row is
-    ''' used. Choosing the blank entry sets the id to 0.
+    ''' The representative is looked up by name within the loaded client, and the first matching row
+    ''' is used. Choosing the blank entry sets the id to 0.
     ''' </summary>
     Private Sub txtNombreRepresentante_SelectedIndexChanged(sender As Object, e As EventArgs) Handles txtNombreRepresentante.SelectedIndexChanged
         If txtNombreRepresentante.Text <> "" Then
-            Dim dtClientes As DataTable = consultar("SELECT * FROM ing_clientes_representante  WHERE nombre='" & txtNombreRepresentante.Text.Replace("'", "''") & "'", bdEmpresaServer)
+            Dim dtClientes As DataTable = consultar("SELECT * FROM ing_clientes_representante  WHERE nombre='" & txtNombreRepresentante.Text.Replace("'", "''") & "' AND idcliente=" & lbidcliente.Text & "", bdEmpresaServer)
             lbIdRepresentante.Text = dtClientes.Rows(0)("id")
             lbDireccionRepresentante.Text = ""
             lbPoblacionRepresentante.Text = ""
