@@ -131,7 +131,7 @@ Public Class frmEditarCuentaBancaria
 
             ' Any other bank code leaves banco empty, and the bank parameter is then sent empty.
             Select Case codigoBanco
-                Case 2080
+                Case "2080"
                     banco = "Abanca"
                 Case "2100"
                     banco = "CaixaBank"
