@@ -41,10 +41,10 @@ Public Class frmEditarCuota
     Dim cant As Double, pre As Double, dto As Double, suma As Double, Sub_total As Double, total As Double
 
 
-    ' An empty field counts as 0.
-    If txtCantidad.Text <> "" Then cant = CDbl(txtCantidad.Text)
-    If txtPrecio.Text <> "" Then pre = CDbl(txtPrecio.Text)
-    If txtDto.Text <> "" Then dto = CDbl(txtDto.Text)
+    ' An empty or non-numeric field counts as 0.
+    If IsNumeric(txtCantidad.Text) Then cant = CDbl(txtCantidad.Text)
+    If IsNumeric(txtPrecio.Text) Then pre = CDbl(txtPrecio.Text)
+    If IsNumeric(txtDto.Text) Then dto = CDbl(txtDto.Text)
 
     suma = cant * pre
     Sub_total = suma
@@ -76,6 +76,7 @@ Public Class frmEditarCuota
     End Sub
 
     Private Sub txtPrecio_TextChanged(sender As Object, e As EventArgs) Handles txtPrecio.TextChanged
+        calcularPartida()
     End Sub
 
 
@@ -84,6 +85,7 @@ Public Class frmEditarCuota
     End Sub
 
     Private Sub txtDto_TextChanged(sender As Object, e As EventArgs) Handles txtDto.TextChanged
+        calcularPartida()
 
     End Sub
 
