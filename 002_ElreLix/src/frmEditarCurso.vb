@@ -262,9 +262,10 @@ Public Class frmEditarCurso
 
         If Me.lbid.Text = "" Then ' nuevo
 
-            execSql("INSERT INTO acd_cursos (nombre, horasTeoria, horasPractica, lugarPracticas, aforo, modalidad, jornadaManana, jornadaTarde, jornadaNoche, idactividad, sincronizado) VALUES ('" & nombre & "', '" & horasTeoria & "', '" & horasPractica & "', '" & lugarPracticas & "', " & aforo & ", '" & modalidad & "', '" & jornadaManana & "', '" & jornadaTarde & "', '" & jornadaNoche & "', " & idActividad & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
+            Dim fechaAlta As String = formatoFechaHoraDb(Date.Now)
+            execSql("INSERT INTO acd_cursos (nombre, horasTeoria, horasPractica, lugarPracticas, aforo, modalidad, jornadaManana, jornadaTarde, jornadaNoche, idactividad, sincronizado) VALUES ('" & nombre & "', '" & horasTeoria & "', '" & horasPractica & "', '" & lugarPracticas & "', " & aforo & ", '" & modalidad & "', '" & jornadaManana & "', '" & jornadaTarde & "', '" & jornadaNoche & "', " & idActividad & ", '" & fechaAlta & "')", bdEmpresaServer)
 
-            Me.lbid.Text = consultar("Select Max(id) As Maxid FROM acd_cursos", bdEmpresaServer).Rows(0)("Maxid")
+            Me.lbid.Text = consultar("Select Max(id) As Maxid FROM acd_cursos WHERE nombre='" & nombre & "' AND idactividad=" & idActividad & " AND aforo=" & aforo & " AND modalidad='" & modalidad & "' AND lugarPracticas='" & lugarPracticas & "' AND sincronizado='" & fechaAlta & "'", bdEmpresaServer).Rows(0)("Maxid")
         Else
             execSql("UPDATE acd_cursos SET nombre='" & nombre & "', horasTeoria='" & horasTeoria & "', horasPractica='" & horasPractica & "', lugarPracticas='" & lugarPracticas & "', aforo=" & aforo & ", modalidad='" & modalidad & "', jornadaManana='" & jornadaManana & "', jornadaTarde='" & jornadaTarde & "', jornadaNoche='" & jornadaNoche & "', idActividad=" & idActividad & ", sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & Me.lbid.Text & "", bdEmpresaServer)
         End If
