@@ -5,7 +5,7 @@ Public Class frmEditarDato
     Private Sub txtCif_LostFocus(sender As Object, e As EventArgs) Handles txtCif.LostFocus
         txtCif.Text = letraCif(txtCif.Text)
         If lbId.Text = "" Then
-            If consultar("SELECT * FROM datos WHERE cif='" & txtCif.Text & "'", bdComunServer).Rows.Count <> 0 Then
+            If consultar("SELECT * FROM datos WHERE cif='" & textoSql(txtCif.Text) & "'", bdComunServer).Rows.Count <> 0 Then
                 MsgBox("Ya existe un dato con este mismo CIF", MsgBoxStyle.Exclamation, "CIF duplicado")
 
 
@@ -72,27 +72,27 @@ Public Class frmEditarDato
             Exit Sub
         End If
         If lbId.Text <> "" Then
-            execSql("UPDATE datos SET nombre='" & txtNombre.Text & "', apellido1='" & txtApellido1.Text & "',  apellido2='" & txtApellido2.Text & "', via='" & txtVia.Text & "', direccion='" & txtDireccion.Text & "', numero='" & txtNumero.Text & "', escalera='" & txtEsc.Text & "', piso='" & txtPiso.Text & "', puerta='" & txtPuerta.Text & "', codigopostal='" & txtCp.Text & "', poblacion='" & txtMunicipio.Text & "', provincia= '" & txtProvincia.Text & "', pais='" & txtPais.Text & "', cif='" & txtCif.Text & "', telefono='" & txtTelefono.Text & "',telefono2='" & txtTelefono2.Text & "', fax='" & txtFax.Text & "',  email='" & txtEmail.Text & "' WHERE id=" & lbId.Text & "", bdComunServer)
+            execSql("UPDATE datos SET nombre='" & textoSql(txtNombre.Text) & "', apellido1='" & textoSql(txtApellido1.Text) & "',  apellido2='" & textoSql(txtApellido2.Text) & "', via='" & textoSql(txtVia.Text) & "', direccion='" & textoSql(txtDireccion.Text) & "', numero='" & textoSql(txtNumero.Text) & "', escalera='" & textoSql(txtEsc.Text) & "', piso='" & textoSql(txtPiso.Text) & "', puerta='" & textoSql(txtPuerta.Text) & "', codigopostal='" & textoSql(txtCp.Text) & "', poblacion='" & textoSql(txtMunicipio.Text) & "', provincia= '" & textoSql(txtProvincia.Text) & "', pais='" & textoSql(txtPais.Text) & "', cif='" & textoSql(txtCif.Text) & "', telefono='" & textoSql(txtTelefono.Text) & "',telefono2='" & textoSql(txtTelefono2.Text) & "', fax='" & textoSql(txtFax.Text) & "',  email='" & textoSql(txtEmail.Text) & "' WHERE id=" & lbId.Text & "", bdComunServer)
         Else
             execSql("INSERT INTO datos (nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, provincia, pais, cif, telefono, telefono2, fax,  email)VALUES (" & _
-                    "'" & txtNombre.Text & "', " & _
-                    "'" & txtApellido1.Text & "', " & _
-                    "'" & txtApellido2.Text & "', " & _
-                    "'" & txtVia.Text & "', " & _
-                    "'" & txtDireccion.Text & "', " & _
-                    "'" & txtNumero.Text & "', " & _
-                    "'" & txtEsc.Text & "', " & _
-                    "'" & txtPiso.Text & "', " & _
-                    "'" & txtPuerta.Text & "', " & _
-                    "'" & txtCp.Text & "', " & _
-                    "'" & txtMunicipio.Text & "', " & _
-                    "'" & txtProvincia.Text & "', " & _
-                    "'" & txtPais.Text & "', " & _
-                    "'" & txtCif.Text & "', " & _
-                    "'" & txtTelefono.Text & "', " & _
-                    "'" & txtTelefono2.Text & "', " & _
-                    "'" & txtFax.Text & "'," & _
-                    "'" & txtEmail.Text & "')", bdComunServer)
+                    "'" & textoSql(txtNombre.Text) & "', " & _
+                    "'" & textoSql(txtApellido1.Text) & "', " & _
+                    "'" & textoSql(txtApellido2.Text) & "', " & _
+                    "'" & textoSql(txtVia.Text) & "', " & _
+                    "'" & textoSql(txtDireccion.Text) & "', " & _
+                    "'" & textoSql(txtNumero.Text) & "', " & _
+                    "'" & textoSql(txtEsc.Text) & "', " & _
+                    "'" & textoSql(txtPiso.Text) & "', " & _
+                    "'" & textoSql(txtPuerta.Text) & "', " & _
+                    "'" & textoSql(txtCp.Text) & "', " & _
+                    "'" & textoSql(txtMunicipio.Text) & "', " & _
+                    "'" & textoSql(txtProvincia.Text) & "', " & _
+                    "'" & textoSql(txtPais.Text) & "', " & _
+                    "'" & textoSql(txtCif.Text) & "', " & _
+                    "'" & textoSql(txtTelefono.Text) & "', " & _
+                    "'" & textoSql(txtTelefono2.Text) & "', " & _
+                    "'" & textoSql(txtFax.Text) & "'," & _
+                    "'" & textoSql(txtEmail.Text) & "')", bdComunServer)
         End If
         Me.Dispose()
     End Sub
@@ -120,4 +120,7 @@ Public Class frmEditarDato
         End With
         configurarTipoPersona()
     End Sub
+    Private Function textoSql(ByVal texto As String) As String
+        Return texto.Replace("\", "\\").Replace("'", "''")
+    End Function
 End Class
