@@ -41,7 +41,7 @@ Public Class frmEditarEjecucionProyecto
             ' no tasks it starts on the project date.
             For i = 0 To lvListado.Items.Count - 1
                 Dim fechaNew = CDate(lvListado.Items(i).SubItems.Item(3).Text)
-                If fecha < fechaNew Then
+                If fecha <= fechaNew Then
                     fecha = fechaNew.AddDays(1)
                 End If
             Next
@@ -128,6 +128,10 @@ Public Class frmEditarEjecucionProyecto
     Private Sub cargarTotales()
         If lbid.Text <> "" Then
             Dim rw As DataRow = consultar("SELECT MIN(inicio) fechaInicio, MAX(fin) fechaFin, SUM(costeManoObra) manoObra, SUM(costeExternos) externos, SUM(costeMateriales) materiales FROM pyt_ejecucion_proyectos_tareas WHERE idproyectoejecucion=" & lbid.Text & "", bdEmpresaServer).Rows(0)
+            If IsDBNull(rw("fechaInicio")) Then
+                calcularCosteTotal()
+                Exit Sub
+            End If
             Dim fechaInicio As Date = rw("fechaInicio")
             Dim fechaFin As Date = rw("fechaFin")
             ' Whole days between the earliest start and the latest end. Tasks from 01/03 to 05/03
@@ -298,7 +302,7 @@ Public Class frmEditarEjecucionProyecto
 
             Dim rw As DataRow = consultar("SELECT SUM(coste) totalCoste FROM pyt_ejecucion_proyectos_GastosIndirectos WHERE idproyectoejecucion =" & lbid.Text & "", bdEmpresaServer).Rows(0)
 
-            txtTotalCosteIndirecto.Text = FormatNumber(rw("totalCoste"))
+            txtTotalCosteIndirecto.Text = If(IsDBNull(rw("totalCoste")), "", FormatNumber(rw("totalCoste")))
 
             calcularCosteTotal()
         End If
@@ -356,6 +360,8 @@ Public Class frmEditarEjecucionProyecto
         Else
             If MsgBox("¿Seguro que quieres quitar la asignacion a la factura?", MsgBoxStyle.YesNo Or MsgBoxStyle.Information, "Aviso") = vbYes Then
                 execSql("UPDATE pyt_ejecucion_proyectos SET idFactura=0 WHERE id=" & lbid.Text & "", bdEmpresaServer)
+            Else
+                chFacturado.Checked = True
             End If
         End If
     End Sub
