@@ -2,10 +2,10 @@ Partial Public Class frmEditarEmpresa
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Shared, so the schema check runs at most once per process, whichever instance of the form
-    ''' triggers it.
+    ''' Per instance, so each card opened checks the common database in use at that time (a flag
+    ''' kept for the whole process stays set after that database is recreated or changed).
     ''' </summary>
-    Private Shared columnasSociedadesRevisadas As Boolean
+    Private columnasSociedadesRevisadas As Boolean
 
     Private WithEvents cbOblicacion200 As System.Windows.Forms.CheckBox
     Private WithEvents cbOblicacion202 As System.Windows.Forms.CheckBox
@@ -66,11 +66,12 @@ Partial Public Class frmEditarEmpresa
 
     ''' <summary>
     ''' Adds the mod_200 and mod_202 columns to empresa_obligaciones when they are missing. Errors
-    ''' on each column are swallowed, and the flag is still set afterwards, so neither column is
-    ''' checked again in this process.
+    ''' on each column are caught, and the flag is only set when every column was checked without
+    ''' error, so a failed check is tried again on the next save.
     ''' </summary>
     Private Sub asegurarColumnasSociedades()
         If columnasSociedadesRevisadas Then Exit Sub
+        Dim completo As Boolean = True
         Dim columnas(1) As String
         columnas(0) = "mod_200"
         columnas(1) = "mod_202"
@@ -82,9 +83,10 @@ Partial Public Class frmEditarEmpresa
                     execSql("ALTER TABLE empresa_obligaciones ADD COLUMN " & columna & " VARCHAR(15) DEFAULT NULL AFTER mod_349", bdComunServer)
                 End If
             Catch ex As Exception
+                completo = False
             End Try
         Next
-        columnasSociedadesRevisadas = True
+        If completo Then columnasSociedadesRevisadas = True
     End Sub
 
     Private Sub cargarObligacionesSociedades(fila As DataRow)
@@ -116,6 +118,7 @@ Partial Public Class frmEditarEmpresa
             ' unchecked instead of falling back to the company default.
             execSql("UPDATE empresa_obligaciones SET mod_200='" & Me.txtPeriodo200.Text & "', mod_202='" & Me.txtPeriodo202.Text & "' WHERE idempresa=" & Me.lbid.Text, bdComunServer)
         Catch ex As Exception
+            MessageBox.Show("No se pudieron guardar las obligaciones de los modelos 200 y 202: " & ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Try
     End Sub
 
