@@ -352,7 +352,9 @@ Partial Public Class frmEditarEmpresa
 
                 If My.Computer.FileSystem.FileExists(archivoLogo) Then
                     readLogo = New IO.StreamReader(archivoLogo)
-                    pbLogo.Image = Image.FromStream(readLogo.BaseStream)
+                    Using imgLogo As Image = Image.FromStream(readLogo.BaseStream)
+                        pbLogo.Image = New Bitmap(imgLogo)
+                    End Using
                     readLogo.Dispose()
                 End If
             Case modLicencia.PERMISO_CONEXION_REMOTA
