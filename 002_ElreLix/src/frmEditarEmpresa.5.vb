@@ -205,7 +205,7 @@ Partial Public Class frmEditarEmpresa
             chInactiva.Checked = True
         Else
             For i As Integer = 0 To lvActividades.Items.Count - 1
-                If lvActividades.Items(i).SubItems(8).Text = "" Then
+                If lvActividades.Items(i).SubItems(8).Text = "" And lvActividades.Items(i).SubItems(2).Text <> "" Then
                     chInactiva.Checked = False
                     Return
                 End If
@@ -304,9 +304,11 @@ Partial Public Class frmEditarEmpresa
                     'RWCONTRO para conexiones locales        
                     Dim rutaLogo As String = modComunes.obtenerLogo(id)
                     If My.Computer.FileSystem.FileExists(rutaLogo) Then
-                        Dim sr As StreamReader = New StreamReader(rutaLogo)
-                        .pbLogo.Image = Image.FromStream(sr.BaseStream)
-                        sr.Dispose()
+                        Using sr As StreamReader = New StreamReader(rutaLogo)
+                            Using img As Image = Image.FromStream(sr.BaseStream)
+                                .pbLogo.Image = New Bitmap(img)
+                            End Using
+                        End Using
                     End If
                 Case modLicencia.PERMISO_CONEXION_REMOTA
                     'RWCONTRO para conexiones por web
