@@ -61,6 +61,8 @@ Partial Public Class frmEditarEmpresa
                 .Visible = True
                 .Top = top
 
+                tcModelosImpresiones.TabPages.Remove(tpModeloAlbaran)
+                tcModelosImpresiones.TabPages.Remove(tpModeloFactura)
                 If .Checked Then
                     tcModelosImpresiones.Visible = True
                     tcModelosImpresiones.TabPages.Add(tpModeloAlbaran)
@@ -207,9 +209,10 @@ Partial Public Class frmEditarEmpresa
     End Sub
     ''' <summary>
     ''' validacion returns True when the item is already at the edge and cannot move, and operacion
-    ''' gives the target index. Only the first selected item moves, so a selection must exist.
+    ''' gives the target index. Only the first selected item moves; with no selection nothing moves.
     ''' </summary>
     Private Sub MoverSeleccionRepresentantes(validacion As Func(Of Integer, Boolean), operacion As Func(Of Integer, Integer))
+        If lvRepresentantes.SelectedItems.Count = 0 Then Exit Sub
         Dim item = lvRepresentantes.SelectedItems(0)
 
         If Not validacion(item.Index) Then
@@ -241,11 +244,15 @@ Partial Public Class frmEditarEmpresa
             .Title = "Seleccionar logotipo de empresa"
             .ShowDialog()
             If .FileName <> "" Then
-                lbRutaCabezeraEmail.Text = ofdBuscarLogo.FileName
                 Try
                     ' Image.FromFile keeps the chosen file open while the image is displayed.
-                    pbCabeceraEmail.Image = Image.FromFile(lbRutaCabezeraEmail.Text)
+                    Dim nuevaImagen As Image = Image.FromFile(ofdBuscarLogo.FileName)
+                    Dim imagenAnterior As Image = pbCabeceraEmail.Image
+                    pbCabeceraEmail.Image = nuevaImagen
+                    If imagenAnterior IsNot Nothing Then imagenAnterior.Dispose()
+                    lbRutaCabezeraEmail.Text = ofdBuscarLogo.FileName
                 Catch ex As Exception
+                    MsgBox("La imagen seleccionada no es válida.", MsgBoxStyle.Information, "Aviso")
                 End Try
             End If
         End With
@@ -326,6 +333,7 @@ Partial Public Class frmEditarEmpresa
     Private Sub btnDuplicarReparto_Click(sender As Object, e As EventArgs) Handles btnDuplicarReparto.Click
         ' The selected row is copied into a new local ("nueva"), not edited in place. The SubItems
         ' indices follow the column order of lvLocal, and column 2 is not copied.
+        If lvLocal.SelectedIndices.Count = 0 Then Exit Sub
         Dim index = lvLocal.SelectedIndices(0)
         With frmEditarLocalEmpresa
             .lbAccion.Text = "nueva"
