@@ -14,7 +14,7 @@ Public Class frmEditarExtintorTarea
     ''' </summary>
     Friend Sub numeroTarea()
         Try
-            txtNumero.Text = Val(modConexionServer.consultar("SELECT MAX(numero) maxNumero FROM extintor_tareas WHERE fecha BETWEEN '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-01-01' AND '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-12-31' AND serie='" & MySqlHelper.EscapeString(txtSerie.Text) & "' ", modConexionServer.bdEmpresaServer).Rows(0).Item("maxNumero")) + 1
+            txtNumero.Text = Val(modConexionServer.consultar("SELECT MAX(numero) maxNumero FROM extintor_tareas WHERE fecha BETWEEN '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-01-01' AND '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-12-31' AND serie='" & MySqlHelper.EscapeString(txtSerie.Text) & "' ", modConexionServer.bdEmpresaServer).Rows(0).Item("maxNumero").ToString()) + 1
         Catch ex As Exception
 
         End Try
@@ -71,6 +71,8 @@ Public Class frmEditarExtintorTarea
             ' Each part of the address is appended only when it is not empty. For example, via
             ' "C/", direccion "Mayor", numero "5", escalera "B", piso "2" and puerta "A" give "C/
             ' Mayor, 5 Esc:B - 2A".
+            lbdireccion.Text = ""
+            lbPoblacion.Text = ""
             If tblCliente.Rows(0).Item("via") <> "" Then lbdireccion.Text = tblCliente.Rows(0).Item("via")
             If tblCliente.Rows(0).Item("direccion") <> "" Then lbdireccion.Text = lbdireccion.Text & " " & tblCliente.Rows(0).Item("direccion")
             If tblCliente.Rows(0).Item("numero") <> "" Then lbdireccion.Text = lbdireccion.Text & ", " & tblCliente.Rows(0).Item("numero")
