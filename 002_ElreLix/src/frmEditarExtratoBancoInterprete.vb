@@ -74,7 +74,7 @@ Public Class frmEditarExtratoBancoInterprete
                 End If
                 Dim contraseniaServidor As String = rw.Item("contrasenaservidor")
                 Dim prefijoArchivo As String = "Extratobanco"
-                Dim sftp As New SftpClient(servidor, 22, usuarioServidor, contraseniaServidor)
+                Using sftp As New SftpClient(servidor, 22, usuarioServidor, contraseniaServidor)
                 sftp.Connect()
                 Dim i As Integer = 0
                 ' Keeps names whose part before the first "_" is exactly "Extratobanco". Only the
@@ -88,6 +88,7 @@ Public Class frmEditarExtratoBancoInterprete
                     End If
                 Next
                 sftp.Disconnect()
+                End Using
                 lbRuta.Text = lstRutas(0)
                 cargarRuta()
         End Select
@@ -107,7 +108,8 @@ Public Class frmEditarExtratoBancoInterprete
         Try
             webClient.DownloadFile(rutaOrigen, directorioTemporal)
         Catch ex As Exception
-
+            If File.Exists(directorioTemporal) Then File.Delete(directorioTemporal)
+            MsgBox("No se pudo descargar el extracto: " & ex.Message, MsgBoxStyle.Critical, "Aviso")
         End Try
 
         webClient.Dispose()
@@ -532,6 +534,7 @@ Public Class frmEditarExtratoBancoInterprete
     ''' already assigned by hand or by a stored concept are not touched.
     ''' </summary>
     Private Sub bgwIncentificarPartidas_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwIncentificarPartidas.DoWork
+        Me.Invoke(New MethodInvoker(Sub()
         Dim conceptoAsociado As String = lbasociacion.Text
 
         For i = 0 To lvAsiento.Items.Count - 1
@@ -543,6 +546,7 @@ Public Class frmEditarExtratoBancoInterprete
             End If
             bgwIncentificarPartidas.ReportProgress(i)
         Next
+                                    End Sub))
     End Sub
 
 
@@ -553,6 +557,7 @@ Public Class frmEditarExtratoBancoInterprete
     Private Sub bgwIncentificarPartidas_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwIncentificarPartidas.RunWorkerCompleted
         limpiarPartida()
         lvAsiento.Visible = True
+        calcularIdentificados()
         frmProgreso.Close()
     End Sub
 
@@ -729,6 +734,9 @@ Public Class frmEditarExtratoBancoInterprete
         Dim xlWorkbook As _Excel.Workbook = Nothing
         Dim xlSheet As _Excel.Worksheet = Nothing
 
+        ' Evitar repintados mientras añadimos filas
+        lvAsiento.BeginUpdate()
+
         Try
             ' Crear y configurar la instancia de Excel
             xlApp = CrearExcel()
@@ -761,9 +769,6 @@ Public Class frmEditarExtratoBancoInterprete
 
             ' Preparar ProgressBar con el total real
             frmProgreso.pbProceso.Maximum = totalFilas
-
-            ' Evitar repintados mientras añadimos filas
-            lvAsiento.BeginUpdate()
 
             ' Contador local para report de progreso
             Dim contadorProgreso As Integer = 0
@@ -868,8 +873,6 @@ Public Class frmEditarExtratoBancoInterprete
                 frmProgreso.progreso(contadorProgreso)
             Next
 
-            lvAsiento.EndUpdate()
-
         Catch ex As Exception
             MessageBox.Show("Error al cargar el Excel: " & ex.Message, "Importación", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
@@ -904,6 +907,8 @@ Public Class frmEditarExtratoBancoInterprete
             GC.WaitForPendingFinalizers()
             GC.Collect()
             GC.WaitForPendingFinalizers()
+
+            lvAsiento.EndUpdate()
 
             ' Reactivar UI
             btnCargarExtrato.Enabled = True
@@ -950,7 +955,8 @@ Public Class frmEditarExtratoBancoInterprete
         With frmProgreso
             .Show()
             .pbProceso.Maximum = lvAsiento.Items.Count
-            bgwGuardar.RunWorkerAsync()
+            Me.Enabled = False
+            bgwGuardar.RunWorkerAsync(New Object() {lbIdSubCuentaBanco.Text, txtActividad.SelectedValue})
         End With
     End Sub
     ''' <summary>
@@ -960,12 +966,13 @@ Public Class frmEditarExtratoBancoInterprete
     ''' from the list text with the current culture.
     ''' </summary>
     Private Sub bgwGuardar_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwGuardar.DoWork
-        Dim idSubCuentaBanco As Integer = lbIdSubCuentaBanco.Text
+        Dim valores As Object() = DirectCast(e.Argument, Object())
+        Dim idSubCuentaBanco As Integer = valores(0)
         Dim ordenLinea As Integer = 1
         For i = 0 To lvAsiento.Items.Count - 1
             Dim strFecha As String = formatoFechaDb(CDate(lvAsiento.Items(i).SubItems(1).Text))
 
-            modConexionServer.execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, orden, idusuario, registro) VALUES ( '" & strFecha & "', '', 0, " & txtActividad.SelectedValue & ", " & ordenLinea & ", " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "') ", modConexionServer.bdEmpresaServer)
+            modConexionServer.execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, orden, idusuario, registro) VALUES ( '" & strFecha & "', '', 0, " & valores(1) & ", " & ordenLinea & ", " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "') ", modConexionServer.bdEmpresaServer)
             ' The new entry is identified as the highest id recorded for the active user.
             Dim tbAsiento As DataTable = modConexionServer.consultar("SELECT Max(cont_asientos.id) AS MaxDeid FROM cont_asientos WHERE idusuario=" & RWUSUARIOACTIVO("id") & "", modConexionServer.bdEmpresaServer)
             Dim idAsiento As Integer = tbAsiento.Rows(0).Item("MaxDeid")
@@ -1009,6 +1016,12 @@ Public Class frmEditarExtratoBancoInterprete
     ''' directorioDestino "/emp_7/archivo".
     ''' </summary>
     Private Sub bgwGuardar_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwGuardar.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            frmProgreso.Close()
+            Me.Enabled = True
+            MsgBox("Error al contabilizar el extracto: " & e.Error.Message, MsgBoxStyle.Critical, "Aviso")
+            Exit Sub
+        End If
         If Not IsNothing(rutaOrigen) Then
             If PERMISO_CONEXION_REMOTA Then
                 Dim rutaDestino As String = rutaOrigen.Replace(RWCONTROL("webservice") & "/archivo/", "")
@@ -1051,9 +1064,11 @@ Public Class frmEditarExtratoBancoInterprete
     Private Sub btnEliminar_Click(sender As Object, e As EventArgs) Handles btnEliminar.Click
         If Not lbRuta.Text = "" Then
             If MsgBox("Seguro que desea eliminar este documento", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Aviso") = vbYes Then
+                If Not IsNothing(rutaOrigen) Then
                 Dim rutaDestino As String = rutaOrigen.Replace(RWCONTROL("webservice") & "/archivo/", "")
                 Dim nombreArchivo As String = rutaDestino.Replace("emp_" & IDEMPRESAACTIVA & "/buzon/", "")
                 Call eliminarArchivosServidor("emp_" & IDEMPRESAACTIVA & "/buzon/" & nombreArchivo)
+                End If
                 cerrar()
             End If
         End If
