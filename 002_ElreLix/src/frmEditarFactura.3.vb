@@ -44,6 +44,10 @@ Partial Public Class frmEditarFactura
                     chIgic.Checked = True
                     chRecargo.Visible = False
                     chIgic.Visible = True
+                Else
+                    chIgic.Checked = False
+                    chRecargo.Visible = True
+                    chIgic.Visible = False
                 End If
 
                 If dt.Rows(0).Item("formapago") <> "" Then
@@ -125,7 +129,7 @@ Partial Public Class frmEditarFactura
             Dim plazo As Decimal = 1
             While plazo <= numero
                 If Not plazo = txtPlazos.Value Then
-                    lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                    lvVencimientos.Items.Add(plazo)
                     If plazo = 1 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo1.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
                     If plazo = 2 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo2.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
                     If plazo = 3 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo3.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
@@ -133,7 +137,7 @@ Partial Public Class frmEditarFactura
                     lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(FormatNumber(txtTotalFactura.Text / txtPlazos.Value))
                     total = total - FormatNumber((txtTotalFactura.Text / txtPlazos.Value))
                 Else
-                    lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                    lvVencimientos.Items.Add(plazo)
                     If plazo = 1 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo1.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
                     If plazo = 2 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo2.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
                     If plazo = 3 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo3.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
@@ -188,6 +192,7 @@ Partial Public Class frmEditarFactura
         Try
             txtReferenciaPartida.Text = dr.Item("referencia")
         Catch ex As Exception
+            txtReferenciaPartida.Text = ""
         End Try
         txtConceptoPartida.Text = dr.Item("concepto")
         If Not dr.Item("cantidad") = 0 Then
