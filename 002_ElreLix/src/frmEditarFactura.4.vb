@@ -19,25 +19,27 @@ Partial Public Class frmEditarFactura
 
         gravarFactura()
 
-        ' Collapses the line editor and gives the list back its full size before the line is
-        ' written.
-        lvListado.Top = 41
-        lvListado.Height = 229
-        lvListado.Enabled = True
-        pnEditarPartida.Visible = False
-
         Dim referencia As String, concepto As String, cantidad As Double, precio As Double, subtotal As Double
         Dim dto As Double, total As Double, iva As Double, ret As Double
         referencia = txtReferenciaPartida.Text
         concepto = txtConceptoPartida.Text
         cantidad = 0
         Try
-            ' A quantity that cannot be parsed ends the save with nothing written, but the editor
-            ' is already hidden.
+            ' A quantity that cannot be parsed ends the save with nothing written, and the editor
+            ' stays open.
             If txtCantidadPartida.Text <> "" Then cantidad = CDbl(txtCantidadPartida.Text)
         Catch ex As Exception
+            MsgBox("La cantidad no es válida.")
+            txtCantidadPartida.Focus()
             Exit Sub
         End Try
+
+        ' Collapses the line editor and gives the list back its full size before the line is
+        ' written.
+        lvListado.Top = 41
+        lvListado.Height = 229
+        lvListado.Enabled = True
+        pnEditarPartida.Visible = False
         precio = 0
         If txtPrecioPartida.Text <> "" Then precio = CDbl(txtPrecioPartida.Text)
         subtotal = 0
@@ -63,7 +65,7 @@ Partial Public Class frmEditarFactura
                 concepto.Replace("'", "''") & "', '" & formatoDecimalDb(cantidad) & "', '" & formatoDecimalDb(precio) & "', '" & formatoDecimalDb(subtotal) & "', '" & formatoDecimalDb(dto) & "', '" & formatoDecimalDb(total) & "', '" & formatoDecimalDb(iva) & "', '" & formatoDecimalDb(total * iva / 100) & "', '" & formatoDecimalDb(ret) & "', '" & formatoDecimalDb(-total * ret / 100) & "')", bdEmpresaServer)
 
             modAlmacen.guardarProducto(referencia, concepto, "", formatoDecimalDb(precio), lbtipoIvaPartida.Text, lbTipoRetencionPartida.Text, txtFecha.Text & lbejercicio.Text, "Material", "Uds.")
-            cargarListaPartidas(lvListado.Items.Count - 1)
+            cargarListaPartidas(lvListado.Items.Count)
         Else
             execSql("UPDATE ing_facturaspartidas SET referencia='" & referencia.Replace("'", "''") & "', concepto='" & concepto.Replace("'", "''") & "', cantidad='" & formatoDecimalDb(cantidad) & "', precio='" & formatoDecimalDb(precio) & "', subtotal='" & formatoDecimalDb(subtotal) & "', dto='" & formatoDecimalDb(dto) & "', total='" & formatoDecimalDb(total) & "', iva='" & formatoDecimalDb(iva) & "', cuotaiva='" & formatoDecimalDb(total * iva / 100) & "', retencion='" & formatoDecimalDb(ret) & "', cuotaretencion='" & formatoDecimalDb(-total * ret / 100) & "' WHERE id=" & lbidpartida.Text, bdEmpresaServer)
             ' Editing an existing line needs a selected row; with none, SelectedIndices(0) throws.
@@ -259,11 +261,14 @@ Partial Public Class frmEditarFactura
         ' The stored header base, VAT and withholding are sums of the stored line amounts. Only
         ' the surcharge comes from the loop above.
         Dim dt As DataTable = consultar("SELECT idfactura, Sum(total) AS SumaDetotal, Sum(cuotaiva) AS SumaDecuotaiva, Sum(cuotaretencion) AS SumaDecuotaretencion FROM ing_facturaspartidas GROUP BY idfactura HAVING idfactura=" & lbidfactura.Text, bdEmpresaServer)
+        If dt.Rows.Count = 0 Then
+            execSql("UPDATE ing_facturas SET base='" & formatoDecimalDb(0) & "', iva='" & formatoDecimalDb(0) & "', recargo='" & formatoDecimalDb(0) & "', retencion='" & formatoDecimalDb(0) & "', total='" & formatoDecimalDb(0) & "' WHERE id=" & lbidfactura.Text, bdEmpresaServer)
+        End If
         Try
             execSql("UPDATE ing_facturas SET base='" & formatoDecimalDb(dt.Rows(0)("SumaDetotal")) & "', iva='" & formatoDecimalDb(dt.Rows(0)("SumaDecuotaiva")) & "', recargo='" & formatoDecimalDb(totalRecargo) & "', retencion='" & formatoDecimalDb(dt.Rows(0)("SumaDecuotaretencion")) & "', total='" & formatoDecimalDb(dt.Rows(0)("SumaDetotal") + dt.Rows(0)("SumaDecuotaiva") + totalRecargo + dt.Rows(0)("SumaDecuotaretencion")) & "' WHERE id=" & lbidfactura.Text, bdEmpresaServer)
         Catch ex As Exception
-            ' With no lines the query returns no row, Rows(0) throws, and the header keeps its
-            ' previous amounts.
+            ' With no lines the query returns no row and Rows(0) throws; the header was already
+            ' set to zero above.
             Exit Sub
         End Try
     End Sub
@@ -336,12 +341,11 @@ Partial Public Class frmEditarFactura
         Try
             If txtCantidadPartida.Text <> "" Then cantidad = CDbl(txtCantidadPartida.Text)
             If txtPrecioPartida.Text <> "" Then precio = CDbl(txtPrecioPartida.Text)
+            If txtDtoPartida.Text <> "" Then dto = CDbl(txtDtoPartida.Text)
         Catch ex As Exception
-            ' A quantity or price that cannot be parsed leaves both amount boxes as they were.
+            ' A quantity, price or discount that cannot be parsed leaves both amount boxes as they were.
             Exit Sub
         End Try
-
-        If txtDtoPartida.Text <> "" Then dto = CDbl(txtDtoPartida.Text)
         ' Subtotal is quantity × price, and the total takes off dto percent (3 × 10 with 10 gives
         ' 30 and 27). Zero results clear the box.
         total = cantidad * precio
