@@ -201,7 +201,7 @@ Partial Public Class frmEditarFactura
                 .Filter = ""
                 .Title = "Impresion de factura en PDF"
                 .FileName = "Factura Num. " & numerorden & " - " & cliente.Trim
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If Not .FileName = "" Then
                     archivo = sfdPdf.FileName
 
