@@ -40,7 +40,7 @@ Partial Public Class frmEditarFactura
         Me.gravarFactura()
 
         Dim nPartidas As Integer = Me.lvListado.Items.Count - 1
-        frmProgreso.pbProceso.Maximum = nPartidas
+        frmProgreso.pbProceso.Maximum = Math.Max(nPartidas, 0)
         For i As Integer = 0 To nPartidas
             Dim referencia As String = ""
             Dim concepto As String = Me.lvListado.Items.Item(i).SubItems(1).Text.Replace("'", "''")
@@ -202,7 +202,9 @@ Partial Public Class frmEditarFactura
             .Filter = ""
             .Title = "Factura-e"
             .FileName = "Factura_" & orden
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then
+                Exit Sub
+            End If
             If .FileName <> "" Then
                 fichero = sfdPdf.FileName
             End If
@@ -225,6 +227,9 @@ Partial Public Class frmEditarFactura
             Me.chBloqueo.Checked = True
         End If
 
+        If Me.lbidfactura.Text = "" Then
+            Exit Sub
+        End If
         Dim idFactura As Integer = Me.lbidfactura.Text
         For f As Integer = 0 To tbFacturas.Rows.Count - 1
             If idFactura = tbFacturas.Rows(f).Item("id") Then
