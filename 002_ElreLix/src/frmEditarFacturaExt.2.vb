@@ -168,7 +168,7 @@ Partial Public Class frmEditarFacturaExt
 
                 For i = 1 To txtPlazos.Value
                     If i <> txtPlazos.Value Then
-                        lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                        lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                         ' Val returns 0 for text that is not numeric, so an empty plazo box makes
                         ' that instalment due on the invoice date.
                         If i = 1 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo1.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
@@ -182,7 +182,7 @@ Partial Public Class frmEditarFacturaExt
                         lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(FormatNumber(txtTotal.Text / txtPlazos.Value))
                         importeTotal = importeTotal - FormatNumber(txtTotal.Text / txtPlazos.Value)
                     Else
-                        lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                        lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                         If i = 1 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo1.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
                         If i = 2 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo2.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
                         If i = 3 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo3.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
@@ -280,6 +280,7 @@ Partial Public Class frmEditarFacturaExt
             descripcion = dtpartidas.Rows(i)("concepto")
             detalle = ""
             If Not IsDBNull(dtpartidas.Rows(i)("detalle")) Then detalle = dtpartidas.Rows(i)("detalle")
+            cantidad = 0 : precio = 0 : subTotal = 0 : dto = 0 : total = 0 : iva = 0 : retencion = 0
             If Not IsDBNull(dtpartidas.Rows(i)("cantidad")) Then cantidad = dtpartidas.Rows(i)("cantidad")
             If Not IsDBNull(dtpartidas.Rows(i)("precio")) Then precio = dtpartidas.Rows(i)("precio")
             If Not IsDBNull(dtpartidas.Rows(i)("subtotal")) Then subTotal = dtpartidas.Rows(i)("subtotal")
