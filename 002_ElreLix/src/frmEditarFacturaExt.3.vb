@@ -331,10 +331,11 @@ Partial Public Class frmEditarFacturaExt
     End Sub
 
     ''' <summary>
-    ''' Requires a selected row. validacion returns True at the edge of the list, which blocks the
-    ''' move.
+    ''' Does nothing with no selected row. validacion returns True at the edge of the list, which
+    ''' blocks the move.
     ''' </summary>
     Private Sub MoverSeleccion(validacion As Func(Of Integer, Boolean), operacion As Func(Of Integer, Integer))
+        If lvListado.SelectedItems.Count = 0 Then Return
         Dim item As ListViewItem = lvListado.SelectedItems(0)
 
         If Not validacion(item.Index) Then
