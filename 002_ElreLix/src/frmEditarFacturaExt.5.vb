@@ -206,7 +206,7 @@ Partial Public Class frmEditarFacturaExt
             numeroFactura()
 
             Dim filas As Integer = Me.lvListado.Items.Count - 1
-            frmProgreso.pbProceso.Maximum = filas
+            frmProgreso.pbProceso.Maximum = Math.Max(filas, 0)
             For i As Integer = 0 To filas
 
                 Dim veces As String = Me.lvListado.Items(i).SubItems(1).Text
@@ -264,7 +264,7 @@ Partial Public Class frmEditarFacturaExt
                     sfdPdf.Title = "Factura-e"
                     sfdPdf.FileName = "Factura_" & nombrefichero
 
-                    sfdPdf.ShowDialog()
+                    If sfdPdf.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                     If sfdPdf.FileName <> "" Then
                         rutaRemota = sfdPdf.FileName
                     End If
