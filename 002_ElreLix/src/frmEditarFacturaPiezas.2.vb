@@ -231,8 +231,14 @@ Partial Public Class frmEditarFacturaPiezas
         End If
         Dim consultaPartida As DataRow = consultar("SELECT * FROM ing_facturaspartidasPiezas WHERE id=" & lbidpieza.Text & "", bdEmpresaServer).Rows(0)
         txtConceptoPartida.Text = consultaPartida("concepto")
-        ' Zero values are not written into the boxes, so those boxes keep whatever they held
-        ' before.
+        ' Zero values are not written into the boxes, so those boxes are left empty.
+        txtCantidadPartida.Text = ""
+        txtPrecioPartida.Text = ""
+        txtSubTotalPartida.Text = ""
+        txtDtoPartida.Text = ""
+        txtTotalPartida.Text = ""
+        txtIvaPartida.Text = ""
+        txtRetPartida.Text = ""
         If consultaPartida("cantidad") <> 0 Then
             txtCantidadPartida.Text = FormatNumber(consultaPartida("cantidad"))
         End If
@@ -282,39 +288,44 @@ Partial Public Class frmEditarFacturaPiezas
         pnEditarPartida.Visible = False
         Dim concepto As String = txtConceptoPartida.Text.Replace("\", "\\").Replace("'", "''")
         Dim cantidad As Double = 0
-        ' Only the quantity is guarded. Unreadable text there ends the save with nothing written,
-        ' after the panel has already been hidden.
+        Dim precio As Double = 0
+        Dim subtotal As Double = 0
+        Dim dto As Double = 0
+        Dim total As Double = 0
+        Dim iva As Double = 0
+        Dim ret As Double = 0
+        ' Unreadable text in any numeric box ends the save with nothing written, shows a message
+        ' and reopens the panel.
         Try
             If txtCantidadPartida.Text <> "" Then
                 cantidad = CDbl(txtCantidadPartida.Text)
             End If
+            If txtPrecioPartida.Text <> "" Then
+                precio = CDbl(txtPrecioPartida.Text)
+            End If
+            If txtSubTotalPartida.Text <> "" Then
+                subtotal = CDbl(txtSubTotalPartida.Text)
+            End If
+            If txtDtoPartida.Text <> "" Then
+                dto = CDbl(txtDtoPartida.Text)
+            End If
+            If txtTotalPartida.Text <> "" Then
+                total = CDbl(txtTotalPartida.Text)
+            End If
+            If txtIvaPartida.Text <> "" Then
+                iva = CDbl(txtIvaPartida.Text)
+            End If
+            If txtRetPartida.Text <> "" Then
+                ret = CDbl(txtRetPartida.Text)
+            End If
         Catch ex As Exception
+            MsgBox("Valor numérico no válido en la partida", vbInformation, "Aviso")
+            pnEditarPartida.Visible = True
+            lvListado.Top = 61
+            lvListado.Height = 209
+            lvListado.Enabled = False
             Exit Sub
         End Try
-        Dim precio As Double = 0
-        If txtPrecioPartida.Text <> "" Then
-            precio = CDbl(txtPrecioPartida.Text)
-        End If
-        Dim subtotal As Double = 0
-        If txtSubTotalPartida.Text <> "" Then
-            subtotal = CDbl(txtSubTotalPartida.Text)
-        End If
-        Dim dto As Double = 0
-        If txtDtoPartida.Text <> "" Then
-            dto = CDbl(txtDtoPartida.Text)
-        End If
-        Dim total As Double = 0
-        If txtTotalPartida.Text <> "" Then
-            total = CDbl(txtTotalPartida.Text)
-        End If
-        Dim iva As Double = 0
-        If txtIvaPartida.Text <> "" Then
-            iva = CDbl(txtIvaPartida.Text)
-        End If
-        Dim ret As Double = 0
-        If txtRetPartida.Text <> "" Then
-            ret = CDbl(txtRetPartida.Text)
-        End If
         If lbidpieza.Text = "" Then
             ' The item count before the insert is the zero-based position of the new line, so the
             ' reload below selects the row just added.
@@ -324,7 +335,7 @@ Partial Public Class frmEditarFacturaPiezas
                     "VALUES(" & lbidfactura.Text & ", " & orden & ", '" & concepto & "', '" & formatoDecimalDb(cantidad) &
                     "', '" & formatoDecimalDb(precio) & "', '" & formatoDecimalDb(subtotal) & "', '" & formatoDecimalDb(dto) &
                     "', '" & formatoDecimalDb(total) & "', '" & formatoDecimalDb(iva) & "', '" & formatoDecimalDb(total * iva / 100) & "', '" & formatoDecimalDb(ret) & "', '" & formatoDecimalDb(-total * ret / 100) & "')", bdEmpresaServer)
-            cargarListaPartidas(lvListado.Items.Count - 1)
+            cargarListaPartidas(orden)
         Else
             execSql("UPDATE ing_facturaspartidasPiezas SET " &
                     " concepto='" & concepto & "', cantidad='" & formatoDecimalDb(cantidad) &
