@@ -12,11 +12,11 @@ Partial Public Class frmEditarFacturaPiezas
         execSql("DELETE FROM ing_recibos WHERE idfactura=" & lbidfactura.Text & "", bdEmpresaServer)
 
         If lbidfactura.Text <> "" And txtTotalFactura.Text <> 0 Then
-            Dim cliente = consultar("SELECT * FROM ing_clientes WHERE cif='" & txtCif.Text & "'", bdEmpresaServer).Rows(0)
+            Dim cliente = consultar("SELECT * FROM ing_clientes WHERE cif='" & txtCif.Text.Replace("'", "''") & "'", bdEmpresaServer).Rows(0)
             Dim serieFactura = txtSerie.Text
             Dim fechaFactura = formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text))
-            Dim formaPago = txtFormaPago.Text
-            Dim ccc = txtCcc1.Text & txtCcc2.Text & txtCcc3.Text & txtCcc4.Text & txtCcc5.Text & txtCcc6.Text
+            Dim formaPago = txtFormaPago.Text.Replace("'", "''")
+            Dim ccc = (txtCcc1.Text & txtCcc2.Text & txtCcc3.Text & txtCcc4.Text & txtCcc5.Text & txtCcc6.Text).Replace("'", "''")
 
             Dim concepto = "Pago correspondiente a la factura " & txtNumero.Text & serieFactura & " del " & Format(CDate(fechaFactura), "dddd, d 'de' MMMM 'de' yyyy")
             If txtPlazos.Value > 0 Then
@@ -28,13 +28,13 @@ Partial Public Class frmEditarFacturaPiezas
                     execSql("INSERT INTO ing_recibos (idfactura, numero, localidad, importe, fecha, serie, vencimiento, " &
                                                     " concepto, " &
                                                     " formapago, iban, idcliente, plazo, situacion, idactividad, sincronizado)" &
-                                    "VALUES(" & lbidfactura.Text & ", '" & numeroRecibo() & "', '" & cliente("poblacion") & "', '" & formatoDecimalDb(lvVencimientos.Items(i - 1).SubItems(2).Text) & "', '" & fechaFactura & "', '" & txtSerie.Text & "', '" & formatoFechaDb(CDate(lvVencimientos.Items(i - 1).SubItems(1).Text)) & "', '" & concepto & "', '" & formaPago & "', '" & ccc & "', " & lbidcliente.Text & ", '" & i & "', 'Pte de cobro', " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
+                                    "VALUES(" & lbidfactura.Text & ", '" & numeroRecibo() & "', '" & cliente("poblacion").ToString().Replace("'", "''") & "', '" & formatoDecimalDb(lvVencimientos.Items(i - 1).SubItems(2).Text) & "', '" & fechaFactura & "', '" & txtSerie.Text & "', '" & formatoFechaDb(CDate(lvVencimientos.Items(i - 1).SubItems(1).Text)) & "', '" & concepto & "', '" & formaPago & "', '" & ccc & "', " & lbidcliente.Text & ", '" & i & "', 'Pte de cobro', " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
                 Next
             Else
                 concepto = "Pago correspondiente a la factura " & txtNumero.Text & serieFactura & " del " & Format(CDate(fechaFactura), "dddd, d 'de' MMMM 'de' yyyy")
                 execSql("INSERT INTO ing_recibos (idfactura, numero, localidad, importe, fecha, serie, vencimiento, concepto, " &
                                                   " formapago, iban, idcliente, situacion, idactividad, sincronizado)" &
-                                  "VALUES(" & lbidfactura.Text & ", '" & numeroRecibo() & "', '" & cliente("poblacion") & "', '" & formatoDecimalDb(txtTotalFactura.Text) & "', '" & fechaFactura & "', '" & txtSerie.Text & "', '" & formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', '" & concepto & "', '" & formaPago & "', '" & ccc & "', " & lbidcliente.Text & ", 'Pte de cobro', " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
+                                  "VALUES(" & lbidfactura.Text & ", '" & numeroRecibo() & "', '" & cliente("poblacion").ToString().Replace("'", "''") & "', '" & formatoDecimalDb(txtTotalFactura.Text) & "', '" & fechaFactura & "', '" & txtSerie.Text & "', '" & formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', '" & concepto & "', '" & formaPago & "', '" & ccc & "', " & lbidcliente.Text & ", 'Pte de cobro', " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
             End If
 
         End If
@@ -363,7 +363,7 @@ Partial Public Class frmEditarFacturaPiezas
             concepto = concepto & " Obra: " & albaran("obra")
         End If
 
-        execSql("INSERT INTO ing_facturaspartidasPiezas(idfactura,  concepto) VALUES (" & lbidfactura.Text & ", '" & concepto & "')", bdEmpresaServer)
+        execSql("INSERT INTO ing_facturaspartidasPiezas(idfactura,  concepto) VALUES (" & lbidfactura.Text & ", '" & CStr(concepto).Replace("'", "''") & "')", bdEmpresaServer)
 
         ' PARTIDAS
         Dim partidas As DataTable = consultar("SELECT * FROM ing_albaranespartidas WHERE idalbaran=" & idalbaran & "", bdEmpresaServer)
@@ -371,7 +371,7 @@ Partial Public Class frmEditarFacturaPiezas
         If partidas.Rows.Count <> 0 Then
 
             For x As Integer = 0 To partidas.Rows.Count - 1
-                Dim referencia As String
+                Dim referencia As String = ""
                 If Not IsDBNull(partidas.Rows(x)("referencia")) Then referencia = partidas.Rows(x)("referencia")
                 Dim concepto1 As String = partidas.Rows(x)("concepto")
                 Dim cantidad As String = partidas.Rows(x)("cantidad")
@@ -387,8 +387,8 @@ Partial Public Class frmEditarFacturaPiezas
                 execSql("INSERT INTO ing_facturaspartidasPiezas (orden, idfactura, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (" &
                                 x & ", " &
                                 lbidfactura.Text & ", '" &
-                                referencia & "', '" &
-                                concepto1 & "', '" &
+                                referencia.Replace("'", "''") & "', '" &
+                                concepto1.Replace("'", "''") & "', '" &
                                 cantidad & "', '" &
                                 precio & "', '" &
                                 subtotal & "', '" &
