@@ -19,7 +19,7 @@ Partial Public Class frmEditarFacturaPiezas
                 .Filter = ""
                 .Title = "Impresion de factura en PDF"
                 .FileName = "Factura Num. " & numSerieDoc & " - " & nombreCliente.Trim
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then nombaux = sfdPdf.FileName
             End With
         Else
