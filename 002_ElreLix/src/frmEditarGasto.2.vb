@@ -154,7 +154,7 @@ Partial Public Class frmEditarGasto
 
     ''' <summary>
     ''' Recomputes all three amounts of base 1, because each of them depends on the base. With base
-    ''' 200,00, IVA 21, Re 5,2 and Ret 15, the amounts are 42,00, 10,40 and 30,00.
+    ''' 200,00, IVA 21, Re 5,2 and Ret 15, the amounts are 42,00, 10,40 and -30,00.
     ''' </summary>
     Private Sub txtBase1_KeyUp(sender As Object, e As KeyEventArgs) Handles txtBase1.KeyUp
         ' Each amount has its own Try, so an unreadable rate blanks only that rate's amount and
@@ -174,8 +174,8 @@ Partial Public Class frmEditarGasto
             Me.txtCuotaRe1.Text = ""
         End Try
         Try
-            ' In this handler the product keeps the sign of base times rate.
-            Me.txtCuotaRet1.Text = FormatNumber(CDbl(txtBase1.Text) * CDbl(txtTipoRet1.Text) / 100,,,,)
+            ' The base is negated before the multiply, so the withholding is shown below zero.
+            Me.txtCuotaRet1.Text = FormatNumber((-CDbl(txtBase1.Text) * CDbl(txtTipoRet1.Text) / 100),,,,)
         Catch ex As Exception
             Me.txtCuotaRet1.Text = ""
         End Try
@@ -196,7 +196,7 @@ Partial Public Class frmEditarGasto
             Me.txtCuotaRe2.Text = ""
         End Try
         Try
-            Me.txtCuotaRet2.Text = FormatNumber(CDbl(txtBase2.Text) * CDbl(txtTipoRet2.Text) / 100,,,,)
+            Me.txtCuotaRet2.Text = FormatNumber((-CDbl(txtBase2.Text) * CDbl(txtTipoRet2.Text) / 100),,,,)
         Catch ex As Exception
             Me.txtCuotaRet2.Text = ""
         End Try
@@ -215,7 +215,7 @@ Partial Public Class frmEditarGasto
             Me.txtCuotaRe3.Text = ""
         End Try
         Try
-            Me.txtCuotaRet3.Text = FormatNumber(CDbl(txtBase3.Text) * CDbl(txtTipoRet3.Text) / 100,,,,)
+            Me.txtCuotaRet3.Text = FormatNumber((-CDbl(txtBase3.Text) * CDbl(txtTipoRet3.Text) / 100),,,,)
         Catch ex As Exception
             Me.txtCuotaRet3.Text = ""
         End Try
@@ -234,7 +234,7 @@ Partial Public Class frmEditarGasto
             Me.txtCuotaRe4.Text = ""
         End Try
         Try
-            Me.txtCuotaRet4.Text = FormatNumber(CDbl(txtBase4.Text) * CDbl(txtTipoRet4.Text) / 100,,,,)
+            Me.txtCuotaRet4.Text = FormatNumber((-CDbl(txtBase4.Text) * CDbl(txtTipoRet4.Text) / 100),,,,)
         Catch ex As Exception
             Me.txtCuotaRet4.Text = ""
         End Try
