@@ -7,17 +7,18 @@ Partial Public Class frmEditarGasto
     ''' the Catch.
     ''' </summary>
     Private Sub txtTotal_KeyUp(sender As Object, e As KeyEventArgs) Handles txtTotal.KeyUp
-        If txtTipoIva1.Text = "" AndAlso frmPrincipal.lbTipoIva.Text <> "EXENTO" Then
-            txtTipoIva1.Text = FormatNumber(ivaValor(frmPrincipal.lbTipoIva.Text, formatoFechaDb(CDate(txtFecha.Text & Me.lbejercicio.Text))), -1)
-        End If
-
         Try
+            If txtTipoIva1.Text = "" AndAlso frmPrincipal.lbTipoIva.Text <> "EXENTO" Then
+                txtTipoIva1.Text = FormatNumber(ivaValor(frmPrincipal.lbTipoIva.Text, formatoFechaDb(CDate(txtFecha.Text & Me.lbejercicio.Text))), -1)
+            End If
+
             ' Derives the base from a VAT-inclusive total. For example, a total of 121 at 21%
             ' gives 121 / 1.21 = 100 and a VAT of 21.
             txtBase1.Text = FormatNumber(txtTotal.Text / (CDbl(txtTipoIva1.Text) / 100 + 1), -1)
             txtCuotaIva1.Text = FormatNumber(txtBase1.Text * txtTipoIva1.Text / 100, -1)
         Catch ex As Exception
             txtBase1.Text = ""
+            txtCuotaIva1.Text = ""
         End Try
 
         ' The due dates depend on the total, so they are rebuilt on every keystroke.
@@ -157,7 +158,7 @@ Partial Public Class frmEditarGasto
                     'Aunque sean varios, los aplicamos al total.
                     For ii As Decimal = 1 To plazos
                         If Not ii = txtPlazos.Value Then
-                            lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                            lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
 
                             If ii = 1 Then
                                 ' Day offsets come from txtPlazo1 to txtPlazo4 and are added to
@@ -181,7 +182,7 @@ Partial Public Class frmEditarGasto
                             importe -= FormatNumber(txtTotal.Text / txtPlazos.Value, -1)
 
                         Else
-                            lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                            lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                             If ii = 1 Then
                                 lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo1.Text), DateValue((txtFecha.Text) & Me.lbejercicio.Text)))
                             End If
