@@ -34,8 +34,10 @@ Public Class frmEditarGastoIndirecto
         Dim tipoLinea As String = Me.txtTipoGasto.Text
 
         Dim porrateo As String = ""
-        Dim uds As Decimal = txtUds.Text
-        Dim precio As Decimal = txtPrecio.Text
+        Dim uds As Decimal = 0
+        If txtUds.Text <> "" Then uds = txtUds.Text
+        Dim precio As Decimal = 0
+        If txtPrecio.Text <> "" Then precio = txtPrecio.Text
         Dim total As Decimal = uds * precio
 
         Dim afeccion As Decimal = 0
