@@ -27,6 +27,9 @@ Public Class frmEditarGrupoAlumno
     Friend Sub cargarDatos()
         Dim fila As Integer = lbFila.Text
         lvAusencia.Items.Clear()
+        lvAusencia.Enabled = True
+        pnEditarAusencia.Visible = False
+        lbFilaAusencia.Text = ""
         With frmAcademiaEditarGrupo.lvAlumnos
             lbAlumno.Text = .Items(fila).SubItems(1).Text
 
