@@ -14,6 +14,7 @@ Public Class frmEditarHuesped
         If txtCif.Text <> "" Then
             Dim dt As DataTable = consultar("SELECT * FROM ing_clientes WHERE cif='" & escaparSql(txtCif.Text) & "'", bdEmpresaServer)
             If dt.Rows.Count = 0 Then
+                lbId.Text = ""
                 Dim resp As MsgBoxResult = MsgBox("Huesped no encontrado, ¿Desea crearlo?", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Aviso")
                 If resp = MsgBoxResult.Yes Then
                     With My.Forms.frmEditarCliente
