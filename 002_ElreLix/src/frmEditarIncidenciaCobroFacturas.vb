@@ -83,6 +83,7 @@ Public Class frmEditarIncidenciaCobroFacturas
             ' amount is zero or positive, row colours are left as they were.
             If totalDiferencia < 0 Then
                 sumaObjetivo = -totalDiferencia
+                filasQueSuma.Clear()
 
                 BuscarCombinaciones(0, 0, New List(Of ListViewItem)())
 
@@ -344,6 +345,7 @@ Public Class frmEditarIncidenciaCobroFacturas
         ' Before the new lines are written, every line of the payment entry whose subaccount
         ' starts with the same three characters as the source subaccount is deleted. The matched
         ' lines below replace them.
+        execSql("UPDATE cont_apuntes apunteFactura JOIN cont_apuntes ON cont_apuntes.idcontejo = apunteFactura.id JOIN cont_subcuentas ON cont_apuntes.idsubcuenta = cont_subcuentas.id SET apunteFactura.idcontejo = 0 WHERE cont_apuntes.idasiento = " & idAsiento & " And SUBSTRING(cont_subcuentas.subcuenta, 1, 3) = '" & codigoSubcuenta & "'", bdEmpresaServer)
         execSql("DELETE cont_apuntes FROM cont_apuntes JOIN cont_subcuentas ON cont_apuntes.idsubcuenta = cont_subcuentas.id WHERE cont_apuntes.idasiento = " & idAsiento & " And SUBSTRING(cont_subcuentas.subcuenta, 1, 3) = '" & codigoSubcuenta & "'", bdEmpresaServer)
 
 
@@ -383,6 +385,7 @@ Public Class frmEditarIncidenciaCobroFacturas
     End Sub
 
     Private Sub btnEditarImporteIncidencia_Click(sender As Object, e As EventArgs) Handles btnEditarImporteIncidencia.Click
+        If Me.lvIncidencia.SelectedIndices.Count = 0 Then Exit Sub
         Dim id As Integer = Me.lvIncidencia.SelectedIndices(0)
 
         Dim importe As Double = CDbl(Me.lvIncidencia.Items(id).SubItems(4).Text)
