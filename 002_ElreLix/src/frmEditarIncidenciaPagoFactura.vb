@@ -23,7 +23,7 @@ Public Class frmEditarIncidenciaPagoFactura
     End Sub
 
     Private Sub gravar()
-        If txtImporte.Text = "" Then
+        If txtImporte.Text = "" OrElse Not IsNumeric(txtImporte.Text) Then
             MsgBox("Debe poner el importe", vbInformation, "Aviso")
             Exit Sub
         End If
