@@ -377,6 +377,7 @@ Public Class frmEditarIncidenciaPagoFacturas
     End Sub
 
     Private Sub btnEditarImporteIncidencia_Click(sender As Object, e As EventArgs) Handles btnEditarImporteIncidencia.Click
+        If lvIncidencia.SelectedIndices.Count = 0 Then Exit Sub
         Dim indArticulo As Integer = lvIncidencia.SelectedIndices(0)
         With frmEditarIncidenciaPagoFactura
             .lbFila.Text = indArticulo
