@@ -113,7 +113,7 @@ Public Class frmEditarIncidenciaResuelta
             For i As Integer = 0 To Me.dgvNota.Rows.Count - 1
                 If cadena1 <> "" Then cadena1 &= "#"
 
-                cadena1 &= Me.dgvNota.Rows(i).Cells(0).Value.ToString
+                cadena1 &= Regex.Replace(Me.dgvNota.Rows(i).Cells(0).Value.ToString, "^  (?=Re:)", "")
 
                 If Me.dgvNota.Rows(i).Cells(1).Value IsNot Nothing Then
                     cadena1 &= "%" & Me.dgvNota.Rows(i).Cells(1).Value.ToString
@@ -155,7 +155,7 @@ Public Class frmEditarIncidenciaResuelta
                     .pbInterprete.Enabled = permisos(Tipo.EscrituraRegistros)
                     ' Without write permission the editor panel is hidden, so the list moves up
                     ' into its place.
-                    If Not permisos(Tipo.EscrituraRegistros) Then .lvInterprete.Top = .pnEditor.Top
+                    If Not CBool(permisos(Tipo.EscrituraRegistros)) Then .lvInterprete.Top = .pnEditor.Top
 
                     .ShowDialog()
 
@@ -173,7 +173,7 @@ Public Class frmEditarIncidenciaResuelta
                     .pnEditor.Visible = permisos(Tipo.EscrituraRegistros)
                     .pnControlesInterprete.Enabled = permisos(Tipo.EscrituraRegistros)
                     .pbInterprete.Enabled = permisos(Tipo.EscrituraRegistros)
-                    If Not permisos(Tipo.EscrituraRegistros) Then .lvInterprete.Top = .pnEditor.Top
+                    If Not CBool(permisos(Tipo.EscrituraRegistros)) Then .lvInterprete.Top = .pnEditor.Top
 
                     .ShowDialog()
 
