@@ -60,6 +60,10 @@ Public Class frmEditarInmobilizado
                         .txtSubCuenta.Text = txtSubcuenta.Text
                         .ShowDialog()
                         sbce = modContabilidad.cargarSubcuenta(txtSubcuenta.Text)
+                        If Not IsNothing(sbce) Then
+                            lbIdSubcuenta.Text = sbce.Id
+                            txtConceptoCuenta.Text = sbce.ConceptoSubcuenta
+                        End If
                     End With
                 End If
             End If
@@ -157,6 +161,21 @@ Public Class frmEditarInmobilizado
                             ' In the start year the annual row is dated 31 December of that year.
                             fechaAux = New Date(fechaAux.Year, "12", "31")
                         Case "TRIMESTRAL"
+                            anterior = fechaAux.Month
+
+                            If anterior >= 1 And anterior <= 3 Then
+                                nuevoMes = 3
+                                fechaAux = New Date(fechaAux.Year, nuevoMes, Date.DaysInMonth(fechaAux.Year, nuevoMes))
+                            ElseIf anterior >= 4 And anterior <= 6 Then
+                                nuevoMes = 6
+                                fechaAux = New Date(fechaAux.Year, nuevoMes, Date.DaysInMonth(fechaAux.Year, nuevoMes))
+                            ElseIf anterior >= 7 And anterior <= 9 Then
+                                nuevoMes = 9
+                                fechaAux = New Date(fechaAux.Year, nuevoMes, Date.DaysInMonth(fechaAux.Year, nuevoMes))
+                            ElseIf anterior >= 10 And anterior <= 12 Then
+                                fechaAux = New Date(fechaAux.Year, 12, 31)
+                            End If
+
                             trimestre = DateDiff(DateInterval.Day, fecha, fechaAux) + 1
                             ' In the start year the quarterly share grows with the days counted
                             ' from the start date to fechaAux. Past 90 days it is held at a
@@ -166,23 +185,12 @@ Public Class frmEditarInmobilizado
                             If trimestre > 90 Then porcentaje = Double.Parse(txtPorcentaje.Text) / 4
                             amortizacion = importe * (porcentaje / 100)
 
-                            anterior = fechaAux.Month
-
-                            If anterior >= 1 And anterior <= 3 Then
-                                nuevoMes = 6
-                                fechaAux = New Date(fechaAux.Year, nuevoMes, Date.DaysInMonth(fechaAux.Year, nuevoMes))
-                            ElseIf anterior >= 4 And anterior <= 6 Then
-                                nuevoMes = 9
-                                fechaAux = New Date(fechaAux.Year, nuevoMes, Date.DaysInMonth(fechaAux.Year, nuevoMes))
-                            ElseIf anterior >= 7 And anterior <= 9 Then
-                                nuevoMes = 12
-                                fechaAux = New Date(fechaAux.Year, nuevoMes, Date.DaysInMonth(fechaAux.Year, nuevoMes))
-                            ElseIf anterior >= 10 And anterior <= 12 Then
-                                fechaAux = New Date((fechaAux.Year + 1), 3, 31)
-                            End If
-
                         Case "MENSUAL"
-                            fechaAux = fechaAux.AddMonths(1)
+                            fechaAux = New Date(fechaAux.Year, fechaAux.Month, Date.DaysInMonth(fechaAux.Year, fechaAux.Month))
+                            dias_fecha = DateDiff(DateInterval.Day, fecha, fechaAux) + 1
+                            porcentaje = (Double.Parse(txtPorcentaje.Text) / 360) * dias_fecha
+                            If dias_fecha > 30 Then porcentaje = Double.Parse(txtPorcentaje.Text) / 12
+                            amortizacion = importe * (porcentaje / 100)
                     End Select
 
                 Else
@@ -202,6 +210,8 @@ Public Class frmEditarInmobilizado
                     End Select
 
                 End If
+
+                If amortizacion <= 0 Then Exit Do
 
                 ' The last instalment is cut down to whatever is still pending, so pendiente lands
                 ' exactly on zero and the loop ends. For example, 1000 at 30% over full years
@@ -492,9 +502,8 @@ Public Class frmEditarInmobilizado
             .Filter = "Archivos pdf (*.pdf)|*.pdf"
             .Title = "Seleccionar una archivo"
             .FileName = "Inmobilizado"
-            .ShowDialog()
 
-            If .FileName <> "" Then
+            If .ShowDialog() = DialogResult.OK AndAlso .FileName <> "" Then
 
                 strArchivo = sfdPdf.FileName
 
