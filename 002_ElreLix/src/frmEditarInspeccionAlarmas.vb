@@ -29,6 +29,10 @@ Public Class frmEditarInspeccionAlarmas
         If Not IsDBNull(tablaDatos("fecharevisiontrimestral")) Then txtFechaRevisonTrimestral.Text = tablaDatos("fecharevisiontrimestral")
         txtCif.Text = tablaDatos("cif")
         cargarCliente()
+        If txtNombreComercial.DataSource IsNot Nothing Then
+            txtNombreComercial.SelectedValue = tablaDatos("idclientelocal")
+            cargarDireccionLocal()
+        End If
         txtObservaciones.Text = tablaDatos("observaciones")
 
         cargarPartidas()
@@ -168,18 +172,27 @@ Public Class frmEditarInspeccionAlarmas
         cargarDireccionLocal()
     End Sub
     Private Sub cargarDireccionLocal()
-        Dim tablaDirecciones As DataRow = modConexionServer.consultar("SELECT * FROM ing_clientes_locales WHERE id=" & txtNombreComercial.SelectedValue & "", bdEmpresaServer).Rows(0)
+        If txtNombreComercial.SelectedValue Is Nothing Then
+            lbDireccionInstalacion.Text = ""
+            Exit Sub
+        End If
+        Dim tablaResultado As DataTable = modConexionServer.consultar("SELECT * FROM ing_clientes_locales WHERE id=" & txtNombreComercial.SelectedValue & "", bdEmpresaServer)
+        If tablaResultado.Rows.Count = 0 Then
+            lbDireccionInstalacion.Text = ""
+            Exit Sub
+        End If
+        Dim tablaDirecciones As DataRow = tablaResultado.Rows(0)
         Dim textoDireccion = ""
-        If tablaDirecciones("via") <> "" Then textoDireccion = tablaDirecciones("via")
-        If tablaDirecciones("direccion") <> "" Then textoDireccion = textoDireccion & " " & tablaDirecciones("direccion")
-        If tablaDirecciones("numero") <> "" Then textoDireccion = textoDireccion & ", " & tablaDirecciones("numero")
-        If tablaDirecciones("escalera") <> "" Then textoDireccion = textoDireccion & " Esc:" & tablaDirecciones("escalera")
-        If tablaDirecciones("piso") <> "" Then textoDireccion = textoDireccion & " - " & tablaDirecciones("piso")
-        If tablaDirecciones("puerta") <> "" Then textoDireccion = textoDireccion & tablaDirecciones("puerta")
-        If tablaDirecciones("codigopostal") <> "" Then textoDireccion = textoDireccion & " - " & tablaDirecciones("codigopostal")
-        If tablaDirecciones("poblacion") <> "" Then textoDireccion = textoDireccion & " " & tablaDirecciones("poblacion")
-        If tablaDirecciones("provincia") <> "" Then textoDireccion = textoDireccion & " (" & tablaDirecciones("provincia") & ")"
-        If tablaDirecciones("pais") <> "" And tablaDirecciones("pais") <> "ESPAÑA" Then textoDireccion = textoDireccion & " " & tablaDirecciones("pais")
+        If tablaDirecciones("via") & "" <> "" Then textoDireccion = tablaDirecciones("via")
+        If tablaDirecciones("direccion") & "" <> "" Then textoDireccion = textoDireccion & " " & tablaDirecciones("direccion")
+        If tablaDirecciones("numero") & "" <> "" Then textoDireccion = textoDireccion & ", " & tablaDirecciones("numero")
+        If tablaDirecciones("escalera") & "" <> "" Then textoDireccion = textoDireccion & " Esc:" & tablaDirecciones("escalera")
+        If tablaDirecciones("piso") & "" <> "" Then textoDireccion = textoDireccion & " - " & tablaDirecciones("piso")
+        If tablaDirecciones("puerta") & "" <> "" Then textoDireccion = textoDireccion & tablaDirecciones("puerta")
+        If tablaDirecciones("codigopostal") & "" <> "" Then textoDireccion = textoDireccion & " - " & tablaDirecciones("codigopostal")
+        If tablaDirecciones("poblacion") & "" <> "" Then textoDireccion = textoDireccion & " " & tablaDirecciones("poblacion")
+        If tablaDirecciones("provincia") & "" <> "" Then textoDireccion = textoDireccion & " (" & tablaDirecciones("provincia") & ")"
+        If tablaDirecciones("pais") & "" <> "" And tablaDirecciones("pais") & "" <> "ESPAÑA" Then textoDireccion = textoDireccion & " " & tablaDirecciones("pais")
         lbDireccionInstalacion.Text = textoDireccion
     End Sub
 
@@ -233,7 +246,7 @@ Public Class frmEditarInspeccionAlarmas
             .Filter = ""
             .Title = "Impresion de factura en PDF"
             .FileName = "Inspeccion Alarmas de " & txtNombreComercial.Text
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
             If .FileName <> "" Then
                 nombreArchivo = sfdPdf.FileName
             End If
