@@ -88,8 +88,9 @@ Public Class frmEditarInspeccionBies
         If txtFechaRevisonTrimestral.Text <> "" Then fechaRevisionTrimestral = "'" & formatoFechaDb(txtFechaRevisonTrimestral.Text).Replace("'", "''") & "'"
         Dim observaciones As String = txtObservaciones.Text.Replace("'", "''")
         If lbid.Text = "" Then
-            execSql("INSERT INTO extintor_inspeccionbies (idclientelocal, fechamarcha, fecharevision, fecharevisionanual, fecharevisiontrimestral, observaciones, idTarea, idactividad, sincronizado) VALUES (" & idcliente & ", " & FechaMarcha & ", " & fechaRevision & ", " & fechaRevisionAnual & ", " & fechaRevisionTrimestral & ", '" & observaciones & "', " & lbIdTarea.Text & ", " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
-            lbid.Text = consultar("SELECT MAX(id) maxid FROM extintor_inspeccionbies", bdEmpresaServer).Rows(0)("maxid")
+            Dim sincronizado As String = formatoFechaHoraDb(Date.Now)
+            execSql("INSERT INTO extintor_inspeccionbies (idclientelocal, fechamarcha, fecharevision, fecharevisionanual, fecharevisiontrimestral, observaciones, idTarea, idactividad, sincronizado) VALUES (" & idcliente & ", " & FechaMarcha & ", " & fechaRevision & ", " & fechaRevisionAnual & ", " & fechaRevisionTrimestral & ", '" & observaciones & "', " & lbIdTarea.Text & ", " & txtActividad.SelectedValue & ", '" & sincronizado & "')", bdEmpresaServer)
+            lbid.Text = consultar("SELECT MAX(id) maxid FROM extintor_inspeccionbies WHERE idclientelocal=" & idcliente & " AND idTarea=" & lbIdTarea.Text & " AND idactividad=" & txtActividad.SelectedValue & " AND sincronizado='" & sincronizado & "'", bdEmpresaServer).Rows(0)("maxid")
         Else
             execSql("UPDATE extintor_inspeccionbies SET idclientelocal=" & idcliente & ", fechamarcha=" & FechaMarcha & ", fecharevision=" & fechaRevision & ", fecharevisionanual=" & fechaRevisionAnual & ", fecharevisiontrimestral=" & fechaRevisionTrimestral & ", observaciones='" & observaciones & "', idTarea=" & lbIdTarea.Text & ", idactividad=" & txtActividad.SelectedValue & ", sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbid.Text & "", bdEmpresaServer)
         End If
@@ -230,7 +231,7 @@ Public Class frmEditarInspeccionBies
             .Filter = ""
             .Title = "Impresion de factura en PDF"
             .FileName = "Inspeccion BIES de " & txtNombreComercial.Text
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
 
             If .FileName <> "" Then
                 Destino = sfdPdf.FileName
