@@ -51,8 +51,8 @@ VALUES (" & idtrabajdor & ", '" & fecha & "', '" & entrada & "', '" & salida _
                             & entrada & "', horaFin='" & salida & "', idusuario=" & idusuario _
                             & ", sincronizado='" & sincronizado & "' WHERE id=" & lbId.Text & ""
             execSql(sentenciaSql, bdEmpresaServer)
+            Me.Dispose()
         End If
-        Me.Dispose()
     End Sub
 
     Private Sub limpiar()
@@ -73,6 +73,7 @@ VALUES (" & idtrabajdor & ", '" & fecha & "', '" & entrada & "', '" & salida _
 
     Private Sub txtHora_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtEntrada.KeyPress, txtSalida.KeyPress
         If e.KeyChar = ChrW(Keys.Return) Then
+            txtMañana_LostFocus(sender, EventArgs.Empty)
             gravar()
             e.Handled = True
         End If
