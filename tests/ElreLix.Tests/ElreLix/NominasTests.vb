@@ -184,4 +184,13 @@ Public Class NominasTests
         Assert.Equal(importe, New CalculadoraFiniquito().Calcular(d).Indemnizacion)
     End Sub
 
+    ' Paga de verano devengada de enero a junio y pagada en julio: quien entró el 1 de abril y se va
+    ' el 10 de julio sin haberla cobrado tiene 91 de los 181 días del devengo.
+    <Fact>
+    Public Sub PagaDeDevengoCompletoPendienteSeProrrateaPorLaAntiguedad()
+        Dim d As New DatosFiniquito With {.FechaAntiguedad = New Date(2026, 4, 1), .FechaBaja = New Date(2026, 7, 10), .SalarioMensual = 1800D}
+        d.Pagas.Add(New PagaFiniquito With {.Descripcion = "Verano", .Importe = 1800D, .MesInicioDevengo = 1, .MesesDevengo = 6, .MesPago = 7})
+        Assert.Equal(904.97D, New CalculadoraFiniquito().Calcular(d).PartesPagas(0).Importe)
+    End Sub
+
 End Class
