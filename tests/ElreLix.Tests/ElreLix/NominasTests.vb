@@ -193,4 +193,13 @@ Public Class NominasTests
         Assert.Equal(904.97D, New CalculadoraFiniquito().Calcular(d).PartesPagas(0).Importe)
     End Sub
 
+    ' Regularización a mitad de año de un contrato de menos de un año en Ceuta o Melilla, con lo
+    ' retenido hasta hoy por encima de la cuota del año: queda el tipo mínimo reducido, el 0,8 %.
+    <Fact>
+    Public Sub RegularizacionEnCeutaYMelillaConElTipoMinimoReducido()
+        Dim d As New DatosIrpf With {.Ejercicio = 2026, .AnioNacimiento = 1990, .RetribucionAnual = 30000D, .Relacion = RelacionIrpf.InferiorAnio, .CeutaMelilla = True,
+            .CotizacionesAnuales = CalculadoraIrpf.EstimarCotizacionesAnuales(30000D, ParametrosCotizacion.Ejercicio2026(), DuracionContrato.Temporal)}
+        Assert.Equal(0.8D, New CalculadoraIrpf(ParametrosIrpf.Ejercicio2026()).TipoRegularizado(d, 15000D, 2000D))
+    End Sub
+
 End Class
