@@ -202,4 +202,24 @@ Public Class NominasTests
         Assert.Equal(0.8D, New CalculadoraIrpf(ParametrosIrpf.Ejercicio2026()).TipoRegularizado(d, 15000D, 2000D))
     End Sub
 
+    ' Una rejilla de tablas laborales (GrillaTabla) con dos filas nuevas, la segunda aún sin su
+    ' fecha, que la tabla exige: el guardado falla tras insertar la primera. Puesta la fecha, el
+    ' segundo guardado inserta solo la que faltaba.
+    <Fact>
+    Public Sub RejillaQueFallaAMitadNoRepiteLasFilasYaGuardadas()
+        PruebasBd.Empresa("nominas")
+        PruebasBd.Sql("CREATE TABLE festivos (id INT AUTO_INCREMENT PRIMARY KEY, nombre VARCHAR(40), fecha DATE, CHECK (fecha IS NOT NULL))")
+        EnSta(Sub()
+                  Dim g As New ElreLix.GrillaTabla With {.Tabla = "festivos", .BaseDatos = PruebasBd.Usuario & "_god_emp_pruebas_nominas"}
+                  g.Cargar()
+                  g.Datos.Rows.Add(Nothing, "Reyes", New Date(2026, 1, 6))
+                  g.Datos.Rows.Add(Nothing, "Lunes de Pascua", DBNull.Value)
+                  SinAvisos(Sub() Assert.False(g.Guardar()))
+                  g.Datos.Rows(1)("fecha") = New Date(2026, 4, 6)
+                  SinAvisos(Sub() Assert.True(g.Guardar()))
+                  Assert.Equal({"Reyes", "Lunes de Pascua"}, g.Datos.Rows.Cast(Of DataRow).Select(Function(r) r("nombre").ToString()).ToArray())
+                  g.Dispose()
+              End Sub)
+    End Sub
+
 End Class
