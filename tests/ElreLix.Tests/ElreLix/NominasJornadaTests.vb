@@ -102,4 +102,24 @@ Public Class NominasJornadaTests
         frm.Dispose()
         Fijar("modLicencia", "RWUSUARIOACTIVO", previo)
     End Sub
+
+    ' En el cuadrante (frmCuadranteJornadas), un día libre que se vuelve a marcar como laborable deja
+    ' de estar entre los días libres del trabajador.
+    <Fact>
+    Public Sub CuadranteDiaLibreVueltoALaborableSeBorra()
+        empresa()
+        PruebasBd.Sql("INSERT INTO rrhh_obreros_jornadas (idobrero, dia, horas, jornada1) VALUES (1, 'Lunes', 8, '08:00-16:00')")
+        PruebasBd.Sql("INSERT INTO rrhh_diasLibres (idobrero, fecha, concepto, observaciones) VALUES (1, '2026-03-02', 'libre', '')")
+        Dim frm = CType(Activator.CreateInstance(Programa.GetType("ElreLix.frmCuadranteJornadas")), Form)
+        CType(Miembro(frm, "udEjercicio"), NumericUpDown).Value = 2026
+        Llamar(frm, "cargarDatos")
+        Dim rejilla = CType(Miembro(frm, "dgwJornadas"), DataGridView)
+        Assert.Equal(CType(Miembro(frm, "lbDiaLibre"), Label).BackColor, rejilla.Rows(2).Cells("dia2").Style.BackColor)
+        rejilla.ClearSelection()
+        rejilla.Rows(2).Cells("dia2").Selected = True
+        Llamar(frm, "LaborableToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+        frm.Dispose()
+        Dim libres = CType(Llamar("modConexionServer", "consultar", "SELECT COUNT(*) FROM rrhh_diasLibres WHERE idobrero=1", PruebasBd.Usuario & "_god_emp_pruebas_jornada"), DataTable)
+        Assert.Equal(0L, CLng(libres.Rows(0)(0)))
+    End Sub
 End Class
