@@ -85,7 +85,7 @@ Public Class frmEditarNominaInterprete
         If usuario = "usuarioweb" Then usuario = "usuarioweb_org"
         Dim contrasena As String = rwDatosControl("contrasenaservidor")
 
-        Dim sftp As SftpClient = New SftpClient(servidor, 22, usuario, contrasena)
+        Using sftp As SftpClient = New SftpClient(servidor, 22, usuario, contrasena)
 
         Try
             sftp.Connect()
@@ -112,6 +112,7 @@ Public Class frmEditarNominaInterprete
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
+        End Using
 
         If lvInterprete.Items.Count > 0 Then
             lvInterprete.Items(0).Selected = True

@@ -14,7 +14,7 @@ Module modActualizaciones
 
     Public Function BuscarNuevaActualizacion(versionActual As String, fichero As String) As String
         Dim nombrearchivo As String = ""
-        Dim Sftp As New SftpClient(servidor, puerto, usuario, contraseña)
+        Using Sftp As New SftpClient(servidor, puerto, usuario, contraseña)
 
         Try
             Sftp.Connect()
@@ -29,6 +29,7 @@ Module modActualizaciones
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
+        End Using
         Return nombrearchivo
     End Function
 

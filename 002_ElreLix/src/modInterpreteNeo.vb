@@ -83,7 +83,7 @@ Module modInterpreteNeo
                 Dim psPrefijo As String = "Gastos"
                 If tipoDocumento = "Fact. Expedida" Then psPrefijo = "Ingresos"
 
-                Dim sftp As New Renci.SshNet.SftpClient(psServidor, 22, psUsuario, psContrasena)
+                Using sftp As New Renci.SshNet.SftpClient(psServidor, 22, psUsuario, psContrasena)
                 Try
                     sftp.Connect()
                     Dim contador As Int32 = 0
@@ -108,6 +108,7 @@ Module modInterpreteNeo
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
+                End Using
         End Select
     End Sub
     Friend Sub redimensionar()
