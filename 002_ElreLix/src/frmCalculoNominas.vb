@@ -469,7 +469,7 @@ Public Class frmCalculoNominas
 
         modConexionServer.execSql("INSERT INTO rrhh_recibos (idnomina, dias, vencimiento, concepto, importe, formapago, iban, situacion, idactividad) VALUES (" _
             & idNomina & ", '', '" & vencimiento.ToString("yyyy-MM-dd") & "', '" & concepto & "', " _
-            & GrillaTabla.SqlValor(liquido) & ", '" & formaPago.Replace("'", "''") & "', '" & iban.Replace("'", "''") & "', 'Pte de pago', " _
+            & GrillaTabla.SqlValor(liquido) & ", '" & formaPago.Replace("\", "\\").Replace("'", "''") & "', '" & iban.Replace("\", "\\").Replace("'", "''") & "', 'Pte de pago', " _
             & idActividad & ")", modConexionServer.bdEmpresaServer)
 
     End Sub
