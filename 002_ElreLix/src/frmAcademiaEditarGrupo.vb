@@ -98,8 +98,7 @@ Public Class frmAcademiaEditarGrupo
             fechaFin = "'" & formatoFechaDb(txtFechaFin.Text) & "'"
         End If
         If lbid.Text = "" Then
-            modConexionServer.execSql("INSERT INTO acd_grupos (idcurso, fechaInicio, fechaFin, idactividad, sincronizado) VALUES (" & lbIdCurso.Text & ", " & fechaInicio & ", " & fechaFin & ", " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", modConexionServer.bdEmpresaServer)
-            lbid.Text = modConexionServer.consultar("Select Max(id) As Maxid FROM acd_grupos", modConexionServer.bdEmpresaServer).Rows(0).Item("Maxid")
+            lbid.Text = modConexionServer.consultar("INSERT INTO acd_grupos (idcurso, fechaInicio, fechaFin, idactividad, sincronizado) VALUES (" & lbIdCurso.Text & ", " & fechaInicio & ", " & fechaFin & ", " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() As Maxid", modConexionServer.bdEmpresaServer).Rows(0).Item("Maxid")
         Else
             modConexionServer.execSql("UPDATE acd_grupos SET idcurso=" & lbIdCurso.Text & ", fechaInicio=" & fechaInicio & ", fechaFin=" & fechaFin & ", idactividad=" & txtActividad.SelectedValue & ", sincronizado='" & formatoFechaHoraDb(Date.Now) & "'" & " WHERE id=" & lbid.Text & "", modConexionServer.bdEmpresaServer)
         End If
