@@ -87,7 +87,7 @@ Public Class frmCambiarActividadEmpresa
 
         frmProgreso.Show()
         ' Matches the last index passed to progreso; for 5 entries Maximum is 4 and i runs 0 to 4.
-        frmProgreso.pbProceso.Maximum = lv.Items.Count - 1
+        frmProgreso.pbProceso.Maximum = Math.Max(0, lv.Items.Count - 1)
 
         ' Every row advances the bar, selected or not.
         For i = 0 To lv.Items.Count - 1

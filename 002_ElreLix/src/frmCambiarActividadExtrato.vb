@@ -96,7 +96,7 @@ Public Class frmCambiarActividadExtrato
     Dim idactividad As Integer = lvActividades.SelectedItems.Item(0).Text
     frmProgreso.Show()
     ' Progress is given as the 0-based row index, so 10 rows run from 0 to 9.
-    frmProgreso.pbProceso.Maximum = lv.Items.Count - 1
+    frmProgreso.pbProceso.Maximum = Math.Max(0, lv.Items.Count - 1)
 
     For y As Integer = 0 To lv.Items.Count - 1
       If lv.Items(y).Selected = True Then

@@ -780,7 +780,7 @@ Public Class frmExtratoCuenta
     Private Sub SaldarPor570CajaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaldarPor570CajaToolStripMenuItem.Click
         With frmProgreso
             .Show()
-            .pbProceso.Maximum = lvExtrato.Items.Count - 1
+            .pbProceso.Maximum = Math.Max(0, lvExtrato.Items.Count - 1)
             For i = 0 To lvExtrato.Items.Count - 1
                 If lvExtrato.Items(i).Selected = True Then
                     Dim idApunte As Integer = lvExtrato.Items(i).Text
@@ -879,7 +879,7 @@ Public Class frmExtratoCuenta
     Private Sub QuitarCotejoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles QuitarCotejoToolStripMenuItem.Click
         With frmProgreso
             .Show()
-            .pbProceso.Maximum = lvExtrato.Items.Count - 1
+            .pbProceso.Maximum = Math.Max(0, lvExtrato.Items.Count - 1)
 
             For i = 0 To lvExtrato.Items.Count - 1
                 If lvExtrato.Items(i).Selected = True Then

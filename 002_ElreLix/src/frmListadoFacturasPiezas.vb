@@ -261,7 +261,7 @@ Public Class frmListadoFacturasPiezas
         End With
         MkDir(res)
         frmProgreso.Show()
-        frmProgreso.pbProceso.Maximum = lvListado.Items.Count - 1
+        frmProgreso.pbProceso.Maximum = Math.Max(0, lvListado.Items.Count - 1)
         For i As Integer = 0 To lvListado.Items.Count - 1
             If lvListado.Items(i).Checked Then
                 modIngresos.facturaPdf(lvListado.Items(i).SubItems(0).Text, res & "\Fact. " & lvListado.Items(i).SubItems(2).Text & " - " & lvListado.Items(i).SubItems(3).Text & ".pdf", "Guardar", False, RWEMPRESA)
