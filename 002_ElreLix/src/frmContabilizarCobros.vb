@@ -118,6 +118,13 @@ order by ing_reciboscobros.fecha", bdEmpresaServer)
     End Sub
 
     Private Sub bgwContabilizar_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bgwContabilizar.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            frmProgreso.Close()
+            MsgBox(e.Error.Message, MsgBoxStyle.Exclamation)
+            cargarListado()
+            btnContabilizar.Enabled = True
+            Return
+        End If
         ' This runs before Dispose because it reads the tick state of the list.
         eliminarNotificacion()
         frmProgreso.Close()
