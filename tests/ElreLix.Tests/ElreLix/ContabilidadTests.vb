@@ -289,4 +289,22 @@ Public Class ContabilidadTests
         Assert.Contains("Balance de cierre", inventario)
         Assert.Contains("Pérdidas y ganancias", inventario)
     End Sub
+
+    ' Plan trimestral de un bien de 1200 al 40 % dado de alta el 15 de febrero: la primera fila
+    ' amortiza los 45 días hasta el 31 de marzo y las siguientes un trimestre cada una, sin saltarse ninguno.
+    <Fact>
+    Public Sub PlanTrimestralDeUnInmovilizadoEmpiezaEnSuTrimestre()
+        Dim filas As New List(Of String)
+        EnSta(Sub()
+                  Using frm As Form = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmEditarInmobilizado")), Form)
+                      Miembro(frm, "txtImporte").Text = "1200"
+                      Miembro(frm, "txtFecha").Text = "15/02/2026"
+                      Miembro(frm, "txtPeriodicidad").Text = "TRIMESTRAL"
+                      Miembro(frm, "txtPorcentaje").Text = "40"
+                      Llamar(frm, "calcular")
+                      filas.AddRange(DirectCast(Miembro(frm, "lvListado"), ListView).Items.Cast(Of ListViewItem).Take(5).Select(Function(i) i.SubItems(1).Text & "|" & i.SubItems(3).Text))
+                  End Using
+              End Sub)
+        Assert.Equal({"31/03/2026|60,00", "30/06/2026|120,00", "30/09/2026|120,00", "31/12/2026|120,00", "31/03/2027|120,00"}, filas)
+    End Sub
 End Class
