@@ -307,4 +307,22 @@ Public Class ContabilidadTests
               End Sub)
         Assert.Equal({"31/03/2026|60,00", "30/06/2026|120,00", "30/09/2026|120,00", "31/12/2026|120,00", "31/03/2027|120,00"}, filas)
     End Sub
+
+    ' Balance de situación del inventario: 1000 en el banco y un deterioro de inversiones en
+    ' empresas del grupo a corto plazo (593, que se añade al plan) de -200, que se escribe y resta
+    ' del total del activo.
+    <Fact>
+    Public Sub BalanceDeSituacionRestaElDeterioroACortoPlazo()
+        Preparar("balance", 1807, "INSERT INTO cont_cuentas (cuenta, grupo, subgrupo, descripcion) VALUES ('593', '5', '59', 'Deterioro de participaciones a corto plazo')", "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco'), (2, '59300000', 'Deterioro'), (3, '70000000', 'Ventas')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1)",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Cobro', 1000, 1), (1, 1, 'Deterioro', -200, 2), (1, 2, 'Ventas', -800, 3)")
+        Dim empresa As New DataTable
+        For Each c In {"cif", "nombre", "apellido1", "apellido2"}
+            empresa.Columns.Add(c)
+        Next
+        Dim hoja As Object = Activator.CreateInstance(Programa.GetType("Microsoft.Office.Interop.Excel.Application")).Workbooks.Add().Worksheets(1)
+        Llamar("modRegistroLibros", "balanceSituacionActivo", hoja, empresa.Rows.Add("B12345678", "Taller", "", ""), 2026, New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True})
+        Dim fila = Function(texto As String) Enumerable.Range(1, 200).First(Function(r) Convert.ToString(hoja.Range("A" & r).Value).Contains(texto))
+        Assert.Equal({-200.0, 800.0}, {CDbl(hoja.Range("H" & fila("(593)")).Value), CDbl(hoja.Range("H" & fila("TOTAL ACTIVO")).Value)})
+    End Sub
 End Class
