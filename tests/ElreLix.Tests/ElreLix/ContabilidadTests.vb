@@ -325,4 +325,22 @@ Public Class ContabilidadTests
         Dim fila = Function(texto As String) Enumerable.Range(1, 200).First(Function(r) Convert.ToString(hoja.Range("A" & r).Value).Contains(texto))
         Assert.Equal({-200.0, 800.0}, {CDbl(hoja.Range("H" & fila("(593)")).Value), CDbl(hoja.Range("H" & fila("TOTAL ACTIVO")).Value)})
     End Sub
+
+    ' Contabilizar cobros: el cobro de un cliente que aún no tiene subcuenta contable se lista
+    ' igual, con la subcuenta del cliente vacía.
+    <Fact>
+    Public Sub CobrosListaElDeUnClienteSinSubcuenta()
+        Preparar("cobros", 1808, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57000000', 'Caja')",
+                 "INSERT INTO ing_facturas (id, numero) VALUES (1, 'F-1')",
+                 "INSERT INTO ing_recibos (id, idfactura, idcliente, idactividad) VALUES (1, 1, 2, 1808)",
+                 "INSERT INTO ing_reciboscobros (id, idrecibo, fecha, fuente, importe) VALUES (1, 1, '2026-03-04', 'Caja', 121)")
+        Dim filas As New List(Of String)
+        EnSta(Sub()
+                  Using frm As Form = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmContabilizarCobros")), Form)
+                      Llamar(frm, "cargarListado")
+                      filas.AddRange(DirectCast(Miembro(frm, "lvListado"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "|" & i.SubItems(10).Text))
+                  End Using
+              End Sub)
+        Assert.Equal({"1|"}, filas)
+    End Sub
 End Class
