@@ -343,4 +343,32 @@ Public Class ContabilidadTests
               End Sub)
         Assert.Equal({"1|"}, filas)
     End Sub
+
+    ' La compra al profesional por el total (1.060), con el total cambiado luego a 1.100 sin
+    ' recalcular las líneas: el descuadre de -40 se avisa y el asiento no se guarda.
+    <Fact>
+    Public Sub AsientoDeImpuestosConElTotalMayorQueSusLineasNoSeGuarda()
+        Preparar("descuadre", 1809, "UPDATE cont_cuentas SET codigo='0'", "INSERT INTO cont_subcuentas (id, subcuenta, concepto, origen, idorigen, contrapartida, idtipooperacion, tipoiva, tiporetencion, modelos, recargo) VALUES " &
+                 "(1, '40000001', 'Asesores SL', 'proveedor', 1, '62300000', 10, 'GENERAL', 'PROFESIONALES', '347', 0), (2, '62300000', 'Servicios', '', 0, '', 0, '', '', '', 0), " &
+                 "(5, '47200000', 'IVA soportado', '', 0, '', 0, '', '', '', 0), (6, '47510000', 'Retenciones', '', 0, '', 0, '', '', '', 0)")
+        Dim avisos As New List(Of String)
+        Libros(1809, Sub(f)
+                         Dim fallos As New List(Of Exception)
+                         AlAbrirse("frmEditarAsiento", Sub(e)
+                                                           Dim a = DirectCast(Miembro(e, "PnAsiento"), Panel).Controls(0)
+                                                           Miembro(a, "txtSubcuenta").Text = "400.1"
+                                                           Llamar(a, "txtCuenta_LostFocus", Nothing, EventArgs.Empty)
+                                                           Miembro(a, "txtTotal").Text = "1.060"
+                                                           Llamar(a, "txtTotal_LostFocus", Nothing, EventArgs.Empty)
+                                                           Miembro(a, "txtTotal").Text = "1.100"
+                                                           AlAbrirse("MessageBoxForm", Sub(m) avisos.Add(CStr(Miembro(m, "msgbox_text"))), fallos)
+                                                           Llamar(a, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                                       End Sub, fallos)
+                         Pulsar(f, "btnFacturasRecibidas")
+                         DirectCast(Miembro(f, "btnAñadir"), ToolStripButton).PerformClick()
+                         If fallos.Count > 0 Then Throw New Exception(fallos(0).ToString())
+                     End Sub)
+        Assert.Equal(0, Consulta("SELECT id FROM cont_asientos").Rows.Count)
+        Assert.Contains(avisos, Function(t) t.Contains("descuadre"))
+    End Sub
 End Class
