@@ -11,7 +11,7 @@ Module modInterpreteCompraNeo
         Dim consulta = "SELECT" _
                       + " gast_proveedores.id," _
                       + " gast_proveedores.nombrecomercial," _
-                  + " CONCAT(gast_proveedores.nombre,' ',gast_proveedores.apellido1,' ', gast_proveedores.apellido1) AS sujeto," _
+                  + " CONCAT(gast_proveedores.nombre,' ',gast_proveedores.apellido1,' ', gast_proveedores.apellido2) AS sujeto," _
                   + "  gast_proveedores.cif," _
                   + " gast_proveedores.telefono," _
                   + " gast_proveedores.telefono2," _
