@@ -304,6 +304,10 @@ Partial Public Class frmAsientoImpuestos
                     End With
 
                     SC = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida1.Text)
+                    If Not IsNothing(SC) Then
+                        lbIdSubcuentaContrapartida1.Text = SC.Id
+                        txtConceptoCuentaContrapartida1.Text = SC.ConceptoSubcuenta
+                    End If
                 End If
 
 
@@ -335,9 +339,10 @@ Partial Public Class frmAsientoImpuestos
                     SC = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida2.Text)
                 End If
 
-                ' On this path only the concept is refreshed. The Id label is set only when the
-                ' first lookup succeeds.
-                If Not IsNothing(SC) Then txtConceptoCuentaContrapartida2.Text = SC.ConceptoSubcuenta
+                If Not IsNothing(SC) Then
+                    lbIdSubcuentaContrapartida2.Text = SC.Id
+                    txtConceptoCuentaContrapartida2.Text = SC.ConceptoSubcuenta
+                End If
 
             End If
         Else
@@ -366,7 +371,10 @@ Partial Public Class frmAsientoImpuestos
                     SC = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida3.Text)
                 End If
 
-                If Not IsNothing(SC) Then txtConceptoCuentaContrapartida3.Text = SC.ConceptoSubcuenta
+                If Not IsNothing(SC) Then
+                    lbIdSubcuentaContrapartida3.Text = SC.Id
+                    txtConceptoCuentaContrapartida3.Text = SC.ConceptoSubcuenta
+                End If
 
 
             End If
@@ -395,7 +403,10 @@ Partial Public Class frmAsientoImpuestos
                     SC = modContabilidad.cargarSubcuenta(txtSubcuentaContrapartida4.Text)
                 End If
 
-                If Not IsNothing(SC) Then txtConceptoCuentaContrapartida4.Text = SC.ConceptoSubcuenta
+                If Not IsNothing(SC) Then
+                    lbIdSubcuentaContrapartida4.Text = SC.Id
+                    txtConceptoCuentaContrapartida4.Text = SC.ConceptoSubcuenta
+                End If
 
 
             End If
