@@ -18,13 +18,15 @@ Partial Public Class frmAsientoImpuestos
             Exit Sub
         End Try
         If txtBase <> "" Then txtBaseWork = CDbl(txtBase)
-        ' All three rates share one Try. If one rate fails to parse, the rates after it are
-        ' skipped and stay 0. For example, a bad VAT rate also zeroes surcharge and withholding.
+        ' All three rates share one Try. A rate that fails to parse shows its message and the
+        ' method leaves, so no quota or the total is touched.
         Try
             If txtTipoIva <> "" Then txtTipoIvaWork = CDbl(txtTipoIva)
             If txtTipoRe <> "" Then txtTipoReWork = CDbl(txtTipoRe)
             If txtTipoRet <> "" Then txtTipoRetWork = CDbl(txtTipoRet)
         Catch ex As Exception
+            MsgBox(ex.Message, vbOKOnly + vbCritical, "Aviso")
+            Exit Sub
         End Try
 
         ' Quotas depend on the parent entry's document type. Any type other than the two invoice
