@@ -371,4 +371,20 @@ Public Class ContabilidadTests
         Assert.Equal(0, Consulta("SELECT id FROM cont_asientos").Rows.Count)
         Assert.Contains(avisos, Function(t) t.Contains("descuadre"))
     End Sub
+
+    ' Una factura recibida leída por el intérprete con su base en la segunda línea: los modelos de
+    ' esa base (sin el 347) van a la segunda línea y la primera queda vacía.
+    <Fact>
+    Public Sub InterpreteLlevaLosModelosDeLaSegundaBaseASuLinea()
+        Preparar("interprete", 1807, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '60000000', 'Compras'), (2, '62300000', 'Servicios profesionales')")
+        Dim modelos As String() = Nothing
+        EnSta(Sub()
+                  Using f As New ElreLix.frmEditarAsientoInterprete
+                      f.txtTipoDocumento.Text = "Fact. Recibida"
+                      SinAvisos(Sub() Llamar(f, "cargarLinea", "62300000", 10, 100.0, 21.0, 0.0, 0.0, "303,347", 2, 0))
+                      modelos = {f.txtModelos1.Text, f.txtModelos2.Text}
+                  End Using
+              End Sub)
+        Assert.Equal({"", "303"}, modelos)
+    End Sub
 End Class
