@@ -148,4 +148,18 @@ Public Class DocumentosTests
         End Using
     End Sub
 
+    ' Un dato nuevo con apóstrofo en el apellido se guarda tal cual (frmEditarDato, Aceptar).
+    <Fact>
+    Public Sub DatoConApostrofoEnElApellidoSeGuarda()
+        EmpresaDelPrograma()
+        PruebasBd.Sql("DELETE FROM " & Usuario & "_god_comun.datos WHERE cif='55555555K'")
+        Dim dato As New ElreLix.frmEditarDato
+        dato.txtCif.Text = "55555555K"
+        dato.txtNombre.Text = "Jordi"
+        dato.txtApellido1.Text = "D'Ors"
+        Llamar(dato, "btnAceptar_Click", Nothing, EventArgs.Empty)
+        Dim filas = Consultar("SELECT nombre, apellido1 FROM datos WHERE cif='55555555K'", Usuario & "_god_comun")
+        Assert.Equal({"Jordi|D'Ors"}, filas.Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & r(1)))
+    End Sub
+
 End Class
