@@ -387,4 +387,21 @@ Public Class ContabilidadTests
               End Sub)
         Assert.Equal({"", "303"}, modelos)
     End Sub
+
+    ' Una factura recibida por revisar con dos bases sale una sola vez en la lista del intérprete.
+    <Fact>
+    Public Sub RevisionDelInterpreteListaUnaVezLaFacturaDeDosBases()
+        Preparar("revision", 1808, "INSERT INTO cont_subcuentas (id, subcuenta, concepto, origen, idorigen) VALUES (1, '40000001', 'Asesores SL', 'proveedor', 1), (2, '60000000', 'Compras', '', 0), (3, '62300000', 'Servicios', '', 0)",
+                 "INSERT INTO cont_asientos (id, fecha, origen, idsujeto, idactividad, documento, revisar) VALUES (1, '2026-03-10', 'Fact. Recibida', 1, 1808, 'R-9', 1)",
+                 "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, basecalculo, linea) VALUES (1, 1, -300, 0, 0), (1, 2, 100, 1, 1), (1, 3, 200, 1, 2)")
+        Dim filas As Integer = -1
+        EnSta(Sub()
+                  Using f As New ElreLix.frmEditarAsientoInterprete
+                      f.txtTipoDocumento.Text = "Fact. Recibida"
+                      SinAvisos(Sub() Llamar(f, "cargarRevision"))
+                      filas = f.lvInterprete.Items.Count
+                  End Using
+              End Sub)
+        Assert.Equal(1, filas)
+    End Sub
 End Class
