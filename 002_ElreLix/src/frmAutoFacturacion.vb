@@ -180,8 +180,8 @@ Public Class frmAutoFacturacion
                 ' The pendientes are grouped by iva, retencion and fecha, so each group's sum gets
                 ' its own rates at the invoice date.
                 tbMirarPendientes = consultar("SELECT Sum(ing_clientes_pendientes.total) AS SumaDetotal, ing_clientes_pendientes.iva, ing_clientes_pendientes.retencion FROM ing_clientes_pendientes GROUP BY ing_clientes_pendientes.iva, ing_clientes_pendientes.retencion, ing_clientes_pendientes.fecha, ing_clientes_pendientes.idcliente, ing_clientes_pendientes.idactividad HAVING (((ing_clientes_pendientes.fecha)<='" & FechaImputacion & "') AND ((ing_clientes_pendientes.idcliente)=" & tbFacturacion.Rows(i).Item("idcliente") & ") AND ((ing_clientes_pendientes.idactividad)=" & txtActividad.SelectedValue & "))", bdEmpresaServer)
-                Dim porc_iva As Double, porc_retencion As Double
                 For j As Integer = 0 To tbMirarPendientes.Rows.Count - 1
+                    Dim porc_iva As Double = 0, porc_retencion As Double = 0
                     Dim ivaPend As String = tbMirarPendientes.Rows(j).Item("iva")
                     Dim fechaPend As String = formatoFechaDb(txtFecha.Text)
                     Dim retencionPend As String = tbMirarPendientes.Rows(j).Item("retencion")
