@@ -144,9 +144,10 @@ Public Class frmAutoFacturacion
                     Dim fecha1 As String = tbVerCuotas.Rows(j).Item("proximo")
                     Dim retencion As Double = 0
 
-                    ' periodicidad must be one of the six values below. Only they move fecha1
-                    ' forward and end this loop.
+                    ' Only the six periodicidad values below move fecha1 forward; any other
+                    ' value counts once.
                     Do While CDate(fecha1) <= CDate(txtFecha.Text)
+                        Dim fechaAnterior As String = fecha1
                         ' If retencionValor fails, the rate from the previous pass is kept, 0 on
                         ' the first.
                         Try
@@ -168,6 +169,8 @@ Public Class frmAutoFacturacion
                         If tbVerCuotas.Rows(j).Item("periodicidad") = "CUATRIMESTRAL" Then fecha1 = CDate(fecha1).AddMonths(4)
                         If tbVerCuotas.Rows(j).Item("periodicidad") = "SEMESTRAL" Then fecha1 = CDate(fecha1).AddMonths(6)
                         If tbVerCuotas.Rows(j).Item("periodicidad") = "ANUAL" Then fecha1 = CDate(fecha1).AddYears(1)
+                        ' Any other periodicity counts once, so the loop ends.
+                        If fecha1 = fechaAnterior Then Exit Do
 
                     Loop
 
@@ -378,6 +381,7 @@ Public Class frmAutoFacturacion
                         ' line. After the loop, fechaCuota is the first date past the invoice date
                         ' and is stored as the new proximo.
                         Do While CDate(fechaCuota) <= CDate(txtFecha.Text)
+                            Dim fechaAnterior As String = fechaCuota
                             Dim conceptoFec As String = ""
                             ' Placeholders in the concept take the period's date, so each line
                             ' names its own month.
@@ -417,6 +421,8 @@ Public Class frmAutoFacturacion
                             End If
 
                             SaltosLinea = SaltosLinea + 1
+                            ' Any other periodicity gives one line, so the loop ends.
+                            If fechaCuota = fechaAnterior Then Exit Do
                         Loop
 
                         'actualizar proximo cuota
