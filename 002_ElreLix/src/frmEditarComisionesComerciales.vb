@@ -475,7 +475,7 @@ WHERE ing_facturas.comisionado=0 AND ing_facturas.fecha<='" & fecha & "' AND ing
             Dim n As Integer = lvComerciales.SelectedIndices(0)
             Dim idComercial As Integer = lvComerciales.Items.Item(n).Text
             Dim comercial As String = lvComerciales.Items.Item(n).SubItems.Item(1).Text
-            Dim idComisionComercial As Integer = lbId.Text
+            Dim idComisionComercial As Integer = If(lbId.Text = "", 0, CInt(lbId.Text))
 
 
             With sfdPdf
@@ -493,8 +493,10 @@ WHERE ing_facturas.comisionado=0 AND ing_facturas.fecha<='" & fecha & "' AND ing
                     pdfComercialComisiones(comercial, tbAux, fecha, .FileName)
 
                     ' Lines are marked LST only when a file name was confirmed.
-                    execSql("UPDATE rrhh_comisionesComercialespartidas SET situacion='LST' WHERE idComisionComercial=" & idComisionComercial & " AND idComercial=" & idComercial & "", bdEmpresaServer)
-                    modificarComisiones(idComercial)
+                    If lbId.Text <> "" Then
+                        execSql("UPDATE rrhh_comisionesComercialespartidas SET situacion='LST' WHERE idComisionComercial=" & idComisionComercial & " AND idComercial=" & idComercial & "", bdEmpresaServer)
+                        modificarComisiones(idComercial)
+                    End If
                 End If
             End With
         End If
