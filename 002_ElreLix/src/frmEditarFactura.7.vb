@@ -254,6 +254,9 @@ Partial Public Class frmEditarFactura
             Me.chBloqueo.Checked = True
         End If
 
+        If Me.lbidfactura.Text = "" Then
+            Exit Sub
+        End If
         Dim idFactura As Integer = Me.lbidfactura.Text
         For f As Integer = 0 To tbFacturas.Rows.Count - 1
             If idFactura = tbFacturas.Rows(f).Item("id") Then
