@@ -344,7 +344,7 @@ Partial Public Class frmEditarFactura
         Me.gravarFactura()
 
         Dim nPartidas As Integer = Me.lvListado.Items.Count - 1
-        frmProgreso.pbProceso.Maximum = nPartidas
+        frmProgreso.pbProceso.Maximum = Math.Max(nPartidas, 0)
         For i As Integer = 0 To nPartidas
             Dim referencia As String = ""
             Dim concepto As String = Me.lvListado.Items.Item(i).SubItems(1).Text.Replace("'", "''")
