@@ -65,10 +65,14 @@ Partial Public Class frmEditarFacturaExt
                 End If
 
                 ' The IGIC checkbox is only made visible and set when the customer has igic.
-                ' Otherwise it is left as it was.
+                ' Otherwise it is cleared and hidden, so a previous client's IGIC does not stay.
                 If dtCliente.Rows(0)("igic") Then
                     chIgic.Visible = True
                     chIgic.Checked = dtCliente.Rows(0)("igic")
+                Else
+                    chIgic.Checked = False
+                    chIgic.Visible = False
+                    chRecargo.Visible = True
                 End If
 
 
