@@ -21,6 +21,8 @@ Partial Public Class frmEditarFacturaExt
                 lbCliente.Text = dtCliente.Rows(0)("nombre") & " " & dtCliente.Rows(0)("apellido1") & " " & dtCliente.Rows(0)("apellido2")
 
 
+                lbdireccion.Text = ""
+                lbPoblacion.Text = ""
                 If Not IsDBNull(dtCliente.Rows(0)("via")) Then
                     lbdireccion.Text = dtCliente.Rows(0)("via")
                 End If
