@@ -387,4 +387,25 @@ Public Class VentasTests
         Dim impresos = Directory.GetFiles(carpeta, "*.impresion.txt").Where(Function(a) File.GetLastWriteTime(a) >= desde).Select(Function(a) Path.GetFileName(a).Split("."c)(0)).ToList()
         Assert.Contains("rptTiketAlbaran80Barras", impresos)
     End Sub
+
+    ' An invoiced delivery note reopened from its listing, unlocked and closed keeps its invoiced
+    ' state.
+    <Fact>
+    Public Sub AlbaranFacturadoReabiertoYGuardadoSigueFacturado()
+        Dim vistos = Usar({"INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT 1, CURDATE(), '7', '', 'B11111111', 'Alfa', 2, 2, '', 'FACTURADO', id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
+                           "INSERT INTO ing_albaranespartidas (idalbaran, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, '', 'Arena', 2, 10, 20, 0, 20, 21, 4.2, 0, 0)"},
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f)
+                                                                               Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                                                                               lv.Items(0).Selected = True
+                                                                               Llamar(f, "lvListado_Click", lv, EventArgs.Empty)
+                                                                               Llamar(f, "lvListado_DoubleClick", lv, EventArgs.Empty)
+                                                                           End Sub,
+                          "frmEditarAlbaranExt", Sub(f)
+                                                     CType(Ctl(f, "chBloqueo"), CheckBox).Checked = False
+                                                     f.Close()
+                                                 End Sub,
+                          "frmListadoAlbaranes", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("FACTURADO|20.00", Dato("SELECT CONCAT_WS('|', estado, base) FROM ing_albaranes WHERE id=1"))
+    End Sub
 End Class
