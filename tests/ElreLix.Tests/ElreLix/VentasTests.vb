@@ -388,6 +388,22 @@ Public Class VentasTests
         Assert.Contains("rptTiketAlbaran80Barras", impresos)
     End Sub
 
+    ' At the point of sale, an invoice made ("Facturar y cobrar") for a client with two surnames
+    ' carries the client's full name.
+    <Fact>
+    Public Sub FacturaDelTpvConLosDosApellidos()
+        Dim vistos = Usar({"UPDATE ing_clientes SET apellido1='D''Ors', apellido2='Gil' WHERE id=2",
+                           "INSERT INTO alm_productos (referencia, concepto, precio, dto, tipoiva, tiporetencion, peso, papelera) VALUES ('TORN', 'Tornillos', 2.5, 0, 'GENERAL', '', 0, 0)"},
+                          "frmPrincipal", Boton(4), "frmEditarTpv", Sub(f)
+                                                                       Llamar(f, "cargarCliente", 2)
+                                                                       Llamar(f, "addProducto", "TORN")
+                                                                       Clic(f, "btnCobrar")
+                                                                   End Sub,
+                          "frmCobrarTpv", Sub(f) Clic(f, "btnFacturarCobrar"))
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("Alfa D'Ors Gil|3.03", Dato("SELECT CONCAT_WS('|', cliente, total) FROM ing_facturas"))
+    End Sub
+
     ' An invoiced delivery note reopened from its listing, unlocked and closed keeps its invoiced
     ' state.
     <Fact>
