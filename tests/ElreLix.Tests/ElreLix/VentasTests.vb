@@ -404,6 +404,31 @@ Public Class VentasTests
         Assert.Equal("Alfa D'Ors Gil|3.03", Dato("SELECT CONCAT_WS('|', cliente, total) FROM ing_facturas"))
     End Sub
 
+    ' Automatic invoicing of a client's pending charges: one with general VAT, then one with no VAT
+    ' type, which takes no VAT in the preview and in the invoice.
+    <Fact>
+    Public Sub FacturacionAutomaticaDePendientesSinIvaTrasUnoConIva()
+        Dim previo As String = Nothing
+        Dim pendiente = "INSERT INTO ing_clientes_pendientes (idcliente, idactividad, fecha, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, retencion) SELECT 2, id, CURDATE(), '', '{0}', 1, {1}, {1}, 0, {1}, '{2}', '' FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"
+        Dim vistos = Usar({String.Format(pendiente, "Obra", 100, "GENERAL"), String.Format(pendiente, "Tasas", 50, "")},
+                          "frmPrincipal", Sub(p)
+                                              Dim a = CType(Instancia("frmAutoFacturacion"), Form)
+                                              CType(Ctl(a, "chPendientes"), CheckBox).Checked = True
+                                              CType(Ctl(a, "txtFecha"), Control).Text = Date.Today.ToShortDateString()
+                                              CType(Ctl(a, "txtCriterio"), Control).Text = "contenido"
+                                              Llamar(a, "cargarActividades", CInt(Dato("SELECT id FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38")))
+                                              Llamar(a, "cargarListado")
+                                              a.ShowDialog()
+                                          End Sub,
+                          "frmAutoFacturacion", Sub(f)
+                                                    previo = CType(Ctl(f, "lvListado"), ListView).Items(0).SubItems(2).Text
+                                                    Clic(f, "btnAceptar")
+                                                End Sub)
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal(FormatNumber(171), previo)
+        Assert.Equal("150.00|21.00|171.00", Dato("SELECT CONCAT_WS('|', base, iva, total) FROM ing_facturas"))
+    End Sub
+
     ' An invoiced delivery note reopened from its listing, unlocked and closed keeps its invoiced
     ' state.
     <Fact>
