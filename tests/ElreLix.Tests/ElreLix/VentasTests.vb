@@ -404,16 +404,14 @@ Public Class VentasTests
         Assert.Equal("Alfa D'Ors Gil|3.03", Dato("SELECT CONCAT_WS('|', cliente, total) FROM ing_facturas"))
     End Sub
 
-    ' Automatic invoicing of a client's pending charges: one with general VAT, then one with no VAT
-    ' type, which takes no VAT in the preview and in the invoice.
-    <Fact>
-    Public Sub FacturacionAutomaticaDePendientesSinIvaTrasUnoConIva()
-        Dim previo As String = Nothing
-        Dim pendiente = "INSERT INTO ing_clientes_pendientes (idcliente, idactividad, fecha, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, retencion) SELECT 2, id, CURDATE(), '', '{0}', 1, {1}, {1}, 0, {1}, '{2}', '' FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"
-        Dim vistos = Usar({String.Format(pendiente, "Obra", 100, "GENERAL"), String.Format(pendiente, "Tasas", 50, "")},
+    ' Automatic invoicing (frmAutoFacturacion) of client 2 with one kind of charge ticked, after the
+    ' given rows; returns the errors and messages seen, and the total that the list showed.
+    Private Shared Function AutoFacturar(casilla As String, ByRef previo As String, ParamArray filas() As String) As List(Of String)
+        Dim visto As String = Nothing
+        Dim vistos = Usar(filas,
                           "frmPrincipal", Sub(p)
                                               Dim a = CType(Instancia("frmAutoFacturacion"), Form)
-                                              CType(Ctl(a, "chPendientes"), CheckBox).Checked = True
+                                              CType(Ctl(a, casilla), CheckBox).Checked = True
                                               CType(Ctl(a, "txtFecha"), Control).Text = Date.Today.ToShortDateString()
                                               CType(Ctl(a, "txtCriterio"), Control).Text = "contenido"
                                               Llamar(a, "cargarActividades", CInt(Dato("SELECT id FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38")))
@@ -421,12 +419,34 @@ Public Class VentasTests
                                               a.ShowDialog()
                                           End Sub,
                           "frmAutoFacturacion", Sub(f)
-                                                    previo = CType(Ctl(f, "lvListado"), ListView).Items(0).SubItems(2).Text
+                                                    visto = CType(Ctl(f, "lvListado"), ListView).Items(0).SubItems(2).Text
                                                     Clic(f, "btnAceptar")
                                                 End Sub)
+        previo = visto
+        Return vistos
+    End Function
+
+    ' Automatic invoicing of a client's pending charges: one with general VAT, then one with no VAT
+    ' type, which takes no VAT in the preview and in the invoice.
+    <Fact>
+    Public Sub FacturacionAutomaticaDePendientesSinIvaTrasUnoConIva()
+        Dim previo As String = Nothing
+        Dim pendiente = "INSERT INTO ing_clientes_pendientes (idcliente, idactividad, fecha, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, retencion) SELECT 2, id, CURDATE(), '', '{0}', 1, {1}, {1}, 0, {1}, '{2}', '' FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"
+        Dim vistos = AutoFacturar("chPendientes", previo, String.Format(pendiente, "Obra", 100, "GENERAL"), String.Format(pendiente, "Tasas", 50, ""))
         Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
         Assert.Equal(FormatNumber(171), previo)
         Assert.Equal("150.00|21.00|171.00", Dato("SELECT CONCAT_WS('|', base, iva, total) FROM ing_facturas"))
+    End Sub
+
+    ' Automatic invoicing of a monthly fee due today with a 10 % discount and no VAT type: the list
+    ' shows the discounted total that the invoice gets, one line of 90.
+    <Fact>
+    Public Sub FacturacionAutomaticaDeCuotaConDescuento()
+        Dim previo As String = Nothing
+        Dim vistos = AutoFacturar("chCuotas", previo, "INSERT INTO ing_clientes_cuotas (idcliente, idactividad, referencia, concepto, cantidad, precio, dto, iva, retencion, periodicidad, proximo) SELECT 2, id, '', 'Cuota', 1, 100, 10, '', '', 'MENSUAL', CURDATE() FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38")
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal(FormatNumber(90), previo)
+        Assert.Equal("1|90.00|0.00|90.00", Dato("SELECT CONCAT_WS('|', (SELECT COUNT(*) FROM ing_facturaspartidas), base, iva, total) FROM ing_facturas"))
     End Sub
 
     ' An invoiced delivery note reopened from its listing, unlocked and closed keeps its invoiced
