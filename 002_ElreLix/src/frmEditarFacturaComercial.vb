@@ -53,6 +53,8 @@ Public Class frmEditarFacturaComercial
                 txtCifComercial.Text = dt.Rows(0)("cif")
                 txtNombreComercial.Text = dt.Rows(0)("nombre") & " " & dt.Rows(0)("apellido1") & " " & dt.Rows(0)("apellido2")
                 lbComerical.Text = txtNombreComercial.Text
+                lbdireccion.Text = ""
+                lbPoblacion.Text = ""
                 If dt.Rows(0)("via") <> "" Then
                     lbdireccion.Text = dt.Rows(0)("via")
                 End If

@@ -47,6 +47,8 @@ Public Class frmEditarNomina
             txtNombreObrero.Text = tablaObreros.Rows(0)("nombre") & " " & tablaObreros.Rows(0)("apellido1") & " " & tablaObreros.Rows(0)("apellido2")
             lbCliente.Text = tablaObreros.Rows(0)("nombre") & " " & tablaObreros.Rows(0)("apellido1") & " " & tablaObreros.Rows(0)("apellido2")
 
+            lbdireccion.Text = ""
+            lbPoblacion.Text = ""
             If tablaObreros.Rows(0)("via") <> "" Then
                 lbdireccion.Text = tablaObreros.Rows(0)("via")
             End If

@@ -44,6 +44,8 @@ Partial Public Class frmEditarOrdenTrabajoMecanica
         txtNombreCliente.Text = datos.Rows(0)("nombre") & " " & datos.Rows(0)("apellido1") & " " & datos.Rows(0)("apellido2")
         lbCliente.Text = datos.Rows(0)("nombre") & " " & datos.Rows(0)("apellido1") & " " & datos.Rows(0)("apellido2")
 
+        lbdireccion.Text = ""
+        lbPoblacion.Text = ""
         If datos.Rows(0)("via") <> "" Then lbdireccion.Text = datos.Rows(0)("via")
         If datos.Rows(0)("direccion") <> "" Then lbdireccion.Text = lbdireccion.Text + " " & datos.Rows(0)("direccion")
         If datos.Rows(0)("numero") <> "" Then lbdireccion.Text = lbdireccion.Text + ", " & datos.Rows(0)("numero")

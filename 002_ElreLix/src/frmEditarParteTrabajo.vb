@@ -59,6 +59,8 @@ Public Class frmEditarParteTrabajo
                 'Datos personales
                 lbCliente.Text = (dt.Rows(0)("nombre") & " " & dt.Rows(0)("apellido1") & " " & dt.Rows(0)("apellido2")).ToString.Trim
 
+                lbdireccion.Text = ""
+                lbPoblacion.Text = ""
                 If dt.Rows(0)("via") <> "" Then
                     lbdireccion.Text = dt.Rows(0)("via")
                 End If

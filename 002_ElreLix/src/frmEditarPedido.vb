@@ -67,6 +67,8 @@ Public Class frmEditarPedido
 
                 lbCliente.Text = dtdatosCliente.Rows(0)("nombre")
 
+                lbdireccion.Text = ""
+                lbPoblacion.Text = ""
                 If dtdatosCliente.Rows(0)("via") <> "" Then
 
                     lbdireccion.Text = dtdatosCliente.Rows(0)("via")

@@ -42,6 +42,8 @@ Partial Public Class frmEditarProforma
                 lbCliente.Text = dtCliente.Rows(0)("nombre") & " " & dtCliente.Rows(0)("apellido1") & " " & dtCliente.Rows(0)("apellido2")
                 ' Only non-empty address parts are added. The puerta value is appended straight
                 ' after piso, with no separator.
+                lbdireccion.Text = ""
+                lbPoblacion.Text = ""
                 If dtCliente.Rows(0)("via") <> "" Then
                     lbdireccion.Text = dtCliente.Rows(0)("via")
                 End If

@@ -62,6 +62,8 @@ Partial Public Class frmEditarProformaExt
             txtNombreCliente.Text = consulta.Rows(0)("nombre") & " " & consulta.Rows(0)("apellido1") & " " & consulta.Rows(0)("apellido2")
             lbCliente.Text = consulta.Rows(0)("nombre") & " " & consulta.Rows(0)("apellido1") & " " & consulta.Rows(0)("apellido2")
             ' Each address part is appended only when it is non-empty, with its own separator.
+            lbdireccion.Text = ""
+            lbPoblacion.Text = ""
             If consulta.Rows(0)("via") <> "" Then
                 lbdireccion.Text = consulta.Rows(0)("via")
             End If

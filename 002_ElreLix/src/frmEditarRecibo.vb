@@ -138,6 +138,8 @@ order by cont_asientos.fecha", bdEmpresaServer)
         If tabla.Rows.Count <> 0 Then
             lbIdCliente.Text = tabla.Rows(0).Item("id")
             lbCliente.Text = tabla.Rows(0).Item("nombre") & " " & tabla.Rows(0).Item("apellido1") & " " & tabla.Rows(0).Item("apellido2")
+            lbdireccion.Text = ""
+            lbPoblacion.Text = ""
             If tabla.Rows(0).Item("via") <> "" Then
                 lbdireccion.Text = tabla.Rows(0).Item("via")
             End If

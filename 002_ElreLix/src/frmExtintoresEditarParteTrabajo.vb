@@ -55,6 +55,8 @@ Public Class frmExtintoresEditarParteTrabajo
                     ' Each address part is added only when it is not empty. For example, "C/",
                     ' "Mayor", "5", "B", "2", "A" gives "C/ Mayor, 5 Esc:B - 2A", with the door
                     ' joined to the floor.
+                    lbdireccion.Text = ""
+                    lbPoblacion.Text = ""
                     If .Rows(0)("via") <> "" Then
                         lbdireccion.Text = .Rows(0)("via")
                     End If

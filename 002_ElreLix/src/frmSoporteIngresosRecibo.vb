@@ -160,6 +160,8 @@ Public Class frmSoporteIngresosRecibo
         Dim tabla As DataTable = consultar("SELECT * FROM ing_clientes WHERE cif='" & txtCif.Text.Replace("'", "''") & "'", bdEmpresaServer)
         If tabla.Rows.Count Then
             lbCliente.Text = tabla.Rows(0).Item("nombre") & " " & tabla.Rows(0).Item("apellido1") & " " & tabla.Rows(0).Item("apellido2")
+            lbdireccion.Text = ""
+            lbPoblacion.Text = ""
             If tabla.Rows(0).Item("via") <> "" Then
                 lbdireccion.Text = tabla.Rows(0).Item("via")
             End If
