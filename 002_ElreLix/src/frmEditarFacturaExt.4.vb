@@ -255,7 +255,7 @@ Partial Public Class frmEditarFacturaExt
                 .Filter = ""
                 .Title = "Impresion de factura en PDF"
                 .FileName = "Factura Num. " & numeroserie & " - " & txtNombreCliente.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
                 If .FileName <> "" Then
                     path = sfdPdf.FileName

@@ -334,7 +334,7 @@ Public Class frmEditarParteTrabajo
                 .Filter = ""
                 .Title = "Impresion de factura en PDF"
                 .FileName = "Parte de trabajo Num. " & txtNumero.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then
                     rutaPdf = Me.sfdPdf.FileName
                 End If

@@ -1055,7 +1055,7 @@ Public Class frmEditarPedido
             .Title = "Impresion de Pedido en PDF"
             .FileName = "Pedido Num. " & txtNumero.Text
 
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             If .FileName <> "" Then
 

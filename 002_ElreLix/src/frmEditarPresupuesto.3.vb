@@ -44,7 +44,7 @@ Partial Public Class frmEditarPresupuesto
                 .Filter = ""
                 .Title = "Impresion de presupuesto en PDF"
                 .FileName = "Presupuesto Num. " & txtNumero.Text & " " & txtNombreCliente.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then
                     rutaPdf = sfdPdf.FileName
                 End If

@@ -717,7 +717,7 @@ Public Class frmEditarPresupuestoEx
                 .Filter = ""
                 .Title = "Impresion de presupuesto en PDF"
                 .FileName = "Presupuesto Num. " & txtNumero.Text & " de " & txtNombreCliente.Text & ".pdf"
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then destino = sfdPdf.FileName
             End With
         End If

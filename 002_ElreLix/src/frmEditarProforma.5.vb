@@ -124,7 +124,7 @@ Partial Public Class frmEditarProforma
                 .Title = "Impresion de Proforma en PDF"
                 ordenNumeroSerie = ordenNumeroSerie.Replace("/", "")
                 .FileName = "Proforma Num. " & ordenNumeroSerie & " - " & nombreCliente.Trim()
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
                 If .FileName <> "" Then
                     destino = sfdPdf.FileName

@@ -36,7 +36,7 @@ Partial Public Class frmEditarProformaExt
                 .Filter = ""
                 .Title = "Impresion de proforma en PDF"
                 .FileName = "proforma Num. " & numDoc & " - " & txtNombreCliente.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then nomfich = sfdPdf.FileName
             End With
         Else

@@ -197,7 +197,7 @@ Public Class frmExtintoresEditarParteTrabajo
             .Filter = ""
             .Title = "Impresion de factura en PDF"
             .FileName = "Parte de trabajo Num. " & txtNumero.Text
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             If .FileName <> "" Then
                 rutafichero = .FileName
             End If
