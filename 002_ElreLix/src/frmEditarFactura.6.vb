@@ -278,7 +278,8 @@ Partial Public Class frmEditarFactura
             txtConceptoPartida.Text = dt.Rows(0)("concepto")
             ' FormatNumber with -1 uses the regional default for decimal digits.
             txtPrecioPartida.Text = FormatNumber(PrecioVenta(dt.Rows(0)), -1)
-            ' A product discount of 0 leaves any discount already typed in place.
+            ' A product discount of 0 leaves the discount empty.
+            txtDtoPartida.Text = ""
             If Not dt.Rows(0)("dto") = 0 Then
                 txtDtoPartida.Text = dt.Rows(0)("dto")
 
