@@ -102,7 +102,8 @@ Partial Public Class frmEditarCliente
                 lbIdProducto.Text = .Item("id")
                 txtConceptoProducto.Text = .Item("concepto")
                 txtPrecioProducto.Text = FormatNumber(.Item("precio"))
-                ' A zero discount leaves txtDtoProducto as it was instead of writing 0 into it.
+                ' A zero discount leaves txtDtoProducto empty instead of writing 0 into it.
+                txtDtoProducto.Text = ""
                 If .Item("dto") <> 0 Then
                     txtDtoProducto.Text = .Item("dto")
                 End If

@@ -124,8 +124,8 @@ Public Class frmEditarPartidasFacturaExt
 
             Me.txtPrecio.Text = FormatNumber(PrecioVenta(rwProducto.Rows(0)))
 
-            ' The product discount is copied only when nonzero, so a discount already typed is
-            ' otherwise kept.
+            ' The product discount is copied only when nonzero; otherwise the box is left empty.
+            Me.txtDto.Text = ""
             If rwProducto.Rows(0).Item("dto") <> 0 Then
                 Me.txtDto.Text = rwProducto.Rows(0).Item("dto")
             End If

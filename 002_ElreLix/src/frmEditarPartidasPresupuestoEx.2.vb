@@ -137,8 +137,9 @@ Partial Public Class frmEditarPartidasPresupuestoEx
                 txtDetalle.Text = tabla.Rows(0).Item("detalle")
             End If
             txtPrecio.Text = FormatNumber(PrecioVenta(tabla.Rows(0)))
-            ' The discount is overwritten only when the product has a nonzero one, so a discount
-            ' typed by hand survives a product with none.
+            ' The discount is filled only when the product has a nonzero one; otherwise it is left
+            ' empty.
+            txtDto.Text = ""
             If tabla.Rows(0).Item("dto") <> 0 Then
                 txtDto.Text = tabla.Rows(0).Item("dto")
             End If

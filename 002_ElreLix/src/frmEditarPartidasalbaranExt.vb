@@ -98,7 +98,8 @@ Public Class frmEditarPartidasalbaranExt
                 txtDetalle.Text = dt.Rows(0).Item("detalle")
             End If
             txtPrecio.Text = FormatNumber(modAlmacen.PrecioVenta(dt.Rows(0)))
-            ' A zero product discount leaves whatever discount is already typed.
+            ' A zero product discount leaves the discount empty.
+            txtDto.Text = ""
             If dt.Rows(0).Item("dto") <> 0 Then
                 txtDto.Text = dt.Rows(0).Item("dto")
             End If

@@ -99,6 +99,7 @@ Public Class frmEditarPartidasproformaExt
             txtConcepto.Text = sTabla.Rows(0)("concepto")
             If Not IsDBNull(sTabla.Rows(0)("detalle")) Then txtDetalle.Text = sTabla.Rows(0)("detalle")
             txtPrecio.Text = FormatNumber(sTabla.Rows(0)("precio"))
+            txtDto.Text = ""
             If sTabla.Rows(0)("dto") <> 0 Then txtDto.Text = sTabla.Rows(0)("dto")
             txtIva.Text = ivaValor(sTabla.Rows(0)("tipoiva"), formatoFechaDb(CDate(lbFecha.Text)))
             txtRet.Text = retencionValor(sTabla.Rows(0)("tiporetencion"), formatoFechaDb(CDate(lbFecha.Text).ToShortDateString))

@@ -1105,6 +1105,7 @@ Public Class frmEditarPedido
             lbIdProducto.Text = dr.Item("id")
             txtConceptoPartida.Text = dr.Item("concepto")
             txtPrecioPartida.Text = FormatNumber(dr.Item("precio"), , TriState.UseDefault, TriState.UseDefault, TriState.UseDefault)
+            txtDtoPartida.Text = ""
             If dr.Item("dto") <> 0 Then
                 txtDtoPartida.Text = dr.Item("dto")
             End If

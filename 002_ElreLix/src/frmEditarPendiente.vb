@@ -70,6 +70,7 @@ Public Class frmEditarPendiente
         If tbProducto.Rows.Count > 0 Then
             txtConcepto.Text = tbProducto.Rows(0).Item("concepto")
             txtPrecio.Text = FormatNumber(tbProducto.Rows(0).Item("precio"))
+            txtDto.Text = ""
             If tbProducto.Rows(0).Item("dto") <> 0 Then txtDto.Text = tbProducto.Rows(0).Item("dto")
             txtIva.Text = ivaValor(tbProducto.Rows(0).Item("tipoiva"), formatoFechaDb(Date.Now))
             txtRet.Text = retencionValor(tbProducto.Rows(0).Item("tiporetencion"), formatoFechaDb(Date.Now))

@@ -448,7 +448,8 @@ Partial Public Class frmEditarPresupuesto
             txtConceptoPartida.Text = dtProducto.Rows(0).Item("concepto")
             txtPrecioPartida.Text = FormatNumber(PrecioVenta(dtProducto.Rows(0)))
             txtPrecioPartida.Text = FormatNumber(PrecioVenta(dtProducto.Rows(0)))
-            ' A zero discount leaves the box as it was.
+            ' A zero discount leaves the box empty.
+            txtDtoPartida.Text = ""
             If dtProducto.Rows(0).Item("dto") <> 0 Then
                 txtDtoPartida.Text = dtProducto.Rows(0).Item("dto")
             End If
