@@ -38,18 +38,19 @@ Public Class frmEditarMediador
                     Return
                 End If
             Else
-                ' With no matching directory row, Rows(0) throws and the Catch leaves the form
-                ' untouched. A failure part way through, such as a DBNull column, keeps the fields
-                ' already assigned.
+                ' With no matching directory row the form is left untouched. A DBNull column is
+                ' copied as empty text; any other error is shown to the user.
                 Try
                     Dim drDatos As DataRow
-                    drDatos = consultar("SELECT * FROM datos WHERE cif='" & textoSql(txtCif.Text) & "'", bdComunServer).Rows(0)
+                    Dim tbDatos As DataTable = consultar("SELECT * FROM datos WHERE cif='" & textoSql(txtCif.Text) & "'", bdComunServer)
+                    If tbDatos.Rows.Count = 0 Then Exit Try
+                    drDatos = tbDatos.Rows(0)
 
                     Dim nombrecomercial As String = drDatos.Item("nombre").ToString.Trim
                     nombrecomercial = nombrecomercial.Replace("  ", " ") ' por si hay algún doble espacio
                     ' The apellido1 column is held in nombre and ends up in txtApellido1.
-                    Dim nombre As String = drDatos("apellido1")
-                    Dim apellido2 As String = drDatos("apellido2")
+                    Dim nombre As String = drDatos("apellido1").ToString
+                    Dim apellido2 As String = drDatos("apellido2").ToString
 
                     ' The name is split only for a natural person whose directory row has both
                     ' surname columns empty.
@@ -85,26 +86,26 @@ Public Class frmEditarMediador
                     txtApellido1.Text = nombre
                     txtApellido2.Text = apellido2
 
-                    txtVia.Text = drDatos("via")
-                    txtDireccion.Text = drDatos("direccion")
-                    txtNumero.Text = drDatos("numero")
-                    txtEsc.Text = drDatos("escalera")
-                    txtPiso.Text = drDatos("piso")
-                    txtPuerta.Text = drDatos("puerta")
-                    txtCp.Text = drDatos("codigopostal")
-                    txtCodMunicipio.Text = drDatos("codigoMunicipio")
-                    txtMunicipio.Text = drDatos("poblacion")
-                    txtProvincia.Text = drDatos("provincia")
-                    txtPais.Text = drDatos("pais")
+                    txtVia.Text = drDatos("via").ToString
+                    txtDireccion.Text = drDatos("direccion").ToString
+                    txtNumero.Text = drDatos("numero").ToString
+                    txtEsc.Text = drDatos("escalera").ToString
+                    txtPiso.Text = drDatos("piso").ToString
+                    txtPuerta.Text = drDatos("puerta").ToString
+                    txtCp.Text = drDatos("codigopostal").ToString
+                    txtCodMunicipio.Text = drDatos("codigoMunicipio").ToString
+                    txtMunicipio.Text = drDatos("poblacion").ToString
+                    txtProvincia.Text = drDatos("provincia").ToString
+                    txtPais.Text = drDatos("pais").ToString
                     ' This replaces the typed, normalised CIF with the directory's own value.
-                    txtCif.Text = drDatos("cif")
-                    txtTelefono.Text = drDatos("telefono")
-                    txtTelefono2.Text = drDatos("telefono2")
-                    txtFax.Text = drDatos("fax")
-                    txtEmail.Text = drDatos("email")
+                    txtCif.Text = drDatos("cif").ToString
+                    txtTelefono.Text = drDatos("telefono").ToString
+                    txtTelefono2.Text = drDatos("telefono2").ToString
+                    txtFax.Text = drDatos("fax").ToString
+                    txtEmail.Text = drDatos("email").ToString
 
                 Catch ex As Exception
-
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation)
                 End Try
 
                 If txtCif.Text = "" Then Return ' salir de rutina para lso cif vacios

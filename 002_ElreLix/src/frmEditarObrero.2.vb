@@ -28,12 +28,12 @@ Partial Public Class frmEditarObrero
                 Exit Sub
             End If
 
-            ' The Try block makes prefill best-effort. With no matching row in datos, Rows(0)
-            ' throws and nothing is copied. A NULL column makes its assignment throw, so prefill
-            ' stops there and earlier fields keep their new values.
+            ' With no matching row in datos nothing is copied. A NULL column is copied as empty
+            ' text; any other error is shown to the user.
             Try
 
                 Dim dtDatos As DataTable = consultar("SELECT * FROM datos WHERE cif='" & textoSql(txtCif.Text) & "'", bdComunServer)
+                If dtDatos.Rows.Count = 0 Then Exit Try
 
                 ' Only the name fields are trimmed. The other fields are copied as stored.
                 txtNombre.Text = dtDatos.Rows(0).Item("nombre").ToString.Trim
@@ -42,44 +42,44 @@ Partial Public Class frmEditarObrero
 
                 txtApellido2.Text = dtDatos.Rows(0).Item("apellido2").ToString.Trim
 
-                txtVia.Text = dtDatos.Rows(0).Item("via")
+                txtVia.Text = dtDatos.Rows(0).Item("via").ToString
 
-                txtDireccion.Text = dtDatos.Rows(0).Item("direccion")
+                txtDireccion.Text = dtDatos.Rows(0).Item("direccion").ToString
 
-                txtNumero.Text = dtDatos.Rows(0).Item("numero")
+                txtNumero.Text = dtDatos.Rows(0).Item("numero").ToString
 
-                txtEsc.Text = dtDatos.Rows(0).Item("escalera")
+                txtEsc.Text = dtDatos.Rows(0).Item("escalera").ToString
 
-                txtPiso.Text = dtDatos.Rows(0).Item("piso")
+                txtPiso.Text = dtDatos.Rows(0).Item("piso").ToString
 
-                txtPuerta.Text = dtDatos.Rows(0).Item("puerta")
+                txtPuerta.Text = dtDatos.Rows(0).Item("puerta").ToString
 
                 ' The postal code is set before town and province. Its TextChanged handler fills
                 ' those two from the code, and the stored values assigned next then replace them.
-                txtCp.Text = dtDatos.Rows(0).Item("codigopostal")
+                txtCp.Text = dtDatos.Rows(0).Item("codigopostal").ToString
 
-                txtMunicipio.Text = dtDatos.Rows(0).Item("poblacion")
+                txtMunicipio.Text = dtDatos.Rows(0).Item("poblacion").ToString
 
-                txtProvincia.Text = dtDatos.Rows(0).Item("provincia")
+                txtProvincia.Text = dtDatos.Rows(0).Item("provincia").ToString
 
-                txtPais.Text = dtDatos.Rows(0).Item("pais")
+                txtPais.Text = dtDatos.Rows(0).Item("pais").ToString
 
                 ' This replaces the typed CIF with the spelling stored in the shared contacts
                 ' database.
-                txtCif.Text = dtDatos.Rows(0).Item("cif")
+                txtCif.Text = dtDatos.Rows(0).Item("cif").ToString
 
-                txtNss.Text = dtDatos.Rows(0).Item("NSS")
+                txtNss.Text = dtDatos.Rows(0).Item("NSS").ToString
 
-                txtTelefono.Text = dtDatos.Rows(0).Item("telefono")
+                txtTelefono.Text = dtDatos.Rows(0).Item("telefono").ToString
 
-                txtTelefono2.Text = dtDatos.Rows(0).Item("telefono2")
+                txtTelefono2.Text = dtDatos.Rows(0).Item("telefono2").ToString
 
-                txtFax.Text = dtDatos.Rows(0).Item("fax")
+                txtFax.Text = dtDatos.Rows(0).Item("fax").ToString
 
-                txtEmail.Text = dtDatos.Rows(0).Item("email")
+                txtEmail.Text = dtDatos.Rows(0).Item("email").ToString
 
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation)
             End Try
 
 
