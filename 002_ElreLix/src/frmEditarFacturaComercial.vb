@@ -433,7 +433,7 @@ Public Class frmEditarFacturaComercial
             ' up to the total. With two decimals, 100 in 3 gives 33.33, 33.33 and 33.34.
             For i As Decimal = 1 To txtPlazos.Value
                 If i <> txtPlazos.Value Then
-                    lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                    lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                     If i = 1 Then
                         lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo1.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
                     End If
@@ -449,7 +449,7 @@ Public Class frmEditarFacturaComercial
                     lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(FormatNumber(CDbl(txtTotalFactura.Text) / CDbl(txtPlazos.Value), -1))
                     totalf = totalf - CDbl(FormatNumber(CDbl(txtTotalFactura.Text) / CDbl(txtPlazos.Value), -1))
                 Else 'ultimo pago
-                    lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                    lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                     If i = 1 Then
                         lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo1.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
                     End If

@@ -87,7 +87,7 @@ Partial Public Class frmEditarPresupuesto
             ' minus 1.01, that is 33.34.
             For contador = 1 To txtPlazos.Value
                 If contador <> txtPlazos.Value Then
-                    lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                    lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                     ' A term's due date is the quote date plus the days typed in the matching
                     ' txtPlazo box. Val reads an empty box as 0 days.
                     If contador = 1 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(CStr(DateAdd("d", Val(txtPlazo1.Text), DateValue(txtFecha.Text & lbejercicio.Text))))
@@ -97,7 +97,7 @@ Partial Public Class frmEditarPresupuesto
                     lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(FormatNumber(CDbl(txtTotalPresupuesto.Text) / txtPlazos.Value))
                     totalvenci -= FormatNumber(CDbl(txtTotalPresupuesto.Text) / txtPlazos.Value)
                 Else
-                    lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                    lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                     If contador = 1 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(CStr(DateAdd("d", Val(txtPlazo1.Text), DateValue(txtFecha.Text & lbejercicio.Text))))
                     If contador = 2 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(CStr(DateAdd("d", Val(txtPlazo2.Text), DateValue(txtFecha.Text & lbejercicio.Text))))
                     If contador = 3 Then lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(CStr(DateAdd("d", Val(txtPlazo3.Text), DateValue(txtFecha.Text & lbejercicio.Text))))

@@ -193,7 +193,7 @@ Partial Public Class frmEditarProforma
                 ' Only instalments 1 to 4 get a due date, from txtPlazo1 to txtPlazo4.
                 For i = 1 To txtPlazos.Value
                     If i <> txtPlazos.Value Then
-                        lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                        lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                         If i = 1 Then
                             lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo1.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
                         End If
@@ -209,7 +209,7 @@ Partial Public Class frmEditarProforma
                         lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(FormatNumber(CDbl(txtTotalProforma.Text) / Convert.ToDouble(txtPlazos.Value)))
                         totalVencimientos = totalVencimientos - FormatNumber(CDbl(txtTotalProforma.Text) / Convert.ToDouble(txtPlazos.Value))
                     Else
-                        lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                        lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                         If i = 1 Then
                             lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo1.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
                         End If

@@ -24,7 +24,7 @@ Partial Public Class frmEditarProformaExt
                     ' Every instalment except the last gets an equal share. The last one gets
                     ' whatever is left in totalFactura.
                     If i <> txtPlazos.Value Then
-                        lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                        lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                         If i = 1 Then 'primer plazo
                             ' Each instalment's due date is the invoice date plus the days in its
                             ' own box. Val gives 0 for an empty box, so the date stays the invoice
@@ -46,7 +46,7 @@ Partial Public Class frmEditarProformaExt
                         ' total. For 100 in 3 instalments: 33.33, 33.33, then 33.34.
                         totalFactura = totalFactura - CDbl(FormatNumber(CDbl(txtTotal.Text) / Convert.ToDouble(txtPlazos.Value)))
                     Else
-                        lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                        lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                         If i = 1 Then 'primer plazo
                             lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo1.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
                         End If
