@@ -149,6 +149,7 @@ Partial Public Class frmEditarAlbaran
     ''' <param name="validacion">Funcion que valida si el elemento seleccionado se puede mover</param>
     ''' <param name="operacion">Funcion de la nueva posicion</param>
     Private Sub MoverSeleccion(validacion As Func(Of Integer, Boolean), operacion As Func(Of Integer, Integer))
+        If lvListado.SelectedItems.Count = 0 Then Return
         Dim seleccion = lvListado.SelectedItems(0)
         If Not validacion.Invoke(seleccion.Index) Then
             Dim nuevaPosicion = operacion.Invoke(seleccion.Index)

@@ -475,6 +475,7 @@ Public Class frmEditarAlbaranExt
     Private Sub MoverSeleccion(validacion As Func(Of Integer, Boolean),
                         operacion As Func(Of Integer, Integer))
 
+        If lvListado.SelectedItems.Count = 0 Then Return
         Dim itemSelec = lvListado.SelectedItems(0)
 
         If validacion(itemSelec.Index) Then Return

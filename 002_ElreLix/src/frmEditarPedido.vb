@@ -1339,6 +1339,7 @@ Public Class frmEditarPedido
     ''' </summary>
     Private Sub MoverSeleccion(validacion As Func(Of Integer, Boolean), operacion As Func(Of Integer, Integer))
 
+        If lvListado.SelectedItems.Count = 0 Then Return
         Dim partidaSeleccionada As ListViewItem = lvListado.SelectedItems(0)
 
         If validacion(partidaSeleccionada.Index) Then Exit Sub

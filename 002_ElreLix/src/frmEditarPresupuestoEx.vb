@@ -439,6 +439,7 @@ Public Class frmEditarPresupuestoEx
     End Sub
     Private Sub MoverSeleccion(validacion As Func(Of Integer, Boolean), operacion As Func(Of Integer, Integer))
         Dim posicion As ListViewItem
+        If lvListado.SelectedItems.Count = 0 Then Return
         posicion = lvListado.SelectedItems(0)
         If Not validacion.Invoke(posicion.Index) Then
             Dim nuevaposicion As Integer = operacion.Invoke(posicion.Index)

@@ -226,6 +226,7 @@ Partial Public Class frmEditarProformaExt
     End Sub
 
     Private Sub MoverSeleccion(ByVal validacion As Func(Of Integer, Boolean), ByVal operacion As Func(Of Integer, Integer))
+        If lvListado.SelectedItems.Count = 0 Then Return
         Dim item = lvListado.SelectedItems(0)
         If validacion(item.Index) = True Then
             Exit Sub

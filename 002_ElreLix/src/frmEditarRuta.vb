@@ -360,9 +360,10 @@ Public Class frmEditarRuta
 
     ''' <summary>
     ''' validacion returns True at the boundary. The same item object is removed and reinserted, so
-    ''' an item at index 2 moved up lands at 1. A selected item is required.
+    ''' an item at index 2 moved up lands at 1. With no selected item nothing moves.
     ''' </summary>
     Private Sub MoverSeleccion(validacion As Func(Of Integer, Boolean), operacion As Func(Of Integer, Integer))
+        If lvListado.SelectedItems.Count = 0 Then Return
         Dim elementoSeleccionado As ListViewItem = lvListado.SelectedItems(0)
         If Not validacion(elementoSeleccionado.Index) Then
             Dim nuevoIndiceSeleccionado As Integer = operacion(elementoSeleccionado.Index)

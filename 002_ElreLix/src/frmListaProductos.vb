@@ -464,6 +464,7 @@ Public Class frmListaProductos
     End Sub
     Private Sub MoverSeleccion(validacion As Func(Of Integer, Boolean), operacion As Func(Of Integer, Integer))
         guardarOrden = True
+        If lvMateriales.SelectedItems.Count = 0 Then Return
         Dim listItem As ListViewItem = lvMateriales.SelectedItems(0)
         If Not validacion(listItem.Index) Then
             Dim btX As Integer = operacion(listItem.Index)

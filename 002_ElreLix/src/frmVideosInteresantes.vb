@@ -113,6 +113,7 @@ VALUES ('" & escaparSql(txtTitulo.Text) & "', '" & escaparSql(txtUrl.Text) & "')
     End Sub
 
     Private Sub MoverSeleccion(validacion As Func(Of Integer, Boolean), operacion As Func(Of Integer, Integer))
+        If lvListado.SelectedItems.Count = 0 Then Return
         Dim seleccion As ListViewItem = lvListado.SelectedItems(0)
 
         If Not validacion(seleccion.Index) Then
