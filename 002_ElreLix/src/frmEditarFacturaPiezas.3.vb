@@ -184,6 +184,9 @@ Partial Public Class frmEditarFacturaPiezas
         ' ACTUALIZAMOS CAMPOS DE BASE, IVA, RECARGO, RETENCION, TOTAL FACRURA
 
         Dim dsSumas As DataTable = consultar("SELECT idfactura, Sum(total) AS SumaDetotal, Sum(cuotaiva) AS SumaDecuotaiva, Sum(cuotaretencion) AS SumaDecuotaretencion FROM ing_facturaspartidasPiezas GROUP BY idfactura HAVING idfactura=" & lbidfactura.Text & "", bdEmpresaServer)
+        If dsSumas.Rows.Count = 0 Then
+            execSql("UPDATE ing_facturasPiezas SET base='" & formatoDecimalDb(0) & "', iva='" & formatoDecimalDb(0) & "', recargo='" & formatoDecimalDb(0) & "', retencion='" & formatoDecimalDb(0) & "', total='" & formatoDecimalDb(0) & "' WHERE id=" & lbidfactura.Text & "", bdEmpresaServer)
+        End If
 
         Try
             execSql("UPDATE ing_facturasPiezas SET base='" & (formatoDecimalDb(dsSumas.Rows(0)("SumaDetotal"))) & "', iva='" & formatoDecimalDb(dsSumas.Rows(0)("SumaDecuotaiva")) & "', recargo='" & formatoDecimalDb(sumaRecargo) & "', retencion='" & formatoDecimalDb(dsSumas.Rows(0)("SumaDecuotaretencion")) & "', total='" & formatoDecimalDb(dsSumas.Rows(0)("SumaDetotal") + dsSumas.Rows(0)("SumaDecuotaiva") + sumaRecargo + dsSumas.Rows(0)("SumaDecuotaretencion")) & "' WHERE id=" & lbidfactura.Text & "", bdEmpresaServer)

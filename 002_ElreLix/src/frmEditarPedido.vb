@@ -559,12 +559,15 @@ Public Class frmEditarPedido
 
 
         ' The stored header takes its base, VAT and withholding from unrounded SQL sums, and its
-        ' surcharge from the rounded loop above. When the order has no lines, Rows(0) throws and
-        ' the header is left as it was.
+        ' surcharge from the rounded loop above. When the order has no lines, the header is set to
+        ' zero.
         Dim dtTotalesGuardar As DataTable
         dtTotalesGuardar = consultar("SELECT idpedido, Sum(total) AS SumaDetotal, Sum(cuotaiva) AS SumaDecuotaiva, " &
                     "Sum(cuotaretencion) AS SumaDecuotaretencion FROM ing_pedidospartidas " &
                     "GROUP BY idpedido HAVING idpedido=" & lbidPedido.Text & "", bdEmpresaServer)
+        If dtTotalesGuardar.Rows.Count = 0 Then
+            execSql("UPDATE ing_pedidos SET base='" & formatoDecimalDb(0) & "', iva='" & formatoDecimalDb(0) & "', recargo='" & formatoDecimalDb(0) & "', retencion='" & formatoDecimalDb(0) & "', total='" & formatoDecimalDb(0) & "' WHERE id=" & lbidPedido.Text & "", bdEmpresaServer)
+        End If
 
         Try
 

@@ -174,6 +174,9 @@ Partial Public Class frmEditarPresupuesto
         Dim rst2 As DataTable
         'sumar la base imponible
         rst2 = consultar("SELECT idpresupuesto, Sum(total) AS SumaDetotal, Sum(cuotaiva) AS SumaDecuotaiva, Sum(cuotaretencion) AS SumaDecuotaretencion FROM ing_presupuestospartidas GROUP BY idpresupuesto HAVING idpresupuesto=" & lbid.Text & "", bdEmpresaServer)
+        If rst2.Rows.Count = 0 Then
+            execSql("UPDATE ing_presupuestos SET base='" & formatoDecimalDb(0) & "', iva='" & formatoDecimalDb(0) & "',retencion='" & formatoDecimalDb(0) & "', total='" & formatoDecimalDb(0) & "' WHERE id=" & lbid.Text & "", bdEmpresaServer)
+        End If
         Try
             execSql("UPDATE ing_presupuestos SET base='" & formatoDecimalDb(rst2.Rows(0)("SumaDetotal")) & "', iva='" & formatoDecimalDb(rst2.Rows(0)("SumaDecuotaiva")) & "',retencion='" & formatoDecimalDb(rst2.Rows(0)("SumaDecuotaretencion")) & "', total='" & formatoDecimalDb(rst2.Rows(0)("SumaDetotal") + rst2.Rows(0)("SumaDecuotaiva") + rst2.Rows(0)("SumaDecuotaretencion")) & "' WHERE id=" & lbid.Text & "", bdEmpresaServer)
         Catch ex As Exception

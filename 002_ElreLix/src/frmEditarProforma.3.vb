@@ -297,11 +297,14 @@ Partial Public Class frmEditarProforma
         cargarVencimientos()
 
         dataProforma = consultar("SELECT idProforma, Sum(total) AS SumaDetotal, Sum(cuotaiva) AS SumaDecuotaiva, Sum(cuotaretencion) AS SumaDecuotaretencion FROM ing_proformapartidas GROUP BY idProforma HAVING idProforma=" & lbidProforma.Text & "", bdEmpresaServer)
+        If dataProforma.Rows.Count = 0 Then
+            execSql("UPDATE ing_proformas SET base='" & formatoDecimalDb(0) & "', iva='" & formatoDecimalDb(0) & "', recargo='" & formatoDecimalDb(0) & "', retencion='" & formatoDecimalDb(0) & "', total='" & formatoDecimalDb(0) & "' WHERE id=" & lbidProforma.Text & "", bdEmpresaServer)
+        End If
 
         Try
             ' The header totals come from the raw sums plus the rounded surcharge. With no lines
-            ' the query returns no row, Rows(0) throws, the exception is swallowed and the header
-            ' keeps its previous totals.
+            ' the query returns no row and Rows(0) throws; the header was already set to zero
+            ' above.
             execSql("UPDATE ing_proformas SET base='" & formatoDecimalDb(dataProforma.Rows(0)("SumaDetotal")) & "', iva='" & formatoDecimalDb(dataProforma.Rows(0)("SumaDecuotaiva")) & "', recargo='" & formatoDecimalDb(recargo) & "', retencion='" & formatoDecimalDb(dataProforma.Rows(0)("SumaDecuotaretencion")) & "', total='" & formatoDecimalDb(dataProforma.Rows(0)("SumaDetotal") + dataProforma.Rows(0)("SumaDecuotaiva") + recargo + dataProforma.Rows(0)("SumaDecuotaretencion")) & "' WHERE id=" & lbidProforma.Text & "", bdEmpresaServer)
         Catch ex As Exception
 
