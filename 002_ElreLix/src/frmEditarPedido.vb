@@ -688,21 +688,20 @@ Public Class frmEditarPedido
     ''' <summary>
     ''' Recomputes the line as subtotal = quantity × price and total = subtotal less the discount
     ''' percentage. For example, 3 × 12,50 = 37,50, and with a 10 discount the total is 33,75. If
-    ''' the quantity or price text cannot be parsed, the existing figures are left unchanged.
+    ''' the quantity, price or discount text cannot be parsed, the existing figures are left unchanged.
     ''' </summary>
     Sub calcularPartida()
 
         Dim pcantidad As Double
         Dim pprecio As Double
+        Dim pdto As Double
         Try
             If txtCantidadPartida.Text <> "" Then pcantidad = txtCantidadPartida.Text
             If txtPrecioPartida.Text <> "" Then pprecio = txtPrecioPartida.Text
+            If txtDtoPartida.Text <> "" Then pdto = txtDtoPartida.Text
         Catch ex As Exception
             Exit Sub
         End Try
-
-        Dim pdto As Double
-        If txtDtoPartida.Text <> "" Then pdto = txtDtoPartida.Text
 
         Dim psubtotal As Double = pcantidad * pprecio
         Dim ptotal As Double = psubtotal - (psubtotal * pdto / 100)

@@ -38,16 +38,19 @@ Partial Public Class frmEditarProforma
 
     ''' <summary>
     ''' Recalculates the line's subtotal and total after discount. An empty quantity or price counts
-    ''' as 0. If either can't be converted, it exits and leaves both result boxes as they were.
+    ''' as 0. If either, or the discount, can't be converted, it exits and leaves both result boxes as
+    ''' they were.
     ''' Example: 3 × 12,50 = 37,50 subtotal, and a 10 discount gives 37,50 − 3,75 = 33,75.
     ''' </summary>
     Sub calcularPartida()
         Dim cantidad As Double
         Dim precio As Double
+        Dim dto As Double
         Try
             'calculamos el total de la linea
             If txtCantidadPartida.Text <> "" Then cantidad = txtCantidadPartida.Text
             If txtPrecioPartida.Text <> "" Then precio = txtPrecioPartida.Text
+            If txtDtoPartida.Text <> "" Then dto = txtDtoPartida.Text
         Catch ex As Exception
             Exit Sub
         End Try
@@ -55,8 +58,6 @@ Partial Public Class frmEditarProforma
         Dim SubTotal As Double = cantidad * precio
         'Calculamos el total
         'Calculamos el descuento
-        Dim dto As Double
-        If txtDtoPartida.Text <> "" Then dto = txtDtoPartida.Text
         Dim total As Double = SubTotal - (SubTotal * dto / 100)
         ' A zero result blanks the box rather than showing 0.
         If SubTotal <> 0 Then
