@@ -119,7 +119,7 @@ Partial Public Class frmEditarProforma
             modAlmacen.guardarProducto(referencia, concepto, "", formatoDecimalDb(precio), lbtipoIvaPartida.Text, lbTipoRetencionPartida.Text, CDate(txtFecha.Text & lbejercicio.Text), "Servicio", "Uds.")
 
             ' The new line is the last row after the reload, so that row gets selected.
-            cargarListaPartidas(lvListado.Items.Count - 1)
+            cargarListaPartidas(lvListado.Items.Count)
         Else
             execSql("UPDATE ing_proformapartidas SET referencia='" & Replace(referencia, "'", "''") & "', concepto='" & Replace(concepto, "'", "''") & "', cantidad='" & formatoDecimalDb(cantidad) & "', precio='" & formatoDecimalDb(precio) & "', subtotal='" & formatoDecimalDb(subtotal) & "', dto='" & formatoDecimalDb(dto) & "', total='" & formatoDecimalDb(total) & "', iva='" & formatoDecimalDb(iva) & "', cuotaiva='" & formatoDecimalDb(total * iva / 100) & "', retencion='" & formatoDecimalDb(retencion) & "', cuotaretencion='" & formatoDecimalDb(-(total * retencion / 100)) & "' WHERE id=" & lbidpartida.Text & "", bdEmpresaServer)
 
