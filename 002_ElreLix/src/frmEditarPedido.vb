@@ -298,10 +298,12 @@ Public Class frmEditarPedido
 
         Dim pcantidad As Double = 0
         Try
-            ' If the quantity cannot be parsed, the method returns without saving the line, even
-            ' though the header has already been written.
+            ' If the quantity cannot be parsed, the method returns with a message without saving
+            ' the line, even though the header has already been written.
             If txtCantidadPartida.Text <> "" Then pcantidad = txtCantidadPartida.Text
         Catch ex As Exception
+            MsgBox("La cantidad no es válida", MsgBoxStyle.Information, "Aviso")
+            txtCantidadPartida.Focus()
             Exit Sub
         End Try
 

@@ -77,20 +77,22 @@ Partial Public Class frmEditarProforma
             End With
         End If
         gravarProforma()
-        lvListado.Top = 41
-        lvListado.Height = 229
-        lvListado.Enabled = True
-        pnEditarPartida.Visible = False
         Dim referencia As String = txtReferenciaPartida.Text
         Dim concepto As String = txtConceptoPartida.Text
         Dim cantidad As Double = 0
         Try
-            ' A quantity that does not convert to a number leaves the method here, and nothing is
-            ' written.
+            ' A quantity that does not convert to a number leaves the method here with a message,
+            ' nothing is written and the editor stays open.
             If txtCantidadPartida.Text <> "" Then cantidad = txtCantidadPartida.Text
         Catch ex As Exception
+            MsgBox("La cantidad no es válida", MsgBoxStyle.Information, "Aviso")
+            txtCantidadPartida.Focus()
             Exit Sub
         End Try
+        lvListado.Top = 41
+        lvListado.Height = 229
+        lvListado.Enabled = True
+        pnEditarPartida.Visible = False
         Dim precio As Double = 0
         If txtPrecioPartida.Text <> "" Then precio = txtPrecioPartida.Text
         Dim subtotal As Double = 0
