@@ -349,6 +349,7 @@ Public Class frmEditarPresupuestoEx
             concepto = CStr(tbPartidas.Rows(i)("concepto"))
             detalle = ""
             If Not IsDBNull(tbPartidas.Rows(i)("detalle")) Then detalle = CStr(tbPartidas.Rows(i)("detalle"))
+            cantidad = 0 : precio = 0 : subtotal = 0 : dto = 0 : total = 0 : iva = 0 : ret = 0
             If Not IsDBNull(tbPartidas.Rows(i)("cantidad")) Then cantidad = CDbl(tbPartidas.Rows(i)("cantidad"))
             If Not IsDBNull(tbPartidas.Rows(i)("precio")) Then precio = CDbl(tbPartidas.Rows(i)("precio"))
             If Not IsDBNull(tbPartidas.Rows(i)("subtotal")) Then subtotal = CDbl(tbPartidas.Rows(i)("subtotal"))
