@@ -315,7 +315,7 @@ Public Class frmEditarRemesa
             .Filter = " archivos pdf (*.pdf)|*.pdf"
             .Title = "Seleccionar una archivo"
             .FileName = Me.Text
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             If .FileName <> "" Then
                 fileName = sfdPdf.FileName
             End If

@@ -464,7 +464,7 @@ Partial Public Class frmEditarReserva
                     .Title = "Seleccionar una archivo"
                     .FileName = "Parte de viajeros."
 
-                    .ShowDialog()
+                    If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                     If .FileName <> "" Then
                         rutaGuardar = sfdPdf.FileName
                     End If

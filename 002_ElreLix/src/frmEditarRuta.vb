@@ -409,7 +409,7 @@ Public Class frmEditarRuta
             .Title = "Seleccionar una archivo"
             ' The name is preset to the form title plus the route name.
             .FileName = Me.Text & " " & txtNombreRuta.Text
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             If .FileName <> "" Then
                 archivo = sfdPdf.FileName
             End If

@@ -322,7 +322,7 @@ Public Class frmListaProductos
             .Filter = "Archivos pdf (*.pdf)|*.pdf"
             .Title = "Seleccionar una archivo"
             .FileName = Me.Text
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         End With
         If sfdPdf.FileName <> "" Then
             ubicacion = sfdPdf.FileName

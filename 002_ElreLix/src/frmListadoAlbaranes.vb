@@ -510,7 +510,7 @@ Public Class frmListadoAlbaranes
                 .Filter = "Archivos pdf (*.pdf)|*.pdf"
                 .Title = "Seleccionar una archivo"
                 .FileName = Me.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then
                     dirXmls = sfdPdf.FileName
                 End If

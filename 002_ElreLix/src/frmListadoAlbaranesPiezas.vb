@@ -187,7 +187,7 @@ Public Class frmListadoAlbaranesPiezas
                 .Filter = "Archivos pdf (*.pdf)|*.pdf"
                 .Title = "Seleccionar una archivo"
                 .FileName = Me.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then
                     nomArchivo = Me.sfdPdf.FileName
                 End If

@@ -176,7 +176,7 @@ Public Class frmListadoCaja
                 .Filter = "Archivos pdf (*.pdf)|*.pdf"
                 .Title = "Seleccionar una archivo"
                 .FileName = Me.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then
                     rutaPdf = sfdPdf.FileName
                 End If

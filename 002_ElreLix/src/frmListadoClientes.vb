@@ -373,7 +373,7 @@ Public Class frmListadoClientes
                 .Filter = " archivos pdf (*.pdf)|*.pdf"
                 .Title = "Seleccionar una archivo"
                 .FileName = Me.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then destino = sfdPdf.FileName
 
             End With

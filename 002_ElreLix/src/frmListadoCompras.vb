@@ -350,7 +350,7 @@ Public Class frmListadoCompras
             .Title = "Seleccionar una archivo"
             .FileName = Me.Text
 
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             If .FileName <> "" Then informe = sfdPdf.FileName
 

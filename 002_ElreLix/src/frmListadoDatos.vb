@@ -127,7 +127,7 @@ Public Class frmListadoDatos
             .Filter = " archivos pdf (*.pdf)|*.pdf"
             .Title = "Seleccionar una archivo"
             .FileName = Me.Text
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             If .FileName <> "" Then
                 sNombreArchivo = sfdPdf.FileName

@@ -231,7 +231,7 @@ Public Class frmListadoFacturasPiezas
                 .Filter = "Archivos pdf (*.pdf)|*.pdf"
                 .Title = "Seleccionar una archivo"
                 .FileName = Me.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then
                     res = sfdPdf.FileName
                 End If
@@ -254,7 +254,7 @@ Public Class frmListadoFacturasPiezas
             .Filter = ""
             .Title = "Crear un archivo de facturas"
             .FileName = "Facturas"
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             If .FileName <> "" Then
                 res = sfdPdf.FileName
             End If

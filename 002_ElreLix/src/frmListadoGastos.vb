@@ -262,7 +262,7 @@ Public Class frmListadoGastos
             .Title = "Seleccionar una archivo"
             ' Obtenemos el nombre del archivo
             .FileName = Me.Text
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             If .FileName <> "" Then rutaPdf = sfdPdf.FileName
         End With
         listadoComprasPdf(filtrado, txtDesdeFecha.Text & lbDesdeEjercicio.Text, txtHastaFecha.Text & lbHastaEjercicio.Text, rutaPdf)

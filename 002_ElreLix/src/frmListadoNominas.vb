@@ -297,7 +297,7 @@ Public Class frmListadoNominas
             .Filter = " archivos pdf (*.pdf)|*.pdf"
             .Title = "Seleccionar una archivo"
             .FileName = Me.Text
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             If .FileName <> "" Then
                 pdfFacturaGuardar = sfdPdf.FileName
             End If

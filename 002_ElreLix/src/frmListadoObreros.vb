@@ -228,7 +228,7 @@ Public Class frmListadoObreros
             .Filter = " archivos pdf (*.pdf)|*.pdf"
             .Title = "Seleccionar una archivo"
             .FileName = Me.Text
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             If .FileName <> "" Then
                 rutaPdf = sfdPdf.FileName
             End If

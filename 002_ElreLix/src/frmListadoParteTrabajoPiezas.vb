@@ -170,7 +170,7 @@ Public Class frmListadoParteTrabajoPiezas
                 .Filter = ""
                 .Title = "Listado de partes de trabajo"
                 .FileName = Me.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then archivo = sfdPdf.FileName
             End With
         End If

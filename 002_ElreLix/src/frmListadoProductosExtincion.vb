@@ -213,7 +213,7 @@ Public Class frmListadoProductosExtincion
                 .Filter = "Archivos pdf (*.pdf)|*.pdf"
                 .Title = "Seleccionar una archivo"
                 .FileName = Me.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
                 If .FileName <> "" Then
                     direccion = sfdPdf.FileName

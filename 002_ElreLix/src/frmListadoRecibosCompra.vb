@@ -279,7 +279,7 @@ Public Class frmListadoRecibosCompra
             .Filter = " archivos pdf (*.pdf)|*.pdf"
             .Title = "Seleccionar una archivo"
             .FileName = Me.Text
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             If .FileName <> "" Then ruta = sfdPdf.FileName
 

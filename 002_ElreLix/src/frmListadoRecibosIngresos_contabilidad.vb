@@ -266,7 +266,7 @@ Public Class frmListadoRecibosIngresos_contabilidad
                 .Filter = " archivos pdf (*.pdf)|*.pdf"
                 .Title = "Seleccionar una archivo"
                 .FileName = Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then
                     destino = sfdPdf.FileName
                 End If

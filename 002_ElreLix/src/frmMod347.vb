@@ -282,7 +282,7 @@ ORDER BY clave, sujeto"
         With sfdPdf
             .Title = "Seleccionar una archivo"
             .FileName = "Mod.347"
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             If .FileName <> "" Then
                 archivo = sfdPdf.FileName
             End If

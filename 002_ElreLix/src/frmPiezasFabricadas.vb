@@ -148,7 +148,7 @@ Public Class frmPiezasFabricadas
                 .Filter = ""
                 .Title = "Listado de partes de trabajo"
                 .FileName = Me.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then strArchivo = sfdPdf.FileName
             End With
         End If

@@ -176,7 +176,7 @@ Public Class frmSoporteIngresosFacturas
 
             .FileName = "Libro de facturas emitidas"
 
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             If .FileName <> "" Then
 

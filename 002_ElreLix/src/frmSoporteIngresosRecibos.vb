@@ -185,7 +185,7 @@ Public Class frmSoporteIngresosRecibos
                 .Filter = " archivos pdf (*.pdf)|*.pdf"
                 .Title = "Seleccionar una archivo"
                 .FileName = Me.Text
-                .ShowDialog()
+                If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
                 If .FileName <> "" Then
                     Nombrearchivo = sfdPdf.FileName
                 End If
