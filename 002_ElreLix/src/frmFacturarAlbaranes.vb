@@ -335,8 +335,8 @@ Public Class frmFacturarAlbaranes
                         ' invoice's calendar year, plus one. If the query or the conversion fails,
                         ' numRecibo stays at 1.
                         dtRecibo = consultar("SELECT Max(numero) AS MaxDenumero " &
-                                    "FROM ing_recibos WHERE (((fecha) Between '01/01/" & Format(CDate(fecha), "yyyy") & "' And " & _
-                                    "'12/31/" & Format(CDate(fecha), "yyyy") & "')) ORDER BY Max(numero)", bdEmpresaServer)
+                                    "FROM ing_recibos WHERE (((fecha) Between '" & Format(CDate(fecha), "yyyy") & "-01-01' And " & _
+                                    "'" & Format(CDate(fecha), "yyyy") & "-12-31')) ORDER BY Max(numero)", bdEmpresaServer)
                         numRecibo = Val(dtRecibo.Rows(0).Item("MaxDenumero")) + 1
                     Catch ex As Exception
                     End Try
