@@ -39,7 +39,7 @@ Partial Public Class frmEditarFacturaPiezas
             btnModificarEspecificaciones.Image = My.Resources.dialog_cancel_5
         Else
             With txtEspecificaciones
-                txtEspecificaciones.Text = consultar("SELECT * FROM empresas WHERE id= " & frmPrincipal.lbId.Text & "", bdComunServer).Rows(0)("escificacionfactura")
+                txtEspecificaciones.Text = consultar("SELECT * FROM empresas WHERE id= " & frmPrincipal.lbId.Text & "", bdComunServer).Rows(0)("escificacionfactura").ToString()
                 .BorderStyle = BorderStyle.None
                 .BackColor = Me.BackColor
                 .ReadOnly = True

@@ -272,7 +272,7 @@ Partial Public Class frmEditarProformaExt
             btnModificarEspecificaciones.Image = My.Resources.dialog_cancel_5
         Else
             With txtEspecificaciones
-                txtEspecificaciones.Text = consultar("SELECT * FROM empresas WHERE id= " & IDEMPRESAACTIVA & "", bdComunServer).Rows(0).Item("escificacionfactura")
+                txtEspecificaciones.Text = consultar("SELECT * FROM empresas WHERE id= " & IDEMPRESAACTIVA & "", bdComunServer).Rows(0).Item("escificacionfactura").ToString()
                 .BorderStyle = BorderStyle.None
                 .BackColor = Me.BackColor
                 .ReadOnly = True
