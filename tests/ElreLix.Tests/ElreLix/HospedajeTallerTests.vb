@@ -328,4 +328,35 @@ Public Class HospedajeTallerTests
         Assert.Equal({"COMPRAS " & FormatNumber(-40), "LABORAL " & FormatNumber(-120)}, balance)
         Assert.Equal("(1) Hostal", actividad)
     End Sub
+
+    ' La autofacturación de piezas de la actividad elegida, con la serie «A»: una factura por cada
+    ' cliente con albaranes de esa actividad, numeradas 1 y 2 en la serie; el albarán de otra
+    ' actividad no se lista ni se factura.
+    <Fact>
+    Public Sub AutofacturacionDePiezasNumeraLasFacturasDeLaSerie()
+        empresa("ing_autofacturacionpiezas")
+        ClienteYTecnico()
+        CType(Miembro("modLicencia", "RWUSUARIOACTIVO"), DataRow).Table.Columns.Add("id", GetType(Integer), "1")
+        PruebasBd.Sql("UPDATE " & PruebasBd.Usuario & "_god_comun.empresa_actividades SET seriefactura='A' WHERE id=19")
+        PruebasBd.Sql("INSERT INTO ing_clientes (id, cif, nombre) VALUES (8, 'B08080808', 'Talleres Peña SL'), (9, 'B09090909', 'Grúas Ñandú SL')")
+        PruebasBd.Sql("INSERT INTO alm_productos (id, concepto) VALUES (1, 'Filtro de aceite')")
+        PruebasBd.Sql("INSERT INTO ing_albaranesPiezas (id, fecha, numero, idcliente, total, estado, idactividad) VALUES (1, CURDATE(), '1', 7, 10, 'PREPARADO FACTURAR', 19), (2, CURDATE(), '2', 8, 20, 'PREPARADO FACTURAR', 19), (3, CURDATE(), '3', 9, 30, 'PREPARADO FACTURAR', 20)")
+        PruebasBd.Sql("INSERT INTO ing_albaranespartidasPiezas (idalbaran, idproducto, cantidad, precio, subtotal, total, iva, cuotaiva) VALUES (1, 1, 1, 10, 10, 10, 21, 2.1), (2, 1, 2, 10, 20, 20, 21, 4.2), (3, 1, 3, 10, 30, 30, 21, 6.3)")
+        EnSta(Sub() SinAvisos(Sub()
+                                  Dim f As New ElreLix.frmAutoFacturacionPiezas
+                                  C(Of TextBox)(f, "txtFecha").Text = Format(Date.Today, "dd/MM/yyyy")
+                                  Llamar(f, "cargarActividades", 19)
+                                  C(Of CheckBox)(f, "chTodos").Checked = True
+                                  Llamar(f, "cargarListado")
+                                  f.Show()
+                                  Llamar(f, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                                  Dim hasta = Date.Now.AddSeconds(60)
+                                  While Not f.IsDisposed AndAlso Date.Now < hasta
+                                      Application.DoEvents()
+                                      Thread.Sleep(20)
+                                  End While
+                              End Sub))
+        Assert.Equal({"7|1|A|12.10", "8|2|A|24.20"}, Filas("SELECT idcliente, numero, serie, CAST(total AS CHAR) FROM ing_facturasPiezas ORDER BY idcliente"))
+    End Sub
+
 End Class
