@@ -359,4 +359,30 @@ Public Class HospedajeTallerTests
         Assert.Equal({"7|1|A|12.10", "8|2|A|24.20"}, Filas("SELECT idcliente, numero, serie, CAST(total AS CHAR) FROM ing_facturasPiezas ORDER BY idcliente"))
     End Sub
 
+    ' Un albarán de piezas con una línea de 2 unidades de la pieza de un parte, guardado dos veces
+    ' (al cerrarlo otra vez tras editarlo), deja 2 unidades servidas en el parte, no 4.
+    <Fact>
+    Public Sub AlbaranDePiezasGuardadoDosVecesNoSirveDosVeces()
+        empresa("ing_albaranpiezas")
+        ClienteYTecnico()
+        CType(Miembro("modLicencia", "RWUSUARIOACTIVO"), DataRow).Table.Columns.Add("id", GetType(Integer), "1")
+        PruebasBd.Sql("INSERT INTO alm_productos (id, concepto) VALUES (1, 'Filtro de aceite')")
+        PruebasBd.Sql("INSERT INTO ing_partestrabajopiezas (id, idparte, idpieza, cantidad, servidos) VALUES (5, 1, 1, 5, 0)")
+        EnSta(Sub()
+                  Dim f As New ElreLix.frmEditarAlbaranPiezas
+                  C(Of Label)(f, "lbidcliente").Text = "7"
+                  C(Of TextBox)(f, "txtFecha").Text = Format(Date.Today, "dd/MM")
+                  C(Of Label)(f, "lbejercicio").Text = "/" & Date.Today.Year
+                  Llamar(f, "cargarActividades", 19)
+                  Dim linea As New ListViewItem("1")
+                  For Each s In {"Filtro de aceite", FormatNumber(2), FormatNumber(10), FormatNumber(20), "0,00", FormatNumber(20), FormatNumber(21), "5", "False"}
+                      linea.SubItems.Add(s)
+                  Next
+                  C(Of ListView)(f, "lvListado").Items.Add(linea)
+                  Llamar(f, "gravarAlbaran")
+                  Llamar(f, "gravarAlbaran")
+                  f.Dispose()
+              End Sub)
+        Assert.Equal({"2.00"}, Filas("SELECT CAST(servidos AS CHAR) FROM ing_partestrabajopiezas"))
+    End Sub
 End Class
