@@ -82,6 +82,7 @@ Public Class frmFacturarAlbaranes
     ''' client chosen, the grouped worker starts without asking.
     ''' </summary>
     Private Sub btnAceptar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAceptar.Click
+        If bwfacturarAlbaranes.IsBusy Or bwFacturarAgrupado.IsBusy Or bwProformaAlbaranes.IsBusy Or bwProformaAgrupado.IsBusy Then Exit Sub
         'Facturar albaranes
         Select Case txtDocumento.Text
             Case "Factura"
