@@ -427,6 +427,7 @@ Public Class frmFacturarAlbaranes
         ' Runs once the worker has ended; this dialog is disposed straight afterwards, so none of
         ' its controls can be used after this point.
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Exclamation)
         Me.Dispose()
     End Sub
 
@@ -764,6 +765,7 @@ Public Class frmFacturarAlbaranes
 
     Private Sub bwFacturarAgrupado_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwFacturarAgrupado.RunWorkerCompleted
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Exclamation)
         Me.Dispose()
     End Sub
 
@@ -952,6 +954,7 @@ Public Class frmFacturarAlbaranes
 
     Private Sub bwProformaAlbaranes_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwProformaAlbaranes.RunWorkerCompleted
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Exclamation)
         Me.Dispose()
     End Sub
 
@@ -1212,6 +1215,7 @@ Public Class frmFacturarAlbaranes
 
     Private Sub bwProformaAgrupado_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwProformaAgrupado.RunWorkerCompleted
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Exclamation)
         Me.Dispose()
     End Sub
 End Class
