@@ -112,9 +112,9 @@ Module modTareaExternos
                 MsgBox("Ponga el precio", MsgBoxStyle.Information, "Aviso")
                 Exit Sub
             End If
-            ' Units become a whole number here, so fractional input is rounded and non-numeric
-            ' text throws. The same rounded value drives the duration check below.
-            Dim udExterno As Integer = .txtUdExterno.Text
+            ' Units become a Decimal, so fractional input is kept as entered and non-numeric
+            ' text throws. The same value drives the duration check below.
+            Dim udExterno As Decimal = .txtUdExterno.Text
             If .lbFilaExterno.Text = "" Then
                 Dim fila As Integer
                 fila = .lvExterno.Items.Count
