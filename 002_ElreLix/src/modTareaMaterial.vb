@@ -112,7 +112,7 @@ Module modTareaMaterial
 
                 ' In add mode the panel stays open for the next line.
                 limpiarPartidaMaterial()
-                .btnBuscarTrajador.Select()
+                .btnBucarMaterial.Select()
             Else
                 Dim fila As Integer = .lbFilaMaterial.Text
                 .lvMaterial.Items(fila).SubItems(1).Text = .txtReferenciaMaterial.Text
@@ -155,9 +155,13 @@ Module modTareaMaterial
                 .txtPrecioMaterial.Text = FormatNumber(dt.Rows(0)("precio"))
             End With
         Else
-            ' When nothing matches, every field is cleared, including the reference being typed
-            ' and lbFilaMaterial.
-            limpiarPartidaMaterial()
+            ' When nothing matches, the product data is cleared but the reference being typed
+            ' and lbFilaMaterial stay, so accept still updates the row being edited.
+            With frmProyectoEditarTarea
+                .txtConceptoMaterial.Text = ""
+                .txtPrecioMaterial.Text = ""
+                .txtTotalMaterial.Text = ""
+            End With
         End If
     End Sub
     Friend Sub txtReferenciaMaterial_KeyUp()
