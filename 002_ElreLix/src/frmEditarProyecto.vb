@@ -26,7 +26,7 @@ Public Class frmEditarProyecto
             Dim fecha As Date = txtFecha.Text & lbejercicio.Text
             For i = 0 To lvListado.Items.Count - 1
                 Dim fechaFinPartida As Date = lvListado.Items(i).SubItems(3).Text
-                If fecha < fechaFinPartida Then
+                If fecha <= fechaFinPartida Then
                     fecha = fechaFinPartida.AddDays(1)
                 End If
             Next
