@@ -12,7 +12,7 @@ Public Class frmEditarParteTrabajo
 
     Friend Sub numeroparte()
         Try
-            txtNumero.Text = Val(modConexionServer.consultar("SELECT MAX(numero) maxNumero FROM ing_partestrabajo WHERE fecha BETWEEN '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-01-01' AND '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-12-31' AND serie='" & textoSql(txtSerie.Text) & "'", modConexionServer.bdEmpresaServer).Rows(0).Item("maxNumero")) + 1
+            txtNumero.Text = Val(modConexionServer.consultar("SELECT MAX(numero) maxNumero FROM ing_partestrabajo WHERE fecha BETWEEN '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-01-01' AND '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-12-31' AND serie='" & textoSql(txtSerie.Text) & "'", modConexionServer.bdEmpresaServer).Rows(0).Item("maxNumero").ToString()) + 1
         Catch ex As Exception
 
         End Try

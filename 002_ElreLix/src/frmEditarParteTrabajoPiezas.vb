@@ -9,7 +9,7 @@ Public Class frmEditarParteTrabajoPiezas
 
     Friend Sub numeroparte()
         Try
-            txtNumero.Text = Val(consultar("SELECT MAX(numero) maxNumero FROM ing_partestrabajo WHERE fecha BETWEEN '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-01-01' AND '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-12-31' AND serie='" & textoSql(txtSerie.Text) & "'", bdEmpresaServer).Rows(0).Item("maxNumero")) + 1
+            txtNumero.Text = Val(consultar("SELECT MAX(numero) maxNumero FROM ing_partestrabajo WHERE fecha BETWEEN '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-01-01' AND '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-12-31' AND serie='" & textoSql(txtSerie.Text) & "'", bdEmpresaServer).Rows(0).Item("maxNumero").ToString()) + 1
         Catch ex As Exception
 
         End Try

@@ -84,7 +84,7 @@ Public Class frmExtintoresEditarCertificadoOperaciones
         Try
             txtNumero.Text = Val(consultar("SELECT MAX(numero) maxNumero FROM extintor_certificadoOperaciones " _
                                            & " WHERE fecha BETWEEN '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-01-01' AND " _
-                                           & "'" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-12-31' AND serie='" & textoSql(txtSerie.Text) & "'", bdEmpresaServer).Rows(0)("maxNumero")) + 1
+                                           & "'" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-12-31' AND serie='" & textoSql(txtSerie.Text) & "'", bdEmpresaServer).Rows(0)("maxNumero").ToString()) + 1
         Catch ex As Exception
 
         End Try

@@ -12,7 +12,7 @@ Public Class frmExtintoresEditarParteTrabajo
             ' The next number is the highest number in the same series within the calendar year of
             ' the date, plus one. For example, "15/03" & "/2024" gives the range 2024-01-01 to
             ' 2024-12-31. Any failure leaves txtNumero as it was.
-            txtNumero.Text = Val(consultar("SELECT MAX(numero) maxNumero FROM extintor_partestrabajo WHERE fecha BETWEEN '" & Format(CDate(txtFecha.Text + lbejercicio.Text), "yyyy") & "-01-01' AND '" & Format(CDate(txtFecha.Text + lbejercicio.Text), "yyyy") & "-12-31' AND serie='" & textoSql(txtSerie.Text) & "'", bdEmpresaServer).Rows(0)("maxNumero")) + 1
+            txtNumero.Text = Val(consultar("SELECT MAX(numero) maxNumero FROM extintor_partestrabajo WHERE fecha BETWEEN '" & Format(CDate(txtFecha.Text + lbejercicio.Text), "yyyy") & "-01-01' AND '" & Format(CDate(txtFecha.Text + lbejercicio.Text), "yyyy") & "-12-31' AND serie='" & textoSql(txtSerie.Text) & "'", bdEmpresaServer).Rows(0)("maxNumero").ToString()) + 1
         Catch ex As Exception
         End Try
     End Sub
