@@ -25,6 +25,10 @@ Public Class frmEditarInspeccionBies
         End If
         txtCif.Text = Dr("cif")
         cargarCliente()
+        If txtNombreComercial.DataSource IsNot Nothing Then
+            txtNombreComercial.SelectedValue = Dr("idclientelocal")
+            cargarDireccionLocal()
+        End If
         txtObservaciones.Text = Dr("observaciones")
         cargarPartidas()
     End Sub

@@ -24,6 +24,10 @@ Public Class frmEditarInspeccionExtintores
         If Not IsDBNull(leer.Item("fecharevisiontrimestral")) Then : txtFechaRevisonTrimestral.Text = leer.Item("fecharevisiontrimestral") : End If
         txtCif.Text = leer.Item("cif")
         cargarCliente()
+        If txtNombreComercial.DataSource IsNot Nothing Then
+            txtNombreComercial.SelectedValue = leer.Item("idclientelocal")
+            cargarDireccionLocal()
+        End If
         txtObservaciones.Text = leer.Item("observaciones")
         cargarPartidas()
 

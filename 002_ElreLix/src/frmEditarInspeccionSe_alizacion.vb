@@ -35,6 +35,10 @@ Public Class frmEditarInspeccionSeñalizacion
         End If
         txtCif.Text = dtDatosInformeInspeccion("cif")
         cargarCliente()
+        If txtNombreComercial.DataSource IsNot Nothing Then
+            txtNombreComercial.SelectedValue = dtDatosInformeInspeccion("idclientelocal")
+            cargarDireccionLocal()
+        End If
 
         txtObservaciones.Text = dtDatosInformeInspeccion("observaciones")
 
