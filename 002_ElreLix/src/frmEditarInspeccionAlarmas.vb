@@ -102,12 +102,13 @@ Public Class frmEditarInspeccionAlarmas
         Dim observaciones As String = escaparSql(txtObservaciones.Text)
 
         If lbid.Text = "" Then
+            Dim sincronizado As String = formatoFechaHoraDb(Date.Now)
             modConexionServer.execSql("" &
                 "INSERT INTO extintor_inspeccionalarmas " &
                         "(idclientelocal, fechamarcha, fecharevision, fecharevisionanual, fecharevisiontrimestral, observaciones, idTarea, idactividad, sincronizado) " &
                     "VALUES " &
-                        "(" & idclientelocal & ", " & fechaPuestaMarcha & ", " & fechaRevision & ", " & fechaRevisonAnual & ", " & fechaRevisonTrimestral & ", '" & observaciones & "', " & lbIdTarea.Text & ", " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
-            lbid.Text = modConexionServer.consultar("SELECT MAX(id) maxid FROM extintor_inspeccionalarmas", bdEmpresaServer).Rows(0)("maxid")
+                        "(" & idclientelocal & ", " & fechaPuestaMarcha & ", " & fechaRevision & ", " & fechaRevisonAnual & ", " & fechaRevisonTrimestral & ", '" & observaciones & "', " & lbIdTarea.Text & ", " & txtActividad.SelectedValue & ", '" & sincronizado & "')", bdEmpresaServer)
+            lbid.Text = modConexionServer.consultar("SELECT MAX(id) maxid FROM extintor_inspeccionalarmas WHERE idclientelocal=@p0 AND idTarea=@p1 AND idactividad=@p2 AND sincronizado=@p3", bdEmpresaServer, idclientelocal, lbIdTarea.Text, txtActividad.SelectedValue, sincronizado).Rows(0)("maxid")
         Else
             modConexionServer.execSql("" &
                 "UPDATE extintor_inspeccionalarmas " &

@@ -92,9 +92,10 @@ Public Class frmEditarInspeccionExtintores
 
         If lbid.Text = "" Then
             'Creamos un nuevo parte de instalacion
+            Dim sincronizado As String = formatoFechaHoraDb(DateTime.Now)
             execSql("INSERT INTO extintor_inspeccionextintores (idclientelocal, fechamarcha, fecharevision, fecharevisionanual, fecharevisiontrimestral, observaciones, idTarea, idactividad, sincronizado) " & _
-                "VALUES (" & IdLocal & ", " & fechamarcha & ", " & fechaRevision & ", " & fechaRevisionAnual & ", " & fechaRevisionTrimestral & ", '" & Observaciones & "', " & lbIdTarea.Text & ", " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(DateTime.Now) & "')", bdEmpresaServer)
-            lbid.Text = consultar("SELECT MAX(id) maxid FROM extintor_inspeccionextintores", bdEmpresaServer).Rows(0).Item("maxid")
+                "VALUES (" & IdLocal & ", " & fechamarcha & ", " & fechaRevision & ", " & fechaRevisionAnual & ", " & fechaRevisionTrimestral & ", '" & Observaciones & "', " & lbIdTarea.Text & ", " & txtActividad.SelectedValue & ", '" & sincronizado & "')", bdEmpresaServer)
+            lbid.Text = consultar("SELECT MAX(id) maxid FROM extintor_inspeccionextintores WHERE idclientelocal=@p0 AND idTarea=@p1 AND idactividad=@p2 AND sincronizado=@p3", bdEmpresaServer, IdLocal, lbIdTarea.Text, txtActividad.SelectedValue, sincronizado).Rows(0).Item("maxid")
 
         Else
             execSql("UPDATE extintor_inspeccionextintores " & _

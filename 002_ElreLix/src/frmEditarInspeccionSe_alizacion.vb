@@ -138,10 +138,11 @@ Public Class frmEditarInspeccionSeñalizacion
         Dim observaciones As String = MySql.Data.MySqlClient.MySqlHelper.EscapeString(txtObservaciones.Text)
 
         If lbid.Text = "" Then
-            execSql("INSERT INTO extintor_inspeccionsenalizacion (idclientelocal, fechamarcha, fecharevision, fecharevisionanual, fecharevisiontrimestral, observaciones, idTarea, idactividad, sincronizado) VALUES (" & idNombreComercial & ", " & fechaMarcha & ", " & fechaRevision & ", " & fechaRevisionAnual & ", " & fechaRevisionTrimestral & ", '" & observaciones & "', " & lbIdTarea.Text & ", " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(DateTime.Now) & "')", bdEmpresaServer)
-            ' After the insert, lbid takes the highest id, so later saves update this record
-            ' instead of inserting another.
-            lbid.Text = consultar("SELECT MAX(id) maxid FROM extintor_inspeccionsenalizacion", bdEmpresaServer).Rows(0).Item("maxid")
+            Dim sincronizado As String = formatoFechaHoraDb(DateTime.Now)
+            execSql("INSERT INTO extintor_inspeccionsenalizacion (idclientelocal, fechamarcha, fecharevision, fecharevisionanual, fecharevisiontrimestral, observaciones, idTarea, idactividad, sincronizado) VALUES (" & idNombreComercial & ", " & fechaMarcha & ", " & fechaRevision & ", " & fechaRevisionAnual & ", " & fechaRevisionTrimestral & ", '" & observaciones & "', " & lbIdTarea.Text & ", " & txtActividad.SelectedValue & ", '" & sincronizado & "')", bdEmpresaServer)
+            ' After the insert, lbid takes the highest id of this save's own row, so later saves
+            ' update this record instead of inserting another.
+            lbid.Text = consultar("SELECT MAX(id) maxid FROM extintor_inspeccionsenalizacion WHERE idclientelocal=@p0 AND idTarea=@p1 AND idactividad=@p2 AND sincronizado=@p3", bdEmpresaServer, idNombreComercial, lbIdTarea.Text, txtActividad.SelectedValue, sincronizado).Rows(0).Item("maxid")
         Else
             execSql("UPDATE extintor_inspeccionsenalizacion SET idclientelocal=" & idNombreComercial & ", fechamarcha=" & fechaMarcha & ", fecharevision=" & fechaRevision & ", fecharevisionanual=" & fechaRevisionAnual & ", fecharevisiontrimestral=" & fechaRevisionTrimestral & ", observaciones='" & observaciones & "', idTarea=" & lbIdTarea.Text & ", idactividad=" & txtActividad.SelectedValue & ", sincronizado='" & formatoFechaHoraDb(DateTime.Now) & "' WHERE id=" & lbid.Text & "", bdEmpresaServer)
         End If
