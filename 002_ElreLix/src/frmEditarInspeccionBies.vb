@@ -147,6 +147,10 @@ Public Class frmEditarInspeccionBies
     End Sub
 
     Private Sub cargarDireccionLocal()
+        If txtNombreComercial.SelectedValue Is Nothing Then
+            lbDireccionInstalacion.Text = ""
+            Exit Sub
+        End If
         Dim Dr As DataRow = consultar("SELECT * FROM ing_clientes_locales WHERE id=" & txtNombreComercial.SelectedValue & "", bdEmpresaServer).Rows(0)
         Dim Direccion = ""
         If Dr("via") <> "" Then

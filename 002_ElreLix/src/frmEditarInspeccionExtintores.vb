@@ -156,6 +156,10 @@ Public Class frmEditarInspeccionExtintores
     End Sub
 
     Private Sub cargarDireccionLocal()
+        If txtNombreComercial.SelectedValue Is Nothing Then
+            lbDireccionInstalacion.Text = ""
+            Exit Sub
+        End If
         'Recuperamos los datos de la calle del cliente local
         Dim leerLocales As DataRow = consultar("SELECT * FROM ing_clientes_locales WHERE id=" & txtNombreComercial.SelectedValue & "", bdEmpresaServer).Rows(0)
         Dim DireccionInstalacion As String = ""

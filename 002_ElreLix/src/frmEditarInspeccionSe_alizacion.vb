@@ -205,6 +205,10 @@ Public Class frmEditarInspeccionSeñalizacion
     ''' Madrid (Madrid)".
     ''' </summary>
     Private Sub cargarDireccionLocal()
+        If txtNombreComercial.SelectedValue Is Nothing Then
+            lbDireccionInstalacion.Text = ""
+            Exit Sub
+        End If
         Dim dtClienterLocal As DataRow = consultar("SELECT * FROM ing_clientes_locales WHERE id=" & txtNombreComercial.SelectedValue & "", bdEmpresaServer).Rows(0)
 
         Dim con As String = ""
