@@ -288,4 +288,22 @@ Public Class ComprasAlmacenTests
         End Using
         Directory.Delete(carpeta, True)
     End Sub
+    ' Una compra guardada con dos líneas del mismo material, precio y descuento, pero de lotes
+    ' distintos, se abre desde su listado con sus dos líneas, cada una con su lote y su cantidad.
+    <Fact>
+    Public Sub CompraGuardadaConDosLotesDelMismoMaterialLosMuestraAparte()
+        PruebasBd.Sql("INSERT INTO gast_compras (id, idtipocompra, fecha, numero, idproveedor) VALUES (5, 600, CURDATE(), 'F5', 1)")
+        PruebasBd.Sql("INSERT INTO gast_compras_productos (orden, idcompra, idproducto, lote, cantidad, precio, subtotal, dto, total, iva, uds_conversion, revisar) VALUES (0, 5, 1, 'A', 2, 3, 6, 0, 6, 21, 1, 0), (1, 5, 1, 'B', 4, 3, 12, 0, 12, 21, 1, 0)")
+        Dim lineas As String() = Nothing
+        EnSta(Sub()
+                  Dim compra As New ElreLix.frmEditarCompraProductos
+                  compra.cargarActividades(0)
+                  Control(Of Label)(compra, "lbId").Text = "5"
+                  Control(Of CheckBox)(compra, "chBloqueo").Checked = True
+                  Llamar(compra, "cargarCompra")
+                  lineas = Control(Of ListView)(compra, "lvListado").Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(3).Text & " " & i.SubItems(4).Text).ToArray()
+                  compra.Dispose()
+              End Sub)
+        Assert.Equal({"A " & FormatNumber(2), "B " & FormatNumber(4)}, lineas)
+    End Sub
 End Class
