@@ -385,4 +385,24 @@ Public Class HospedajeTallerTests
               End Sub)
         Assert.Equal({"2.00"}, Filas("SELECT CAST(servidos AS CHAR) FROM ing_partestrabajopiezas"))
     End Sub
+
+    ' Una ejecución guardada que aún no tiene tareas se abre desde su listado, con su nombre y su
+    ' coste total a cero.
+    <Fact>
+    Public Sub EjecucionSinTareasSeAbreDesdeSuListado()
+        empresa("pyt_ejecucion")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos (id, fecha, numero, inicio, fin, nombre, idCliente, idactividad, idFactura, idPresupuesto) VALUES (1, CURDATE(), 1, CURDATE(), CURDATE(), 'Reforma', 7, 19, 0, 0)")
+        Dim vista = ""
+        EnSta(Sub() Dialogo("frmListadoEjecucionProyectos", Sub(l)
+                                                                 Dim lv = C(Of ListView)(l, "lvListado")
+                                                                 lv.Items(0).Selected = True
+                                                                 Dialogo("frmEditarEjecucionProyecto", Sub(f)
+                                                                                                           vista = C(Of TextBox)(f, "txtNombre").Text & " " & C(Of TextBox)(f, "txtTotalCosteTotal").Text
+                                                                                                           f.Close()
+                                                                                                       End Sub, Sub() Llamar(l, "lvListado_DoubleClick", lv, EventArgs.Empty))
+                                                                 l.Close()
+                                                             End Sub, Sub() Llamar(Principal(), "clicbtnGestionEjecucion", Nothing, EventArgs.Empty)))
+        Assert.Equal("Reforma " & FormatNumber(0), vista)
+    End Sub
 End Class
