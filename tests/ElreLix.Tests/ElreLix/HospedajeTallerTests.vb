@@ -405,4 +405,25 @@ Public Class HospedajeTallerTests
                                                              End Sub, Sub() Llamar(Principal(), "clicbtnGestionEjecucion", Nothing, EventArgs.Empty)))
         Assert.Equal("Reforma " & FormatNumber(0), vista)
     End Sub
+
+    ' Un externo de 1,5 horas a 10 en una tarea de una ejecución: la línea lleva las 1,5 unidades que
+    ' dan su total de 15.
+    <Fact>
+    Public Sub ExternoConUnidadesDecimalesLlevaLasQueDanSuTotal()
+        empresa("pyt_ejecucion")
+        Dim linea = ""
+        EnSta(Sub()
+                  Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                  Dim t = CType(formularios.GetType().GetProperty("frmEjecucionProyectoEditarTarea").GetValue(formularios), Form)
+                  C(Of TextBox)(t, "txtFechaIncio").Text = Date.Today.ToShortDateString()
+                  C(Of TextBox)(t, "txtReferenciaExterno").Text = "Grúa"
+                  C(Of TextBox)(t, "txtUdExterno").Text = FormatNumber(1.5)
+                  C(Of TextBox)(t, "txtPrecioExterno").Text = FormatNumber(10)
+                  Llamar("modEjecucionTareaExternos", "txtUdPrecioExterno_KeyUp")
+                  Llamar("modEjecucionTareaExternos", "btnAceptarExterno_Click")
+                  linea = String.Join(" ", C(Of ListView)(t, "lvExterno").Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Skip(3).Select(Function(x) x.Text))
+                  t.Dispose()
+              End Sub)
+        Assert.Equal(FormatNumber(1.5) & " " & FormatNumber(10) & " " & FormatNumber(15), linea)
+    End Sub
 End Class
