@@ -214,6 +214,21 @@ Public Class ComprasAlmacenTests
                   Assert.Equal(2, Tabla("SELECT a.id FROM cont_asientos a JOIN cont_apuntes p ON p.idasiento=a.id WHERE a.origen='Pago recibo'").Rows.Count)
               End Sub)
     End Sub
+    ' Con una retención puesta, teclear de nuevo la base la deja restando, como al teclear su tipo:
+    ' base 100, IVA 21 y retención 15 dan -15 de retención y 106 de total.
+    <Fact>
+    Public Sub RetencionDeUnGastoRestaAlTeclearLaBase()
+        EnSta(Sub()
+                  Dim f As New ElreLix.frmEditarGasto
+                  Control(Of TextBox)(f, "txtTipoIva1").Text = "21"
+                  Control(Of TextBox)(f, "txtTipoRet1").Text = "15"
+                  Control(Of TextBox)(f, "txtBase1").Text = "100"
+                  Llamar(f, "txtBase1_KeyUp", Nothing, New KeyEventArgs(Keys.D0))
+                  Assert.Equal(FormatNumber(-15), Control(Of TextBox)(f, "txtCuotaRet1").Text)
+                  Assert.Equal(FormatNumber(106), Control(Of TextBox)(f, "txtTotal").Text)
+                  f.Dispose()
+              End Sub)
+    End Sub
     ' Un comercial nuevo de la pestaña Comerciales con el 10 % sobre sus ventas; su cliente tiene una
     ' factura de 200. La liquidación nueva lo calcula, el listado lo muestra y se le hace su factura.
     <Fact>
