@@ -261,6 +261,30 @@ Public Class ContabilidadTests
         Assert.Equal("00000000000150000", f.Substring(f.IndexOf("<T30303000>") + 11, 17))
     End Sub
 
+    ' Un cobro ya casado con dos facturas se edita (frmEditarIncidenciaCobroFacturas) y una vuelve a
+    ' pendientes: al aceptar, esa factura queda otra vez sin casar y la otra sigue casada.
+    <Fact>
+    Public Sub CobroEditadoDevuelveAPendientesLaFacturaQueSeQuita()
+        Preparar("cobro", 1807, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '43000002', 'Vins de Loire'), (2, '57200000', 'Banco'), (3, '55500000', 'Partidas pendientes')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, idsujeto, documento) VALUES (1, '2026-02-10', 'Fact. Expedida', 2, 'F1'), (2, '2026-02-11', 'Fact. Expedida', 2, 'F2'), (3, '2026-03-01', 'Apunte', 0, '')",
+                 "INSERT INTO cont_apuntes (id, idasiento, linea, concepto, importe, idsubcuenta, idcontejo) VALUES (1, 1, 0, 'F1', 100, 1, 1), (2, 2, 0, 'F2', 50, 1, 2), " &
+                 "(3, 3, 0, 'Cobro', 150, 2, 0), (4, 3, 1, 'Cobro', -100, 1, 1), (5, 3, 2, 'Cobro', -50, 1, 2)")
+        EnSta(Sub()
+                  Dim f As Object = Activator.CreateInstance(Programa.GetType("ElreLix.frmEditarIncidenciaCobroFacturas"))
+                  f.Show()
+                  Miembro(f, "lbId").Text = "3"
+                  Miembro(f, "lbConcepto").Text = "Cobro"
+                  Miembro(f, "lbSubcuentaOrigen").Text = "43000002"
+                  Miembro(f, "lbImporteOrigen").Text = FormatNumber(150)
+                  Llamar(f, "cargarCobros", 3)
+                  Dim lv As ListView = Miembro(f, "lvIncidencia")
+                  lv.Items(1).Selected = True
+                  Llamar(f, "lvIncidencia_MouseUp", lv, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+                  Llamar(f, "btnAceptar_Click", Nothing, EventArgs.Empty)
+              End Sub)
+        Assert.Equal("1 1,2 0", String.Join(",", Consulta("SELECT CONCAT(id, ' ', idcontejo) FROM cont_apuntes WHERE id IN (1, 2) ORDER BY id").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())))
+    End Sub
+
     ' Legalización en PDF: el diario y el inventario, como los escribe en Excel.
     <Fact>
     Public Sub LegalizacionEscribeLosLibrosEnPdf()
