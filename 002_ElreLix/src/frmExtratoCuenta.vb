@@ -44,6 +44,8 @@ Public Class frmExtratoCuenta
 
     End Sub
     Sub cargarListado()
+        ' A date box left with text that is not a date comes back empty; nothing is reloaded then.
+        If Not IsDate(txtDesdeFecha.Text) OrElse Not IsDate(txtHastaFecha.Text) Then Exit Sub
         If lbIdCuenta.Text <> "" Then
             Dim dtSub As DataRow
             Dim dt As DataTable

@@ -16,6 +16,8 @@ Public Class frmListadoRecibos
         End With
     End Sub
     Public Sub cargarListado()
+        ' A date box left with text that is not a date comes back empty; nothing is reloaded then.
+        If Not IsDate(txtDesdeFecha.Text) OrElse Not IsDate(txtHastaFecha.Text) Then Exit Sub
         Dim total As Decimal = 0
         Dim filtroActividad As String = ""
         Dim fechaDesde As String = formatoFechaDb(CDate(txtDesdeFecha.Text))
