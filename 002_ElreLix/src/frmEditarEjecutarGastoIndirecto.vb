@@ -31,9 +31,11 @@ Public Class frmEditarEjecutarGastoIndirecto
     Private Sub gravar()
         Dim tipoGasto As String = txtTipoGasto.Text
         Dim prorrateo As String = ""
-        ' Empty or non-numeric units or price throw here. Only afeccion falls back to zero.
-        Dim udsGI As Decimal = txtUds.Text
-        Dim precioGI As Decimal = txtPrecio.Text
+        ' Empty units, price or afeccion count as zero, as in calcularTotal.
+        Dim udsGI As Decimal = 0
+        If txtUds.Text <> "" Then udsGI = txtUds.Text
+        Dim precioGI As Decimal = 0
+        If txtPrecio.Text <> "" Then precioGI = txtPrecio.Text
         Dim total As Decimal = udsGI * precioGI
         Dim afeccion As Decimal = 0
         If txtAfeccion.Text <> "" Then afeccion = txtAfeccion.Text
