@@ -163,6 +163,7 @@ Partial Public Class frmEditarGasto
                 comprobarDuplicados()
                 '-------------------------------------------------------------------
             Else
+                lbIdProveedor.Text = ""
                 If MsgBox("Proveedor no encontrado, ¿Desea crearlo?", vbYesNo + vbInformation, "Aviso") = vbYes Then
                     With frmEditarProveedor
                         .cargarVias()
