@@ -192,7 +192,9 @@ Public Class frmVentaTpvVista
 
         If My.Computer.FileSystem.FileExists(pathlogo) Then
             Dim sr As New StreamReader(pathlogo)
-            pbLogo.Image = Image.FromStream(sr.BaseStream)
+            Using img As Image = Image.FromStream(sr.BaseStream)
+                pbLogo.Image = New Bitmap(img)
+            End Using
             sr.Dispose()
         End If
 
