@@ -145,13 +145,16 @@ Public Class frmEditarActividadEmpresa
             .Filter = "Imagen BMP (*.bmp)|*.bmp|Imagen JPG (*.jpg)|*.jpg|Imagen PNG (*.png)|*.png"
             .Title = "Seleccionar logotipo de empresa"
             If .ShowDialog() = DialogResult.OK AndAlso .FileName <> "" Then
-                lbRutaLogo.Text = .FileName
                 Try
-                    ' A load failure is ignored, but the path is already in lbRutaLogo and will
-                    ' still be saved. Image.FromFile keeps the file locked while the image is in
-                    ' use.
-                    pbLogo.Image = Image.FromFile(lbRutaLogo.Text)
+                    ' The path goes to lbRutaLogo only once the image loads. Image.FromFile keeps
+                    ' the file locked while the image is in use, so the previous one is disposed.
+                    Dim nuevaImagen As Image = Image.FromFile(.FileName)
+                    Dim imagenAnterior As Image = pbLogo.Image
+                    pbLogo.Image = nuevaImagen
+                    If imagenAnterior IsNot Nothing Then imagenAnterior.Dispose()
+                    lbRutaLogo.Text = .FileName
                 Catch ex As Exception
+                    MsgBox("La imagen seleccionada no es válida.", MsgBoxStyle.Information, "Aviso")
                 End Try
             End If
         End With

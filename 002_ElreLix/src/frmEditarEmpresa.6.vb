@@ -264,10 +264,14 @@ Partial Public Class frmEditarEmpresa
             .Title = "Seleccionar logotipo de empresa"
             .ShowDialog()
             If .FileName <> "" Then
-                lbRutaPieEmail.Text = ofdBuscarLogo.FileName
                 Try
-                    pbPieEmail.Image = Image.FromFile(lbRutaPieEmail.Text)
+                    Dim nuevaImagen As Image = Image.FromFile(ofdBuscarLogo.FileName)
+                    Dim imagenAnterior As Image = pbPieEmail.Image
+                    pbPieEmail.Image = nuevaImagen
+                    If imagenAnterior IsNot Nothing Then imagenAnterior.Dispose()
+                    lbRutaPieEmail.Text = ofdBuscarLogo.FileName
                 Catch ex As Exception
+                    MsgBox("La imagen seleccionada no es válida.", MsgBoxStyle.Information, "Aviso")
                 End Try
             End If
         End With
