@@ -143,7 +143,7 @@ Partial Public Class frmEditarFacturaPiezas
             ' invoice total: 100.00 in 3 gives 33.33, 33.33 and 33.34.
             For i As Decimal = 1 To txtPlazos.Value
                 If i <> txtPlazos.Value Then
-                    lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                    lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                     If i = 1 Then
                         ' Every due date counts its days from the invoice date, not from the
                         ' previous due date. Only instalments 1 to 4 have a day field, so any
@@ -162,7 +162,7 @@ Partial Public Class frmEditarFacturaPiezas
                     lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(FormatNumber(txtTotalFactura.Text / txtPlazos.Value))
                     totalVencimientos = totalVencimientos - FormatNumber(txtTotalFactura.Text / txtPlazos.Value)
                 Else
-                    lvVencimientos.Items.Add(lvVencimientos.Items.Count - 1)
+                    lvVencimientos.Items.Add(lvVencimientos.Items.Count + 1)
                     If i = 1 Then
                         lvVencimientos.Items(lvVencimientos.Items.Count - 1).SubItems.Add(DateAdd("d", Val(txtPlazo1.Text), DateValue(txtFecha.Text & lbejercicio.Text)))
                     End If
