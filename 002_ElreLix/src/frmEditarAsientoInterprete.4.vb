@@ -1,6 +1,8 @@
 Partial Public Class frmEditarAsientoInterprete
     Inherits System.Windows.Forms.Form
 
+    Private calculoPorTotalValido As Boolean = True
+
     Friend Sub cargarSubcuenta()
         ' An empty subaccount resets the header fields and sets the date to today as dd/MM.
         If txtSubcuenta.Text <> "" Then
@@ -131,7 +133,7 @@ Partial Public Class frmEditarAsientoInterprete
         ' key from reaching the box.
         If e.KeyChar = Microsoft.VisualBasic.ChrW(13) Then
             calcularPorTotal()
-            gravar(False)
+            If calculoPorTotalValido Then gravar(False)
             e.Handled = True
         End If
 
@@ -270,6 +272,7 @@ Partial Public Class frmEditarAsientoInterprete
     End Sub
 
     Friend Sub calcularPorTotal()
+        calculoPorTotalValido = True
         If txtBase2.Text = "" Then
             Dim ntotal As Double
             Dim ntipoiva, ntipore, ntiporet As Double
@@ -295,6 +298,7 @@ Partial Public Class frmEditarAsientoInterprete
                 If txtTipoRe1.Text <> "" Then ntipore = CDbl(txtTipoRe1.Text) / 100
                 If txtTipoRet1.Text <> "" Then ntiporet = CDbl(txtTipoRet1.Text) / 100
             Catch ex As Exception
+                calculoPorTotalValido = False
                 Exit Sub
             End Try
 
