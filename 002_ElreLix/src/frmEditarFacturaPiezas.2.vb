@@ -282,10 +282,6 @@ Partial Public Class frmEditarFacturaPiezas
             End With
         End If
         gravarFactura()
-        lvListado.Top = 41
-        lvListado.Height = 229
-        lvListado.Enabled = True
-        pnEditarPartida.Visible = False
         Dim concepto As String = txtConceptoPartida.Text.Replace("\", "\\").Replace("'", "''")
         Dim cantidad As Double = 0
         Dim precio As Double = 0
@@ -295,7 +291,7 @@ Partial Public Class frmEditarFacturaPiezas
         Dim iva As Double = 0
         Dim ret As Double = 0
         ' Unreadable text in any numeric box ends the save with nothing written, shows a message
-        ' and reopens the panel.
+        ' and leaves the panel open.
         Try
             If txtCantidadPartida.Text <> "" Then
                 cantidad = CDbl(txtCantidadPartida.Text)
@@ -320,12 +316,12 @@ Partial Public Class frmEditarFacturaPiezas
             End If
         Catch ex As Exception
             MsgBox("Valor numérico no válido en la partida", vbInformation, "Aviso")
-            pnEditarPartida.Visible = True
-            lvListado.Top = 61
-            lvListado.Height = 209
-            lvListado.Enabled = False
             Exit Sub
         End Try
+        lvListado.Top = 41
+        lvListado.Height = 229
+        lvListado.Enabled = True
+        pnEditarPartida.Visible = False
         If lbidpieza.Text = "" Then
             ' The item count before the insert is the zero-based position of the new line, so the
             ' reload below selects the row just added.
