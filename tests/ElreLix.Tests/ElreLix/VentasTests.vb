@@ -153,6 +153,16 @@ Public Class VentasTests
         principal.Dispose()
     End Sub
 
+    ' The listing's first row, opened as a person does: a click, then a double-click.
+    Private Shared Function PrimeraFila() As Action(Of Object)
+        Return Sub(f)
+                   Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                   lv.Items(0).Selected = True
+                   Llamar(f, "lvListado_Click", lv, EventArgs.Empty)
+                   Llamar(f, "lvListado_DoubleClick", lv, EventArgs.Empty)
+               End Sub
+    End Function
+
     ' The tab's button of the given form, pressed on the main window.
     Private Shared Function Boton(indice As Integer) As Action(Of Object)
         Return Sub(p)
@@ -368,12 +378,7 @@ Public Class VentasTests
                     End Sub
         Dim vistos = Usar({"INSERT INTO ing_albaranes (fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT CURDATE(), '7', '', 'B11111111', 'Alfa', 2, 2, '', '', id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
                            "INSERT INTO alm_productos (referencia, concepto, precio, dto, tipoiva, tiporetencion, peso, papelera) VALUES ('TORN', 'Tornillos', 2.5, 0, 'GENERAL', '', 0, 0)"},
-                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f)
-                                                                               Dim lv = CType(Ctl(f, "lvListado"), ListView)
-                                                                               lv.Items(0).Selected = True
-                                                                               Llamar(f, "lvListado_Click", lv, EventArgs.Empty)
-                                                                               Llamar(f, "lvListado_DoubleClick", lv, EventArgs.Empty)
-                                                                           End Sub,
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", PrimeraFila(),
                           "frmEditarAlbaranExt", Sub(f)
                                                      numero = CType(Ctl(f, "txtNumero"), Control).Text
                                                      f.Close()
@@ -455,12 +460,7 @@ Public Class VentasTests
     Public Sub AlbaranFacturadoReabiertoYGuardadoSigueFacturado()
         Dim vistos = Usar({"INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT 1, CURDATE(), '7', '', 'B11111111', 'Alfa', 2, 2, '', 'FACTURADO', id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
                            "INSERT INTO ing_albaranespartidas (idalbaran, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, '', 'Arena', 2, 10, 20, 0, 20, 21, 4.2, 0, 0)"},
-                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f)
-                                                                               Dim lv = CType(Ctl(f, "lvListado"), ListView)
-                                                                               lv.Items(0).Selected = True
-                                                                               Llamar(f, "lvListado_Click", lv, EventArgs.Empty)
-                                                                               Llamar(f, "lvListado_DoubleClick", lv, EventArgs.Empty)
-                                                                           End Sub,
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", PrimeraFila(),
                           "frmEditarAlbaranExt", Sub(f)
                                                      CType(Ctl(f, "chBloqueo"), CheckBox).Checked = False
                                                      f.Close()
