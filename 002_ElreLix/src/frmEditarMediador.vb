@@ -29,7 +29,7 @@ Public Class frmEditarMediador
                 Message = "Ya existe un mediador con este mismo CIF, ¿Desea continuar?"
                 Dim Style As MsgBoxStyle
                 Dim Response As MsgBoxResult
-                Style = vbYesNo + vbCritical + vbQuestion
+                Style = vbYesNo + vbQuestion
                 ' Message to the user
                 Response = MsgBox(Message, Style, "CIF duplicado")
                 If Response = vbNo Then
