@@ -620,6 +620,7 @@ WHERE s.origen = 'personal'", bdEmpresaServer)
         eliminarApunte()
     End Sub
     Private Sub eliminarApunte()
+        If lvAsiento.SelectedItems.Count = 0 OrElse lvAsiento.SelectedIndices(0) < 6 Then Exit Sub
         If MsgBox("Seguro que desea eliminar el apunte seleccionado", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Pregunta") = MsgBoxResult.Yes Then
             lvAsiento.Items.RemoveAt(lvAsiento.SelectedIndices(0))
         End If
@@ -1153,7 +1154,7 @@ WHERE s.origen = 'personal'", bdEmpresaServer)
             End If
         Else
             Dim rutaDestino As String = "/emp_" & IDEMPRESAACTIVA & "/" & lbejercicio.Text.Remove(0, 1) & "/nominas"
-            Dim rutaOrigen As String = "emp_" & IDEMPRESAACTIVA & "/buzon/" & lvInterprete.SelectedItems(0).SubItems(2).Text
+            Dim rutaOrigen As String = "emp_" & IDEMPRESAACTIVA & "/buzon/" & lvInterprete.Items(fila).SubItems(2).Text
             Dim nombrePdf As String = "nomina_" & idAsiento & ".pdf"
             renombraArchivosServidor(rutaOrigen, rutaDestino, nombrePdf)
         End If
@@ -1184,6 +1185,9 @@ WHERE s.origen = 'personal'", bdEmpresaServer)
     End Sub
     Private Sub continuarSiguiente(fila As Integer)
         fila = fila + 1
+        Do While fila < lvInterprete.Items.Count AndAlso lvInterprete.Items(fila).SubItems(2).Text = ""
+            fila = fila + 1
+        Loop
         If fila < lvInterprete.Items.Count Then
             cargarSujetos()
             lbFila.Text = fila
@@ -1244,7 +1248,7 @@ WHERE cont_asientos.origen='Nomina' AND cont_asientos.idsujeto=" & idsujeto & " 
                         End If
                     Else
                         Dim rutaDestino As String = "/emp_" & IDEMPRESAACTIVA & "/" & lbejercicio.Text.Remove(0, 1) & "/nominas"
-                        Dim rutaOrigen As String = "emp_" & IDEMPRESAACTIVA & "/buzon/" & lvInterprete.SelectedItems(0).SubItems(2).Text
+                        Dim rutaOrigen As String = "emp_" & IDEMPRESAACTIVA & "/buzon/" & lvInterprete.Items(fila).SubItems(2).Text
                         Dim nombrePdf As String = "nomina_" & idAsiento & ".pdf"
                         renombraArchivosServidor(rutaOrigen, rutaDestino, nombrePdf)
                     End If
@@ -1375,6 +1379,7 @@ WHERE cont_asientos.origen='Nomina' AND cont_asientos.idsujeto=" & idsujeto & " 
         End If
     End Sub
     Private Sub btnDescargarDocumento_Click(sender As Object, e As EventArgs) Handles btnDescargarDocumento.Click
+        If lvInterprete.SelectedItems.Count = 0 Then Exit Sub
         Dim fila As Integer = lvInterprete.SelectedIndices(0)
         Dim pRemoto As String = "/archivo/emp_" & IDEMPRESAACTIVA & "/buzon/" & lvInterprete.Items(fila).SubItems(2).Text
 
