@@ -216,10 +216,11 @@ Partial Public Class frmEditarObrero
 
         For Each rango In rangos
             Dim checkRangos() As String = rango.Split("-"c)
-            ' TimeSpan.Parse throws FormatException on a part that is not a time. An end before
+            ' A range with a part that is not a time is left out of the total. An end before
             ' its start makes the total smaller.
-            Dim horaInicio As TimeSpan = TimeSpan.Parse(checkRangos(0).Trim())
-            Dim horaFin As TimeSpan = TimeSpan.Parse(checkRangos(1).Trim())
+            Dim horaInicio As TimeSpan
+            Dim horaFin As TimeSpan
+            If Not TimeSpan.TryParse(checkRangos(0).Trim(), horaInicio) OrElse Not TimeSpan.TryParse(checkRangos(1).Trim(), horaFin) Then Continue For
 
             totalHoras += (horaFin - horaInicio)
         Next

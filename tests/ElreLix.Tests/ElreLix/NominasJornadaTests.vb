@@ -41,6 +41,20 @@ Public Class NominasJornadaTests
         Assert.Equal(3000D, CDec(fila("devengado")))
     End Sub
 
+    ' En la ficha del trabajador (frmEditarObrero), salir de un tramo de jornada con la hora de
+    ' inicio y el guion pero sin la de fin no falla: el tramo incompleto no suma horas.
+    <Fact>
+    Public Sub TramoDeJornadaSinHoraDeFinNoSuma()
+        EnSta(Sub()
+                  Dim frm = CType(Activator.CreateInstance(Programa.GetType("ElreLix.frmEditarObrero")), Form)
+                  Dim tramo = CType(Miembro(frm, "txtJornada1"), TextBox)
+                  tramo.Text = "08:00 - "
+                  Llamar(frm, "txtJornada_Validated", tramo, EventArgs.Empty)
+                  Assert.Equal("", CType(Miembro(frm, "lbHoras"), Label).Text)
+                  frm.Dispose()
+              End Sub)
+    End Sub
+
     ' Guardadas como guardarTodas, el recibo pone salario y paga en devengos y la cotización del
     ' trabajador y el IRPF en sus deducciones; el resumen cobra las cuotas de los dos y la empresa.
     <Fact>
