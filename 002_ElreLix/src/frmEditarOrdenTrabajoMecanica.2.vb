@@ -39,6 +39,8 @@ Partial Public Class frmEditarOrdenTrabajoMecanica
             Case "cif" : datos = consultar("SELECT * FROM ing_clientes WHERE cif='" + txtCif.Text.Replace("\", "\\").Replace("'", "''") + "'", bdEmpresaServer)
         End Select
 
+        If datos.Rows.Count = 0 Then Exit Sub
+
         lbidcliente.Text = datos.Rows(0)("id")
         txtCif.Text = datos.Rows(0)("cif")
         txtNombreCliente.Text = datos.Rows(0)("nombre") & " " & datos.Rows(0)("apellido1") & " " & datos.Rows(0)("apellido2")
@@ -46,6 +48,7 @@ Partial Public Class frmEditarOrdenTrabajoMecanica
 
         lbdireccion.Text = ""
         lbPoblacion.Text = ""
+        lbTelefono.Text = ""
         If datos.Rows(0)("via") <> "" Then lbdireccion.Text = datos.Rows(0)("via")
         If datos.Rows(0)("direccion") <> "" Then lbdireccion.Text = lbdireccion.Text + " " & datos.Rows(0)("direccion")
         If datos.Rows(0)("numero") <> "" Then lbdireccion.Text = lbdireccion.Text + ", " & datos.Rows(0)("numero")
