@@ -311,13 +311,13 @@ Partial Public Class frmEditarOrdenTrabajoMecanica
 
     Private Sub calcularOrden()
         Dim cantidad As Double
-        If txtCantidadOrden.Text <> "" Then cantidad = CDbl(txtCantidadOrden.Text) Else cantidad = 0
+        If IsNumeric(txtCantidadOrden.Text) Then cantidad = CDbl(txtCantidadOrden.Text) Else cantidad = 0
         Dim precio As Double
-        If txtPrecioOrden.Text <> "" Then precio = CDbl(txtPrecioOrden.Text) Else precio = 0
+        If IsNumeric(txtPrecioOrden.Text) Then precio = CDbl(txtPrecioOrden.Text) Else precio = 0
 
         Dim importe As Double = cantidad * precio
         Dim dto As Double = 0
-        If txtDtoOrden.Text <> "" Then dto = CDbl(txtDtoOrden.Text)
+        If IsNumeric(txtDtoOrden.Text) Then dto = CDbl(txtDtoOrden.Text)
         ' The discount is a percentage of the amount. For example, 2 x 50 with dto 10 gives
         ' importe 100 and total 90.
         Dim total As Double = importe - (importe * dto / 100)
