@@ -14,12 +14,12 @@ Partial Public Class frmEditarOrdenTrabajoMecanica
 
     Private Sub guardar()
 
-        If (lvOrdenes.Items.Count <> 0 Or lvMateriales.Items.Count <> 0) Then
+        If (lvOrdenes.Items.Count <> 0 Or lvMateriales.Items.Count <> 0 Or lbid.Text <> "") Then
             Dim fechaDB As String = formatoFechaDb(txtFecha.Text + lbejercicio.Text)
-            Dim numero As String = txtNumero.Text
+            Dim numero As String = txtNumero.Text.Replace("'", "''")
             Dim serie As String = ""
             Dim idvehiculo As Integer = txtVehiculo.SelectedValue
-            Dim kilometros As String = txtKilometros.Text
+            Dim kilometros As String = txtKilometros.Text.Replace("'", "''")
             Dim idcliente As Integer = lbidcliente.Text
             Dim concepto As String = ""
             Dim totalServicios As Decimal
@@ -41,7 +41,7 @@ Partial Public Class frmEditarOrdenTrabajoMecanica
             'si lbId.Text = "" entonces es insertar
             If lbid.Text = "" Then
                 execSql("INSERT INTO ing_ordenestrabajo (fecha, numero, serie, idVehiculo, kilometros, idcliente, concepto, totalServicios, totalMateriales, total,  idactividad, sincronizado)" + vbCrLf +
-                        "VALUES ('" + fechaDB + "', '" + numero + "', '" + serie + "', " & idvehiculo & ", '" + txtKilometros.Text + "', " & idcliente & ", '" + concepto + "', '" + formatoDecimalDb(totalServicios) + "', '" + formatoDecimalDb(totalMateriales) + "', '" + formatoDecimalDb(total) + "', " & idactividad & ",  '" + sincronizado + "')", bdEmpresaServer)
+                        "VALUES ('" + fechaDB + "', '" + numero + "', '" + serie + "', " & idvehiculo & ", '" + kilometros + "', " & idcliente & ", '" + concepto + "', '" + formatoDecimalDb(totalServicios) + "', '" + formatoDecimalDb(totalMateriales) + "', '" + formatoDecimalDb(total) + "', " & idactividad & ",  '" + sincronizado + "')", bdEmpresaServer)
                 lbid.Text = consultar("SELECT MAX(id) FROM ing_ordenestrabajo", bdEmpresaServer).Rows(0)(0)
             Else
                 'si no, es actualizar
@@ -94,7 +94,7 @@ Partial Public Class frmEditarOrdenTrabajoMecanica
                 End If
                 Dim tipoiva As String = lvOrdenes.Items(j).SubItems(9).Text
                 execSql("INSERT INTO ing_ordenestrabajoOrden (orden, idOrdenTrabajo, referencia, concepto, detalle, cantidad, precio, subtotal, dto, total, iva, tipoiva)" + vbCrLf +
-                      "VALUES (" & k & ", " + lbid.Text + " , '" + referencia + "', '" + concepto_2 + "', '" + detalle + "', '" + formatoDecimalDb(cantidad) + "', '" + formatoDecimalDb(precio) + "', '" + formatoDecimalDb(subtotal) + "', '" + formatoDecimalDb(dto) + "', '" + formatoDecimalDb(total_2) + "', '" + formatoDecimalDb(iva) + "', '" + tipoiva + "')", bdEmpresaServer)
+                      "VALUES (" & k & ", " + lbid.Text + " , '" + referencia.Replace("'", "''") + "', '" + concepto_2.Replace("'", "''") + "', '" + detalle + "', '" + formatoDecimalDb(cantidad) + "', '" + formatoDecimalDb(precio) + "', '" + formatoDecimalDb(subtotal) + "', '" + formatoDecimalDb(dto) + "', '" + formatoDecimalDb(total_2) + "', '" + formatoDecimalDb(iva) + "', '" + tipoiva + "')", bdEmpresaServer)
 
 
                 ' grabar artículo si no està en almacen 
@@ -149,12 +149,12 @@ Partial Public Class frmEditarOrdenTrabajoMecanica
                 Dim idproducto As Integer = lvMateriales.Items(j).SubItems(10).Text
 
                 execSql("INSERT INTO ing_ordenestrabajoMateriales (orden, idOrdenTrabajo, idproducto, referencia, concepto, cantidad, precio, subtotal, dto,  total, iva, tipoiva)" + vbCrLf +
-                      "VALUES (" & k & ", " + lbid.Text + " , " & idproducto & ", '" + referencia + "',  '" + concepto_2 + "', '" + formatoDecimalDb(cantidad) + "', '" + formatoDecimalDb(precio) + "', '" + formatoDecimalDb(subtotal) + "', '" + formatoDecimalDb(dto) + "', '" + formatoDecimalDb(totalMaterial) + "', '" + formatoDecimalDb(iva) + "', '" + tipoiva + "')", bdEmpresaServer)
+                      "VALUES (" & k & ", " + lbid.Text + " , " & idproducto & ", '" + referencia.Replace("'", "''") + "',  '" + concepto_2.Replace("'", "''") + "', '" + formatoDecimalDb(cantidad) + "', '" + formatoDecimalDb(precio) + "', '" + formatoDecimalDb(subtotal) + "', '" + formatoDecimalDb(dto) + "', '" + formatoDecimalDb(totalMaterial) + "', '" + formatoDecimalDb(iva) + "', '" + tipoiva + "')", bdEmpresaServer)
 
             Next
 
             If actualizarEspecificacionOrdenTrabajo = True Then
-                execSql("UPDATE empresas SET especificacionOrdenTrabajo='" + txtEspecificaciones.Text + "' WHERE id=" & IDEMPRESAACTIVA & "", bdComunServer)
+                execSql("UPDATE empresas SET especificacionOrdenTrabajo='" + txtEspecificaciones.Text.Replace("'", "''") + "' WHERE id=" & IDEMPRESAACTIVA & "", bdComunServer)
             End If
 
         End If
@@ -409,6 +409,8 @@ Partial Public Class frmEditarOrdenTrabajoMecanica
         txtConceptoMaterial.Text = ""
         txtCantidadMaterial.Text = ""
         txtPrecioMaterial.Text = ""
+        txtSubtotalMaterial.Text = ""
+        txtDtoMaterial.Text = ""
 
         txtTotalMaterial.Text = ""
         txtIvaMaterial.Text = ivaValor(frmPrincipal.lbTipoIva.Text, formatoFechaDb(txtFecha.Text + lbejercicio.Text))
