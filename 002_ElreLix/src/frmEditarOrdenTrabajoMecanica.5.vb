@@ -383,11 +383,14 @@ WHERE alm_productos.referencia='" & Me.txtReferenciaMaterial.Text.Trim.Replace("
                 ' Totals are recomputed only after every row is in place.
                 .calcularTotalesPartida()
                 .ShowDialog()
+                ' The note closes itself without a dialog result; its id is set once it is saved.
+                If .lbid.Text <> "" Then
+                    'generar albaran
+                    Me.chCompletado.Checked = True
+                    completarTrabajo()
+                End If
 
             End With
-            'generar albaran
-            Me.chCompletado.Checked = True
-            completarTrabajo()
         End If
     End Sub
 

@@ -272,6 +272,40 @@ Public Class HospedajeTallerTests
         Assert.Equal({"2", "2"}, Filas("SELECT idVehiculo FROM ing_albaranes UNION ALL SELECT idVehiculo FROM ing_facturas"))
     End Sub
 
+    ' El albarán generado de una orden y cerrado sin guardarse (sin líneas) no completa la orden;
+    ' generado otra vez y guardado, sí.
+    <Fact>
+    Public Sub OrdenDeTrabajoCompletadaSoloConSuAlbaranGuardado()
+        empresa("mec_completado")
+        ClienteYTecnico()
+        CType(Miembro("modLicencia", "RWUSUARIOACTIVO"), DataRow).Table.Columns.Add("id", GetType(Integer), "1")
+        Fijar("modComunes", "IDEMPRESAACTIVA", 19)
+        PruebasBd.Sql("INSERT INTO ing_clientes_vehiculos (idcliente, matricula, marca, modelo, papelera) VALUES (7, '1111AAA', 'Seat', 'Ibiza', 0)")
+        Dim tras = ""
+        EnSta(Sub()
+                  C(Of Label)(Principal(), "lbTipoIva").Text = "GENERAL"
+                  Nuevo("clicbtnMecanicaOrdenesTrabajo", "frmListadoOrdenesTrabajo|frmEditarOrdenTrabajoMecanica",
+                        Sub(f)
+                            C(Of TextBox)(f, "txtCif").Text = "B07070707"
+                            Llamar(f, "cargarDatosCliente", "cif")
+                            Pulsar(f, "btnAñadirOrden")
+                            C(Of TextBox)(f, "txtConceptoOrden").Text = "Mano de obra"
+                            C(Of TextBox)(f, "txtCantidadOrden").Text = "1"
+                            Pulsar(f, "btnAceptarOrden")
+                            Dim generar = Sub(usuario As Action(Of Form)) Dialogo("frmEditarAlbaranMecanica", usuario, Sub() Dialogo("MessageBoxForm", Sub(m) m.DialogResult = DialogResult.Yes, Sub() Pulsar(f, "btnGenerarAlbaran")))
+                            generar(Sub(a)
+                                        C(Of ListView)(a, "lvPartidas").Items.Clear()
+                                        a.Close()
+                                    End Sub)
+                            tras = String.Join(" ", Filas("SELECT completado+0 FROM ing_ordenestrabajo"))
+                            generar(Sub(a) a.Close())
+                            f.Close()
+                        End Sub)
+              End Sub)
+        Assert.Equal("0", tras)
+        Assert.Equal({"1|1"}, Filas("SELECT completado+0, (SELECT COUNT(*) FROM ing_albaranes) FROM ing_ordenestrabajo"))
+    End Sub
+
     ' Del estudio de un proyecto con una tarea de 83 de coste, su presupuesto con el 50 % de margen:
     ' 124,50 de base más el 21 % de IVA.
     <Fact>
