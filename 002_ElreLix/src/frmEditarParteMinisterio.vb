@@ -1,6 +1,8 @@
 Public Class frmEditarParteMinisterio
     Private Sub btnEnviar_Click(sender As Object, e As EventArgs) Handles btnEnviar.Click
 
+        If bgwMinisterio.IsBusy Then Return
+
         frmProgreso.Show()
         Dim total As Integer = lvListado.Items.Count
         ' Maximum counts every listed row, checked or not.
@@ -199,6 +201,12 @@ Public Class frmEditarParteMinisterio
     End Sub
 
     Private Sub bgwMinisterio_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwMinisterio.RunWorkerCompleted
+
+        If e.Error IsNot Nothing Then
+            frmProgreso.Close()
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical, "Aviso")
+            Return
+        End If
 
         Dim respuesta As String = e.Result
         frmProgreso.Close()
