@@ -1,4 +1,6 @@
 Public Class frmEditarPartidaCompraProducto
+    ' True while the Enter handler of the reference box runs, so its lost-focus handler does not prompt as well.
+    Private preguntandoCrear As Boolean
     Friend Sub cargarIvas()
         modFunciones_comunes.CargarComboIvas(Me.txtIva, Me.lbFecha.Text, "")
     End Sub
@@ -46,7 +48,6 @@ Public Class frmEditarPartidaCompraProducto
                         Me.lbConversionUds.Text = FormatNumber(conversion, 3)
                         Me.txtPrecioAlmacen.Text = FormatNumber(precioA)
                     Else
-                        Me.lbConversionUds.Text = FormatNumber(0)
                         Me.txtPrecioAlmacen.Text = FormatNumber(0)
                     End If
                 Case "txtCantidad"
@@ -81,13 +82,13 @@ Public Class frmEditarPartidaCompraProducto
                 Me.lbIdProducto.Text = dt.Rows(0).Item("id")
                 Me.txtConcepto.Text = dt.Rows(0).Item("concepto")
                 Me.txtCantidad.Text = "1"
-                If Not IsDBNull(dt.Rows(0).Item("precio")) Then Me.txtPrecio.Text = FormatNumber(dt.Rows(0).Item("precio"))
+                If Not IsDBNull(dt.Rows(0).Item("precio")) Then Me.txtPrecio.Text = FormatNumber(dt.Rows(0).Item("precio")) Else Me.txtPrecio.Text = ""
                 ' The VAT rate comes from the product's VAT type at the date of the line, not
                 ' today's date.
                 Me.txtIva.Text = ivaValor(dt.Rows(0).Item("tipoiva"), formatoFechaDb(CDate(Me.lbFecha.Text)))
                 ' Si la linea proveedor no tiene unidades de conversion de producto, se buscan en su nombre
                 If Not IsDBNull(dt.Rows(0).Item("uds_conversion")) Then
-                    Me.lbConversionUds.Text = FormatNumber(dt.Rows(0).Item("uds_conversion"))
+                    Me.lbConversionUds.Text = FormatNumber(dt.Rows(0).Item("uds_conversion"), 3)
                 Else
                     ' Defaults to 1 when the concept has no usable count.
                     Dim conversion As Integer = 1
@@ -254,6 +255,7 @@ Public Class frmEditarPartidaCompraProducto
     Private Sub txtReferencia_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtReferencia.KeyPress
         If e.KeyChar = ChrW(Keys.Enter) Then
             e.Handled = True
+            preguntandoCrear = True
 
             Call productoReferencia(Me.txtReferencia.Text)
             If Me.lbIdProducto.Text = "" Then
@@ -281,11 +283,13 @@ Public Class frmEditarPartidaCompraProducto
             Else
                 Me.txtPrecio.Select()
             End If
+            preguntandoCrear = False
         End If
     End Sub
 
     Private Sub txtReferencia_LostFocus(sender As Object, e As EventArgs) Handles txtReferencia.LostFocus
         ' This only prompts when a reference was typed but no product matched it.
+        If preguntandoCrear Then Exit Sub
         If Me.txtReferencia.Text <> "" And Me.lbIdProducto.Text = "" Then
             Dim mensaje As MsgBoxResult = MsgBox("Producto no encontrado, ¿Desea crearlo?", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Aviso")
             If mensaje = MsgBoxResult.Yes Then
