@@ -189,8 +189,8 @@ Public Class frmEditarPartidasFacturaExt
             .ShowDialog()
         End With
         ' After the list closes, the line is reloaded from whatever reference txtReferencia then
-        ' holds.
-        productoReferencia(txtReferencia.Text)
+        ' holds, if it holds one.
+        If txtReferencia.Text <> "" Then productoReferencia(txtReferencia.Text)
     End Sub
 
     Private Sub txtReferencia_KeyDown(sender As Object, e As KeyEventArgs) Handles txtReferencia.KeyDown
@@ -238,6 +238,14 @@ Public Class frmEditarPartidasFacturaExt
         Dim referencia As String = Me.txtReferencia.Text
         Dim concepto As String = Me.txtConcepto.Text
         Dim detalle As String = Me.txtDetalle.Text
+
+        For Each txt As Control In New Control() {txtCantidad, txtPrecio, txtDto}
+            If txt.Text <> "" AndAlso Not IsNumeric(txt.Text) Then
+                MsgBox("Valor numérico no válido.")
+                txt.Focus()
+                Exit Sub
+            End If
+        Next
 
         Dim cantidad As Double
         If txtCantidad.Text <> "" Then cantidad = txtCantidad.Text
