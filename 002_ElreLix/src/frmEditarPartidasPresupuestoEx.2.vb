@@ -13,12 +13,12 @@ Partial Public Class frmEditarPartidasPresupuestoEx
 
         Dim precio As Double
         If txtPrecio.Text <> "" Then
-            precio = CDbl(txtPrecio.Text)
+            Double.TryParse(txtPrecio.Text, precio)
         End If
 
         Dim dto As Double
         If txtDto.Text <> "" Then
-            dto = CDbl(txtDto.Text)
+            Double.TryParse(txtDto.Text, dto)
         End If
 
         Dim subTotal As Double
@@ -578,35 +578,35 @@ Partial Public Class frmEditarPartidasPresupuestoEx
     Private Sub calcularMaterial()
         Dim cantidad As Double
         If txtCantidadMaterial.Text <> "" Then
-            cantidad = CDbl(txtCantidadMaterial.Text)
+            Double.TryParse(txtCantidadMaterial.Text, cantidad)
         Else
             cantidad = 0
         End If
 
         Dim ml As Double
         If txtMLinealesMaterial.Text <> "" Then
-            ml = CDbl(txtMLinealesMaterial.Text)
+            Double.TryParse(txtMLinealesMaterial.Text, ml)
         Else
             ml = 0
         End If
 
         Dim medida_1 As Double
         If txtMedida1Material.Text <> "" Then
-            medida_1 = CDbl(txtMedida1Material.Text)
+            Double.TryParse(txtMedida1Material.Text, medida_1)
         Else
             medida_1 = 0
         End If
 
         Dim medida_2 As Double
         If txtMedida2Material.Text <> "" Then
-            medida_2 = CDbl(txtMedida2Material.Text)
+            Double.TryParse(txtMedida2Material.Text, medida_2)
         Else
             medida_2 = 0
         End If
 
         Dim precio As Double
         If txtPrecioMaterial.Text <> "" Then
-            precio = CDbl(txtPrecioMaterial.Text)
+            Double.TryParse(txtPrecioMaterial.Text, precio)
         Else
             precio = 0
         End If
