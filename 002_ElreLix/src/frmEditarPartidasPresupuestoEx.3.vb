@@ -27,6 +27,8 @@ Partial Public Class frmEditarPartidasPresupuestoEx
                     Dim dtObrero As DataTable = consultar("SELECT * FROM rrhh_obreros WHERE id=" & idObrero, bdEmpresaServer)
                     If dtObrero.Rows.Count > 0 Then
                         .Items(i).SubItems.Add(dtObrero.Rows(0).Item("cif") & "  " & dtObrero.Rows(0).Item("nombre") & " " & dtObrero.Rows(0).Item("apellido1") & " " & dtObrero.Rows(0).Item("apellido2"))
+                    Else
+                        .Items(i).SubItems.Add("")
                     End If
                     Dim horasServicio As Double = CDbl(aInfoServicio(1))
                     Dim precioServicio As Double = CDbl(aInfoServicio(2))
@@ -249,6 +251,7 @@ Partial Public Class frmEditarPartidasPresupuestoEx
     Private Sub modificarMaterial()
         ' The list is disabled while the panel is open, so the row index kept in lbFilaMaterial
         ' keeps pointing at the same row.
+        If lvListadoMaterial.SelectedIndices.Count = 0 Then Exit Sub
         pnEditarMaterial.Top = 0
         pnEditarMaterial.Visible = True
         lvListadoMaterial.Enabled = False
@@ -412,6 +415,7 @@ Partial Public Class frmEditarPartidasPresupuestoEx
         txtHorasServicio.Text = ""
         txtPrecioServicio.Text = ""
         txtTotalServicio.Text = ""
+        lbFilaServicio.Text = ""
     End Sub
 
     Private Sub btnModificarServicio_Click(sender As Object, e As EventArgs) Handles btnModificarServicio.Click
@@ -421,6 +425,7 @@ Partial Public Class frmEditarPartidasPresupuestoEx
 
     Private Sub modificarServicio()
         ' Requires a selected row. Only the first selected row is edited.
+        If lvListadoServicio.SelectedIndices.Count = 0 Then Exit Sub
         Dim i As Integer = lvListadoServicio.SelectedIndices(0)
         pnEditarServicio.Top = 0
         pnEditarServicio.Visible = True
@@ -554,7 +559,7 @@ Partial Public Class frmEditarPartidasPresupuestoEx
                 .Items.Item(y).SubItems.Add(txtCif.Text & " " & txtNombreObrero.Text)
                 .Items.Item(y).SubItems.Add(FormatNumber(txtHorasServicio.Text))
                 .Items.Item(y).SubItems.Add(FormatNumber(txtPrecioServicio.Text))
-                .Items.Item(y).SubItems.Add(FormatNumber(txtTotalServicio.Text))
+                .Items.Item(y).SubItems.Add(FormatNumber(If(txtTotalServicio.Text = "", "0", txtTotalServicio.Text)))
             End With
             limpiarServicio()
             ' After adding, the panel stays open and is cleared, so the next worker can be entered
@@ -567,7 +572,7 @@ Partial Public Class frmEditarPartidasPresupuestoEx
                 .Items.Item(i).SubItems.Item(1).Text = txtCif.Text & " " & txtNombreObrero.Text
                 .Items.Item(i).SubItems.Item(2).Text = FormatNumber(txtHorasServicio.Text)
                 .Items.Item(i).SubItems.Item(3).Text = FormatNumber(txtPrecioServicio.Text)
-                .Items.Item(i).SubItems.Item(4).Text = FormatNumber(txtTotalServicio.Text)
+                .Items.Item(i).SubItems.Item(4).Text = FormatNumber(If(txtTotalServicio.Text = "", "0", txtTotalServicio.Text))
             End With
             cancelarServicio()
             lvListadoServicio.Enabled = True
