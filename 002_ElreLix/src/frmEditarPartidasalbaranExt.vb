@@ -268,6 +268,7 @@ Public Class frmEditarPartidasalbaranExt
     End Sub
     Public Sub limpiar()
         lbFila.Text = ""
+        lbIdProducto.Text = ""
         txtReferencia.Text = ""
         txtConcepto.Text = ""
         txtDetalle.Text = ""

@@ -393,6 +393,56 @@ Public Class VentasTests
         Assert.Contains("rptTiketAlbaran80Barras", impresos)
     End Sub
 
+    ' A new delivery note: a line of a product looked up by its reference, then a line typed with
+    ' no reference, which carries no product.
+    <Fact>
+    Public Sub AlbaranConProductoYLineaSinReferencia()
+        Dim vistos = Usar({"INSERT INTO alm_productos (referencia, concepto, precio, dto, tipoiva, tiporetencion, peso, papelera) VALUES ('TORN', 'Tornillos', 2.5, 0, 'GENERAL', '', 0, 0)"},
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarAlbaranExt", Sub(f)
+                                                     Escribir(f, "txtCif", "B11111111")
+                                                     Llamar(f, "cargarCliente")
+                                                     Clic(f, "btnAñadirPartida")
+                                                 End Sub,
+                          "frmEditarPartidasalbaranExt", Sub(f)
+                                                             Llamar(f, "productoReferencia", "TORN")
+                                                             Clic(f, "btnAceptar")
+                                                             Escribir(f, "txtConcepto", "Portes")
+                                                             Escribir(f, "txtCantidad", "1")
+                                                             Escribir(f, "txtPrecio", "5")
+                                                             Clic(f, "btnAceptar")
+                                                             f.Close()
+                                                         End Sub,
+                          "frmEditarAlbaranExt", Sub(f) f.Close(),
+                          "frmListadoAlbaranes", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("Portes -,Tornillos TORN", Dato("SELECT GROUP_CONCAT(p.concepto, ' ', IFNULL(a.referencia, '-') ORDER BY p.concepto) FROM ing_albaranespartidas p LEFT JOIN alm_productos a ON a.id=p.idproducto"))
+    End Sub
+
+    ' Two delivery notes; the second opened from its listing and closed, then "modify" pressed
+    ' again on the row still highlighted opens that same note again.
+    <Fact>
+    Public Sub AlbaranReabiertoDosVecesDesdeLaMismaFila()
+        Dim numeros As New List(Of String)
+        Dim leerYCerrar = Sub(f As Object)
+                              numeros.Add(CType(Ctl(f, "txtNumero"), Control).Text)
+                              f.Close()
+                          End Sub
+        Dim vistos = Usar({"INSERT INTO ing_albaranes (fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT CURDATE(), n.numero, '', 'B11111111', 'Alfa', 2, 2, '', '', a.id, 0 FROM (SELECT '7' numero UNION SELECT '8') n, " & Usuario & "_god_comun.empresa_actividades a WHERE a.idempresa=38"},
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f)
+                                                                               Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                                                                               lv.Items(1).Selected = True
+                                                                               Llamar(f, "lvListado_Click", lv, EventArgs.Empty)
+                                                                               Llamar(f, "lvListado_DoubleClick", lv, EventArgs.Empty)
+                                                                           End Sub,
+                          "frmEditarAlbaranExt", leerYCerrar,
+                          "frmListadoAlbaranes", Sub(f) Clic(f, "btnModificar"),
+                          "frmEditarAlbaranExt", leerYCerrar,
+                          "frmListadoAlbaranes", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal({"8", "8"}, numeros.ToArray())
+    End Sub
+
     ' At the point of sale, an invoice made ("Facturar y cobrar") for a client with two surnames
     ' carries the client's full name.
     <Fact>
