@@ -97,7 +97,7 @@ Public Class frmEditarPartidasproformaExt
         If sTabla.Rows.Count > 0 Then
             txtReferencia.Text = sTabla.Rows(0)("referencia")
             txtConcepto.Text = sTabla.Rows(0)("concepto")
-            If Not IsDBNull(sTabla.Rows(0)("detalle")) Then txtDetalle.Text = sTabla.Rows(0)("detalle")
+            If Not IsDBNull(sTabla.Rows(0)("detalle")) Then txtDetalle.Text = sTabla.Rows(0)("detalle") Else txtDetalle.Text = ""
             txtPrecio.Text = FormatNumber(sTabla.Rows(0)("precio"))
             txtDto.Text = ""
             If sTabla.Rows(0)("dto") <> 0 Then txtDto.Text = sTabla.Rows(0)("dto")
