@@ -368,9 +368,9 @@ Public Class frmEditarPerceptor
 
         Try
             If IdPerceptor = 0 Then
-                execSql($"INSERT INTO rcm_perceptores SET {sets}, papelera=0", bdEmpresaServer)
-                ' The new id is read back so the caller can use IdPerceptor after DialogResult.OK.
-                IdPerceptor = CInt(consultar("SELECT MAX(id) id FROM rcm_perceptores", bdEmpresaServer).Rows(0)("id"))
+                ' The new id is read back on the same connection, so the caller can use IdPerceptor
+                ' after DialogResult.OK.
+                IdPerceptor = CInt(consultar($"INSERT INTO rcm_perceptores SET {sets}, papelera=0; SELECT LAST_INSERT_ID()", bdEmpresaServer).Rows(0)(0))
             Else
                 execSql($"UPDATE rcm_perceptores SET {sets} WHERE id={IdPerceptor}", bdEmpresaServer)
             End If
