@@ -138,6 +138,7 @@ Public Class frmEditarPieza
         ' lbtipoIva keeps the IVA type for the chosen rate. That type is what gravar saves, not
         ' the percentage.
         lbtipoIva.Text = ivaTipo(txtIva.Text, formatoFechaDb(DateTime.Now))
+        calcularPartida()
     End Sub
 
     ' Formato numérico del campo txtPrecio cuando pierde el foco
@@ -171,9 +172,9 @@ Public Class frmEditarPieza
     Public Sub calcularPartida()
         Dim _cantidad As Double = 1
         Dim _precio As Double
-        If txtPrecio.Text <> "" Then _precio = CDbl(Me.txtPrecio.Text)
+        If IsNumeric(txtPrecio.Text) Then _precio = CDbl(Me.txtPrecio.Text)
         Dim _dto As Double
-        If Me.txtDto.Text <> "" Then _dto = CDbl(Me.txtDto.Text)
+        If IsNumeric(Me.txtDto.Text) Then _dto = CDbl(Me.txtDto.Text)
         Dim _subTotal As Double = _cantidad * _precio
         Dim _subTotalDto As Double = _subTotal - _subTotal * _dto / 100
         Dim _iva As Double
