@@ -87,7 +87,7 @@ Partial Public Class frmEditarPresupuesto
 
             'Consultar si tiene email
             Dim dt As DataRow = consultar("SELECT ing_clientes.* FROM ing_presupuestos " &
-         "JOIN ing_clientes_locales ON ing_presupuestos.idclientelocal=ing_clientes_locales.idcliente " &
+         "JOIN ing_clientes_locales ON ing_presupuestos.idclientelocal=ing_clientes_locales.id " &
          "JOIN ing_clientes ON ing_clientes_locales.idcliente=ing_clientes.id " &
          "WHERE ing_presupuestos.id=" & Val(lbid.Text), bdEmpresaServer).Rows(0)
 
@@ -104,7 +104,7 @@ Partial Public Class frmEditarPresupuesto
                     End With
 
                     dt = consultar("SELECT ing_clientes.* FROM ing_presupuestos " &
-              "JOIN ing_clientes_locales ON ing_presupuestos.idclientelocal=ing_clientes_locales.idcliente " &
+              "JOIN ing_clientes_locales ON ing_presupuestos.idclientelocal=ing_clientes_locales.id " &
               "JOIN ing_clientes ON ing_clientes_locales.idcliente=ing_clientes.id " &
               "WHERE ing_presupuestos.id=" & Val(lbid.Text), bdEmpresaServer).Rows(0)
                 Else
