@@ -97,8 +97,8 @@ Public Class frmEditarProductoExtincion
                  "marca='" & textoSql(txtMarca.Text) & "', " &
                  "tipoProducto='" & textoSql(txtTipo.Text) & "', " &
                  "kg='" & formatoDecimalDb(kg) & "', " &
-                 "agente='" & txtAgente.Text & "', " &
-                 "gas='" & txtGas.Text & "',  " &
+                 "agente='" & textoSql(txtAgente.Text) & "', " &
+                 "gas='" & textoSql(txtGas.Text) & "',  " &
                  "preciorevision='" & formatoDecimalDb(pRevision) & "', " &
                  "preciorecarga='" & formatoDecimalDb(pRecarga) & "', " &
                  "precionuevo='" & formatoDecimalDb(pNuevo) & "',  " &
@@ -108,7 +108,7 @@ Public Class frmEditarProductoExtincion
         Else
             execSql("INSERT INTO alm_productos " &
                  "(referencia, concepto, marca, tipoProducto, kg, agente, gas, preciorevision, preciorecarga, precionuevo, tipoiva, tipo, sincronizado) " &
-                 "VALUES ('" & textoSql(txtReferencia.Text) & "','" & textoSql(txtConcepto.Text) & "', '" & textoSql(txtMarca.Text) & "', '" & textoSql(txtTipo.Text) & "', '" & formatoDecimalDb(kg) & "', '" & txtAgente.Text & "', '" & txtGas.Text & "', '" & formatoDecimalDb(pRevision) & "', '" & formatoDecimalDb(pRecarga) & "', '" & formatoDecimalDb(pNuevo) & "',  '" & lbtipoIva.Text & "', 'Extincion', '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
+                 "VALUES ('" & textoSql(txtReferencia.Text) & "','" & textoSql(txtConcepto.Text) & "', '" & textoSql(txtMarca.Text) & "', '" & textoSql(txtTipo.Text) & "', '" & formatoDecimalDb(kg) & "', '" & textoSql(txtAgente.Text) & "', '" & textoSql(txtGas.Text) & "', '" & formatoDecimalDb(pRevision) & "', '" & formatoDecimalDb(pRecarga) & "', '" & formatoDecimalDb(pNuevo) & "',  '" & lbtipoIva.Text & "', 'Extincion', '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
 
         End If
 
