@@ -10,7 +10,7 @@ Public Class frmEditarProductoTpv
         Dim cantidad As Double
         ' Empty text leaves the value at zero.
         If txtCantidad.Text <> "" Then
-            cantidad = txtCantidad.Text
+            Double.TryParse(txtCantidad.Text, cantidad)
         End If
         Dim precio As Double
         If txtPrecio.Text <> "" Then
@@ -54,7 +54,8 @@ Public Class frmEditarProductoTpv
     End Sub
     Private Sub gravarPartida()
         'Calcula el iva del total
-        Dim total = CDbl(txtTotal.Text)
+        Dim total As Double = 0
+        If txtTotal.Text <> "" Then total = CDbl(txtTotal.Text)
         Dim iva = CDbl(txtIva.Text)
         Dim importeIva As Double = total * (iva / 100)
 
