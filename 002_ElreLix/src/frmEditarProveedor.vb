@@ -110,6 +110,10 @@ Public Class frmEditarProveedor
         txtEmail.Text = filaSql("email")
         txtFormaPago.Text = filaSql("formapago")
         txtPlazos.Value = filaSql("numpagos")
+        txtPlazo1.Text = filaSql("pago1").ToString
+        txtPlazo2.Text = filaSql("pago2").ToString
+        txtPlazo3.Text = filaSql("pago3").ToString
+        txtPlazo4.Text = filaSql("pago4").ToString
         If Not IsDBNull(filaSql("iban")) Then
             txtCcc1.Text = Mid$(filaSql("iban"), 1, 4)
             txtCcc2.Text = Mid$(filaSql("iban"), 5, 4)
@@ -562,7 +566,7 @@ Public Class frmEditarProveedor
                     txtMunicipio.Text = .municipio & ""
                     txtProvincia.Text = .provincia & ""
                     If String.IsNullOrWhiteSpace(txtPais.Text) Then txtPais.Text = "ESPAÑA"
-                    txtTelefono.Text = .telefono.Replace(" ", "") & ""
+                    txtTelefono.Text = (.telefono & "").Replace(" ", "")
                     txtTelefono2.Text = ""
                     txtFax.Text = ""
                     txtEmail.Text = ""
