@@ -54,7 +54,7 @@ Public Class frmEditarProyecto
         If lbid.Text = "" Then
             execSql("INSERT INTO pyt_proyectos (fecha, numero, inicio, fin, nombre,  idactividad, sincronizado) " _
             & "VALUES ('" & fecha & "', " & numero & ", " & fechaInicio & ", " & fechaFin & ", '" & nombre & "', " & idActividad & ",  '" & sincronizado & "')", bdEmpresaServer)
-            lbid.Text = consultar("SELECT MAX(id) FROM pyt_proyectos", bdEmpresaServer).Rows(0)(0)
+            lbid.Text = consultar("SELECT MAX(id) FROM pyt_proyectos WHERE fecha='" & fecha & "' AND numero=" & numero & " AND nombre='" & nombre & "' AND idactividad=" & idActividad & " AND sincronizado='" & sincronizado & "'", bdEmpresaServer).Rows(0)(0)
         Else
             execSql("UPDATE pyt_proyectos SET fecha='" & fecha & "', numero=" & numero & ", inicio=" & fechaInicio & ", fin=" & fechaFin & ", nombre='" & nombre _
             & "', idactividad=" & idActividad & ",  sincronizado='" & sincronizado & "' WHERE id=" & lbid.Text, bdEmpresaServer)
@@ -252,6 +252,7 @@ Public Class frmEditarProyecto
         End If
     End Sub
     Friend Sub calcularFechaFin()
+        If txtFechaInicio.Text = "" Then Exit Sub
         Dim fechaInicio As Date = txtFechaInicio.Text
         Dim fechaFin As Date = fechaInicio.AddDays(udDias.Value)
         txtFechaFin.Text = fechaFin.ToShortDateString
@@ -298,6 +299,8 @@ Public Class frmEditarProyecto
             Dim resp As MsgBoxResult = MsgBox("¿Seguro que quieres quitar la asignacion al presupuesto?", MsgBoxStyle.YesNo + MsgBoxStyle.Information, "Aviso")
             If resp = MsgBoxResult.Yes Then
                 execSql("UPDATE pyt_proyectos SET idPresupuesto=0 WHERE id=" & lbid.Text, bdEmpresaServer)
+            Else
+                chPresupuestado.Checked = True
             End If
         End If
     End Sub
@@ -330,7 +333,7 @@ Public Class frmEditarProyecto
     End Sub
 
     Private Sub lvListado_KeyDown(sender As Object, e As KeyEventArgs) Handles lvListado.KeyDown
-        If Not chBloqueo.Checked AndAlso lvListado.Items.Count > 1 Then
+        If Not chBloqueo.Checked AndAlso lvListado.Items.Count > 0 Then
             Select Case e.KeyData
                 Case Keys.Delete
                     eliminarTarea()

@@ -333,6 +333,22 @@ Public Class HospedajeTallerTests
         Assert.Equal({"124.50|21.00|150.65"}, Filas("SELECT CAST(CAST(base AS DECIMAL(15,2)) AS CHAR), CAST(CAST(iva AS DECIMAL(5,2)) AS CHAR), CAST(CAST(total AS DECIMAL(15,2)) AS CHAR) FROM ing_presupuestos"))
     End Sub
 
+    ' En un estudio nuevo, aún sin tareas ni fecha de inicio, cambiar sus días no lo rompe: la fecha
+    ' de fin espera a que haya inicio.
+    <Fact>
+    Public Sub ProyectoNuevoSinTareasCambiaSusDias()
+        empresa("pyt_dias")
+        Dim fin As String = Nothing
+        EnSta(Sub()
+                  Dim p As New ElreLix.frmEditarProyecto
+                  C(Of NumericUpDown)(p, "udDias").Value = 5
+                  Llamar(p, "tmBusqueda_Tick", Nothing, EventArgs.Empty)
+                  fin = C(Of TextBox)(p, "txtFechaFin").Text
+                  p.Dispose()
+              End Sub)
+        Assert.Equal("", fin)
+    End Sub
+
     ' Una ejecución nueva cerrada sin cliente no se guarda; el balance de otra, desde los informes
     ' de proyectos, lleva su mano de obra (120) aparte de sus compras (40).
     <Fact>
