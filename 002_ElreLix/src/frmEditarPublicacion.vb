@@ -42,14 +42,14 @@ Public Class frmEditarPublicacion
                 Dim archivoNombre As String = "public_" & lbId.Text & "." & extencion
                 publicarDocumentacion(rutaImg, 0, "publicaciones", archivoNombre)
             End If
-            If Not urlDoc.StartsWith("https://") Then
+            If urlDoc <> "" AndAlso Not urlDoc.StartsWith("https://") AndAlso Not urlDoc.StartsWith("http://") Then
                 Dim archivoNombre As String = "public_" & lbId.Text & "_detalle"
                 publicarDocumentacion(urlDoc, 0, "publicaciones", archivoNombre)
                 urlDoc = RWCONTROL.Item("webservice") & "/archivo/publicaciones/" & archivoNombre
                 execSql("UPDATE publicaciones SET  url='" & textoSql(urlDoc) & "' WHERE id=" & lbId.Text, bdComunServer)
             End If
             ' Only new notices send a push alert, so editing never alerts again.
-            If nuevo Then
+            If nuevo AndAlso chPublicado.Checked Then
                 Dim destino As String = "{""tipo"":""aviso"",""destino"":""inicio""}"
                 enviarNotificacionesPush(0, chVisibleTodos.Checked, txtCategoria.Text, txtconcepto.Text, destino)
             End If
@@ -64,7 +64,10 @@ Public Class frmEditarPublicacion
         txtUrl.Text = dr("url")
         chPublicado.Checked = dr("publicado")
         chVisibleTodos.Checked = dr("visibleTodos")
-        Dim rutaImagen = RWCONTROL.Item("webservice") & "/archivo/publicaciones/public_" & dr("id") & ".png"
+        ' Notices saved before the extension was stored have it empty; their image is a png.
+        Dim extencion As String = "" & dr("extencion")
+        If extencion = "" Then extencion = "png"
+        Dim rutaImagen = RWCONTROL.Item("webservice") & "/archivo/publicaciones/public_" & dr("id") & "." & extencion
         pbImagen.ImageLocation = rutaImagen
     End Sub
     Private Sub btnBuscarImagen_Click(sender As Object, e As EventArgs) Handles btnBuscarImagen.Click
@@ -75,13 +78,18 @@ Public Class frmEditarPublicacion
             If .FileName <> "" Then
                 lbRutaImagen.Text = ofdBuscarImagen.FileName
                 If lbRutaImagen.Text <> "" Then
-                    pbImagen.Image = Image.FromFile(lbRutaImagen.Text)
+                    Dim anterior As Image = pbImagen.Image
+                    Using img As Image = Image.FromFile(lbRutaImagen.Text)
+                        pbImagen.Image = New Bitmap(img)
+                    End Using
+                    If anterior IsNot Nothing Then anterior.Dispose()
                 End If
             End If
         End With
     End Sub
 
     Private Sub frmEditarPublicacion_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If pbImagen.Image IsNot Nothing Then pbImagen.Image.Dispose()
         Dispose()
     End Sub
 
