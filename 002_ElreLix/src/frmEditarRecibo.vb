@@ -78,10 +78,10 @@ WHERE ing_recibos.id=" & lbidRecibo.Text, bdEmpresaServer).Rows(0)
         If RWEMPRESA("sincronizarRecibosContabilidad") Then
             If lbIdCotejo.Text <> 0 Then
                 tabla = consultar("SELECT cont_apuntes.id, (select cont_subcuentas.concepto
-from cont_apuntes
-join cont_subcuentas on cont_apuntes.idsubcuenta=cont_subcuentas.id
-where idasiento=cont_apuntes.idasiento and (cont_subcuentas.subcuenta like '570%' or  cont_subcuentas.subcuenta like '572%' or cont_subcuentas.subcuenta like '520%')
-order by cont_apuntes.importe desc
+from cont_apuntes a
+join cont_subcuentas on a.idsubcuenta=cont_subcuentas.id
+where a.idasiento=cont_apuntes.idasiento and (cont_subcuentas.subcuenta like '570%' or  cont_subcuentas.subcuenta like '572%' or cont_subcuentas.subcuenta like '520%')
+order by a.importe desc
 limit 1) fuente, cont_asientos.fecha, -cont_apuntes.importe importe, 0 idremesa
 FROM cont_apuntes
 join cont_asientos on cont_apuntes.idasiento=cont_asientos.id
@@ -270,7 +270,7 @@ order by cont_asientos.fecha", bdEmpresaServer)
         Me.lvCobros.Height = 256
         If lbidCobro.Text = "" Then
             execSql("INSERT INTO ing_reciboscobros (idrecibo, fecha, importe, fuente) VALUES(" & lbidRecibo.Text & ", '" & formatoFechaDb(txtFechaCobro.Text) & "', '" & formatoDecimalDb(txtImporteCobro.Text) & "', '" & Replace(txtFuenteCobro.Text, "'", "''") & "') ", bdEmpresaServer)
-            lbidCobro.Text = consultar("SELECT Max(ing_reciboscobros.id) AS MaxDeid FROM ing_reciboscobros", bdEmpresaServer).Rows(0).Item("MaxDeid")
+            lbidCobro.Text = consultar("SELECT Max(ing_reciboscobros.id) AS MaxDeid FROM ing_reciboscobros WHERE idrecibo=" & lbidRecibo.Text, bdEmpresaServer).Rows(0).Item("MaxDeid")
         Else
             execSql("UPDATE ing_reciboscobros SET fecha='" & formatoFechaDb(txtFechaCobro.Text) & "', importe='" & formatoDecimalDb(txtImporteCobro.Text) & "', fuente='" & Replace(txtFuenteCobro.Text, "'", "''") & "' WHERE id=" & lbidCobro.Text, bdEmpresaServer)
 
@@ -330,7 +330,7 @@ order by cont_asientos.fecha", bdEmpresaServer)
         txtImporteCobro.Text = ""
     End Sub
 
-    Private Sub txtImporteCobro_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtImporte.KeyPress
+    Private Sub txtImporteCobro_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtImporteCobro.KeyPress
         If e.KeyChar = ChrW(13) Then
 
             Me.gravarCobro()
@@ -358,8 +358,8 @@ order by cont_asientos.fecha", bdEmpresaServer)
         End If
     End Sub
 
-    Private Sub txtImporte_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtImporteCobro.KeyPress
-        If e.KeyChar = ChrW(13) Then
+    Private Sub txtImporte_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtImporte.KeyPress
+        If e.KeyChar = ChrW(13) AndAlso pnEditarCobro.Visible Then
             gravarCobro()
             e.Handled = True
         End If

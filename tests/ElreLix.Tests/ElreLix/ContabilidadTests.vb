@@ -368,6 +368,31 @@ Public Class ContabilidadTests
         Assert.Equal({"1|"}, filas)
     End Sub
 
+    ' Recibo casado en contabilidad (sincronización de recibos) con dos cobros, uno por caja y otro
+    ' por el banco: cada cobro lleva la fuente de su propio asiento.
+    <Fact>
+    Public Sub CobrosDeUnReciboCasadoLlevanLaFuenteDeSuAsiento()
+        Preparar("fuentes46", 1846, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '43000002', 'Vins de Loire'), (2, '57000000', 'Caja'), (3, '57200000', 'Banco')",
+                 "INSERT INTO cont_asientos (id, fecha, origen) VALUES (1, '2026-02-10', 'Fact. Expedida'), (2, '2026-03-01', 'Apunte'), (3, '2026-03-02', 'Apunte')",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta, idcontejo) VALUES (1, 0, 'F1', 121, 1, 5), (2, 0, 'Cobro', 50, 2, 0), (2, 1, 'Cobro', -50, 1, 5), (3, 0, 'Cobro', 71, 3, 0), (3, 1, 'Cobro', -71, 1, 5)",
+                 "INSERT INTO ing_recibos (id, idcliente, importe) VALUES (1, 2, 121)")
+        Dim empresa = DirectCast(Miembro("modComunes", "RWEMPRESA"), DataRow).Table.Copy().Rows(0)
+        empresa("sincronizarRecibosContabilidad") = True
+        globales.Poner("modComunes", "RWEMPRESA", empresa)
+        Dim fuentes As New List(Of String)
+        EnSta(Sub()
+                  Using frm As Form = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmEditarRecibo")), Form)
+                      Miembro(frm, "lbidRecibo").Text = "1"
+                      Miembro(frm, "lbIdCotejo").Text = "5"
+                      Miembro(frm, "lbIdAsiento").Text = "1"
+                      Miembro(frm, "txtImporte").Text = "121"
+                      Llamar(frm, "cargarCobros")
+                      fuentes.AddRange(DirectCast(Miembro(frm, "lvCobros"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+                  End Using
+              End Sub)
+        Assert.Equal({"Caja", "Banco"}, fuentes)
+    End Sub
+
     ' La compra al profesional por el total (1.060), con el total cambiado luego a 1.100 sin
     ' recalcular las líneas: el descuadre de -40 se avisa y el asiento no se guarda.
     <Fact>
