@@ -26,19 +26,19 @@ Public Class frmEditarReciboCompra
         Try
             Me.lbCif.Text = rwEmpresa("cif")
             Me.lbempresa.Text = rwEmpresa("nombre") & " " & rwEmpresa("apellido1") & " " & rwEmpresa("apellido2")
-            If rwEmpresa!via <> "" Then Me.lbdireccion.Text = rwEmpresa!via
+            If rwEmpresa!via & "" <> "" Then Me.lbdireccion.Text = rwEmpresa!via
             'dir. completa
-            If rwEmpresa("direccion") <> "" Then Me.lbdireccion.Text = Me.lbdireccion.Text & " " & rwEmpresa("direccion")
-            If rwEmpresa("numero") <> "" Then Me.lbdireccion.Text = Me.lbdireccion.Text & ", " & rwEmpresa("numero")
-            If rwEmpresa("escalera") <> "" Then Me.lbdireccion.Text = Me.lbdireccion.Text & " Esc:" & rwEmpresa("escalera")
-            If rwEmpresa("piso") <> "" Then Me.lbdireccion.Text = Me.lbdireccion.Text & " - " & rwEmpresa("piso")
-            If rwEmpresa("puerta") <> "" Then Me.lbdireccion.Text = Me.lbdireccion.Text & rwEmpresa("puerta")
+            If rwEmpresa("direccion") & "" <> "" Then Me.lbdireccion.Text = Me.lbdireccion.Text & " " & rwEmpresa("direccion")
+            If rwEmpresa("numero") & "" <> "" Then Me.lbdireccion.Text = Me.lbdireccion.Text & ", " & rwEmpresa("numero")
+            If rwEmpresa("escalera") & "" <> "" Then Me.lbdireccion.Text = Me.lbdireccion.Text & " Esc:" & rwEmpresa("escalera")
+            If rwEmpresa("piso") & "" <> "" Then Me.lbdireccion.Text = Me.lbdireccion.Text & " - " & rwEmpresa("piso")
+            If rwEmpresa("puerta") & "" <> "" Then Me.lbdireccion.Text = Me.lbdireccion.Text & rwEmpresa("puerta")
 
             'poblacion
-            If rwEmpresa("codigopostal") <> "" Then Me.lbPoblacion.Text = rwEmpresa("codigopostal")
-            If rwEmpresa("poblacion") <> "" Then Me.lbPoblacion.Text = Me.lbPoblacion.Text & " " & rwEmpresa("poblacion")
-            If rwEmpresa("provincia") <> "" Then Me.lbPoblacion.Text = Me.lbPoblacion.Text & " (" & rwEmpresa("provincia") & ")"
-            If rwEmpresa("pais") <> "" And rwEmpresa("pais") <> "ESPAÑA" Then Me.lbPoblacion.Text = Me.lbPoblacion.Text & " " & rwEmpresa("pais")
+            If rwEmpresa("codigopostal") & "" <> "" Then Me.lbPoblacion.Text = rwEmpresa("codigopostal")
+            If rwEmpresa("poblacion") & "" <> "" Then Me.lbPoblacion.Text = Me.lbPoblacion.Text & " " & rwEmpresa("poblacion")
+            If rwEmpresa("provincia") & "" <> "" Then Me.lbPoblacion.Text = Me.lbPoblacion.Text & " (" & rwEmpresa("provincia") & ")"
+            If rwEmpresa("pais") & "" <> "" And rwEmpresa("pais") & "" <> "ESPAÑA" Then Me.lbPoblacion.Text = Me.lbPoblacion.Text & " " & rwEmpresa("pais")
         Catch ex As Exception
         End Try
     End Sub
@@ -72,11 +72,17 @@ Public Class frmEditarReciboCompra
             Me.lbpte.BackColor = Color.Red
             execSql("UPDATE gast_recibos SET situacion='Pte de pago', fechapago=null WHERE id=" & lbidRecibo.Text & "", bdEmpresaServer)
         Else
+            Me.lbpte.BackColor = Color.Green
             Try
-                maxFechaPago = consultar("SELECT idrecibo, Max(fecha) AS MaxDefecha FROM gast_pagos GROUP BY idrecibo HAVING gast_pagos.idrecibo=" & lbidRecibo.Text & "", bdEmpresaServer).Rows(0)("MaxDefecha")
-                Me.lbpte.BackColor = Color.Green
-                execSql("UPDATE gast_recibos SET situacion='Pagado', fechapago='" & formatoFechaDb(maxFechaPago) & "' WHERE id=" & Me.lbidRecibo.Text & "", bdEmpresaServer)
+                Dim tbFechaPago As DataTable = consultar("SELECT idrecibo, Max(fecha) AS MaxDefecha FROM gast_pagos GROUP BY idrecibo HAVING gast_pagos.idrecibo=" & lbidRecibo.Text & "", bdEmpresaServer)
+                If tbFechaPago.Rows.Count = 0 Then
+                    execSql("UPDATE gast_recibos SET situacion='Pagado', fechapago=null WHERE id=" & Me.lbidRecibo.Text & "", bdEmpresaServer)
+                Else
+                    maxFechaPago = tbFechaPago.Rows(0)("MaxDefecha")
+                    execSql("UPDATE gast_recibos SET situacion='Pagado', fechapago='" & formatoFechaDb(maxFechaPago) & "' WHERE id=" & Me.lbidRecibo.Text & "", bdEmpresaServer)
+                End If
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Aviso")
             End Try
 
         End If
@@ -109,13 +115,6 @@ Public Class frmEditarReciboCompra
         Call gravarPago()
     End Sub
     Public Sub gravarPago()
-        Me.btnAñadirPago.Visible = True
-        Me.btnModificarPago.Visible = True
-        Me.btnEliminarPago.Visible = True
-        Me.pnEditarPago.Visible = False
-        Me.lvPagos.Top = 39
-        Me.lvPagos.Height = 256
-
         If Me.txtFechaPago.Text = "" Then
             MsgBox("Debe poner la fecha de pago", MsgBoxStyle.Information, "Aviso")
             Me.txtFechaPago.Focus()
@@ -127,6 +126,13 @@ Public Class frmEditarReciboCompra
             Me.txtImportePago.Focus()
             Exit Sub
         End If
+
+        Me.btnAñadirPago.Visible = True
+        Me.btnModificarPago.Visible = True
+        Me.btnEliminarPago.Visible = True
+        Me.pnEditarPago.Visible = False
+        Me.lvPagos.Top = 39
+        Me.lvPagos.Height = 256
 
         If Me.lbidPago.Text = "" Then
             execSql("INSERT INTO gast_pagos (idrecibo, fecha, importe, fuente) VALUES(" & Me.lbidRecibo.Text & ", '" & textoSql(formatoFechaDb(Me.txtFechaPago.Text)) & "', '" & textoSql(formatoDecimalDb(Me.txtImportePago.Text)) & "', '" & textoSql(Me.txtFuentePago.Text) & "') ", bdEmpresaServer)

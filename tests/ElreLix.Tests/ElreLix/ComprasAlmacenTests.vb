@@ -214,6 +214,30 @@ Public Class ComprasAlmacenTests
                   Assert.Equal(2, Tabla("SELECT a.id FROM cont_asientos a JOIN cont_apuntes p ON p.idasiento=a.id WHERE a.origen='Pago recibo'").Rows.Count)
               End Sub)
     End Sub
+    ' En la ficha de un recibo de proveedor, aceptar un pago sin fecha avisa y deja abierto el panel
+    ' del pago para ponerla.
+    <Fact>
+    Public Sub PagoSinFechaDejaAbiertoSuPanel()
+        EnSta(Sub()
+                  FacturaProveedor("F-1")
+                  Dim listado As New ElreLix.frmListadoRecibosCompra
+                  listado.Show()
+                  Dim lv = Control(Of ListView)(listado, "lvListado")
+                  lv.Items(0).Selected = True
+                  Llamar(listado, "lvListado_Click", lv, EventArgs.Empty)
+                  Dim abierto As Boolean
+                  EnDialogo(Of ElreLix.frmEditarReciboCompra)(Sub() Llamar(listado, "modificarRecibo"),
+                      Sub(f)
+                          Control(Of Button)(f, "btnAñadirPago").PerformClick()
+                          Control(Of TextBox)(f, "txtFechaPago").Text = ""
+                          SinAvisos(Sub() Control(Of Button)(f, "btnAceptarPago").PerformClick())
+                          abierto = Control(Of GroupBox)(f, "pnEditarPago").Visible
+                          f.Close()
+                      End Sub)
+                  listado.Dispose()
+                  Assert.True(abierto)
+              End Sub)
+    End Sub
     ' Con una retención puesta, teclear de nuevo la base la deja restando, como al teclear su tipo:
     ' base 100, IVA 21 y retención 15 dan -15 de retención y 106 de total.
     <Fact>
