@@ -1,10 +1,13 @@
 Public Class frmEditarReciboNomina
     Private actualizarRecibo As Boolean = False
+    Private Function escaparSql(ByVal texto As String) As String
+        Return texto.Replace("\", "\\").Replace("'", "''")
+    End Function
     Private Sub frmEditarReciboCompra_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If actualizarRecibo Then
             Dim ccc As String
             ccc = txtCcc1.Text & txtCcc2.Text & txtCcc3.Text & txtCcc4.Text & txtCcc5.Text & txtCcc6.Text
-            execSql("UPDATE rrhh_recibos SET formapago='" & txtFormaPago.Text & "', iban='" & ccc & "' WHERE id=" & lbidRecibo.Text & "", bdEmpresaServer)
+            execSql("UPDATE rrhh_recibos SET formapago='" & escaparSql(txtFormaPago.Text) & "', iban='" & escaparSql(ccc) & "' WHERE id=" & lbidRecibo.Text & "", bdEmpresaServer)
         End If
         Me.Dispose()
     End Sub
@@ -126,13 +129,6 @@ Public Class frmEditarReciboNomina
         gravarPago()
     End Sub
     Public Sub gravarPago()
-        btnAñadirPago.Visible = True
-        btnModificarPago.Visible = True
-        btnEliminarPago.Visible = True
-        pnEditarPago.Visible = False
-        lvPagos.Top = 39
-        lvPagos.Height = 256
-
         If txtFechaPago.Text = "" Then
             MsgBox("Debe poner la fecha de pago", MsgBoxStyle.Information, "Aviso")
             txtFechaPago.Focus()
@@ -143,11 +139,18 @@ Public Class frmEditarReciboNomina
             txtImportePago.Focus()
             Exit Sub
         End If
+
+        btnAñadirPago.Visible = True
+        btnModificarPago.Visible = True
+        btnEliminarPago.Visible = True
+        pnEditarPago.Visible = False
+        lvPagos.Top = 39
+        lvPagos.Height = 256
         If lbidPago.Text = "" Then
-            execSql("INSERT INTO rrhh_pagos (idrecibo, fecha, importe, fuente) VALUES(" & lbidRecibo.Text & ", '" & formatoFechaDb(CDate(txtFechaPago.Text)) & "', '" & formatoDecimalDb(txtImportePago.Text) & "', '" & txtFuentePago.Text & "') ", bdEmpresaServer)
+            execSql("INSERT INTO rrhh_pagos (idrecibo, fecha, importe, fuente) VALUES(" & lbidRecibo.Text & ", '" & formatoFechaDb(CDate(txtFechaPago.Text)) & "', '" & formatoDecimalDb(txtImportePago.Text) & "', '" & escaparSql(txtFuentePago.Text) & "') ", bdEmpresaServer)
             lbidPago.Text = consultar("SELECT Max(rrhh_pagos.id) AS MaxDeid FROM rrhh_pagos", bdEmpresaServer).Rows(0)("MaxDeid")
         Else
-            execSql("UPDATE rrhh_pagos SET fecha='" & formatoFechaDb(CDate(txtFechaPago.Text)) & "', importe='" & formatoDecimalDb(txtImportePago.Text) & "', fuente='" & txtFuentePago.Text & "' WHERE id=" & lbidPago.Text & "", bdEmpresaServer)
+            execSql("UPDATE rrhh_pagos SET fecha='" & formatoFechaDb(CDate(txtFechaPago.Text)) & "', importe='" & formatoDecimalDb(txtImportePago.Text) & "', fuente='" & escaparSql(txtFuentePago.Text) & "' WHERE id=" & lbidPago.Text & "", bdEmpresaServer)
         End If
         cargarPagos()
 
