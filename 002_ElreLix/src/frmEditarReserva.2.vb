@@ -16,9 +16,9 @@ Partial Public Class frmEditarReserva
     End Sub
 
     Private Sub dtpFechaSalida_CloseUp(sender As Object, e As EventArgs) Handles dtpFechaSalida.CloseUp
-        ' Equal dates are kept here, so this handler can leave zero nights; the arrival handler
-        ' below moves departure on ties too.
-        If dtpFechaEntrada.Value > dtpFechaSalida.Value Then
+        ' Equal dates move departure one day forward, as in the arrival handler below, so the stay
+        ' keeps at least one night.
+        If dtpFechaEntrada.Value >= dtpFechaSalida.Value Then
             dtpFechaSalida.Value = dtpFechaEntrada.Value.AddDays(1)
         End If
         ' DateDiff counts day boundaries, so arrival on the 10th and departure on the 13th gives 3
@@ -98,9 +98,11 @@ Partial Public Class frmEditarReserva
                         Else
                             condicionEntrada = False
                         End If
-                    Catch ex As Exception
-                        ' Any failure, not just a missing row, leaves this side marked as free.
+                    Catch ex As IndexOutOfRangeException
+                        ' Only a missing row leaves this side marked as free.
                         condicionEntrada = True
+                    Catch ex As Exception
+                        condicionEntrada = False
                     End Try
                     Try
                         ' Takes the next reservation starting after arrival. Departure may fall on
@@ -113,8 +115,10 @@ Partial Public Class frmEditarReserva
                         Else
                             condicionSalida = False
                         End If
-                    Catch ex As Exception
+                    Catch ex As IndexOutOfRangeException
                         condicionSalida = True
+                    Catch ex As Exception
+                        condicionSalida = False
                     End Try
 
                     ' A room counts as free only when it clears both the previous and the next
