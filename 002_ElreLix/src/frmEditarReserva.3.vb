@@ -20,7 +20,7 @@ Partial Public Class frmEditarReserva
             ' is taken.
             Dim rowHb As DataRow = consultar("SELECT hpd_habitaciones.*, hpd_tipos.tipo " & "FROM hpd_habitaciones " & "JOIN hpd_tipos ON hpd_habitaciones.idtipo=hpd_tipos.id " & "WHERE hpd_habitaciones.id=" & item & "", bdEmpresaServer).Rows(0)
 
-            If (rowHb.Item("adultos")) <> 0 Then capacidad = rowHb.Item("adultos") & " huespedes "
+            If (rowHb.Item("adultos")) <> 0 Then capacidad = rowHb.Item("adultos") & " huespedes " Else capacidad = Nothing
             Dim row As DataRow = dtAr.NewRow
             row("id") = rowHb.Item("id")
             row("nombre") = rowHb.Item("nombre")
