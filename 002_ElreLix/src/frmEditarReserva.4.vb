@@ -55,7 +55,7 @@ Partial Public Class frmEditarReserva
             ' to create one.
             lbidcliente.Text = consultar("SELECT * FROM ing_clientes WHERE cif='" & MySqlHelper.EscapeString(txtCifCliente.Text) & "'", bdEmpresaServer).Rows(0)("id")
             cargarCliente()
-        Catch ex As Exception
+        Catch ex As IndexOutOfRangeException
             If MsgBox("Cliente no encontrado, ¿Desea crearlo?", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Aviso") = MsgBoxResult.Yes Then
                 With frmEditarCliente
                     .txtTipoDocumento.Text = "DNI"
@@ -71,6 +71,8 @@ Partial Public Class frmEditarReserva
                 ' cargarCliente does nothing while lbidcliente is still empty.
                 cargarCliente()
             End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
 
@@ -94,9 +96,9 @@ Partial Public Class frmEditarReserva
 
         If chCheckIn.Checked = True Then
             For row = 0 To lvHuespedes.Items.Count - 1
-                ' A row is blocked only when column 2 is empty while column 3 has text; rows with
-                ' both empty pass.
-                If lvHuespedes.Items(row).SubItems(2).Text = "" AndAlso lvHuespedes.Items(row).SubItems(3).Text <> "" Then
+                ' A row is blocked when column 2 or column 3 is empty. A removed guest leaves both
+                ' empty; it passes, and saving skips it.
+                If (lvHuespedes.Items(row).SubItems(2).Text = "") <> (lvHuespedes.Items(row).SubItems(3).Text = "") Then
                     MsgBox("Debe completar los datos de todos los huespedes", vbInformation, "Aviso")
                     Exit Sub
                 End If
