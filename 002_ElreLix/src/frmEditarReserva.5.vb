@@ -59,7 +59,7 @@ Partial Public Class frmEditarReserva
                         idVinculo = lbid.Text
                     End If
                     execSql("INSERT INTO hpd_reservas (fecha, numero, entrada, salida, idhabitacion, regimen, idcliente, cliente, nombreCliente, apellido1Cliente, apellido2Cliente, telefono, email, formapago, adultos, otras, checkin, checkout, deposito, idmediador, idVinculo, sincronizado)VALUES ('" & fechaDb & "', " & numero & ",  '" & formatoFechaDb(fechaEntrada) & "', '" & formatoFechaDb(fechaSalida) & "', " & habitacion & ", '" & regimen & "', " & idcliente & ", '" &
-                            txtCliente.Text & "', '" & nombreCliente & "', '" & ap1Cliente & "', '" & ap2Cliente & "', '" & txtTelefono.Text & "', '" & txtEmail.Text & "', '" & txtFormaPago.Text & "', " & udHuespedes.Value & ", '" & txtOtras.Text & "', '" & checkinDatabase & "', '" & checkoutDatabase & "', '" & deposito & "', " & txtMediador.SelectedValue & ", " & idVinculo & ",  '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
+                            textoSql(txtCliente.Text) & "', '" & textoSql(nombreCliente) & "', '" & textoSql(ap1Cliente) & "', '" & textoSql(ap2Cliente) & "', '" & textoSql(txtTelefono.Text) & "', '" & textoSql(txtEmail.Text) & "', '" & textoSql(txtFormaPago.Text) & "', " & udHuespedes.Value & ", '" & textoSql(txtOtras.Text) & "', '" & checkinDatabase & "', '" & checkoutDatabase & "', '" & deposito & "', " & txtMediador.SelectedValue & ", " & idVinculo & ",  '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
 
                     '-Añdimos a array de reservas
                     Dim idReserva As Integer = consultar("SELECT Max(id) AS MaxDeid FROM hpd_reservas", bdEmpresaServer).Rows(0)("MaxDeid")
@@ -89,14 +89,14 @@ Partial Public Class frmEditarReserva
 
                     If lvHuespedes.Items(i).SubItems(5).Text = "x" Then titularContrato = True
 
-                    execSql("INSERT INTO hpd_huespedes (idreserva, idcliente, cif, nombre, apellido1, apellido2, titularContrato, telefono, telefono2, email, parentesco) VALUES (" & lbid.Text & "," & idcc & ", '" & cif & "', '" & nombre & "', '" & apellido1 & "', '" & apellido2 & "', " & titularContrato & ", '" & telefono & "', '" & telefono2 & "', '" & email & "', '" & parentesco & "')", bdEmpresaServer)
+                    execSql("INSERT INTO hpd_huespedes (idreserva, idcliente, cif, nombre, apellido1, apellido2, titularContrato, telefono, telefono2, email, parentesco) VALUES (" & lbid.Text & "," & idcc & ", '" & textoSql(cif) & "', '" & textoSql(nombre) & "', '" & textoSql(apellido1) & "', '" & textoSql(apellido2) & "', " & titularContrato & ", '" & textoSql(telefono) & "', '" & textoSql(telefono2) & "', '" & textoSql(email) & "', '" & textoSql(parentesco) & "')", bdEmpresaServer)
                 Next
 
             Else
 
                 execSql("INSERT INTO hpd_reservas (fecha, numero, entrada, salida, idhabitacion, regimen, idcliente, cliente, nombreCliente, apellido1Cliente, apellido2Cliente, telefono, email, formapago, adultos, otras, checkin, checkout, deposito, idmediador, sincronizado)VALUES ('" & fechaDb & "', " & numero & ", '" &
-                        formatoFechaDb(fechaEntrada) & "', '" & formatoFechaDb(fechaSalida) & "', " & lbIdHabitacion.Text & ", '" & regimen & "', " & idcliente & ", '" & txtCliente.Text & "', '" & nombreCliente & "', '" & ap1Cliente & "', '" & ap2Cliente &
-                        "', '" & txtTelefono.Text & "', '" & txtEmail.Text & "', '" & txtFormaPago.Text & "', " & udHuespedes.Value & ", '" & txtOtras.Text & "', '" & checkinDatabase & "', '" & checkoutDatabase & "', '" & deposito & "', " & txtMediador.SelectedValue & ",  '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
+                        formatoFechaDb(fechaEntrada) & "', '" & formatoFechaDb(fechaSalida) & "', " & lbIdHabitacion.Text & ", '" & regimen & "', " & idcliente & ", '" & textoSql(txtCliente.Text) & "', '" & textoSql(nombreCliente) & "', '" & textoSql(ap1Cliente) & "', '" & textoSql(ap2Cliente) &
+                        "', '" & textoSql(txtTelefono.Text) & "', '" & textoSql(txtEmail.Text) & "', '" & textoSql(txtFormaPago.Text) & "', " & udHuespedes.Value & ", '" & textoSql(txtOtras.Text) & "', '" & checkinDatabase & "', '" & checkoutDatabase & "', '" & deposito & "', " & txtMediador.SelectedValue & ",  '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
 
                 lbid.Text = consultar("SELECT Max(id) AS MaxDeid FROM hpd_reservas", bdEmpresaServer).Rows(0)("MaxDeid")
 
@@ -145,8 +145,8 @@ Partial Public Class frmEditarReserva
             End If
 
             execSql("UPDATE hpd_reservas SET fecha='" & fechaDb & "', numero=" & numero & ", entrada='" & formatoFechaDb(fechaEntrada) & "', salida='" & formatoFechaDb(fechaSalida) & "', " & habitacion & " regimen= '" &
-                        regimen & "', idcliente=" & idcliente & ", cliente='" & txtCliente.Text & "',  nombreCliente='" & nombreCliente & "', apellido1Cliente='" & ap1Cliente & "', apellido2Cliente='" & ap2Cliente & "', telefono='" & txtTelefono.Text & "', email='" & txtEmail.Text &
-                        "', formapago='" & txtFormaPago.Text & "', adultos=" & udHuespedes.Value & ", otras='" & txtOtras.Text & "', checkin= '" & checkinDatabase & "', checkout= '" & checkoutDatabase & "', deposito='" & deposito & "', idmediador=" & txtMediador.SelectedValue & ", sincronizado='" & formatoFechaHoraDb(Date.Now) &
+                        regimen & "', idcliente=" & idcliente & ", cliente='" & textoSql(txtCliente.Text) & "',  nombreCliente='" & textoSql(nombreCliente) & "', apellido1Cliente='" & textoSql(ap1Cliente) & "', apellido2Cliente='" & textoSql(ap2Cliente) & "', telefono='" & textoSql(txtTelefono.Text) & "', email='" & textoSql(txtEmail.Text) &
+                        "', formapago='" & textoSql(txtFormaPago.Text) & "', adultos=" & udHuespedes.Value & ", otras='" & textoSql(txtOtras.Text) & "', checkin= '" & checkinDatabase & "', checkout= '" & checkoutDatabase & "', deposito='" & deposito & "', idmediador=" & txtMediador.SelectedValue & ", sincronizado='" & formatoFechaHoraDb(Date.Now) &
                         "'" & " WHERE (id=" & lbid.Text & " OR idVinculo=" & idvinculo & ")", bdEmpresaServer)
 
             array.Add(lbid.Text)

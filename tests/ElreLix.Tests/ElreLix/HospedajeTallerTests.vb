@@ -153,6 +153,27 @@ Public Class HospedajeTallerTests
         Assert.Equal("Hay 0 habitaciones disponibles", habitacion)
     End Sub
 
+    ' Una reserva nueva desde el planning para un cliente con apóstrofo en el nombre se guarda.
+    <Fact>
+    Public Sub ReservaDeClienteConApostrofoSeGuarda()
+        empresa("hpd_apostrofo")
+        PruebasBd.Sql("INSERT INTO hpd_tipos (id, tipo) VALUES (1, 'Doble')")
+        PruebasBd.Sql("INSERT INTO hpd_habitaciones (nombre, idtipo, adultos, idLocal) VALUES ('101', 1, 2, 1)")
+        EnSta(Sub()
+                  Dim planing As New ElreLix.frmHospedajePlaning
+                  Llamar(planing, "cargardias", Date.Today)
+                  planing.Show()
+                  Dim dg = C(Of DataGridView)(planing, "dgPlaning")
+                  Dialogo("frmEditarReserva", Sub(f)
+                                                  C(Of Label)(f, "txtCliente").Text = "Ana O'Neil"
+                                                  C(Of NumericUpDown)(f, "udHuespedes").Value = 1
+                                                  Pulsar(f, "btnAceptar")
+                                              End Sub, Sub() dg.GetType().GetMethod("OnCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dg, {New DataGridViewCellEventArgs(2, 0)}))
+                  planing.Dispose()
+              End Sub)
+        Assert.Equal({"Ana O'Neil|2"}, Filas("SELECT cliente, DATEDIFF(entrada, CURDATE()) FROM hpd_reservas"))
+    End Sub
+
     ' Un huésped entrado y no comunicado: las avisos de la ventana principal traen el parte de
     ' viajeros al ministerio, que se abre con las entradas de su local, y el de frmEditarParteViajeros.
     <Fact>
