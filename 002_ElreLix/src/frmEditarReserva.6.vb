@@ -239,7 +239,11 @@ Partial Public Class frmEditarReserva
             lbTotalCobrar.Text = FormatNumber(CDbl(lbtotalCargos.Text) - CDbl(txtDepositoCargo.Text), -1)
 
         Catch ex As Exception
-
+            If txtDepositoCargo.Text.Trim = "" Then
+                lbTotalCobrar.Text = lbtotalCargos.Text
+            Else
+                lbTotalCobrar.Text = ""
+            End If
         End Try
     End Sub
 
@@ -271,11 +275,18 @@ Partial Public Class frmEditarReserva
 
     Private Sub calcularCargoHabitacion(idHabitacion As Integer, fechaEntrada As Date, fechaSalida As Date, criterioCalculo As String)
 
+        Dim primerDiaSiguiente As New Date(fechaEntrada.Year + 1, 1, 1)
+        If fechaSalida > primerDiaSiguiente Then
+            calcularCargoHabitacion(idHabitacion, fechaEntrada, primerDiaSiguiente, criterioCalculo)
+            calcularCargoHabitacion(idHabitacion, primerDiaSiguiente, fechaSalida, criterioCalculo)
+            Exit Sub
+        End If
+
         Dim dt As DataTable = consultar("SELECT CONCAT('Estancia ', hpd_habitaciones.nombre,' ', hpd_temporadas.temporada) concepto, hpd_temporadas.inicio, hpd_temporadas.fin, hpd_temporadas.precio, hpd_temporadas.incrementodesayuno, " & _
             "hpd_temporadas.incrementomediapension, hpd_temporadas.incrementopensioncompleta, hpd_temporadas.tipoiva" & vbCrLf & _
             "FROM hpd_temporadas" & vbCrLf & _
             "JOIN hpd_habitaciones ON hpd_temporadas.idtipo = hpd_habitaciones.idtipo" & vbCrLf & _
-            "WHERE hpd_temporadas.fin >='" & Format(fechaEntrada, "2000-MM-dd") & "'  AND hpd_temporadas.inicio <= '" & Format(fechaSalida, "2000-MM-dd") & "' AND hpd_habitaciones.id = " & idHabitacion & vbCrLf & _
+            "WHERE hpd_temporadas.fin >='" & Format(fechaEntrada, "2000-MM-dd") & "'  AND hpd_temporadas.inicio <= '" & Format(fechaSalida.AddYears(2000 - fechaEntrada.Year), "yyyy-MM-dd") & "' AND hpd_habitaciones.id = " & idHabitacion & vbCrLf & _
             "ORDER BY hpd_temporadas.fin ASC", bdEmpresaServer)
 
 
@@ -291,8 +302,8 @@ Partial Public Class frmEditarReserva
                 fechaVariableEntrada = inicioTemporada
             End If
 
-            Dim fechaVariableSalida = New Date(2000, fechaSalida.Month, fechaSalida.Day)
-            If fechaVariableSalida > finTemporada Then
+            Dim fechaVariableSalida = fechaSalida.AddYears(2000 - fechaEntrada.Year)
+            If fechaVariableSalida > finTemporada AndAlso Not (fechaVariableSalida.Year > 2000 AndAlso finTemporada.AddDays(1) = fechaVariableSalida) Then
                 fechaVariableSalida = finTemporada
             End If
 

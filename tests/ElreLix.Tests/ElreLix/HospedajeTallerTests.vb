@@ -174,6 +174,34 @@ Public Class HospedajeTallerTests
         Assert.Equal({"Ana O'Neil|2"}, Filas("SELECT cliente, DATEDIFF(entrada, CURDATE()) FROM hpd_reservas"))
     End Sub
 
+    ' Una estancia del 30 de diciembre al 2 de enero cobra sus tres noches con la temporada de
+    ' todo el año.
+    <Fact>
+    Public Sub EstanciaQueCruzaElAñoCobraSusNoches()
+        empresa("hpd_fin_de_anio")
+        PruebasBd.Sql("INSERT INTO hpd_tipos (id, tipo) VALUES (1, 'Doble')")
+        PruebasBd.Sql("INSERT INTO hpd_habitaciones (nombre, idtipo, adultos, idLocal) VALUES ('101', 1, 2, 1)")
+        PruebasBd.Sql("INSERT INTO hpd_temporadas (idtipo, temporada, inicio, fin, precio, tipoiva) VALUES (1, 'Anual', '2000-01-01', '2000-12-31', 50, '')")
+        Dim noches As New List(Of String)
+        EnSta(Sub()
+                  Dim planing As New ElreLix.frmHospedajePlaning
+                  Llamar(planing, "cargardias", Date.Today)
+                  planing.Show()
+                  Dim dg = C(Of DataGridView)(planing, "dgPlaning")
+                  Dialogo("frmEditarReserva", Sub(f)
+                                                  C(Of DateTimePicker)(f, "dtpFechaEntrada").Value = New Date(Date.Today.Year, 12, 30)
+                                                  C(Of DateTimePicker)(f, "dtpFechaSalida").Value = New Date(Date.Today.Year + 1, 1, 2)
+                                                  Llamar(f, "dtpFechaSalida_CloseUp", Nothing, EventArgs.Empty)
+                                                  For Each i As ListViewItem In C(Of ListView)(f, "lvListadoCargos").Items
+                                                      noches.Add(i.SubItems(2).Text)
+                                                  Next
+                                                  f.Close()
+                                              End Sub, Sub() dg.GetType().GetMethod("OnCellDoubleClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(dg, {New DataGridViewCellEventArgs(2, 0)}))
+                  planing.Dispose()
+              End Sub)
+        Assert.Equal({"2", "1"}, noches.ToArray())
+    End Sub
+
     ' Un huésped entrado y no comunicado: las avisos de la ventana principal traen el parte de
     ' viajeros al ministerio, que se abre con las entradas de su local, y el de frmEditarParteViajeros.
     <Fact>
