@@ -26,7 +26,7 @@ Partial Public Class frmEditarReserva
                 "INTO ing_facturas(fecha, numero, serie, idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, contabilizado, origen, idactividad, idusuario, sincronizado)" &
                 "VALUES ('" & formatoFechaDb(fecha) & "', '" & numerofactura & "', '', '" & rowcliente("id") & "', '" & textoSql(rowcliente("cif")) & "', '" & textoSql(nomCliente) & "', '',  '" & textoSql(rowcliente("formapago")) & "', " & rowcliente("numpagos") & ", '" & textoSql(rowcliente("pago1")) & "', '" & textoSql(rowcliente("pago2")) & "', '" & textoSql(rowcliente("pago3")) & "', '" & textoSql(rowcliente("pago4")) & "', ''," & rowcliente("imprimircuentaempresa") & ", 0, '" & censoSII & "', " & txtActividad.SelectedValue & ", " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
 
-        lbIdFactura.Text = consultar("SELECT Max(Id) AS MaxDeId FROM ing_facturas", bdEmpresaServer).Rows(0)("MaxDeId")
+        lbIdFactura.Text = consultar("SELECT Max(Id) AS MaxDeId FROM ing_facturas WHERE origen='" & textoSql(censoSII) & "'", bdEmpresaServer).Rows(0)("MaxDeId")
 
         Dim concepto As String
         Dim row2 As DataRow = consultar("SELECT " &
@@ -191,8 +191,8 @@ Partial Public Class frmEditarReserva
             Dim idReserva As Integer = lbid.Text
             Dim tbReservas As DataTable = consultar("SELECT * FROM hpd_reservas WHERE (id=" & idReserva & " OR idVinculo=" & idReserva & ")", bdEmpresaServer)
             For a As Integer = 0 To tbReservas.Rows.Count - 1
-                Dim loteComunicacionReserva As String = tbReservas.Rows(a)("loteComunicacionReserva")
-                Dim loteComunicacionParteViajeros As String = tbReservas.Rows(a)("loteComunicacionParteViajeros")
+                Dim loteComunicacionReserva As String = "" & tbReservas.Rows(a)("loteComunicacionReserva")
+                Dim loteComunicacionParteViajeros As String = "" & tbReservas.Rows(a)("loteComunicacionParteViajeros")
                 If String.IsNullOrEmpty(loteComunicacionReserva) OrElse loteComunicacionReserva = "USUARIO" Then
                     If String.IsNullOrEmpty(loteComunicacionParteViajeros) OrElse loteComunicacionParteViajeros = "USUARIO" Then
                         execSql("DELETE FROM hpd_reservas WHERE id=" & tbReservas.Rows(a)("id") & "", bdEmpresaServer)
@@ -260,7 +260,7 @@ Partial Public Class frmEditarReserva
                         Else
                             habitacionLibre = False
                         End If
-                    Catch ex As Exception
+                    Catch ex As IndexOutOfRangeException
                         habitacionLibre = True
                     End Try
                     Try 'Salida
@@ -270,7 +270,7 @@ Partial Public Class frmEditarReserva
                         Else
                             habitacionLibre2 = False
                         End If
-                    Catch ex As Exception
+                    Catch ex As IndexOutOfRangeException
                         habitacionLibre2 = True
                     End Try
 
@@ -337,6 +337,7 @@ Partial Public Class frmEditarReserva
                 .Items(.SelectedIndices(0)).SubItems(8).Text = ""
                 .Items(.SelectedIndices(0)).SubItems(9).Text = ""
                 .Items(.SelectedIndices(0)).SubItems(10).Text = ""
+                .Items(.SelectedIndices(0)).SubItems(11).Text = ""
             End With
         Catch ex As Exception
         End Try
