@@ -283,6 +283,7 @@ Public Class frmEditarSubCuenta
                 txtModelos.Text = modelosAfectados(txtTipoOperacion.Text, txtSubcuentaContrapartida.Text, lbtipoIva.Text, lbTipoRetencion.Text, "GENERAL")
             Else
 
+                lbIdSubcuentaContrapartida.Text = ""
                 Cta = CuentaContable(txtSubcuentaContrapartida.Text)
                 If IsNothing(Cta) = False Then
                     lbIdCuentaContrapartida.Text = Cta.Id
@@ -308,6 +309,9 @@ Public Class frmEditarSubCuenta
             txtSubCuenta.Text = d("subcuenta")
             txtConceptoSubCuenta.Text = d("concepto")
             solicitudDatos()
+            If IsDBNull(d("idorigen")) = False Then
+                lbidOrigen.Text = d("idorigen")
+            End If
             If lbOrigen.Text = "perceptor" Then
                 RcmAsegurarTablas()
                 Dim xp As DataTable = modConexionServer.consultar("SELECT * FROM rcm_perceptores WHERE id=" & CInt(d("idorigen")) & "", modConexionServer.bdEmpresaServer)
@@ -363,18 +367,18 @@ Public Class frmEditarSubCuenta
                         lbCifOrigen.Text = x.Rows(0)("cif")
                         txtConceptoSubCuenta.Text = x.Rows(0)("nombre") & " " & x.Rows(0)("apellido1") & " " & x.Rows(0)("apellido2")
                     End If
-                    If IsDBNull(d("contrapartida")) = False Then
-                        txtSubcuentaContrapartida.Text = d("contrapartida")
-                        cargarContrapartida()
-                        txtTipoOperacion.SelectedValue = d("idtipooperacion")
-                        txtIva.Text = ivaValor(d("tipoiva"), formatoFechaDb(Date.Now))
-                        txtRet.Text = retencionValor(d("tiporetencion"), formatoFechaDb(Date.Now))
-                        If d("recargo") Then
-                            txtRe.Text = modEjecuciones.recargoValor(txtIva.Text, formatoFechaDb(Date.Now), 0)
-                        End If
-                        txtModelos.Text = d("modelos")
-                    End If
                 End If
+            End If
+            If IsDBNull(d("contrapartida")) = False Then
+                txtSubcuentaContrapartida.Text = d("contrapartida")
+                cargarContrapartida()
+                txtTipoOperacion.SelectedValue = d("idtipooperacion")
+                txtIva.Text = ivaValor(d("tipoiva"), formatoFechaDb(Date.Now))
+                txtRet.Text = retencionValor(d("tiporetencion"), formatoFechaDb(Date.Now))
+                If d("recargo") Then
+                    txtRe.Text = modEjecuciones.recargoValor(txtIva.Text, formatoFechaDb(Date.Now), 0)
+                End If
+                txtModelos.Text = d("modelos")
             End If
         End If
     End Sub
@@ -645,10 +649,11 @@ Public Class frmEditarSubCuenta
             iban = modConexionServer.consultar("SELECT * FROM cuentasbancarias WHERE cuentabanco='" & textoSql(txtCcc1.Text & txtCcc2.Text & txtCcc3.Text & txtCcc4.Text & txtCcc5.Text & txtCcc6.Text) & "' AND idempresa=" & IDEMPRESAACTIVA & "", modConexionServer.bdComunServer)
             If iban.Rows.Count > 0 Then
                 lbidOrigen.Text = iban.Rows(0)("id")
+                cta = modConexionServer.consultar("SELECT * FROM cont_subcuentas WHERE origen='cuenta corriente' AND idorigen=" & lbidOrigen.Text & " AND subcuenta LIKE '" & textoSql(txtSubCuenta.Text.Substring(0, 3)) & "%' ", modConexionServer.bdEmpresaServer)
+            Else
+                lbidOrigen.Text = 0
             End If
-
-            cta = modConexionServer.consultar("SELECT * FROM cont_subcuentas WHERE origen='cuenta corriente' AND idorigen=" & lbidOrigen.Text & " AND subcuenta LIKE '" & textoSql(txtSubCuenta.Text.Substring(0, 3)) & "%' ", modConexionServer.bdEmpresaServer)
-            If cta.Rows.Count > 0 Then
+            If IsNothing(cta) = False AndAlso cta.Rows.Count > 0 Then
                 MsgBox("El CIF que ha especificado ya tiene la cuenta " & cta.Rows(0)("subcuenta") & " asignada", MsgBoxStyle.Information, "Aviso")
                 lbidOrigen.Text = 0
                 txtCcc1.Text = ""
