@@ -71,9 +71,8 @@ Public Class frmEditarTarea
     End Sub
 
     Private Sub gravar()
-        ' Only an empty date is stopped here. The CDate calls below throw if the text is not a
-        ' date.
-        If Me.txtFecha.Text = "" Then
+        ' An empty date or one that is not a date is stopped here, before anything is deleted.
+        If Not IsDate(Me.txtFecha.Text) Then
             MsgBox("Debe poner la fecha", vbInformation, "Aviso")
 
             Return
