@@ -249,12 +249,15 @@ Public Class frmEditarTemporadasPrecios
         txtTemporada.Text = dt.Item("temporada")
 
         Dim fechaInicio As Date = dt.Item("inicio")
-        ' The stored day and month are placed in the current year for display. gravar drops this
-        ' year again when saving.
-        Me.txtFechaInicio.Text = New Date(Now.Year, fechaInicio.Month, fechaInicio.Day).ToShortDateString
+        ' The stored day and month are placed in the current year for display, and the end in the
+        ' next year when it falls before the start. A day missing from that year becomes the last
+        ' day of its month. gravar drops this year again when saving.
+        Me.txtFechaInicio.Text = New Date(Now.Year, fechaInicio.Month, Math.Min(fechaInicio.Day, Date.DaysInMonth(Now.Year, fechaInicio.Month))).ToShortDateString
 
         Dim fechafin As Date = dt.Item("fin")
-        Me.txtFechaFin.Text = New Date(Now.Year, fechafin.Month, fechafin.Day).ToShortDateString
+        Dim anioFin As Integer = Now.Year
+        If New Date(2000, fechafin.Month, fechafin.Day) < New Date(2000, fechaInicio.Month, fechaInicio.Day) Then anioFin += 1
+        Me.txtFechaFin.Text = New Date(anioFin, fechafin.Month, Math.Min(fechafin.Day, Date.DaysInMonth(anioFin, fechafin.Month))).ToShortDateString
 
         txtPrecio.Text = FormatNumber(dt.Item("precio"))
         txtPrecioAd.Text = FormatNumber(dt.Item("incrementodesayuno"))
