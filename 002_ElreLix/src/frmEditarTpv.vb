@@ -156,12 +156,18 @@ Public Class frmEditarTpv
     Friend Sub addProducto(referencia As String)
         If referencia <> "" Then
 
-            ' Partial match on the reference. When several products match, only the first row
-            ' returned is used.
+            ' Partial match on the reference. When several products match, a row whose reference
+            ' equals the code is used, otherwise the first row returned.
             Dim dtProducto = consultar("SELECT * FROM alm_productos WHERE referencia LIKE '%" & referencia.Replace("'", "''") & "%' AND papelera=0", bdEmpresaServer)
             If dtProducto.Rows.Count > 0 Then
 
                 Dim rwProducto As DataRow = dtProducto.Rows(0)
+                For Each rwCandidato As DataRow In dtProducto.Rows
+                    If rwCandidato("referencia").ToString = referencia Then
+                        rwProducto = rwCandidato
+                        Exit For
+                    End If
+                Next
 
                 ' Products sold by weight go through the edit dialog, starting at quantity 1,
                 ' instead of being added directly.
@@ -252,7 +258,7 @@ Public Class frmEditarTpv
 
                         Dim nTotal As Double = nSubtotal - ((nSubtotal * nDto) / 100)
 
-                        Dim nIva As Double = ivaValor(dtProducto.Rows(0)("tipoiva"), formatoFechaDb(lbFecha.Text))
+                        Dim nIva As Double = ivaValor(rwProducto("tipoiva"), formatoFechaDb(lbFecha.Text))
 
                         Dim cuotaIva As Double = (nTotal * nIva) / 100
                         Dim totalTotal As Double = nTotal + cuotaIva
@@ -421,7 +427,9 @@ Public Class frmEditarTpv
             Dim precio As String = lvNota.Items(fila).SubItems(4).Text
             ' The price keeps three decimals unless its text ends in "0", in which case the
             ' default digit count is used.
-            If precio.ToString.Substring(precio.ToString.Length - 1) = "0" Then
+            If precio = "" Then
+                .txtPrecio.Text = ""
+            ElseIf precio.ToString.Substring(precio.ToString.Length - 1) = "0" Then
                 .txtPrecio.Text = FormatNumber(precio, -1)
             Else
                 .txtPrecio.Text = FormatNumber(precio, 3)

@@ -459,6 +459,21 @@ Public Class VentasTests
         Assert.Equal("Alfa D'Ors Gil|3.03", Dato("SELECT CONCAT_WS('|', cliente, total) FROM ing_facturas"))
     End Sub
 
+    ' At the point of sale, a code that is also part of another product's reference adds the
+    ' product whose reference is that code.
+    <Fact>
+    Public Sub TpvAñadeElProductoDeReferenciaIgualAlCodigo()
+        Dim vistos = Usar({"INSERT INTO alm_productos (referencia, concepto, precio, dto, tipoiva, tiporetencion, peso, papelera) VALUES ('TORN8', 'Tornillos de 8', 9, 0, 'GENERAL', '', 0, 0), ('TORN', 'Tornillos', 2.5, 0, 'GENERAL', '', 0, 0)"},
+                          "frmPrincipal", Boton(4), "frmEditarTpv", Sub(f)
+                                                                       Llamar(f, "cargarCliente", 2)
+                                                                       Llamar(f, "addProducto", "TORN")
+                                                                       Clic(f, "btnCobrar")
+                                                                   End Sub,
+                          "frmCobrarTpv", Sub(f) Clic(f, "btnFacturarCobrar"))
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("Tornillos|3.03", Dato("SELECT CONCAT_WS('|', p.concepto, f.total) FROM ing_facturas f JOIN ing_facturaspartidas p ON p.idfactura=f.id"))
+    End Sub
+
     ' Automatic invoicing (frmAutoFacturacion) of client 2 with one kind of charge ticked, after the
     ' given rows; returns the errors and messages seen, and the total that the list showed.
     Private Shared Function AutoFacturar(casilla As String, ByRef previo As String, ParamArray filas() As String) As List(Of String)
