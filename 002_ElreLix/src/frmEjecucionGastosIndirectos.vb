@@ -192,7 +192,7 @@ Public Class frmEjecucionGastosIndirectos
 
             ' Rows are grouped across all projects by tipo and concepto. Each MAX is taken on its
             ' own, so uds and precio may come from different rows.
-            Dim tbGastos As DataTable = consultar("SELECT tipo, concepto, MAX(uds) uds, MAX(precio) precio, MAX(afeccion) afeccion, prorrateo FROM pyt_ejecucion_proyectos_GastosIndirectos  GROUP BY tipo, concepto", bdEmpresaServer)
+            Dim tbGastos As DataTable = consultar("SELECT tipo, concepto, MAX(uds) uds, MAX(precio) precio, MAX(afeccion) afeccion, MAX(prorrateo) prorrateo FROM pyt_ejecucion_proyectos_GastosIndirectos  GROUP BY tipo, concepto", bdEmpresaServer)
             ' Generated rows replace whatever the list held.
             lvGastos.Items.Clear()
             For fila As Integer = 0 To tbGastos.Rows.Count - 1
