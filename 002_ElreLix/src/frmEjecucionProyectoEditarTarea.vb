@@ -208,15 +208,15 @@ Public Class frmEjecucionProyectoEditarTarea
     Private Sub calcularCosteTotal()
         Dim coste1 As Decimal
         If txtTotalCosteMObra.Text <> "" Then
-            coste1 = CDec(txtTotalCosteMObra.Text)
+            Decimal.TryParse(txtTotalCosteMObra.Text, Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture, coste1)
         End If
         Dim coste2 As Decimal
         If txtTotalCosteExternos.Text <> "" Then
-            coste2 = CDec(txtTotalCosteExternos.Text)
+            Decimal.TryParse(txtTotalCosteExternos.Text, Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture, coste2)
         End If
         Dim coste3 As Decimal
         If txtTotalCosteMateriales.Text <> "" Then
-            coste3 = CDec(txtTotalCosteMateriales.Text)
+            Decimal.TryParse(txtTotalCosteMateriales.Text, Globalization.NumberStyles.Any, Globalization.CultureInfo.CurrentCulture, coste3)
         End If
 
         Dim costeTotal As Decimal = coste1 + coste2 + coste3
@@ -299,10 +299,9 @@ Public Class frmEjecucionProyectoEditarTarea
 
         ' An empty lbid marks a new task. Any id in it means the existing row is updated.
         If lbid.Text = "" Then
-            execSql("INSERT INTO pyt_ejecucion_proyectos_tareas (idproyectoejecucion, nombre, descripcion, inicio, fin, duracion, costeManoObra, costeExternos, costeMateriales, costeTotal, notas) VALUES (" & idProyecto & ", '" & nombre & "', '" & descripcion & "', '" & fechaInicio & "',  '" & fechaFin & "', " & duracion & ", '" & costeMobra & "', '" & costeExterno & "', '" & costeMateriales & "', '" & costeTotal & "', '" & notas & "')", bdEmpresaServer)
             ' lbid must be set before the line savers run, because each of them reads the task id
             ' from lbid.Text.
-            lbid.Text = consultar("SELECT MAX(id) FROM pyt_ejecucion_proyectos_tareas", bdEmpresaServer).Rows(0)(0)
+            lbid.Text = consultar("INSERT INTO pyt_ejecucion_proyectos_tareas (idproyectoejecucion, nombre, descripcion, inicio, fin, duracion, costeManoObra, costeExternos, costeMateriales, costeTotal, notas) VALUES (" & idProyecto & ", '" & nombre & "', '" & descripcion & "', '" & fechaInicio & "',  '" & fechaFin & "', " & duracion & ", '" & costeMobra & "', '" & costeExterno & "', '" & costeMateriales & "', '" & costeTotal & "', '" & notas & "'); SELECT LAST_INSERT_ID()", bdEmpresaServer).Rows(0)(0)
             gravarTareasManoObra()
             gravarTareasExternos()
             gravarTareasMateriales()
