@@ -35,12 +35,12 @@ Public Class frmEjecucionProyectoFactura
                 Catch ex As Exception
                 End Try
 
-                txtCcc1.Text = Mid(dtCliente.Rows(0).Item("iban"), 1, 4)
-                txtCcc2.Text = Mid(dtCliente.Rows(0).Item("iban"), 5, 4)
-                txtCcc3.Text = Mid(dtCliente.Rows(0).Item("iban"), 9, 4)
-                txtCcc4.Text = Mid(dtCliente.Rows(0).Item("iban"), 13, 4)
-                txtCcc5.Text = Mid(dtCliente.Rows(0).Item("iban"), 17, 4)
-                txtCcc6.Text = Mid(dtCliente.Rows(0).Item("iban"), 21, 4)
+                txtCcc1.Text = Mid(dtCliente.Rows(0).Item("iban").ToString(), 1, 4)
+                txtCcc2.Text = Mid(dtCliente.Rows(0).Item("iban").ToString(), 5, 4)
+                txtCcc3.Text = Mid(dtCliente.Rows(0).Item("iban").ToString(), 9, 4)
+                txtCcc4.Text = Mid(dtCliente.Rows(0).Item("iban").ToString(), 13, 4)
+                txtCcc5.Text = Mid(dtCliente.Rows(0).Item("iban").ToString(), 17, 4)
+                txtCcc6.Text = Mid(dtCliente.Rows(0).Item("iban").ToString(), 21, 4)
                 chImprIbam.Checked = dtCliente.Rows(0).Item("imprimircuentaempresa")
             End If
         End If
@@ -83,7 +83,7 @@ Public Class frmEjecucionProyectoFactura
         bgwFacturar.RunWorkerAsync()
     End Sub
     Private Sub bgwFacturar_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwFacturar.DoWork
-        Dim idFactura As Integer = generarFactura()
+        Dim idFactura As Integer = CInt(Me.Invoke(New Func(Of Integer)(AddressOf generarFactura)))
         e.Result = idFactura
     End Sub
     Private Sub bgwFacturar_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bgwFacturar.ProgressChanged
@@ -91,6 +91,10 @@ Public Class frmEjecucionProyectoFactura
     End Sub
     Private Sub bgwFacturar_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwFacturar.RunWorkerCompleted
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical, "Error")
+            Exit Sub
+        End If
         Dim idFactura As Integer = e.Result
         execSql("UPDATE pyt_ejecucion_proyectos SET idFactura=" & idFactura & " WHERE id=" & lbIdEjecucion.Text & " ", bdEmpresaServer)
         Dim invertir As Boolean = serieIquierda(Me.txtActividad.SelectedValue, "seriefactura")
@@ -160,7 +164,7 @@ Public Class frmEjecucionProyectoFactura
         execSql("DELETE FROM ing_facturaspartidas WHERE idfactura=" & maxid & " ", bdEmpresaServer)
         Dim dIvaGeneral As Decimal = ivaValor("GENERAL", fechaFactura_)
         Dim dGastosIndirectos As Decimal = 0
-        If IsDBNull(drGastosInd.Item("GastosIndirectos")) = False Then
+        If IsDBNull(drGastosInd.Item("GastosIndirectos")) = False AndAlso dtTareas.Rows.Count > 0 Then
             dGastosIndirectos = drGastosInd.Item("GastosIndirectos") / dtTareas.Rows.Count
         End If
 

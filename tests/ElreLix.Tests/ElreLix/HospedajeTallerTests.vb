@@ -505,6 +505,27 @@ Public Class HospedajeTallerTests
         Assert.Equal("Reforma " & FormatNumber(0), vista)
     End Sub
 
+    ' La factura de una ejecución con gastos indirectos y aún sin tareas se genera, con su cabecera
+    ' y sin líneas, sin repartir esos gastos entre cero tareas.
+    <Fact>
+    Public Sub FacturaDeEjecucionSinTareasConGastosIndirectos()
+        empresa("pyt_factura")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos (id, fecha, numero, inicio, fin, nombre, idCliente, idactividad, idFactura, idPresupuesto) VALUES (1, CURDATE(), 1, CURDATE(), CURDATE(), 'Reforma', 7, 19, 0, 0)")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_GastosIndirectos (idproyectoejecucion, tipo, concepto, coste) VALUES (1, 'Alquiler', 'Nave', 50)")
+        Dim factura As Object = Nothing
+        EnSta(Sub()
+                  Dim f As New ElreLix.frmEjecucionProyectoFactura
+                  Llamar(f, "cargarActividades", 19)
+                  C(Of Label)(f, "lbIdEjecucion").Text = "1"
+                  C(Of Label)(f, "lbidcliente").Text = "7"
+                  C(Of TextBox)(f, "txtCif").Text = "B07070707"
+                  factura = Llamar(f, "generarFactura")
+                  f.Dispose()
+              End Sub)
+        Assert.Equal({CStr(factura) & "|7|0"}, Filas("SELECT f.id, f.idcliente, COUNT(p.id) FROM ing_facturas f LEFT JOIN ing_facturaspartidas p ON p.idfactura=f.id GROUP BY f.id"))
+    End Sub
+
     ' Un externo de 1,5 horas a 10 en una tarea de una ejecución: la línea lleva las 1,5 unidades que
     ' dan su total de 15.
     <Fact>
