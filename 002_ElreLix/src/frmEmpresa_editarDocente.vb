@@ -104,27 +104,27 @@ Public Class frmEmpresa_editarDocente
 
 
         If dt2.Rows.Count > 0 Then
-            txtCif.Text = dt2.Rows(0)("cif")
-            txtNombre.Text = dt2.Rows(0)("nombre")
-            txtApellido1.Text = dt2.Rows(0)("apellido1")
-            txtApellido2.Text = dt2.Rows(0)("apellido2")
-            txtVia.Text = dt2.Rows(0)("via")
-            txtDireccion.Text = dt2.Rows(0)("direccion")
-            txtNumero.Text = dt2.Rows(0)("numero")
-            txtEsc.Text = dt2.Rows(0)("escalera")
-            txtPiso.Text = dt2.Rows(0)("piso")
-            txtPuerta.Text = dt2.Rows(0)("puerta")
+            txtCif.Text = dt2.Rows(0)("cif").ToString()
+            txtNombre.Text = dt2.Rows(0)("nombre").ToString()
+            txtApellido1.Text = dt2.Rows(0)("apellido1").ToString()
+            txtApellido2.Text = dt2.Rows(0)("apellido2").ToString()
+            txtVia.Text = dt2.Rows(0)("via").ToString()
+            txtDireccion.Text = dt2.Rows(0)("direccion").ToString()
+            txtNumero.Text = dt2.Rows(0)("numero").ToString()
+            txtEsc.Text = dt2.Rows(0)("escalera").ToString()
+            txtPiso.Text = dt2.Rows(0)("piso").ToString()
+            txtPuerta.Text = dt2.Rows(0)("puerta").ToString()
             ' Assigning the postal code fires txtCp_TextChanged, which fills town and province by
             ' lookup; the next two lines must stay after it so the stored town and province win.
-            txtCp.Text = dt2.Rows(0)("codigopostal")
-            txtMunicipio.Text = dt2.Rows(0)("poblacion")
-            txtProvincia.Text = dt2.Rows(0)("provincia")
-            txtpais.Text = dt2.Rows(0)("pais")
-            txtCif.Text = dt2.Rows(0)("cif")
-            txtTelefono.Text = dt2.Rows(0)("telefono")
-            txtTelefono2.Text = dt2.Rows(0)("telefono2")
-            txtFax.Text = dt2.Rows(0)("fax")
-            txtEmail.Text = dt2.Rows(0)("email")
+            txtCp.Text = dt2.Rows(0)("codigopostal").ToString()
+            txtMunicipio.Text = dt2.Rows(0)("poblacion").ToString()
+            txtProvincia.Text = dt2.Rows(0)("provincia").ToString()
+            txtpais.Text = dt2.Rows(0)("pais").ToString()
+            txtCif.Text = dt2.Rows(0)("cif").ToString()
+            txtTelefono.Text = dt2.Rows(0)("telefono").ToString()
+            txtTelefono2.Text = dt2.Rows(0)("telefono2").ToString()
+            txtFax.Text = dt2.Rows(0)("fax").ToString()
+            txtEmail.Text = dt2.Rows(0)("email").ToString()
 
         End If
     End Sub
