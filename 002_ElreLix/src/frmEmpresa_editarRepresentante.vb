@@ -69,7 +69,9 @@ Public Class frmEmpresa_editarRepresentante
                 Dim bytes() As Byte = System.IO.File.ReadAllBytes(dialogo.FileName)
                 Using ms As New MemoryStream(bytes)
                     pbLogo.SizeMode = PictureBoxSizeMode.Zoom
-                    pbLogo.Image = New Bitmap(Image.FromStream(ms))
+                    Using original As Image = Image.FromStream(ms)
+                        pbLogo.Image = New Bitmap(original)
+                    End Using
                 End Using
                 ' Set only after a successful load; on error the previous image and flag stay as
                 ' they were.
@@ -298,15 +300,15 @@ Public Class frmEmpresa_editarRepresentante
             txtPuerta.Text = dts.Rows(0).Item("puerta").ToString.ToUpper
             ' Setting the postal code fires txtCp_TextChanged. The two lines after it then replace
             ' that result with the directory's own values.
-            txtCp.Text = dts.Rows(0).Item("codigopostal")
+            txtCp.Text = dts.Rows(0).Item("codigopostal").ToString
             txtMunicipio.Text = dts.Rows(0).Item("poblacion").ToString.ToUpper
             txtProvincia.Text = dts.Rows(0).Item("provincia").ToString.ToUpper
             txtpais.Text = dts.Rows(0).Item("pais").ToString.ToUpper
             txtCif.Text = dts.Rows(0).Item("cif")
             txtTelefono.Text = dts.Rows(0).Item("telefono")
-            txtTelefono2.Text = dts.Rows(0).Item("telefono2")
-            txtFax.Text = dts.Rows(0).Item("fax")
-            txtEmail.Text = dts.Rows(0).Item("email")
+            txtTelefono2.Text = dts.Rows(0).Item("telefono2").ToString
+            txtFax.Text = dts.Rows(0).Item("fax").ToString
+            txtEmail.Text = dts.Rows(0).Item("email").ToString
         End If
     End Sub
 
