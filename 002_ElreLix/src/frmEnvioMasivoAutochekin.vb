@@ -1,6 +1,8 @@
 Imports System.Net
 Imports System.Text
 Public Class frmEnvioMasivoAutochekin
+    Private whatsappEnviado As Boolean
+
     Friend Sub cargaDatos()
         Dim _idEmpresa As Integer = CInt(frmPrincipal.lbId.Text) ' Obtener el ID de la empresa
         Dim empresaEncriptado = modFunciones_comunes.EncryptString(CStr(_idEmpresa)) 'Obtenemos la empresa encriptado
@@ -72,11 +74,14 @@ FROM hpd_reservas WHERE hpd_reservas.entrada <='" & fechaMaxPrecheckin & "' AND 
                 Dim email = lvListado.Items(i).SubItems(2).Text
                 Dim urlActivacion = lvListado.Items(i).SubItems(4).Text
 
-                ' Starts True and only the email result can clear it. The WhatsApp response is
-                ' ignored, so a row with no email is marked whatever happens to the WhatsApp.
-                Dim enviado As Boolean = True
-                If telefono <> "" Then enviarWhatsapp(telefono, urlActivacion) 'enviamos el whatsapp
-                If email <> "" Then enviado = enviarEmail(email, urlActivacion) 'enviamos el email
+                ' Starts False and is set when the WhatsApp request is accepted or the email is
+                ' sent, so a row with nothing delivered is not marked.
+                Dim enviado As Boolean = False
+                If telefono <> "" Then
+                    enviarWhatsapp(telefono, urlActivacion) 'enviamos el whatsapp
+                    enviado = whatsappEnviado
+                End If
+                If email <> "" Then enviado = enviarEmail(email, urlActivacion) OrElse enviado 'enviamos el email
 
                 If enviado Then
                     'Actualizamos la fecha de prechekin
@@ -95,9 +100,10 @@ FROM hpd_reservas WHERE hpd_reservas.entrada <='" & fechaMaxPrecheckin & "' AND 
 
     ''' <summary>
     ''' Returns the response body, or the error body on a WebException that has one, or "". Failures
-    ''' while writing the request are outside the Try and reach the caller.
+    ''' while writing the request also return "".
     ''' </summary>
     Private Function enviarWhatsapp(telefono As String, url As String) As String
+        whatsappEnviado = False
         Dim tokenWhatsapp As String = CStr(RWEMPRESA("tokenWhatsapp"))
         Dim idWhatsapp As String = CStr(RWEMPRESA("idWhatsapp"))
 
@@ -116,7 +122,7 @@ FROM hpd_reservas WHERE hpd_reservas.entrada <='" & fechaMaxPrecheckin & "' AND 
 
         Dim postData As String = String.Format(
             "telefonoDestino={0}&empresa={1}&urlChekin={2}&telefonoEmpresa={3}&emailEmpresa={4}&token={5}&idTelefonoWhatsapp={6}",
-            telefonoDestino,
+            Uri.EscapeDataString(telefonoDestino),
             Uri.EscapeDataString(empresa),
             Uri.EscapeDataString(urlChekin),
             Uri.EscapeDataString(telefonoEmpresa),
@@ -132,18 +138,20 @@ FROM hpd_reservas WHERE hpd_reservas.entrada <='" & fechaMaxPrecheckin & "' AND 
         Dim byteArray As Byte() = Encoding.UTF8.GetBytes(postData)
         request.ContentLength = byteArray.Length
 
-        Using dataStream As System.IO.Stream = request.GetRequestStream()
-            dataStream.Write(byteArray, 0, byteArray.Length)
-        End Using
-
-        'Aquí leemos la respuesta o el error
         Dim responseText As String = ""
         Try
+            Using dataStream As System.IO.Stream = request.GetRequestStream()
+                dataStream.Write(byteArray, 0, byteArray.Length)
+            End Using
+
+            'Aquí leemos la respuesta o el error
             Using response As HttpWebResponse = DirectCast(request.GetResponse(), HttpWebResponse)
                 Using reader As New System.IO.StreamReader(response.GetResponseStream())
                     responseText = reader.ReadToEnd()
                 End Using
             End Using
+            whatsappEnviado = True
+        Catch ex As System.IO.IOException
         Catch ex As WebException
             ' Si hay error 400, aquí debe aparecer el JSON explicativo.
             If ex.Response IsNot Nothing Then
