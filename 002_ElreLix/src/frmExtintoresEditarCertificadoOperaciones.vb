@@ -82,7 +82,7 @@ Public Class frmExtintoresEditarCertificadoOperaciones
     End Sub
     Friend Sub numeroCertificadoOperaciones()
         Try
-            txtNumero.Text = Val(consultar("SELECT MAX(numero) maxNumero FROM extintor_certificadoOperaciones " _
+            txtNumero.Text = Val(consultar("SELECT COALESCE(MAX(numero), 0) maxNumero FROM extintor_certificadoOperaciones " _
                                            & " WHERE fecha BETWEEN '" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-01-01' AND " _
                                            & "'" & Format(CDate(txtFecha.Text & lbejercicio.Text), "yyyy") & "-12-31' AND serie='" & textoSql(txtSerie.Text) & "'", bdEmpresaServer).Rows(0)("maxNumero").ToString()) + 1
         Catch ex As Exception
@@ -135,6 +135,7 @@ Public Class frmExtintoresEditarCertificadoOperaciones
                                & " JOIN alm_productos ON extintor_certificadoOperacionesPartidas.idproducto=alm_productos.id" _
                                & " WHERE extintor_certificadoOperacionesPartidas.id=" & lbidpartida.Text & "", bdEmpresaServer).Rows(0)
 
+        limpiarPartida()
         lbidpartida.Text = rowPartida("id")
         lbIdProducto.Text = rowPartida("idproducto")
         txtReferenciaPartida.Text = rowPartida("referencia")
@@ -188,6 +189,11 @@ Public Class frmExtintoresEditarCertificadoOperaciones
         Dim ph As String
         Dim revision As String
         Dim accion As String
+        If lbIdProducto.Text = "" Then
+            MsgBox("Seleccione el producto", 64, "Aviso")
+            txtReferenciaPartida.Focus()
+            Exit Sub
+        End If
         gravarRegistro()
         lvListado.Top = 41
         lvListado.Height = 229
@@ -291,6 +297,7 @@ Public Class frmExtintoresEditarCertificadoOperaciones
 
     Public Sub limpiarPartida()
         lbidpartida.Text = ""
+        lbIdProducto.Text = ""
         txtReferenciaPartida.Text = ""
         txtConceptoPartida.Text = ""
         txtPlaca_ubicacionPartida.Text = ""
@@ -593,6 +600,10 @@ Public Class frmExtintoresEditarCertificadoOperaciones
     End Sub
 
     Private Sub txtReferenciaPartida_LostFocus(sender As Object, e As EventArgs) Handles txtReferenciaPartida.LostFocus
+        If txtReferenciaPartida.Text <> "" And (tmBusqueda.Enabled Or lbIdProducto.Text = "") Then
+            tmBusqueda.Stop()
+            productoReferencia(txtReferenciaPartida.Text)
+        End If
         If txtReferenciaPartida.Text <> "" And lbIdProducto.Text = "" Then
             If MsgBox("Referencia no encontrada, ¿Desea crearla?", 4 + 64, "Aviso") = 6 Then
                 With frmEditarProductoExtincion
@@ -632,7 +643,9 @@ Public Class frmExtintoresEditarCertificadoOperaciones
             chFacturado.ForeColor = Color.MistyRose
             estado = "PTE DE FACTURAR"
         End If
-        execSql("UPDATE extintor_certificadoOperaciones SET estado='" & estado & "' WHERE id=" & lbid.Text & "", bdEmpresaServer)
+        If lbid.Text <> "" Then
+            execSql("UPDATE extintor_certificadoOperaciones SET estado='" & estado & "' WHERE id=" & lbid.Text & "", bdEmpresaServer)
+        End If
     End Sub
 
     Private Sub tmBusqueda_Tick(sender As Object, e As EventArgs) Handles tmBusqueda.Tick
