@@ -36,20 +36,20 @@ Public Class frmExtintoresListadoPartesTrabajo
             ' An empty box becomes "%" so every number matches. Any other text has no wildcard, so
             ' the number must match exactly.
             If txtBuscar.Text <> "" Then filtro = textoBuscar Else filtro = "%"
-            filtrado = modConexionServer.consultar("SELECT extintor_partestrabajo.* , ing_clientes_locales.nombrecomercial FROM extintor_partestrabajo JOIN ing_clientes_locales ON extintor_partestrabajo.idclientelocal=ing_clientes_locales.id WHERE fecha BETWEEN '" & filtroFechaDesdeDb & "' AND '" & filtroFechaHastaDb & "' AND extintor_partestrabajo.numero LIKE '" & filtro & "' And extintor_partestrabajo.idactividad=" & txtActividad.SelectedValue & " " & condicion & " AND extintor_partestrabajo.papelera=0" & " ORDER BY fecha, numero", bdEmpresaServer)
+            filtrado = modConexionServer.consultar("SELECT extintor_partestrabajo.* , ing_clientes_locales.nombrecomercial FROM extintor_partestrabajo JOIN ing_clientes_locales ON extintor_partestrabajo.idclientelocal=ing_clientes_locales.id WHERE fecha BETWEEN '" & filtroFechaDesdeDb & "' AND '" & filtroFechaHastaDb & "' AND extintor_partestrabajo.numero LIKE '" & filtro & "' " & condicion & " AND extintor_partestrabajo.papelera=0" & " ORDER BY fecha, numero", bdEmpresaServer)
         End If
         If opNombre.Checked = True Then
             ' "orden alfabetico" matches names that start with the text, and "contenido" matches
             ' names that contain it anywhere.
             If txtTipoBusqueda.Text = "orden alfabetico" Then filtro = textoBuscar & "%"
             If txtTipoBusqueda.Text = "contenido" Then filtro = "%" & textoBuscar & "%"
-            filtrado = modConexionServer.consultar("SELECT extintor_partestrabajo.* , ing_clientes_locales.nombrecomercial FROM extintor_partestrabajo JOIN ing_clientes_locales ON extintor_partestrabajo.idclientelocal=ing_clientes_locales.id WHERE fecha BETWEEN '" & filtroFechaDesdeDb & "' AND '" & filtroFechaHastaDb & "' AND ing_clientes_locales.nombrecomercial LIKE '" & filtro & "' AND extintor_partestrabajo.idactividad=" & txtActividad.SelectedValue & " " & condicion & "  AND extintor_partestrabajo.papelera=0" & " ORDER BY fecha, numero", bdEmpresaServer)
+            filtrado = modConexionServer.consultar("SELECT extintor_partestrabajo.* , ing_clientes_locales.nombrecomercial FROM extintor_partestrabajo JOIN ing_clientes_locales ON extintor_partestrabajo.idclientelocal=ing_clientes_locales.id WHERE fecha BETWEEN '" & filtroFechaDesdeDb & "' AND '" & filtroFechaHastaDb & "' AND ing_clientes_locales.nombrecomercial LIKE '" & filtro & "' " & condicion & "  AND extintor_partestrabajo.papelera=0" & " ORDER BY fecha, numero", bdEmpresaServer)
         End If
         ' The list is cleared first so that Items(f) below is the item just added for row f.
         lvListado.Items.Clear()
         ' The first row's id is preset so that Modify and Delete act on the top row without a
         ' click.
-        If filtrado.Rows.Count <> 0 Then lbid.Text = filtrado.Rows(0)("id")
+        If filtrado.Rows.Count <> 0 Then lbid.Text = filtrado.Rows(0)("id") Else lbid.Text = ""
         For f As Integer = 0 To filtrado.Rows.Count - 1
             ' The item text is the row id, shown in the narrow untitled column. lvListado_Click
             ' reads it back from there.
@@ -114,7 +114,7 @@ Public Class frmExtintoresListadoPartesTrabajo
         eliminarpresupuesto()
     End Sub
     Sub eliminarpresupuesto()
-        If MsgBox("¿Seguro que deseas eliminar el Parte de trabajo seleccionado?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Pregunta") = vbYes Then
+        If lbid.Text <> "" AndAlso MsgBox("¿Seguro que deseas eliminar el Parte de trabajo seleccionado?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Pregunta") = vbYes Then
             ' This is a soft delete: papelera=1 hides the row, and cargarListado only lists
             ' papelera=0.
             modConexionServer.execSql("UPDATE extintor_partestrabajo SET papelera=1 WHERE id=" & lbid.Text & "", bdEmpresaServer)

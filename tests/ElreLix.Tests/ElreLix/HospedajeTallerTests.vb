@@ -253,6 +253,27 @@ Public Class HospedajeTallerTests
         Assert.Contains("Íñigo Peña Ruiz 22222222J", Impreso("rptCertificadoOperaciones"))
     End Sub
 
+    ' Con «Todas las Actividades» elegida, el listado de partes de extintores trae los partes de
+    ' cada actividad de la empresa.
+    <Fact>
+    Public Sub PartesDeExtintoresDeTodasLasActividades()
+        empresa("ext_partes")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO " & PruebasBd.Usuario & "_god_comun.empresa_actividades (idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (19, '2', 'Extintores', '', 1, 0)")
+        PruebasBd.Sql("INSERT INTO extintor_partestrabajo (fecha, numero, serie, idclientelocal, idactividad, papelera) SELECT CURDATE(), '1', '', MAX(l.id), MIN(a.id), 0 FROM ing_clientes_locales l, " & PruebasBd.Usuario & "_god_comun.empresa_actividades a WHERE a.idempresa=19")
+        PruebasBd.Sql("INSERT INTO extintor_partestrabajo (fecha, numero, serie, idclientelocal, idactividad, papelera) SELECT CURDATE(), '2', '', MAX(l.id), MAX(a.id), 0 FROM ing_clientes_locales l, " & PruebasBd.Usuario & "_god_comun.empresa_actividades a WHERE a.idempresa=19")
+        Dim listados = -1
+        EnSta(Sub()
+                  Dim f As New ElreLix.frmExtintoresListadoPartesTrabajo
+                  f.Show()
+                  C(Of ComboBox)(f, "txtActividad").SelectedValue = 0
+                  Llamar(f, "cargarListado")
+                  listados = C(Of ListView)(f, "lvListado").Items.Count
+                  f.Dispose()
+              End Sub)
+        Assert.Equal(2, listados)
+    End Sub
+
     ' Una inspección de BIE, una de señalización y una de alarmas, cada una desde su listado con
     ' la lista de comprobaciones que trae el programa, guardadas e impresas.
     <Fact>
