@@ -164,9 +164,10 @@ Public Class frmExtratoCuenta
         txtDesdeFecha.Text = formatoCortoFecha(txtDesdeFecha.Text, Convert.ToInt32(udEjercicio.Value))
         lvExtrato.Focus()
 
-        ' This call does not check guardarCotejos. Leaving a date box therefore rewrites every
-        ' cotejada row shown and clears its incidencia.
-        actualizarCotejo()
+        ' Pending automatic cotejos are saved before the list is reloaded.
+        If guardarCotejos Then
+            actualizarCotejo()
+        End If
         cargarlistado()
     End Sub
 
@@ -174,7 +175,9 @@ Public Class frmExtratoCuenta
         txtHastaFecha.Text = formatoCortoFecha(txtHastaFecha.Text, Convert.ToInt32(udEjercicio.Value))
         lvExtrato.Focus()
 
-        actualizarCotejo()
+        If guardarCotejos Then
+            actualizarCotejo()
+        End If
         cargarlistado()
     End Sub
 
@@ -332,7 +335,9 @@ Public Class frmExtratoCuenta
 
     Private Sub txtActividad_SelectedIndexChanged(sender As Object, e As EventArgs) Handles txtActividad.SelectedIndexChanged
         If txtActividad.Focused = True Then
-            actualizarCotejo()
+            If guardarCotejos Then
+                actualizarCotejo()
+            End If
             cargarlistado()
         End If
     End Sub
@@ -454,6 +459,7 @@ Public Class frmExtratoCuenta
 
             Dim frmAsiento = frmEditarAsiento
             With frmAsiento
+                .chBloqueo.Visible = permisoEscritura(1)
                 If permisoEscritura(1) Then
                     ' chBloqueo is checked for every subcuenta except those starting with 555.
                     If lbTitulo.Text.Substring(0, 3) <> "555" Then
@@ -463,7 +469,6 @@ Public Class frmExtratoCuenta
                     End If
 
                 End If
-                .chBloqueo.Visible = permisoEscritura(1)
                 .Text = "Modificar Asiento"
                 .ejercicio = Convert.ToInt32(udEjercicio.Value)
                 .cargarActividades(txtActividad.SelectedValue)
@@ -521,7 +526,9 @@ Public Class frmExtratoCuenta
                 ' just reset to 0.
                 lvExtrato.Items.Clear()
             End If
-            actualizarCotejo()
+            If guardarCotejos Then
+                actualizarCotejo()
+            End If
             cargarlistado()
             If fila < lvExtrato.Items.Count Then
                 lvExtrato.EnsureVisible(fila)
@@ -735,8 +742,8 @@ Public Class frmExtratoCuenta
             ' The account being left is marked revisado before moving on.
             execSql("UPDATE cont_subcuentas SET revisado=True WHERE id=" & lbIdCuenta.Text & " ", bdEmpresaServer)
 
-            filaListadoSubcuentas += 1
-            If lvListadoSubcuentas.Items.Count > filaListadoSubcuentas Then
+            If lvListadoSubcuentas.Items.Count > filaListadoSubcuentas + 1 Then
+                filaListadoSubcuentas += 1
                 pnCotejado.Visible = False
                 lbCotejadoDebe.Text = ""
                 lbCotejadoHaber.Text = ""
@@ -766,7 +773,7 @@ Public Class frmExtratoCuenta
             lbCotejadoDebe.Text = ""
             lbCotejadoHaber.Text = ""
             lbCotejadoSaldo.Text = ""
-            btnCotejo.Visible = True
+            btnCotejo.Visible = permisoEscritura(1)
             btnCotejo.Text = "Cotejo Automatico"
 
 
@@ -780,6 +787,9 @@ Public Class frmExtratoCuenta
     End Sub
 
     Private Sub SaldarPor570CajaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SaldarPor570CajaToolStripMenuItem.Click
+        If guardarCotejos Then
+            actualizarCotejo()
+        End If
         With frmProgreso
             .Show()
             .pbProceso.Maximum = Math.Max(0, lvExtrato.Items.Count - 1)
@@ -879,6 +889,9 @@ Public Class frmExtratoCuenta
     End Sub
 
     Private Sub QuitarCotejoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles QuitarCotejoToolStripMenuItem.Click
+        If guardarCotejos Then
+            actualizarCotejo()
+        End If
         With frmProgreso
             .Show()
             .pbProceso.Maximum = Math.Max(0, lvExtrato.Items.Count - 1)
@@ -921,6 +934,9 @@ Public Class frmExtratoCuenta
             Dim nombreConcepto As String
 
             nombreConcepto = lvExtrato.Items(fila).SubItems(2).Text
+            If guardarCotejos Then
+                actualizarCotejo()
+            End If
             With frmExtratoCuentaIncidencia
                 ' The incidence form reads the selected rows through this shared ListView
                 ' reference.
@@ -950,6 +966,9 @@ Public Class frmExtratoCuenta
     End Sub
     Private Sub IncidenciaPagos()
         If lvExtrato.SelectedItems.Count <> 0 Then
+            If guardarCotejos Then
+                actualizarCotejo()
+            End If
             Dim fila As Integer
             fila = lvExtrato.SelectedIndices(0)
             With frmExtratoCuentaIncidencia
@@ -978,6 +997,9 @@ Public Class frmExtratoCuenta
     End Sub
     Private Sub incidenciaApunte()
         If lvExtrato.SelectedItems.Count <> 0 Then
+            If guardarCotejos Then
+                actualizarCotejo()
+            End If
             Dim fila As Integer
             fila = lvExtrato.SelectedIndices(0)
             With frmExtratoCuentaIncidencia
@@ -1004,6 +1026,9 @@ Public Class frmExtratoCuenta
     End Sub
     Private Sub cambiarCuenta()
         If lvExtrato.SelectedItems.Count <> 0 Then
+            If guardarCotejos Then
+                actualizarCotejo()
+            End If
             Dim fila As Integer
             fila = lvExtrato.SelectedIndices(0)
             With frmTraspasarACuenta
@@ -1074,6 +1099,12 @@ Public Class frmExtratoCuenta
     End Sub
     Private Sub buscarCobroFactura()
         Dim fila As Integer
+        If lvExtrato.SelectedItems.Count = 0 Then
+            Exit Sub
+        End If
+        If guardarCotejos Then
+            actualizarCotejo()
+        End If
         ' A selected row is required. Ctrl+C only calls this when exactly one row is selected.
         fila = lvExtrato.SelectedIndices(0)
 
@@ -1130,6 +1161,12 @@ Public Class frmExtratoCuenta
     End Sub
     Private Sub buscarPagoFactura()
         Dim fila As Integer
+        If lvExtrato.SelectedItems.Count = 0 Then
+            Exit Sub
+        End If
+        If guardarCotejos Then
+            actualizarCotejo()
+        End If
         fila = lvExtrato.SelectedIndices(0)
 
         Dim idApunte As Integer = lvExtrato.Items(fila).Text
@@ -1241,6 +1278,9 @@ Public Class frmExtratoCuenta
     End Sub
 
     Private Sub CambiarDeActividadToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CambiarDeActividadToolStripMenuItem.Click
+        If guardarCotejos Then
+            actualizarCotejo()
+        End If
         With frmCambiarActividadExtrato
             .cargarActividades()
             .lv = lvExtrato
@@ -1281,6 +1321,9 @@ Public Class frmExtratoCuenta
 
                 End If
 
+                If guardarCotejos Then
+                    actualizarCotejo()
+                End If
                 With frmLiquidarSaldoContable
                     .txtFecha.Text = Format(fecha, "dd/MM")
                     .lbejercicio.Text = "/" & fecha.Year

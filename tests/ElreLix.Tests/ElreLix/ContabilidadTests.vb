@@ -285,6 +285,29 @@ Public Class ContabilidadTests
         Assert.Equal("1 1,2 0", String.Join(",", Consulta("SELECT CONCAT(id, ' ', idcontejo) FROM cont_apuntes WHERE id IN (1, 2) ORDER BY id").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())))
     End Sub
 
+    ' Extracto del banco con incidencias a la vista y un cobro cotejado que tiene una incidencia
+    ' anotada: salir de la casilla de la fecha recarga el listado y la incidencia sigue ahí.
+    <Fact>
+    Public Sub ExtractoConservaLaIncidenciaDeUnApunteCotejadoAlSalirDeLaFecha()
+        Preparar("extracto", 1845, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco'), (2, '43000002', 'Vins de Loire')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1), (2, '2026-03-05', 'Apunte', 2)",
+                 "INSERT INTO cont_apuntes (id, idasiento, linea, concepto, importe, idsubcuenta, idcontejo, incidencia, notasincidencia) VALUES (1, 1, 0, 'Cobro', 100, 1, 1, 'cobro_factura', 'Falta la factura'), " &
+                 "(2, 1, 1, 'Cobro', -100, 2, 0, '', ''), (3, 2, 0, 'Pago', -100, 1, 1, '', ''), (4, 2, 1, 'Pago', 100, 2, 0, '', '')")
+        Dim filas As Integer
+        EnSta(Sub()
+                  Using frm As Form = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmExtratoCuenta")), Form)
+                      Miembro(frm, "chMostraIncidencias").Checked = True
+                      Miembro(frm, "lbIdCuenta").Text = "1"
+                      Miembro(frm, "txtDesdeFecha").Text = "01/01/2026"
+                      Miembro(frm, "txtHastaFecha").Text = "31/12/2026"
+                      Llamar(frm, "cargarListado")
+                      Llamar(frm, "txtDesdeFecha_LostFocus", Nothing, EventArgs.Empty)
+                      filas = DirectCast(Miembro(frm, "lvExtrato"), ListView).Items.Count
+                  End Using
+              End Sub)
+        Assert.Equal("2 cobro_factura|Falta la factura", filas & " " & String.Join(",", Consulta("SELECT CONCAT(incidencia, '|', notasincidencia) FROM cont_apuntes WHERE id=1").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())))
+    End Sub
+
     ' Legalización en PDF: el diario y el inventario, como los escribe en Excel.
     <Fact>
     Public Sub LegalizacionEscribeLosLibrosEnPdf()
