@@ -57,7 +57,7 @@ Partial Class frmFichaSolicitudContrato
         splitDatos.Dock = DockStyle.Fill
         splitDatos.Location = New Point(0, 0)
         splitDatos.Name = "splitDatos"
-        splitDatos.Orientation = Orientation.Horizontal
+        splitDatos.Orientation = Orientation.Vertical
         ' 
         ' splitDatos.Panel1
         ' 
