@@ -27,6 +27,8 @@ Public Class frmFiniquitos
         AddHandler btnGuardar.Click, Sub() guardar()
         AddHandler btnReciboPdf.Click, Sub() imprimirFiniquito()
         AddHandler cbContrato.SelectedIndexChanged, Sub() cargarContrato()
+        AddHandler dtBaja.ValueChanged, Sub() datosNomina = Nothing
+        AddHandler cbCausa.SelectedIndexChanged, Sub() datosNomina = Nothing
         AddHandler MyBase.Load, Sub() cargarContratos()
     End Sub
 

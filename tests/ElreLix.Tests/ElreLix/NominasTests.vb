@@ -79,6 +79,31 @@ Public Class NominasTests
         Assert.Equal(383.55D, r.Indemnizacion)
     End Sub
 
+    ' Calculado el finiquito, cambiar la fecha de baja antes de guardar pide calcularlo de nuevo: no
+    ' se guarda la nómina calculada para la fecha anterior bajo la nueva.
+    <Fact>
+    Public Sub FiniquitoNoSeGuardaSiCambiaLaBajaTrasCalcular()
+        empresaConNominas()
+        PruebasBd.EnSta(Sub()
+                            Dim frm = formulario("frmFiniquitos")
+                            ejecutar(frm, "cargarContratos", "cargarContrato")
+                            DirectCast(miembro(frm, "dtBaja"), Windows.Forms.DateTimePicker).Value = New Date(2026, 3, 31)
+                            ejecutar(frm, "calcular")
+                            DirectCast(miembro(frm, "dtBaja"), Windows.Forms.DateTimePicker).Value = New Date(2026, 4, 30)
+                            Using t As New Windows.Forms.Timer With {.Interval = 100}
+                                AddHandler t.Tick, Sub()
+                                                       For Each m In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(x) x.GetType().Name = "MessageBoxForm").ToArray()
+                                                           m.DialogResult = If(CStr(Miembro(m, "msgbox_text")).Contains("¿Continuar?"), Windows.Forms.DialogResult.Yes, Windows.Forms.DialogResult.No)
+                                                       Next
+                                                   End Sub
+                                t.Start()
+                                ejecutar(frm, "guardar")
+                            End Using
+                            DirectCast(frm, IDisposable).Dispose()
+                        End Sub)
+        Assert.Equal(0, DirectCast(Llamar("modConexionServer", "consultar", "SELECT id FROM rrhh_nominas", PruebasBd.Usuario & "_god_emp_pruebas_nominas"), DataTable).Rows.Count)
+    End Sub
+
     ' Asiento de una nómina guardada (modContabilidad.nomina, como al guardar el cálculo del mes): la
     ' Seguridad Social de la empresa va a gasto (642), la 476 recoge el TC1 entero y el IRPF va a la 4751.
     <Fact>
