@@ -225,10 +225,10 @@ Public Class frmGastosIndirectos
                 If rw.Rows(i)("prorrateo") Then
                     prorrateo = "x"
 
-                    ' Here the daily cost is rounded before multiplying, but recalcularProrrateos
-                    ' rounds only at the end. Example: 100 over 30 days is 3.33 a day, so 10 days
-                    ' cost 33.30 here against 33.33 there.
-                    coste = FormatNumber(coste / diasTrabajoEfectivo, , , , )
+                    ' The daily cost is not rounded before multiplying, as in recalcularProrrateos,
+                    ' which rounds only at the end. Example: 100 over 30 days for 10 days costs
+                    ' 33.33 in both.
+                    coste = coste / diasTrabajoEfectivo
                     coste = coste * udDias.Value
 
                 End If
