@@ -14,8 +14,13 @@ Public Class frmGenerarAmortizaciones
         lvListado.Items.Clear()
 
         ' The day and month typed in txtFecha are joined with lbejercicio to form the cut-off
-        ' date. CDate throws if the joined text is not a valid date.
-        Dim fecha As String = formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text))
+        ' date. If the joined text is not a valid date, the user is told and nothing is loaded.
+        Dim fechaCorte As Date
+        If Not Date.TryParse(txtFecha.Text & lbejercicio.Text, fechaCorte) Then
+            MsgBox("Fecha no valida", vbInformation, "Aviso")
+            Exit Sub
+        End If
+        Dim fecha As String = formatoFechaDb(fechaCorte)
         Dim dt As DataTable = consultar("SELECT cont_inmobilizadoamortizacion.id, cont_inmobilizadoamortizacion.fecha, cont_inmobilizado.descripcion, cont_inmobilizadoamortizacion.porcentaje, cont_inmobilizadoamortizacion.importe FROM cont_inmobilizado JOIN cont_inmobilizadoamortizacion ON cont_inmobilizado.id=cont_inmobilizadoamortizacion.idinmobilizado WHERE cont_inmobilizadoamortizacion.fecha<='" & fecha & "' " & " AND cont_inmobilizadoamortizacion.contabilizado=False ORDER BY cont_inmobilizadoamortizacion.fecha", bdEmpresaServer)
 
         lvListado.Items.Clear()
