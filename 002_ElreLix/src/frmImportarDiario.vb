@@ -31,9 +31,8 @@ Public Class frmImportarDiario
                 Try
                     'Rellenamos las columnas
                     If txtColFechaAsiento.Text <> "" Then
-                        ' An empty date cell has Value Nothing, so ToString throws and the shared
-                        ' catch skips every later column of this row.
-                        If IsDate(xlWorkSheet.Range(txtColFechaAsiento.Text & fila).Value.ToString()) Then
+                        ' An empty date cell has Value Nothing, which IsDate reports as not a date.
+                        If IsDate(xlWorkSheet.Range(txtColFechaAsiento.Text & fila).Value) Then
                             txtFechaAsiento.Text = CDate(xlWorkSheet.Range(txtColFechaAsiento.Text & fila).Value).ToShortDateString
                         Else
                             MsgBox("Fecha no valida", vbInformation, "Aviso")
@@ -49,9 +48,13 @@ Public Class frmImportarDiario
                     End If
 
                     If txtColDebeAsiento.Text <> "" Then
-                        ' FormatNumber throws on non-numeric text, which also ends the preview
-                        ' through the shared catch.
-                        txtDebeAsiento.Text = FormatNumber(xlWorkSheet.Range(txtColDebeAsiento.Text & fila).Value)
+                        ' FormatNumber throws on non-numeric text, so the debit cell has its own
+                        ' Try and the later columns are still previewed.
+                        Try
+                            txtDebeAsiento.Text = FormatNumber(xlWorkSheet.Range(txtColDebeAsiento.Text & fila).Value)
+                        Catch exDebe As Exception
+                            txtDebeAsiento.Text = ""
+                        End Try
                     End If
 
                     If txtColHaberAsiento.Text <> "" Then
@@ -274,7 +277,7 @@ Public Class frmImportarDiario
                     execSql("INSERT INTO cont_importar_diario (fila, fecha, subcuenta, concepto, debe, haber) VALUES (" & sqlTexto(txtFilaAsientos.Text) & ", " & sqlTexto(txtColFechaAsiento.Text) & ", " & sqlTexto(txtColSubCuentaAsiento.Text) & ", " & sqlTexto(txtColConceptoAsiento.Text) & ", " & sqlTexto(txtColDebeAsiento.Text) & ", " & sqlTexto(txtColHaberAsiento.Text) & ")", bdEmpresaServer)
                 End If
             Case 1
-                Dim tbConfigBanco As DataTable = consultar("SELECT * FROM cont_importar_bancos", bdEmpresaServer)
+                Dim tbConfigBanco As DataTable = consultar("SELECT * FROM cont_importar_bancos WHERE idsubcuenta=" & sqlTexto(lbIdSubCuentaBanco.Text), bdEmpresaServer)
                 If tbConfigBanco.Rows.Count > 0 Then
                     execSql("UPDATE cont_importar_bancos SET " & " idsubcuenta=" & sqlTexto(lbIdSubCuentaBanco.Text) & ", " & " fila=" & sqlTexto(txtFilaBanco.Text) & ", fecha= " & sqlTexto(txtColFechaBanco.Text) & ", concepto=" & sqlTexto(txtColConceptoBanco.Text) & ", importe=" & sqlTexto(txtColImporteBanco.Text) & ", referencia1=" & sqlTexto(txtColReferenciaBanco1.Text) & ", referencia2=" & sqlTexto(txtColReferenciaBanco2.Text) & " WHERE id=" & tbConfigBanco.Rows(0).Item("id") & "", bdEmpresaServer)
                 Else
@@ -317,7 +320,7 @@ Public Class frmImportarDiario
 
     Private Sub txtColFecha_KeyUp(sender As Object, e As KeyEventArgs) Handles txtColFechaAsiento.KeyUp
         If txtColFechaAsiento.Text <> "" And frmImportarExcel.txtRuta.Text <> "" And txtFilaAsientos.Text <> "" Then
-            If IsDate(xlWorkSheet.Range(txtColFechaAsiento.Text & txtFilaAsientos.Text).Value.ToString()) Then
+            If IsDate(xlWorkSheet.Range(txtColFechaAsiento.Text & txtFilaAsientos.Text).Value) Then
                 txtFechaAsiento.Text = CDate(xlWorkSheet.Range(txtColFechaAsiento.Text & txtFilaAsientos.Text).Value).ToShortDateString
             Else
                 MsgBox("Fecha no valida", vbInformation, "Aviso")
@@ -486,6 +489,7 @@ Public Class frmImportarDiario
         Me.AddOwnedForm(frmBusqueda)
         frmBusqueda.StartPosition = FormStartPosition.CenterParent
         frmBusqueda.ShowDialog()
+        frmBusqueda.Dispose()
         frmBusqueda = Nothing
 
         If txtSubCuentaBanco.Text <> "" Then
@@ -589,10 +593,10 @@ Public Class frmImportarDiario
             txtConceptoAsiento.Text = "APERTURA"
             lbPersonalizado.Text = 1
         Else
-            If txtColConceptoBanco.Text <> "" And frmImportarExcel.txtRuta.Text <> "" And txtFilaBanco.Text <> "" Then
-                txtConceptoBanco.Text = xlWorkSheet.Range(txtColConceptoBanco.Text & txtFilaBanco.Text).Value
+            If txtColConceptoAsiento.Text <> "" And frmImportarExcel.txtRuta.Text <> "" And txtFilaAsientos.Text <> "" Then
+                txtConceptoAsiento.Text = xlWorkSheet.Range(txtColConceptoAsiento.Text & txtFilaAsientos.Text).Value
             Else
-                txtConceptoBanco.Text = ""
+                txtConceptoAsiento.Text = ""
             End If
             lbPersonalizado.Text = 0
 
