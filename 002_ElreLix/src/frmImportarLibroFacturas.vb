@@ -37,61 +37,68 @@ Public Class frmImportarLibroFacturas
                     ' The date is formatted against the exercise year chosen on frmImportarExcel.
                     txtFecha.Text = formatoCortoFecha(fechaImportada, frmImportarExcel.udEjercicio.Value)
                 End If
-                ' The invoice number is read inside the date branch, so it is only previewed when
-                ' a date column is set.
-                If txtColNumFactura.Text <> "" Then
-                    txtNumFactura.Text = xlWorkSheet(txtColNumFactura.Text & CStr(XX)).Value
-                End If
+            End If
+            ' The invoice number is read whether or not a date column is set.
+            If txtColNumFactura.Text <> "" Then
+                txtNumFactura.Text = xlWorkSheet(txtColNumFactura.Text & CStr(XX)).Value
             End If
 
             If txtColBase.Text <> "" Then
                 ' Each amount is wrapped in its own Try. If FormatNumber fails on a cell, that box
-                ' keeps its previous text and the remaining fields are still read.
+                ' is cleared and the remaining fields are still read.
                 Try
                     txtBase.Text = FormatNumber(xlWorkSheet(txtColBase.Text & CStr(XX)).Value)
                 Catch ex As Exception
+                    txtBase.Text = ""
                 End Try
             End If
             If txtColIva.Text <> "" Then
                 Try
                     txtIva.Text = FormatNumber(xlWorkSheet(txtColIva.Text & CStr(XX)).Value)
                 Catch ex As Exception
+                    txtIva.Text = ""
                 End Try
             End If
             If txtColCuotaIva.Text <> "" Then
                 Try
                     txtCuotaIva.Text = FormatNumber(xlWorkSheet(txtColCuotaIva.Text & CStr(XX)).Value)
                 Catch ex As Exception
+                    txtCuotaIva.Text = ""
                 End Try
             End If
             If txtColRe.Text <> "" Then
                 Try
                     txtRe.Text = FormatNumber(xlWorkSheet(txtColRe.Text & CStr(XX)).Value)
                 Catch ex As Exception
+                    txtRe.Text = ""
                 End Try
             End If
             If txtColCuotaRe.Text <> "" Then
                 Try
                     txtCuotaRe.Text = FormatNumber(xlWorkSheet(txtColCuotaRe.Text & CStr(XX)).Value)
                 Catch ex As Exception
+                    txtCuotaRe.Text = ""
                 End Try
             End If
             If txtColRet.Text <> "" Then
                 Try
                     txtRet.Text = FormatNumber(xlWorkSheet(txtColRet.Text & CStr(XX)).Value)
                 Catch ex As Exception
+                    txtRet.Text = ""
                 End Try
             End If
             If txtColCuotaRet.Text <> "" Then
                 Try
                     txtCuotaRet.Text = FormatNumber(xlWorkSheet(txtColCuotaRet.Text & CStr(XX)).Value)
                 Catch ex As Exception
+                    txtCuotaRet.Text = ""
                 End Try
             End If
             If txtColTotal.Text <> "" Then
                 Try
                     txtTotal.Text = FormatNumber(xlWorkSheet(txtColTotal.Text & CStr(XX)).Value)
                 Catch ex As Exception
+                    txtTotal.Text = ""
                 End Try
             End If
 
@@ -414,7 +421,7 @@ Public Class frmImportarLibroFacturas
         If txtColNumFactura.Text <> "" And frmImportarExcel.txtRuta.Text <> "" And txtFila.Text <> "" Then
             ' Here the invoice number is trimmed, whereas rellenarColumnas shows it as stored in
             ' the cell.
-            txtNumFactura.Text = xlWorkSheet(txtColNumFactura.Text & txtFila.Text).Value.ToString.Trim
+            txtNumFactura.Text = Convert.ToString(xlWorkSheet(txtColNumFactura.Text & txtFila.Text).Value).Trim
         Else
             txtNumFactura.Text = ""
         End If
