@@ -80,12 +80,12 @@ Public Class frmImportarPiezasAlbaran
 
         With dgvListado
             For i As Integer = 0 To .Rows.Count - 1
-                Dim cantidadActual As String = .Rows(i).Cells(2).Value
+                Dim cantidadActual As String = Convert.ToString(.Rows(i).Cells(2).Value)
                 If cantidadActual <> "" Then
                     'Tengo algo seleccionado, PROCESO
                     Dim idLinea As Integer = .Rows(i).Cells(0).Value
                     Dim idPieza As Integer = .Rows(i).Cells(1).Value
-                    Dim concepto As String = .Rows(i).Cells(3).Value
+                    Dim concepto As String = Convert.ToString(.Rows(i).Cells(3).Value)
                     Dim cantidad As Double = CDbl(cantidadActual)
                     Dim precio As Double = 0
                     If .Rows(i).Cells(5).Value <> "" Then
@@ -96,9 +96,9 @@ Public Class frmImportarPiezasAlbaran
                     Dim Importe As Double = cantidad * precio
 
                     ' The VAT rate is looked up for the row's VAT type as of today's date.
-                    Dim iva As Double = CDbl(ivaValor(.Rows(i).Cells(10).Value, formatoFechaDb(CDate(Date.Now.ToShortDateString))))
+                    Dim iva As Double = CDbl(ivaValor(Convert.ToString(.Rows(i).Cells(10).Value), formatoFechaDb(CDate(Date.Now.ToShortDateString))))
 
-                    Dim confirmado As Boolean = CBool(.Rows(i).Cells(11).Value)
+                    Dim confirmado As Boolean = Not IsDBNull(.Rows(i).Cells(11).Value) AndAlso CBool(.Rows(i).Cells(11).Value)
 
                     Dim linea As New ListViewItem(CStr(idPieza))
                     linea.SubItems.Add(concepto)
@@ -180,15 +180,19 @@ Public Class frmImportarPiezasAlbaran
             Dim tablaTemporal As DataTable = consultar("SELECT * FROM alm_productos WHERE id=" & idArticulo & "", bdEmpresaServer)
             Dim rt5 As DataRow = tablaTemporal.Rows(0)
 
-            dgvListado.Rows(e.RowIndex).Cells(5).Value = FormatNumber(rt5.Item("precio"))
-            Dim fechaPrecio As Date = rt5.Item("fechaPrecio")
-            dgvListado.Rows(e.RowIndex).Cells(6).Value = fechaPrecio.ToShortDateString
-            ' The colour is set both ways because a red style left from an older price would
-            ' otherwise stay.
-            If fechaPrecio < fechaact.AddYears(-1) Then
-                dgvListado.Rows(e.RowIndex).Cells(6).Style.ForeColor = Color.Red
-            Else
-                dgvListado.Rows(e.RowIndex).Cells(6).Style.ForeColor = Color.Black
+            If Not IsDBNull(rt5.Item("precio")) Then
+                dgvListado.Rows(e.RowIndex).Cells(5).Value = FormatNumber(rt5.Item("precio"))
+            End If
+            If Not IsDBNull(rt5.Item("fechaPrecio")) Then
+                Dim fechaPrecio As Date = rt5.Item("fechaPrecio")
+                dgvListado.Rows(e.RowIndex).Cells(6).Value = fechaPrecio.ToShortDateString
+                ' The colour is set both ways because a red style left from an older price would
+                ' otherwise stay.
+                If fechaPrecio < fechaact.AddYears(-1) Then
+                    dgvListado.Rows(e.RowIndex).Cells(6).Style.ForeColor = Color.Red
+                Else
+                    dgvListado.Rows(e.RowIndex).Cells(6).Style.ForeColor = Color.Black
+                End If
             End If
         End If
     End Sub

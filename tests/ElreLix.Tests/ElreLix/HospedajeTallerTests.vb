@@ -506,6 +506,29 @@ Public Class HospedajeTallerTests
         Assert.Equal({"2.00"}, Filas("SELECT CAST(servidos AS CHAR) FROM ing_partestrabajopiezas"))
     End Sub
 
+    ' Una pieza de un parte cuyo producto ya no existe se importa al albarán de piezas, sin
+    ' concepto, en vez de abortar la importación.
+    <Fact>
+    Public Sub PiezaSinProductoSeImportaAlAlbaran()
+        empresa("ing_importarpiezas")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO ing_partestrabajo (id, fecha, numero, idobrero) VALUES (1, CURDATE(), '1', 3)")
+        PruebasBd.Sql("INSERT INTO ing_partestrabajopiezas (id, idparte, idpieza, cantidad, servidos) VALUES (5, 1, 99, 2, 0)")
+        Dim lineas As String() = Nothing
+        EnSta(Sub()
+                  Dim f As New ElreLix.frmImportarPiezasAlbaran
+                  f.Show()
+                  Llamar(f, "cargarDatos")
+                  C(Of DataGridView)(f, "dgvListado").Rows(0).Cells(2).Value = "2"
+                  Pulsar(f, "btnAceptar")
+                  Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                  Dim albaran = CType(formularios.GetType().GetProperty("frmEditarAlbaranPiezas").GetValue(formularios), Form)
+                  lineas = C(Of ListView)(albaran, "lvListado").Items.Cast(Of ListViewItem)().Select(Function(x) x.Text & "|" & x.SubItems(1).Text & "|" & x.SubItems(2).Text).ToArray()
+                  albaran.Dispose()
+              End Sub)
+        Assert.Equal({"99||" & FormatNumber(2)}, lineas)
+    End Sub
+
     ' Una ejecución guardada que aún no tiene tareas se abre desde su listado, con su nombre y su
     ' coste total a cero.
     <Fact>
