@@ -163,6 +163,17 @@ Public Class frmImportarProductosExcel
         txtReferencia.Text = ""
         txtConcepto.Text = ""
         txtPrecio.Text = ""
+        txtMargenPrecio.Text = ""
+        txtPrecio1.Text = ""
+        txtMargenPrecio1.Text = ""
+        txtPrecio2.Text = ""
+        txtMargenPrecio2.Text = ""
+        txtPrecio3.Text = ""
+        txtMargenPrecio3.Text = ""
+        txtPrecio4.Text = ""
+        txtMargenPrecio4.Text = ""
+        txtPrecio5.Text = ""
+        txtMargenPrecio5.Text = ""
         txtDto.Text = ""
         txtIva.Text = ivaValor(frmPrincipal.lbTipoIva.Text, formatoFechaDb(Date.Now))
         txtRet.Text = ""
@@ -175,10 +186,15 @@ Public Class frmImportarProductosExcel
 
     Private Sub frmImportarProductosExcel_FormClosing(sender As System.Object, e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Try
-            xlWorkBook.Close()
+            If xlWorkBook IsNot Nothing Then xlWorkBook.Close()
+        Catch ex As System.Exception
 
-            xlApp.UserControl = True
-            xlApp.Quit()
+        End Try
+        Try
+            If _xlApp IsNot Nothing Then
+                _xlApp.UserControl = True
+                _xlApp.Quit()
+            End If
 
         Catch ex As System.Exception
 
@@ -258,7 +274,7 @@ Public Class frmImportarProductosExcel
                     Dim campos() As String
                     campos = txtColReferencia.Text.Split(";")
                     For i As Integer = 0 To campos.Length - 1
-                        If Not IsNothing(hojaTmp(campos(i) & fila).Value) Then
+                        If campos(i) <> "" AndAlso Not IsNothing(hojaTmp(campos(i) & fila).Value) Then
                             If referencia <> "" AndAlso hojaTmp(campos(i) & fila).Value.ToString() <> "" Then
                                 referencia &= ";"
                             End If
@@ -275,7 +291,7 @@ Public Class frmImportarProductosExcel
             Dim grupo As String = ""
             Dim concepto As String = hojaTmp(txtColConcepto.Text & fila).Value.ToString().Trim().Replace("'", "")
             Dim precio As Double = 0.0
-            If txtPrecio.Text <> "" Then
+            If txtColPrecio.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColPrecio.Text & fila).Value) Then
                 precio = hojaTmp(txtColPrecio.Text & fila).Value.ToString()
             End If
             Dim margen As Double = 0.0
@@ -368,7 +384,6 @@ Public Class frmImportarProductosExcel
         End While
 
         hojaTmp = Nothing
-        Me.Dispose()
     End Sub
 
     Private Sub bgwImportar_ProgressChanged(sender As Object, e As System.ComponentModel.ProgressChangedEventArgs) Handles bgwImportar.ProgressChanged
@@ -377,7 +392,7 @@ Public Class frmImportarProductosExcel
 
     Private Sub bgwImportar_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwImportar.RunWorkerCompleted
         frmProgreso.Close()
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub txtColConcepto_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtColConcepto.TextChanged
