@@ -231,9 +231,10 @@ Partial Public Class frmInformBs
                 .Items(.Items.Count - 1).SubItems.Add("")
                 Dim x As Integer = .Items.Count - 1
                 For i = 0 To tablaCuenta.Rows.Count - 1
-                    ' Only accounts with a positive total are listed and counted. If the table has
-                    ' rows but none is positive, the heading is still shown, with 0.
-                    If tablaCuenta.Rows(i).Item("total") > 0 Then
+                    ' Only accounts with a non-zero total are listed and counted, except a credit
+                    ' 5523 or 5524, which the liabilities section IV lists instead. If no row
+                    ' qualifies, the heading is still shown, with 0.
+                    If tablaCuenta.Rows(i).Item("total") > 0 OrElse (tablaCuenta.Rows(i).Item("total") < 0 AndAlso tablaCuenta.Rows(i).Item("cuenta") <> "5523" AndAlso tablaCuenta.Rows(i).Item("cuenta") <> "5524") Then
                         .Items.Add(.Items.Count + 1)
                         .Items(.Items.Count - 1).Font = _cursiva
                         .Items(.Items.Count - 1).SubItems.Add("    (" & tablaCuenta.Rows(i).Item("cuenta") & ") " & tablaCuenta.Rows(i).Item("descripcion"))

@@ -366,6 +366,36 @@ Public Class ModelosTests
         End Try
     End Sub
 
+    ' Inversión a corto plazo en una empresa del grupo (5303) con su deterioro (593, acreedor) y una
+    ' cuenta con una asociada (5523) acreedora: el deterioro resta en el activo y la 5523 va solo al
+    ' pasivo, así que activo y pasivo suman lo mismo.
+    <Fact>
+    Public Sub BalanceDeSituacionRestaElDeterioroDeInversionesDelGrupo()
+        PruebasBd.Empresa("balancegrupo")
+        For Each orden In {"CREATE TABLE cont_cuentas (cuenta VARCHAR(3), descripcion VARCHAR(100))",
+                           "CREATE TABLE cont_subcuentas (id INT PRIMARY KEY, subcuenta VARCHAR(15))",
+                           "CREATE TABLE cont_asientos (id INT PRIMARY KEY, fecha DATE, origen VARCHAR(30), idactividad INT)",
+                           "CREATE TABLE cont_apuntes (idasiento INT, idsubcuenta INT, importe DECIMAL(12,2))",
+                           "INSERT INTO cont_subcuentas VALUES (1, '57200000'), (2, '53030000'), (3, '59300000'), (4, '55230000'), (5, '10000000'), (6, '69800000')",
+                           "INSERT INTO cont_asientos VALUES (1, '2026-03-01', 'Apertura', 0)",
+                           "INSERT INTO cont_apuntes VALUES (1, 1, 800), (1, 2, 1000), (1, 3, -100), (1, 4, -300), (1, 5, -1500), (1, 6, 100)"}
+            PruebasBd.Sql(orden)
+        Next
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
+        Try
+            Dim frm = formulario("frmInformBs", "txtDesdeFecha=01/01|lbDesdeEjercicio=/2026|txtHastaFecha=31/12|lbHastaEjercicio=/2026")
+            frm.cargarListado()
+            Dim control = Function(nombre As String) frm.GetType().GetProperty(nombre, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
+            ' Activo: 800 en bancos y 900 de inversiones (1000 menos 100); pasivo: 1500 de capital,
+            ' 300 de la 5523 y -100 de resultado.
+            Assert.Equal({FormatNumber(1700), FormatNumber(1700)}, {control("lbTotalActivo").Text, control("lbTotalPasivo").Text})
+            frm.Dispose()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
+    End Sub
+
     ' Resumen anual del IVA sobre la base común y la de empresa que crea el propio programa, con
     ' una venta de 1000 al 21 %.
     <Fact>
