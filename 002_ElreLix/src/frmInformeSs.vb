@@ -25,6 +25,7 @@ Public Class frmInformeSs
     ''' </summary>
     Sub cargarListado()
         ' Formatamos fechas
+        If Not IsDate(txtDesdeFecha.Text & lbDesdeEjercicio.Text) OrElse Not IsDate(txtHastaFecha.Text & lbHastaEjercicio.Text) Then Exit Sub
         Dim fechaDesde As String = formatoFechaDb(CDate(txtDesdeFecha.Text & lbDesdeEjercicio.Text))
         Dim fechaHasta As String = formatoFechaDb(CDate(txtHastaFecha.Text & lbHastaEjercicio.Text))
 
