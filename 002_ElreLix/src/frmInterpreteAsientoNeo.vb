@@ -85,7 +85,9 @@ Public Class frmInterpreteAsientoNeo
                 txtConceptoSubcuenta.Text = subcuenta.ConceptoSubcuenta
                 ' The document type comes from the subcuenta and decides both the CIF query and
                 ' the default counterpart.
+                Dim recargarOperaciones As Boolean = IsNothing(tbOperaciones) OrElse txtTipoDocumento.Text <> subcuenta.TipoDocumento
                 txtTipoDocumento.Text = subcuenta.TipoDocumento
+                If recargarOperaciones Then cargarTipos_operacion()
 
                 Try
                     Select Case txtTipoDocumento.Text
@@ -165,10 +167,11 @@ Public Class frmInterpreteAsientoNeo
                     Dim tbModelos As String = subcuenta.Modelos
 
                     'Rellenar
+                    ' Every value is written to Items(0), so the list is cleared first. No row is
+                    ' proposed when no counterpart was found above.
+                    lvDesgloseAsiento.Items.Clear()
+                    If Not IsNothing(contrapartida) Then
                     With lvDesgloseAsiento
-                        ' Every value is written to Items(0), so the list is expected to be empty
-                        ' here. contrapartida must be set by one of the branches above, because it
-                        ' is read without a check.
                         .Items.Add(contrapartida.Id)
                         .Items(0).SubItems.Add("(" & contrapartida.Subcuenta & ") " & contrapartida.ConceptoSubcuenta)
                         ' Requires tbOperaciones to be loaded by cargarTipos_operacion and to
@@ -189,6 +192,7 @@ Public Class frmInterpreteAsientoNeo
                         .Items(0).SubItems.Add("")
                         .Items(0).SubItems.Add(tbModelos)
                     End With
+                    End If
                 End If
                 txtFecha.Focus()
             Else
