@@ -29,6 +29,7 @@ Public Class frmLegalicacion
             MsgBox("Ponga la ruta del fichero a generar", MsgBoxStyle.Information, "Aviso")
             Exit Sub
         End If
+        If bgwLegalizacion.IsBusy Then Exit Sub
         frmProgreso.Show()
         ' Maximum is set before the worker starts so that every progress report arrives against
         ' the final range.
@@ -68,6 +69,7 @@ Public Class frmLegalicacion
     Private Sub bgwLegalizacion_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwLegalizacion.RunWorkerCompleted
         ' Runs on the UI thread and closes the progress form whether generation finished or threw.
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Critical, "Error")
     End Sub
 #Region "Generar Libros Excel"
     Private Sub generarLibrosExcel(bgwLegalizacion As BackgroundWorker)
