@@ -25,22 +25,30 @@ Public Class frmLegalizacionNeo
             Exit Sub
         End If
 
+        If bgwLegalizacion.IsBusy Then Exit Sub
+
         frmProgreso.Show()
         frmProgreso.pbProceso.Maximum = 112
-        bgwLegalizacion.RunWorkerAsync(RWEMPRESA)
+        bgwLegalizacion.RunWorkerAsync(New Object() {RWEMPRESA, rbLibros.Checked, rbCuentas.Checked, udEjercicio.Value, txtFechaJunta.Text, txtRutaFichero.Text})
 
     End Sub
 
     Private Sub bgwLegalizacion_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwLegalizacion.DoWork
 
-        Dim rwEmp As DataRow = e.Argument
+        Dim args As Object() = CType(e.Argument, Object())
+        Dim rwEmp As DataRow = CType(args(0), DataRow)
+        Dim libros As Boolean = CBool(args(1))
+        Dim cuentas As Boolean = CBool(args(2))
+        Dim ejercicio As Decimal = CDec(args(3))
+        Dim fechaJunta As String = CStr(args(4))
+        Dim ruta As String = CStr(args(5))
         ' Runs the branch of the first checked option; the book register starts checked, and the
         ' meeting date is only passed on for annual accounts.
         Select Case True
-            Case rbLibros.Checked
-                modRegistroLibros.generar(rwEmp, udEjercicio.Value, txtRutaFichero.Text, bgwLegalizacion)
-            Case rbCuentas.Checked
-                modCuentasAnuales.generar(rwEmp, udEjercicio.Value, txtFechaJunta.Text, txtRutaFichero.Text, bgwLegalizacion)
+            Case libros
+                modRegistroLibros.generar(rwEmp, ejercicio, ruta, bgwLegalizacion)
+            Case cuentas
+                modCuentasAnuales.generar(rwEmp, ejercicio, fechaJunta, ruta, bgwLegalizacion)
         End Select
 
     End Sub
@@ -53,6 +61,10 @@ Public Class frmLegalizacionNeo
 
         ' Raised whether DoWork finished or threw, so the progress window closes in both cases.
         frmProgreso.Close()
+
+        If e.Error IsNot Nothing Then
+            MsgBox("No se ha podido generar el fichero: " & e.Error.Message, vbCritical, "Error")
+        End If
 
     End Sub
 
