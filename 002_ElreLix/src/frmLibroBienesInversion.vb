@@ -61,14 +61,14 @@ Public Class frmLibroBienesInversion
                 total_re += RE
                 total_ret += Retencion
             Next
-            txtTotalBases.Text = FormatNumber(total_base)
-            txtTotalIvas.Text = FormatNumber(total_iva)
-            txtTotalRecargos.Text = FormatNumber(total_re)
-            txtTotalretenciones.Text = FormatNumber(total_ret)
-            txtTotalTotales.Text = FormatNumber(total_base + total_iva + total_re + total_ret)
 
             lvListado.Items(lvListado.Items.Count - 1).EnsureVisible()
         End If
+        txtTotalBases.Text = FormatNumber(total_base)
+        txtTotalIvas.Text = FormatNumber(total_iva)
+        txtTotalRecargos.Text = FormatNumber(total_re)
+        txtTotalretenciones.Text = FormatNumber(total_ret)
+        txtTotalTotales.Text = FormatNumber(total_base + total_iva + total_re + total_ret)
     End Sub
     Private Sub lvListado_Click(sender As Object, e As EventArgs) Handles lvListado.Click
         Try
@@ -179,6 +179,7 @@ Public Class frmLibroBienesInversion
     Private Sub lvListado_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lvListado.SelectedIndexChanged
         If lvListado.SelectedItems.Count <> 0 Then
             Dim diario As Integer = lvListado.SelectedItems(0).Text
+            lbid.Text = lvListado.SelectedItems(0).Text
             If RWEMPRESA("bloquearCotejados") <> False Then
                 Dim tablaApuntes As DataTable = consultar("SELECT * FROM cont_apuntes WHERE idasiento = " & diario & " AND idcontejo<>0", bdEmpresaServer)
                 If tablaApuntes.Rows.Count > 0 Then
