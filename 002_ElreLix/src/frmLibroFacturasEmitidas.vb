@@ -221,6 +221,13 @@ Public Class frmLibroFacturasEmitidas
             ' Scrolls to the last row, which is the newest entry under the default date order.
             lvListado.Items(lvListado.Items.Count - 1).EnsureVisible()
             lbRegistros.Text = filtrado.Rows.Count & " registros"
+        Else
+            txtTotalBases.Text = FormatNumber(0)
+            txtTotalIvas.Text = FormatNumber(0)
+            txtTotalRecargos.Text = FormatNumber(0)
+            txtTotalretenciones.Text = FormatNumber(0)
+            txtTotalTotales.Text = FormatNumber(0)
+            lbRegistros.Text = filtrado.Rows.Count & " registros"
         End If
     End Sub
 
@@ -437,6 +444,8 @@ Public Class frmLibroFacturasEmitidas
                             Dim idcotejo As Integer = dtAsiento.Rows(i).Item("idcontejo")
                             If RWEMPRESA("bloquearCotejados") AndAlso idcotejo <> 0 Then
                                 MsgBox("No se puede eliminar ya que hay apuntes cotejados", MsgBoxStyle.Information, "Aviso")
+                                cargarListado()
+                                frmProgreso.Close()
                                 Exit Sub
                             ElseIf idcotejo <> 0 Then
                                 ' This clears the match id on every line sharing it, so the
