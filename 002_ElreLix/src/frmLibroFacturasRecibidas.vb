@@ -446,7 +446,7 @@ Public Class frmLibroFacturasRecibidas
         Dim i As Integer = 0
         For i = 0 To lvListado.Items.Count - 1
             Dim idAsiento As Integer = lvListado.Items(i).Text
-            Dim archivo As String = "https://archivo.example/archivo/emp_46/2023/gastos/factura_" & idAsiento & ".pdf"
+            Dim archivo As String = RWCONTROL("webservice") & "/archivo/emp_" & IDEMPRESAACTIVA & "/" & frmListadoLibros.udEjercicio.Value & "/gastos/factura_" & idAsiento & ".pdf"
 
             Dim request As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(archivo)
             request.Method = "HEAD"
@@ -462,7 +462,12 @@ Public Class frmLibroFacturasRecibidas
                 End If
 
             Catch ex As System.Net.WebException
-
+                Dim respuestaError As System.Net.HttpWebResponse = TryCast(ex.Response, System.Net.HttpWebResponse)
+                If respuestaError Is Nothing OrElse respuestaError.StatusCode <> Net.HttpStatusCode.NotFound Then
+                    If respuestaError IsNot Nothing Then respuestaError.Close()
+                    Continue For
+                End If
+                respuestaError.Close()
             End Try
             execSql("UPDATE cont_asientos SET pdf=False WHERE id=" & idAsiento & " ", bdEmpresaServer)
         Next
