@@ -22,7 +22,7 @@ Public Class frmLibroGastos
             Else
                 filtroTexto = "%"
             End If
-            filtrado = consultar("SELECT cont_asientos.id, cont_asientos.fecha, cont_asientos.documento, cont_apuntes.concepto, cont_apuntes.importe, cont_apuntes.iva, cont_apuntes.re, cont_apuntes.ret, cont_apuntes.modelos FROM cont_asientos JOIN cont_apuntes ON cont_asientos.id=cont_apuntes.idasiento JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id WHERE cont_asientos.fecha BETWEEN '" & frmListadoLibros.filtradoFechaDesde & "' AND '" & frmListadoLibros.filtradoFechaHasta & "' AND cont_subcuentas.subcuenta LIKE '6%' " & actividadFiltro & " AND cont_asientos.origen<>'Apertura' And cont_asientos.documento Like '" & filtroTexto & "' " & sqlOrden, bdEmpresaServer)
+            filtrado = consultar("SELECT cont_asientos.id, cont_asientos.fecha, cont_asientos.documento, cont_apuntes.concepto descripcion, cont_apuntes.importe, cont_apuntes.iva, cont_apuntes.re, cont_apuntes.ret, cont_apuntes.modelos, cont_subcuentas.concepto FROM cont_asientos JOIN cont_apuntes ON cont_asientos.id=cont_apuntes.idasiento JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id WHERE cont_asientos.fecha BETWEEN '" & frmListadoLibros.filtradoFechaDesde & "' AND '" & frmListadoLibros.filtradoFechaHasta & "' AND cont_subcuentas.subcuenta LIKE '6%' " & actividadFiltro & " AND cont_asientos.origen<>'Apertura' And cont_asientos.documento Like '" & filtroTexto & "' " & sqlOrden, bdEmpresaServer)
         End If
         If opNombre.Checked Then
             If txtTipoBusqueda.Text = "orden alfabetico" Then
@@ -123,6 +123,13 @@ Public Class frmLibroGastos
             txtTotalTotales.Text = FormatNumber(totalBases + totalIvas + totalRecargos + totalRetenciones)
             lvListado.Items(lvListado.Items.Count - 1).EnsureVisible()
             lbRegistros.Text = filtrado.Rows.Count & " registros"
+        Else
+            txtTotalBases.Text = FormatNumber(0)
+            txtTotalIvas.Text = FormatNumber(0)
+            txtTotalRecargos.Text = FormatNumber(0)
+            txtTotalretenciones.Text = FormatNumber(0)
+            txtTotalTotales.Text = FormatNumber(0)
+            lbRegistros.Text = filtrado.Rows.Count & " registros"
         End If
     End Sub
 
@@ -196,7 +203,7 @@ Public Class frmLibroGastos
     Friend Sub seleccionarMes()
         If frmListadoLibros.filtradoMes = "" Then
             txtDesdeFecha.Text = CDate(frmListadoLibros.filtradoFechaDesde).ToShortDateString.Replace(lbDesdeEjercicio.Text, "")
-            txtHastaFecha.Text = CDate(frmListadoLibros.filtradoFechaHasta).ToShortDateString.Replace(lbDesdeEjercicio.Text, "")
+            txtHastaFecha.Text = CDate(frmListadoLibros.filtradoFechaHasta).ToShortDateString.Replace(lbHastaEjercicio.Text, "")
         Else
             FECHASDEMES(txtMes, txtDesdeFecha, txtHastaFecha, frmListadoLibros.udEjercicio.Value)
         End If

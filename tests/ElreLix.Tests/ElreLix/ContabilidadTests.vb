@@ -119,6 +119,22 @@ Public Class ContabilidadTests
         Assert.Equal({1, 3}, filas)
     End Sub
 
+    ' Libro de gastos buscando por número: las tres compras del ejercicio, cada una con su subcuenta.
+    <Fact>
+    Public Sub LibroDeGastosBuscaPorNumero()
+        Facturas()
+        Dim filas As New List(Of String)
+        Libros(1801, Sub(f)
+                         Pulsar(f, "btnGastos")
+                         Dim gastos = DirectCast(Miembro(f, "PnLibro"), Panel).Controls(0)
+                         Miembro(gastos, "opNumero").Checked = True
+                         Miembro(gastos, "opNombre").Checked = False
+                         Llamar(gastos, "cargarListado")
+                         filas.AddRange(DirectCast(Miembro(gastos, "lvListado"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text & "|" & i.SubItems(3).Text))
+                     End Sub)
+        Assert.Equal({"R-1|Servicios profesionales", "R-2|Servicios profesionales", "R-3|Compras"}, filas)
+    End Sub
+
     ' El resumen del Excel: una fila por tipo de IVA y otra por retención, y el TOTAL debajo de todas.
     <Fact>
     Public Sub ExcelDeFacturasRecibidasSumaElTotal()
