@@ -102,7 +102,7 @@ Public Class frmLiquidarCuenta
         If txtSubCuentaContrapartida.Text <> "" Then
             txtSubCuentaContrapartida.Text = formatoCuentaContable(txtSubCuentaContrapartida.Text)
             cargarSubCuentaDestino()
-            If txtSubCuentaContrapartida.Text = "" Then
+            If txtDescripcionCuentaContrapartida.Text = "" Then
 
                 If MsgBox("Cuenta no encontrada, ¿Desea crearla?", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Aviso") = MsgBoxResult.Yes Then
                     With frmEditarSubCuenta
@@ -122,6 +122,7 @@ Public Class frmLiquidarCuenta
         ' The id label is only filled when the counterpart code was found in cont_subcuentas, so
         ' an unknown account starts no work.
         If lbIdSubCuentaContrapartida.Text <> "" Then  'Compruebo si la subcuenta esta creada
+            If bgwSubcuentas.IsBusy Then Exit Sub
 
             'Mostramos el formulario de progreso y me mantengo a la espera de los datos leidos por base de datos
             frmProgreso.Show()
@@ -129,28 +130,35 @@ Public Class frmLiquidarCuenta
             frmProgreso.pbProceso.Maximum = lvListado.Items.Count
 
             'Llamo al subproceso encargado de traspasar las subcuentas
-            bgwSubcuentas.RunWorkerAsync()
+            Dim filas As New List(Of String())
+            For Each item As ListViewItem In lvListado.Items
+                filas.Add(New String() {item.Text, item.SubItems(3).Text})
+            Next
+            bgwSubcuentas.RunWorkerAsync(New Object() {lbIdSubCuentaContrapartida.Text, lbIdActividad.Text, lbEjercicio.Text, filas})
 
         End If
 
     End Sub
 
     Private Sub bgwSubcuentas_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles bgwSubcuentas.DoWork
-        Dim idSubcuentaContrapartida As Integer = lbIdSubCuentaContrapartida.Text
-        Dim idActividad As Integer = Me.lbIdActividad.Text
+        Dim args As Object() = CType(e.Argument, Object())
+        Dim idSubcuentaContrapartida As Integer = CInt(args(0))
+        Dim idActividad As Integer = CInt(args(1))
+        Dim ejercicio As String = CStr(args(2))
+        Dim filas As List(Of String()) = CType(args(3), List(Of String()))
 
-        For i = 0 To lvListado.Items.Count - 1
+        For i = 0 To filas.Count - 1
             'Obtenemos el saldo de la cuenta marcada
-            Dim saldoSubcuenta As String = lvListado.Items(i).SubItems(3).Text
+            Dim saldoSubcuenta As String = filas(i)(1)
             ' Rows whose balance column is empty get no entry.
             If saldoSubcuenta <> "" Then
                 ' Each ledger row becomes one journal entry with two lines that cancel out: the
                 ' sub-account is posted minus its balance and the counterpart plus it, so the
                 ' entry sums to zero.
-                Dim idsubcuenta As Integer = lvListado.Items(i).Text
+                Dim idsubcuenta As Integer = CInt(filas(i)(0))
                 ' The entry is dated on the latest existing entry date for this sub-account within
                 ' the year in lbEjercicio (Y-01-01 to Y-12-31) and this activity.
-                Dim fechaApunte As String = formatoFechaDb(consultar("SELECT MAX(cont_asientos.fecha) maxFecha FROM cont_apuntes JOIN cont_asientos ON cont_apuntes.idasiento=cont_asientos.id WHERE cont_apuntes.idsubcuenta=" & idsubcuenta & " And cont_asientos.fecha Between '" & Me.lbEjercicio.Text & "-01-01' And '" & Me.lbEjercicio.Text & "-12-31' AND cont_asientos.idactividad=" & idActividad & "", bdEmpresaServer).Rows(0)("maxFecha"))
+                Dim fechaApunte As String = formatoFechaDb(consultar("SELECT MAX(cont_asientos.fecha) maxFecha FROM cont_apuntes JOIN cont_asientos ON cont_apuntes.idasiento=cont_asientos.id WHERE cont_apuntes.idsubcuenta=" & idsubcuenta & " And cont_asientos.fecha Between '" & ejercicio & "-01-01' And '" & ejercicio & "-12-31' AND cont_asientos.idactividad=" & idActividad & "", bdEmpresaServer).Rows(0)("maxFecha"))
 
                 execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, orden, idusuario, registro) VALUES ( '" & fechaApunte & "', '', 0, " & idActividad & ", 1, " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "') ", bdEmpresaServer)
                 ' The new entry's id is taken as the highest id owned by the active user, so this
@@ -160,7 +168,7 @@ Public Class frmLiquidarCuenta
                 'Creamos el apunte del asiento
                 execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta,  concepto, importe) VALUES (" & idAsiento & ", " & idsubcuenta & ",  'LIQUIDACION DE CUENTA CONTABLE', '" & formatoDecimalDb(-saldoSubcuenta) & "') ", bdEmpresaServer)
                 'Creamos el apunte de cuenta de destino del asiento
-                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta,  concepto, importe) VALUES (" & idAsiento & ", " & Me.lbIdSubCuentaContrapartida.Text & ",  'LIQUIDACION DE CUENTA CONTABLE', '" & formatoDecimalDb(CDbl(saldoSubcuenta)) & "') ", bdEmpresaServer)
+                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta,  concepto, importe) VALUES (" & idAsiento & ", " & idSubcuentaContrapartida & ",  'LIQUIDACION DE CUENTA CONTABLE', '" & formatoDecimalDb(CDbl(saldoSubcuenta)) & "') ", bdEmpresaServer)
                 ' Reports the row count done, not a percentage, to match the bar's Maximum set to
                 ' the item count. Rows skipped for an empty balance report nothing, so the bar can
                 ' jump.
@@ -177,6 +185,9 @@ Public Class frmLiquidarCuenta
     Private Sub bgwTraspaso_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwSubcuentas.RunWorkerCompleted
         'Cerramos el form de progreso y lo liberamos
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical, "Error")
+        End If
         Me.Dispose()
     End Sub
 
