@@ -74,8 +74,8 @@ Public Class frmLiquidarSaldoContable
     End Sub
 
     Private Sub aceptar()
-        ' With no amount nothing is recorded and the dialog stays open.
-        If txtImporte.Text <> "" Then
+        ' With no amount or no counterpart account nothing is recorded and the dialog stays open.
+        If txtImporte.Text <> "" AndAlso lbIdSubCuentaContrapartida.Text <> "" Then
 
             Dim cuentaPri As Integer
             Dim cuentaSec As Integer
