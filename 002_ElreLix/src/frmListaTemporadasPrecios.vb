@@ -9,6 +9,7 @@ Public Class frmListaTemporadasPrecios
         Dim dtbTemporadas As DataTable = consultar("SELECT * FROM hpd_temporadas WHERE idtipo=" & lbIdTipo.Text & " ORDER BY inicio", bdEmpresaServer)
 
         lvListado.Items.Clear()
+        lbIdTemporada.Text = ""
         For i As Integer = 0 To dtbTemporadas.Rows.Count - 1
             lvListado.Items.Add(dtbTemporadas.Rows(i).Item("id"))
             ' Only day and month come from the stored dates; the current year is always appended,
@@ -86,6 +87,7 @@ Public Class frmListaTemporadasPrecios
         lvTipos.Height = 211
         pnEditarTipo.Visible = False
         limpiarTipo()
+        cargarTipos()
 
     End Sub
 
@@ -127,9 +129,9 @@ Public Class frmListaTemporadasPrecios
         If MsgBox("Seguro que desea eliminar tipo seleccionado", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Pregunta") = MsgBoxResult.Yes Then
             execSql("DELETE FROM hpd_tipos WHERE id=" & lbIdTipo.Text.ToString, bdEmpresaServer)
         End If
-        cargarTipos()
-        ' This runs after cargarTipos, so lbIdTipo ends empty and the next accept inserts.
+        ' This runs before cargarTipos, which then points lbIdTipo at the first type by name.
         limpiarTipo()
+        cargarTipos()
     End Sub
     Private Sub cargarTipos()
         Dim dtbTipos As DataTable = consultar("SELECT * FROM hpd_tipos ORDER BY tipo", bdEmpresaServer)

@@ -202,6 +202,29 @@ Public Class HospedajeTallerTests
         Assert.Equal({"2", "1"}, noches.ToArray())
     End Sub
 
+    ' En las temporadas, «añadir tipo» y luego «cancelar» dejan elegido un tipo, y la temporada
+    ' nueva se guarda en él.
+    <Fact>
+    Public Sub TemporadaNuevaTrasCancelarUnTipo()
+        empresa("hpd_temporadas")
+        PruebasBd.Sql("INSERT INTO hpd_tipos (id, tipo) VALUES (1, 'Doble')")
+        EnSta(Sub()
+                  Dim listado As New ElreLix.frmListaTemporadasPrecios
+                  listado.Show()
+                  Pulsar(listado, "btnAñadirTipo")
+                  Pulsar(listado, "btnCancelarPartida")
+                  Dialogo("frmEditarTemporadasPrecios", Sub(f)
+                                                            C(Of ComboBox)(f, "txtTemporada").Text = "Verano"
+                                                            C(Of TextBox)(f, "txtFechaInicio").Text = "01/07/" & Date.Today.Year
+                                                            C(Of TextBox)(f, "txtFechaFin").Text = "31/08/" & Date.Today.Year
+                                                            C(Of TextBox)(f, "txtPrecio").Text = "60"
+                                                            Pulsar(f, "btnAceptar")
+                                                        End Sub, Sub() Pulsar(listado, "btnAñadirTemporada"))
+                  listado.Dispose()
+              End Sub)
+        Assert.Equal({"1|Verano|1"}, Filas("SELECT idtipo, temporada, inicio='2000-07-01' FROM hpd_temporadas"))
+    End Sub
+
     ' Un huésped entrado y no comunicado: las avisos de la ventana principal traen el parte de
     ' viajeros al ministerio, que se abre con las entradas de su local, y el de frmEditarParteViajeros.
     <Fact>
