@@ -47,7 +47,7 @@ WHERE ing_albaranes.fecha BETWEEN '" & fechaDesde & "' And '" & fechaHasta & "' 
 ORDER BY ing_albaranes.fecha, ing_albaranes.numero", bdEmpresaServer)
 
         lvListado.Items.Clear()
-        ' lbid holds the id that modificar and eliminar act on; after every reload it points to
+        ' lbid holds the id of the last clicked row; after every reload it points to
         ' the first row until a row is clicked.
         If tbAlbaranes.Rows.Count > 0 Then lbid.Text = tbAlbaranes.Rows(0)("id")
 
@@ -177,7 +177,7 @@ ORDER BY ing_albaranes.fecha, ing_albaranes.numero", bdEmpresaServer)
             Dim index As Integer = lvListado.SelectedIndices(0)
             With frmEditarAlbaranMecanica
                 .Text = "Modificar albaran"
-                .lbid.Text = lbid.Text
+                .lbid.Text = lvListado.Items(index).Text
                 .cargarActividades(txtActividad.SelectedValue)
                 CargarComboIvas(.txtIvaPartida, Date.Now, "")
                 .chBloqueo.Visible = True
@@ -204,6 +204,8 @@ ORDER BY ing_albaranes.fecha, ing_albaranes.numero", bdEmpresaServer)
         eliminar()
     End Sub
     Sub eliminar()
+        If lvListado.SelectedItems.Count = 0 Then Exit Sub
+        lbid.Text = lvListado.SelectedItems(0).Text
         If MsgBox("¿Seguro que deseas eliminar el albaran seleccionado?", vbQuestion + vbYesNo, "Pregunta") = vbYes Then
             ' The note is only flagged as binned, and sincronizado records when that happened.
             execSql("UPDATE ing_albaranes SET papelera=True, sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbid.Text & "", bdEmpresaServer)
