@@ -198,6 +198,8 @@ Public Class frmListadoAlmacen
             n = lvListado.SelectedIndices(0)
         End If
 
+        If lvListado.Items.Count = 0 Then Exit Sub
+
         ' lbDestino, set by the calling form, chooses which form receives the material. Any other
         ' value opens the product history instead.
         Select Case lbDestino.Text
