@@ -26,8 +26,8 @@ Public Class frmListadoAsientos
         Dim idasiento As Integer
         ' The day/month text is joined with the "/year" label, e.g. "01/01" & "/2015" gives
         ' "01/01/2015".
-        Dim desde As String = formatoFechaDb(CDate(Me.txtDesdeFecha.Text & Me.lbDesdeEjercicio.Text))
-        Dim hasta As String = formatoFechaDb(CDate(Me.txtHastaFecha.Text & Me.lbHastaEjercicio.Text))
+        Dim desde As String = formatoFechaDb(CDate(If(Me.txtDesdeFecha.Text = "", "01/01", Me.txtDesdeFecha.Text) & Me.lbDesdeEjercicio.Text))
+        Dim hasta As String = formatoFechaDb(CDate(If(Me.txtHastaFecha.Text = "", "31/12", Me.txtHastaFecha.Text) & Me.lbHastaEjercicio.Text))
         Dim importeDesde As String
         If Me.txtImporteDesde.Text <> "" Then
             importeDesde = formatoDecimalDb(Me.txtImporteDesde.Text)
@@ -62,6 +62,7 @@ Public Class frmListadoAsientos
         Me.lvListado.Items.Clear()
         Me.lbSaldoDebe.Text = ""
         Me.lbSaldoHaber.Text = ""
+        Me.lbidAsiento.Text = ""
         If filtrado.Rows.Count <> 0 Then
             ' The first row's entry becomes the current one, so Modificar and Eliminar have a
             ' target before the user selects anything.
@@ -285,7 +286,7 @@ Public Class frmListadoAsientos
     Private Sub eliminarAsiento()
         ' permisoEscritura(1) is the write flag; the add, lock and delete paths all check it.
         If permisoEscritura(1) Then
-            If MsgBox("¿Seguro que deseas eliminar el asiento seleccionado?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Pregunta") = MsgBoxResult.Yes Then
+            If Me.lbidAsiento.Text <> "" AndAlso MsgBox("¿Seguro que deseas eliminar el asiento seleccionado?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Pregunta") = MsgBoxResult.Yes Then
                 Dim dt As DataTable = consultar("SELECT * FROM cont_apuntes  WHERE idasiento=" & Me.lbidAsiento.Text & "", bdEmpresaServer)
                 For i = 0 To dt.Rows.Count - 1
                     ' Cotejo links are undone first on every line sharing the same cotejo id,
@@ -539,11 +540,12 @@ Public Class frmListadoAsientos
         ' Starting at id 0 with both totals 0 lets the first row pass the comparison and simply
         ' open the first group.
         Dim idasiento As Integer = 0
-        For i = 0 To Me.lvListado.Items.Count - 1
+        Dim filas As List(Of String()) = e.Argument
+        For i = 0 To filas.Count - 1
             ' Each entry's debit and credit are summed from the displayed Debe and Haber texts
             ' (subitems 5 and 6). A group ends whenever the entry id in subitem 1 changes, so only
             ' adjacent lines count as one entry.
-            Dim idasientoNuevo As Integer = Me.lvListado.Items(i).SubItems(1).Text
+            Dim idasientoNuevo As Integer = filas(i)(0)
             If idasiento <> idasientoNuevo Then
                 ' Both totals are rounded through FormatNumber before comparing, so float noise
                 ' does not flag a balanced entry. For example, 0.1 + 0.2 gives
@@ -555,24 +557,24 @@ Public Class frmListadoAsientos
                     Return
                 Else
                     idasiento = idasientoNuevo
-                    If Me.lvListado.Items(i).SubItems(5).Text <> "" Then
-                        saldoDebe = Me.lvListado.Items(i).SubItems(5).Text
+                    If filas(i)(1) <> "" Then
+                        saldoDebe = filas(i)(1)
                     Else
                         saldoDebe = 0
                     End If
-                    If Me.lvListado.Items(i).SubItems(6).Text <> "" Then
-                        saldoHaber = Me.lvListado.Items(i).SubItems(6).Text
+                    If filas(i)(2) <> "" Then
+                        saldoHaber = filas(i)(2)
                     Else
                         saldoHaber = 0
                     End If
                 End If
 
             Else
-                If Me.lvListado.Items(i).SubItems(5).Text <> "" Then
-                    saldoDebe += Me.lvListado.Items(i).SubItems(5).Text
+                If filas(i)(1) <> "" Then
+                    saldoDebe += filas(i)(1)
                 End If
-                If Me.lvListado.Items(i).SubItems(6).Text <> "" Then
-                    saldoHaber += Me.lvListado.Items(i).SubItems(6).Text
+                If filas(i)(2) <> "" Then
+                    saldoHaber += filas(i)(2)
                 End If
             End If
             bgwDescuadre.ReportProgress(i)
@@ -671,10 +673,14 @@ Public Class frmListadoAsientos
     Private Sub lvListado_KeyDown(sender As Object, e As KeyEventArgs) Handles lvListado.KeyDown
         If permisoEscritura(1) Then
             Select Case True
-                Case e.Control And e.KeyCode = Keys.D
+                Case e.Control And e.KeyCode = Keys.D AndAlso Not bgwDescuadre.IsBusy
                     frmProgreso.Show()
                     frmProgreso.pbProceso.Maximum = Me.lvListado.Items.Count
-                    bgwDescuadre.RunWorkerAsync()
+                    Dim filas As New List(Of String())
+                    For Each item As ListViewItem In Me.lvListado.Items
+                        filas.Add(New String() {item.SubItems(1).Text, item.SubItems(5).Text, item.SubItems(6).Text})
+                    Next
+                    bgwDescuadre.RunWorkerAsync(filas)
                 Case e.KeyCode = Keys.Delete
                     ' The Delete key removes the entry only when the Delete button is visible, so
                     ' the cotejo lock applies here too.

@@ -324,6 +324,33 @@ Public Class ContabilidadTests
         Assert.Equal("2 cobro_factura|Falta la factura", filas & " " & String.Join(",", Consulta("SELECT CONCAT(incidencia, '|', notasincidencia) FROM cont_apuntes WHERE id=1").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())))
     End Sub
 
+    ' Listado de asientos con la fecha desde vaciada: lista desde el 1 de enero; una búsqueda sin
+    ' resultados deja sin asiento elegido (Eliminar no tiene a cuál).
+    <Fact>
+    Public Sub ListadoDeAsientosSinFechaDesdeNiAsientoElegido()
+        Preparar("asientos46", 1846, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco'), (2, '70000000', 'Ventas')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, idactividad, orden) VALUES (1, '2026-01-15', 'Apunte', 1846, 1)",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Cobro', 100, 1), (1, 1, 'Cobro', -100, 2)")
+        Dim filas As Integer, elegido As String = Nothing
+        EnSta(Sub()
+                  Miembro(Forms("frmPrincipal"), "lbId").Text = "1846"
+                  Dim f As Object = Activator.CreateInstance(Programa.GetType("ElreLix.frmListadoAsientos"))
+                  f.Show()
+                  Miembro(f, "udEjercicio").Value = 2026
+                  Llamar(f, "cargarActividades")
+                  Miembro(f, "txtDesdeFecha").Text = ""
+                  Miembro(f, "txtHastaFecha").Text = "31/12"
+                  Llamar(f, "cargarListado")
+                  filas = DirectCast(Miembro(f, "lvListado"), ListView).Items.Count
+                  Miembro(f, "txtbusca").Text = "no existe"
+                  Llamar(f, "cargarListado")
+                  elegido = Miembro(f, "lbidAsiento").Text
+                  f.Dispose()
+              End Sub)
+        Assert.Equal(2, filas)
+        Assert.Equal("", elegido)
+    End Sub
+
     ' Legalización en PDF: el diario y el inventario, como los escribe en Excel.
     <Fact>
     Public Sub LegalizacionEscribeLosLibrosEnPdf()
