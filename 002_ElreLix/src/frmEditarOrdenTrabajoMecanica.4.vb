@@ -420,19 +420,19 @@ Partial Public Class frmEditarOrdenTrabajoMecanica
     End Sub
     Private Sub calcularMaterial()
         Dim cantidad As Double
-        If txtCantidadMaterial.Text <> "" Then
+        If IsNumeric(txtCantidadMaterial.Text) Then
             cantidad = txtCantidadMaterial.Text
         Else
             cantidad = 0
         End If
         Dim precio As Double
-        If txtPrecioMaterial.Text <> "" Then
+        If IsNumeric(txtPrecioMaterial.Text) Then
             precio = txtPrecioMaterial.Text
         Else
             precio = 0
         End If
         Dim dto As Double
-        If txtDtoMaterial.Text <> "" Then
+        If IsNumeric(txtDtoMaterial.Text) Then
             dto = txtDtoMaterial.Text
         Else
             dto = 0
