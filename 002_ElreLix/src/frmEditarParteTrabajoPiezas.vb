@@ -40,12 +40,12 @@ Public Class frmEditarParteTrabajoPiezas
             Dim idPieza As Integer = dt.Rows(i).Item("idPieza")
             With lvListado
                 .Items.Add(idPieza)
-                .Items(i).SubItems.Add(dt.Rows(i).Item("concepto"))
+                .Items(i).SubItems.Add(dt.Rows(i).Item("concepto").ToString)
                 .Items(i).SubItems.Add(FormatNumber(dt.Rows(i).Item("cantidad")))
                 .Items(i).SubItems.Add(dt.Rows(i).Item("horaInicio"))
                 .Items(i).SubItems.Add(dt.Rows(i).Item("horaFin"))
                 .Items(i).SubItems.Add(dt.Rows(i).Item("total"))
-                If dt.Rows(i).Item("conceptoConfirmado") = False Then
+                If IsDBNull(dt.Rows(i).Item("conceptoConfirmado")) OrElse dt.Rows(i).Item("conceptoConfirmado") = False Then
                     .Items(i).BackColor = Color.Yellow
                 End If
             End With
@@ -389,7 +389,7 @@ Public Class frmEditarParteTrabajoPiezas
             e.Handled = True
             SendKeys.Send(":")
         End If
-        If InStr(1, "0123456789.," & Chr(8), e.KeyChar) = 0 Then
+        If InStr(1, "0123456789.,:" & Chr(8), e.KeyChar) = 0 Then
             e.KeyChar = ""
         End If
     End Sub
@@ -424,6 +424,8 @@ Public Class frmEditarParteTrabajoPiezas
         End If
         If total <> 0 Then
             lbTotalHoras.Text = FormatNumber(total)
+        Else
+            lbTotalHoras.Text = FormatNumber(0)
         End If
     End Sub
 
@@ -454,7 +456,7 @@ Public Class frmEditarParteTrabajoPiezas
         For i As Integer = 0 To dt.Rows.Count - 1
             acs.Add(dt.Rows(i)("concepto"))
         Next
-        txtConcepto.AutoCompleteCustomSource = acs
+        e.Result = acs
 
     End Sub
 
@@ -464,6 +466,9 @@ Public Class frmEditarParteTrabajoPiezas
 
 
     Private Sub bgwPiezas_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwPiezas.RunWorkerCompleted
+        If e.Error Is Nothing Then
+            txtConcepto.AutoCompleteCustomSource = CType(e.Result, AutoCompleteStringCollection)
+        End If
         Console.WriteLine("listo")
     End Sub
 

@@ -552,6 +552,26 @@ Public Class HospedajeTallerTests
         Assert.Equal({"99||" & FormatNumber(2)}, lineas)
     End Sub
 
+    ' Un parte de piezas con una línea cuyo producto ya no existe se abre, con esa línea sin
+    ' concepto y marcada para revisar.
+    <Fact>
+    Public Sub ParteDePiezasConProductoBorradoSeAbre()
+        empresa("ing_partepiezas")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO ing_partestrabajo (id, fecha, numero, idobrero) VALUES (1, CURDATE(), '1', 3)")
+        PruebasBd.Sql("INSERT INTO ing_partestrabajopiezas (id, idparte, idpieza, cantidad, total) VALUES (5, 1, 99, 2, 1.5)")
+        Dim linea = ""
+        EnSta(Sub()
+                  Dim f As New ElreLix.frmEditarParteTrabajoPiezas
+                  C(Of Label)(f, "lbid").Text = "1"
+                  Llamar(f, "cargarParte")
+                  Dim i = C(Of ListView)(f, "lvListado").Items(0)
+                  linea = i.Text & "|" & i.SubItems(1).Text & "|" & (i.BackColor = Drawing.Color.Yellow) & "|" & C(Of Label)(f, "lbTotalHoras").Text
+                  f.Dispose()
+              End Sub)
+        Assert.Equal("99||True|" & FormatNumber(1.5), linea)
+    End Sub
+
     ' Una ejecución guardada que aún no tiene tareas se abre desde su listado, con su nombre y su
     ' coste total a cero.
     <Fact>
