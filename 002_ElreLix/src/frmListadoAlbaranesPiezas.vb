@@ -44,6 +44,7 @@ Public Class frmListadoAlbaranesPiezas
         End If
         filtrado = consultar("SELECT ing_albaranesPiezas.*, CONCAT(ing_clientes.cif,'  ', ing_clientes.nombrecomercial) cliente FROM ing_albaranesPiezas JOIN ing_clientes ON ing_albaranesPiezas.idcliente=ing_clientes.id WHERE ing_albaranesPiezas.fecha BETWEEN '" & fecha1 & "' AND '" & fecha2 & "' " & filtroTexto & " " & estado & " " & sqlCliente & " AND ing_albaranesPiezas.papelera=false ORDER BY ing_albaranesPiezas.fecha, ing_albaranesPiezas.numero", bdEmpresaServer)
         lvListado.Items.Clear()
+        lbid.Text = ""
         If filtrado.Rows.Count > 0 Then
             lbid.Text = filtrado.Rows(0).Item("id")
             For i = 0 To filtrado.Rows.Count - 1
@@ -131,6 +132,8 @@ Public Class frmListadoAlbaranesPiezas
         eliminarAlbaran()
     End Sub
     Sub eliminarAlbaran()
+        If lvListado.SelectedItems.Count = 0 Then Exit Sub
+        lbid.Text = lvListado.SelectedItems(0).Text
         If MsgBox("¿Seguro que deseas eliminar el albaran seleccionado?", vbQuestion + vbYesNo, "Pregunta") = vbYes Then
             execSql("UPDATE ing_albaranesPiezas SET papelera=True, sincronizado='" & formatoFechaHoraDb(Now) & "' WHERE id=" & lbid.Text & "", bdEmpresaServer)
             lbid.Text = ""
@@ -435,7 +438,7 @@ Public Class frmListadoAlbaranesPiezas
         With Me.ofdImportarExcel
             .Filter = "Archivo de excel (*.xlsx)|*.xlsx"
             .Title = "Selecionar el archivo de excel para extraer datos"
-            .ShowDialog()
+            If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             If .FileName <> "" Then
                 archivo = Me.ofdImportarExcel.FileName
                 frmProgreso.Show()
@@ -462,8 +465,15 @@ Public Class frmListadoAlbaranesPiezas
         xlApp.Quit() 'Cerrar Documento
         Marshal.ReleaseComObject(xlWorkSheet) 'Eliminar objeto
         xlWorkSheet = Nothing
+        Marshal.ReleaseComObject(xlWorkBook)
+        xlWorkBook = Nothing
+        Marshal.ReleaseComObject(_xlApp)
+        _xlApp = Nothing
         GC.Collect() 'Recolectar basura
         GC.WaitForPendingFinalizers() 'Liberar todos los objetos marcados
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, vbExclamation, "Aviso")
+        End If
         cargarListado()
         frmProgreso.Close()
     End Sub
