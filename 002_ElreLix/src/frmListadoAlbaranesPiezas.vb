@@ -100,6 +100,7 @@ Public Class frmListadoAlbaranesPiezas
     Sub modificarAlbaran()
         If lvListado.SelectedItems.Count = 0 Then Exit Sub
         Dim indice As Integer = lvListado.SelectedIndices(0)
+        lbid.Text = lvListado.Items(indice).Text
 
 
         If lbid.Text <> "" Then
