@@ -8,7 +8,7 @@ Partial Public Class frmEditarPartidasPresupuestoEx
     Sub calcularPartida()
         Dim cantidad As Double
         If txtCantidad.Text <> "" Then
-            cantidad = CDbl(txtCantidad.Text)
+            Double.TryParse(txtCantidad.Text, cantidad)
         End If
 
         Dim precio As Double
