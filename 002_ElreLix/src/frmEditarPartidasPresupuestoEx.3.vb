@@ -446,7 +446,7 @@ Partial Public Class frmEditarPartidasPresupuestoEx
     Private Sub calcularServicio()
         Dim horas As Double
         If txtHorasServicio.Text <> "" Then
-            horas = CDbl(txtHorasServicio.Text)
+            Double.TryParse(txtHorasServicio.Text, horas)
         Else
             ' Blank hours count as 1, so the total shows the bare price while hours are still
             ' being typed. For example, a price of 20 shows 20, and 8 hours shows 160.
@@ -455,7 +455,7 @@ Partial Public Class frmEditarPartidasPresupuestoEx
 
         Dim precio As Double
         If txtPrecioServicio.Text <> "" Then
-            precio = CDbl(txtPrecioServicio.Text)
+            Double.TryParse(txtPrecioServicio.Text, precio)
         Else
             precio = 0
         End If
