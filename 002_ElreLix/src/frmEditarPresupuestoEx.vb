@@ -60,7 +60,7 @@ Public Class frmEditarPresupuestoEx
 
     Private Sub txtNombreCliente_KeyDown(sender As Object, e As KeyEventArgs) _
         Handles txtNombreCliente.KeyDown, txtObra.KeyDown
-        lbIdClienteLocal.Text = 0 'si introduce cliente a mano supongo es un cliente sin fichar
+        If sender Is txtNombreCliente AndAlso Not e.Alt AndAlso (e.KeyCode = Keys.Back OrElse e.KeyCode = Keys.Delete OrElse e.KeyCode = Keys.Space OrElse (e.KeyCode >= Keys.D0 AndAlso e.KeyCode <= Keys.Z) OrElse (e.KeyCode >= Keys.NumPad0 AndAlso e.KeyCode <= Keys.Divide) OrElse e.KeyCode >= Keys.OemSemicolon) Then lbIdClienteLocal.Text = 0 'si introduce cliente a mano supongo es un cliente sin fichar
         Select Case e.KeyCode
             Case Keys.F4 'F4 buscar cliente
                 buscarCliente()
@@ -219,7 +219,7 @@ Public Class frmEditarPresupuestoEx
                 iva = 0
             End If
             If recargo = True Then
-                reciva = CDbl(modEjecuciones.recargoValor(iva, formatoFechaDb(CDate(txtFecha.Text)), 0))
+                reciva = CDbl(modEjecuciones.recargoValor(iva, formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)), 0))
             Else
                 reciva = 0
             End If
@@ -426,7 +426,7 @@ Public Class frmEditarPresupuestoEx
     End Sub
     Private Sub lvListado_KeyDown(sender As Object, e As KeyEventArgs) Handles lvListado.KeyDown
         'gestiona los eventos del teclado
-        If lvListado.Items.Count <= 1 Then Exit Sub
+        If lvListado.Items.Count = 0 Then Exit Sub
 
         Select Case e.KeyData
             Case Keys.Delete 'elimina la partida
@@ -611,7 +611,7 @@ Public Class frmEditarPresupuestoEx
         Else
             'cambia las caracteristicas del txtextbox
             With txtEspecificaciones
-                .Text = tbEmpresa.Rows(0)("escificacionpresupuesto")
+                .Text = tbEmpresa.Rows(0)("escificacionpresupuesto").ToString()
                 .BorderStyle = BorderStyle.None
                 .BackColor = Me.BackColor
                 .ReadOnly = True
@@ -819,6 +819,8 @@ Empresa:
         frmProgreso.Close()
     End Sub
     Private Sub chPresupuestado_Click(sender As Object, e As EventArgs) Handles chAceptado.Click
+        If lbid.Text = "" AndAlso chBloqueo.Checked = False Then Call gravar()
+        If lbid.Text = "" Then Exit Sub
         execSql("UPDATE ing_presupuestos SET aceptado=" & chAceptado.Checked & " WHERE id=" & lbid.Text & "", bdEmpresaServer)
     End Sub
 
