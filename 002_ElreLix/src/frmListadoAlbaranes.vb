@@ -392,6 +392,7 @@ Public Class frmListadoAlbaranes
             If itemselec < lvListado.Items.Count Then
                 lvListado.EnsureVisible(itemselec)
                 lvListado.Items(itemselec).Selected = True
+                lbid.Text = lvListado.Items(itemselec).Text
             End If
 
         Else
@@ -407,6 +408,10 @@ Public Class frmListadoAlbaranes
 
     Public Sub eliminarAlbaran()
         Dim consulta As MsgBoxResult
+
+        If lbid.Text = "" Then
+            Exit Sub
+        End If
 
         consulta = MsgBox("¿Seguro que deseas eliminar el albaran seleccionado?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Pregunta")
 
