@@ -106,8 +106,6 @@ Public Class frmFacturarAlbaranes
                     bwFacturarAgrupado.RunWorkerAsync()
                 End If
 
-                'Notificar
-                Call notificarDespacho("Facturas emitidas")
             Case "Proforma"
                 If lbidcliente.Text = "" Then
                     Dim ans As Integer = MsgBox("Al no seleccionar ningun cliente, se genera una proforma por cada albarán a su correspondiente cliente ¿Desea continuar?",
@@ -160,6 +158,7 @@ Public Class frmFacturarAlbaranes
                 ' The item Text must be a numeric note id; the conversion to Integer throws
                 ' otherwise.
                 Dim idAlbaran As Integer = lvAlbaranes.Items(i).Text
+                totalRecargo = 0
 
                 'obtener datos factura
                 rwAlbaran = consultar("SELECT * FROM ing_albaranes WHERE id=" & idAlbaran & "", bdEmpresaServer).Rows(0)
@@ -220,7 +219,7 @@ Public Class frmFacturarAlbaranes
                     End If
                     Dim serieAlbaran As String = ""
                     If IsDBNull(rwActividad("seriealbaran")) = False Then
-                        serieAlbaran = rwActividad("seriefactura")
+                        serieAlbaran = rwActividad("seriealbaran")
                     End If
                     Dim nfAlbaran As String = ordenNumeroSerie(serieAlbaran, numAlbaran, letraAlbaran)
                     ' The header line has only concepto, origen and idorigen and no amounts, so
@@ -281,10 +280,15 @@ Public Class frmFacturarAlbaranes
 
                 '*** Actualizar totales ***
                 Dim dtTotales As DataTable = consultar("SELECT idfactura, Sum(total) AS SumaDetotal, Sum(cuotaiva) AS SumaDecuotaiva, Sum(cuotaretencion) AS SumaDecuotaretencion FROM ing_facturaspartidas GROUP BY idfactura HAVING idfactura=" & idFactura & "", bdEmpresaServer)
+                sumaBase = 0
+                sumaCuotaIva = 0
+                sumaCuotaRecargo = 0
+                sumaCuotaRetencion = 0
+                totalFactura = 0
                 'Total base
                 Try
                     ' If the totals query returns no row, each Try skips its assignment and the
-                    ' variable keeps whatever value it held before.
+                    ' variable keeps the 0 it was given for this note.
                     sumaBase = dtTotales.Rows(0)("SumaDetotal")
                 Catch ex As Exception
                 End Try
@@ -428,6 +432,8 @@ Public Class frmFacturarAlbaranes
         ' its controls can be used after this point.
         frmProgreso.Close()
         If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Exclamation)
+        'Notificar
+        If e.Error Is Nothing Then Call notificarDespacho("Facturas emitidas")
         Me.Dispose()
     End Sub
 
@@ -470,9 +476,9 @@ Public Class frmFacturarAlbaranes
                 "'" & textoSql(rwCliente("pago4")) & "', " &
                 "'" & textoSql(rwCliente("iban")) & "', " & rwCliente("imprimircuentaempresa") & ", " & idActividad & ", " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
 
-        ' Here the id is the highest id in the whole ing_facturas table, with no user filter. No
-        ' invoice may be created between the insert and this read.
-        Dim idFactura As Integer = consultar("SELECT Max(ing_facturas.id) AS MaxDeid FROM ing_facturas", bdEmpresaServer).Rows(0).Item("MaxDeid")
+        ' Here the id is the highest id owned by the active user, so this read must follow its own
+        ' insert directly.
+        Dim idFactura As Integer = consultar("SELECT Max(ing_facturas.id) AS MaxDeid FROM ing_facturas WHERE idusuario=" & RWUSUARIOACTIVO("id") & "", bdEmpresaServer).Rows(0).Item("MaxDeid")
 
         '** Facturar albaranes agrupados**
         'Facturar albaranes marcados
@@ -500,7 +506,7 @@ Public Class frmFacturarAlbaranes
                         End If
                         Dim serieAlbaran As String = ""
                         If IsDBNull(rwActividad("seriealbaran")) = False Then
-                            serieAlbaran = rwActividad("seriefactura")
+                            serieAlbaran = rwActividad("seriealbaran")
                         End If
                         Dim nfAlbaran As String = ordenNumeroSerie(serieAlbaran, numAlbaran, letraAlbaran)
                         ' The header names each note's own client by nombrecomercial, while the
@@ -564,6 +570,7 @@ Public Class frmFacturarAlbaranes
                             If dtAlbaranPartidas.Rows(x).Item("concepto").ToString.Contains("### Pedido") Then
                                 bwFacturarAgrupado.ReportProgress(i)
                             Else
+                                dtoLote = ""
                                 If IsDBNull(dtAlbaranPartidas.Rows(x).Item("lote")) = False Then
                                     If dtAlbaranPartidas.Rows(x).Item("lote") <> "" Then
                                         'fechacaducidad
@@ -634,7 +641,7 @@ Public Class frmFacturarAlbaranes
                                 End If
                                 'Realizar Calculo de recargo
                                 If rwCliente("recargo") = True Then
-                                    totalRecargo += (dtAlbaranPartidas.Rows(x).Item("subtotal") * recargoValor(dtAlbaranPartidas.Rows(x).Item("iva"), formatoFechaDb(CDate(txtFecha.Text)), 0) / 100)
+                                    totalRecargo += (dtAlbaranPartidas.Rows(x).Item("total") * recargoValor(dtAlbaranPartidas.Rows(x).Item("iva"), formatoFechaDb(CDate(txtFecha.Text)), 0) / 100)
                                 Else
                                     totalRecargo = 0
                                 End If
@@ -766,6 +773,8 @@ Public Class frmFacturarAlbaranes
     Private Sub bwFacturarAgrupado_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwFacturarAgrupado.RunWorkerCompleted
         frmProgreso.Close()
         If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Exclamation)
+        'Notificar
+        If e.Error Is Nothing Then Call notificarDespacho("Facturas emitidas")
         Me.Dispose()
     End Sub
 
@@ -802,6 +811,7 @@ Public Class frmFacturarAlbaranes
         For i = 0 To lvAlbaranes.Items.Count - 1
             If lvAlbaranes.Items(i).Checked = True Then
                 Dim idAlbaran As Integer = lvAlbaranes.Items(i).Text
+                totalRecargo = 0
 
                 'obtener datos proforma
                 rwAlbaran = consultar("SELECT * FROM ing_albaranes WHERE id=" & idAlbaran & "", bdEmpresaServer).Rows(0)
@@ -853,7 +863,7 @@ Public Class frmFacturarAlbaranes
                     End If
                     Dim serieAlbaran As String = ""
                     If IsDBNull(rwActividad("seriealbaran")) = False Then
-                        serieAlbaran = rwActividad("seriefactura")
+                        serieAlbaran = rwActividad("seriealbaran")
                     End If
                     Dim nfAlbaran As String = ordenNumeroSerie(serieAlbaran, numAlbaran, letraAlbaran)
                     descrProforma = ">>> Albaran Nº " & nfAlbaran & " del " & rwAlbaran("fecha") & " - " & rwCliente("nombrecomercial")
@@ -997,9 +1007,9 @@ Public Class frmFacturarAlbaranes
                 "'" & textoSql(rwCliente("pago4")) & "', " & _
                 "'" & textoSql(rwCliente("iban")) & "', " & rwCliente("imprimircuentaempresa") & ", " & idActividad & ", " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
 
-        ' The proforma id is the highest id in ing_proformas overall, so no other proforma may be
-        ' created between the insert and this read.
-        Dim idProforma As Integer = consultar("SELECT Max(ing_proformas.id) AS MaxDeid FROM ing_proformas", bdEmpresaServer).Rows(0).Item("MaxDeid")
+        ' The proforma id is the highest id owned by the active user, so this read must follow its
+        ' own insert directly.
+        Dim idProforma As Integer = consultar("SELECT Max(ing_proformas.id) AS MaxDeid FROM ing_proformas WHERE idusuario=" & RWUSUARIOACTIVO("id") & "", bdEmpresaServer).Rows(0).Item("MaxDeid")
 
 
         '** proformar albaranes agrupados**
@@ -1025,7 +1035,7 @@ Public Class frmFacturarAlbaranes
                         End If
                         Dim serieAlbaran As String = ""
                         If IsDBNull(rwActividad("seriealbaran")) = False Then
-                            serieAlbaran = rwActividad("seriefactura")
+                            serieAlbaran = rwActividad("seriealbaran")
                         End If
                         Dim nfAlbaran As String = ordenNumeroSerie(serieAlbaran, numAlbaran, letraAlbaran)
                         Dim rwClienteAlbaran As DataRow = consultar("Select * FROM ing_clientes WHERE id=" & rwAlbaran("idcliente") & "", bdEmpresaServer).Rows(0)
@@ -1085,6 +1095,7 @@ Public Class frmFacturarAlbaranes
                             If dtAlbaranPartidas.Rows(x).Item("concepto").ToString.Contains("### Pedido") Then
                                 bwProformaAgrupado.ReportProgress(i)
                             Else
+                                dtoLote = ""
                                 If IsDBNull(dtAlbaranPartidas.Rows(x).Item("lote")) = False Then
                                     If dtAlbaranPartidas.Rows(x).Item("lote") <> "" Then
                                         'fechacaducidad
@@ -1097,7 +1108,7 @@ Public Class frmFacturarAlbaranes
                                 ' detalle.
                                 Dim dtRepetidos As DataTable = consultar("SELECT id, cantidad FROM ing_proformapartidas WHERE idproforma=" & idProforma & " And referencia='" & textoSql(dtAlbaranPartidas.Rows(x).Item("referencia")) & "'" & _
                                                                                    " And concepto='" & textoSql(dtAlbaranPartidas.Rows(x).Item("concepto") & dtoLote) & "'" & _
-                                                                                   " And detalle='" & textoSql(dtAlbaranPartidas.Rows(x).Item("detalle") & dtoLote) & "'" & _
+                                                                                   " And detalle='" & textoSql(dtAlbaranPartidas.Rows(x).Item("detalle")) & "'" & _
                                                                                    " And precio=" & formatoDecimalDb(dtAlbaranPartidas.Rows(x).Item("precio")) & "" & _
                                                                                    " And dto=" & formatoDecimalDb(dtAlbaranPartidas.Rows(x).Item("dto")) & "", bdEmpresaServer)
                                 If dtRepetidos.Rows.Count = 0 Then
@@ -1150,7 +1161,7 @@ Public Class frmFacturarAlbaranes
                                 End If
                                 'Realizar Calculo de recargo
                                 If rwCliente("recargo") = True Then
-                                    totalRecargo += (dtAlbaranPartidas.Rows(x).Item("subtotal") * recargoValor(dtAlbaranPartidas.Rows(x).Item("iva"), formatoFechaDb(CDate(txtFecha.Text)), 0) / 100)
+                                    totalRecargo += (dtAlbaranPartidas.Rows(x).Item("total") * recargoValor(dtAlbaranPartidas.Rows(x).Item("iva"), formatoFechaDb(CDate(txtFecha.Text)), 0) / 100)
                                 Else
                                     totalRecargo = 0
                                 End If

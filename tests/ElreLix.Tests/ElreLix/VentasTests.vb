@@ -365,6 +365,31 @@ Public Class VentasTests
         Assert.Equal("2.5000|30.00|FACTURADO", Dato("SELECT CONCAT_WS('|', p.cantidad, p.total, a.estado) FROM ing_facturaspartidas p JOIN ing_facturas f ON f.id=p.idfactura, ing_albaranes a WHERE f.idcliente=2 AND p.concepto='Arena'"))
     End Sub
 
+    ' Two delivery notes of 100 at 21 % of a client with surcharge, invoiced from their listing
+    ' one invoice per note: each invoice carries only its own surcharge, 5,20, and totals 126,20.
+    <Fact>
+    Public Sub AlbaranesFacturadosUnoPorUnoConRecargo()
+        Dim vistos = Usar({"UPDATE ing_clientes SET recargo=1 WHERE id=2",
+                           "INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT n.id, CURDATE(), n.id + 6, '', 'B11111111', 'Alfa', 2, 2, '', '', a.id, 0 FROM (SELECT 1 id UNION SELECT 2) n, " & Usuario & "_god_comun.empresa_actividades a WHERE a.idempresa=38",
+                           "INSERT INTO ing_albaranespartidas (idalbaran, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, '', 'Arena', 1, 100, 100, 0, 100, 21, 21, 0, 0), (2, '', 'Grava', 1, 100, 100, 0, 100, 21, 21, 0, 0)"},
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f)
+                                                                               Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                                                                               lv.Focus()
+                                                                               For Each fila As ListViewItem In lv.Items
+                                                                                   fila.Checked = True
+                                                                               Next
+                                                                               Clic(f, "btnFacturacionAlbaranes")
+                                                                           End Sub,
+                          "frmFacturarAlbaranes", Sub(f)
+                                                      ' What "Yes" to one invoice per note starts.
+                                                      CType(Instancia("frmProgreso"), Form).Show()
+                                                      CType(Ctl(f, "bwfacturarAlbaranes"), System.ComponentModel.BackgroundWorker).RunWorkerAsync()
+                                                  End Sub,
+                          "frmListadoAlbaranes", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("5.20|126.20,5.20|126.20", Dato("SELECT GROUP_CONCAT(CONCAT_WS('|', recargo, total) ORDER BY id) FROM ing_facturas"))
+    End Sub
+
     ' A saved delivery note reopened from its listing; at the point of sale, a ticket of the note
     ' printed ("Cobrar") and an invoice made ("Facturar y cobrar") for a client.
     <Fact>
