@@ -915,6 +915,11 @@ Public Class frmFacturarAlbaranes
 
                 '*** Actualizar totales ***
                 Dim dtTotales As DataTable = consultar("SELECT idproforma, Sum(total) AS SumaDetotal, Sum(cuotaiva) AS SumaDecuotaiva, Sum(cuotaretencion) AS SumaDecuotaretencion FROM ing_proformapartidas GROUP BY idproforma HAVING idproforma=" & idProforma & "", bdEmpresaServer)
+                sumaBase = 0
+                sumaCuotaIva = 0
+                sumaCuotaRecargo = 0
+                sumaCuotaRetencion = 0
+                totalProforma = 0
                 'Total base
                 Try
                     sumaBase = dtTotales.Rows(0)("SumaDetotal")
