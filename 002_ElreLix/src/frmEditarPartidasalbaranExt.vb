@@ -19,16 +19,16 @@ Public Class frmEditarPartidasalbaranExt
     Public Sub calcularPartida()
         Dim cantidad As Double
         If txtCantidad.Text <> "" Then
-            cantidad = CDbl(txtCantidad.Text)
+            Double.TryParse(txtCantidad.Text, cantidad)
         End If
         Dim precio As Double
         If txtPrecio.Text <> "" Then
-            precio = CDbl(txtPrecio.Text)
+            Double.TryParse(txtPrecio.Text, precio)
         End If
 
         Dim subTotal, dto, total As Double
         If txtDto.Text <> "" Then
-            dto = CDbl(txtDto.Text)
+            Double.TryParse(txtDto.Text, dto)
         End If
 
         subTotal = cantidad * precio
