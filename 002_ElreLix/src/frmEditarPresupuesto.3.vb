@@ -421,7 +421,7 @@ Partial Public Class frmEditarPresupuesto
             With txtEspecificaciones
                 ' Leaving edit mode reloads the company's stored text, discarding the typed
                 ' changes. The company row must exist.
-                txtEspecificaciones.Text = consultar("SELECT * FROM empresas WHERE id= " & frmPrincipal.lbId.Text & "", bdComunServer).Rows(0).Item("escificacionpresupuesto")
+                txtEspecificaciones.Text = consultar("SELECT * FROM empresas WHERE id= " & frmPrincipal.lbId.Text & "", bdComunServer).Rows(0).Item("escificacionpresupuesto").ToString()
                 .BorderStyle = BorderStyle.None
                 .BackColor = Me.BackColor
                 .ReadOnly = True
