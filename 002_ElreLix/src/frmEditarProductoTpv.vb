@@ -14,12 +14,12 @@ Public Class frmEditarProductoTpv
         End If
         Dim precio As Double
         If txtPrecio.Text <> "" Then
-            precio = txtPrecio.Text
+            Double.TryParse(txtPrecio.Text, precio)
         End If
         Dim subtotal As Double = cantidad * precio
         Dim dto As Double
         If txtDto.Text <> "" Then
-            dto = txtDto.Text
+            Double.TryParse(txtDto.Text, dto)
         End If
         ' Worked example: 2 units at 10 with 10% discount and 21% VAT give subtotal 20, total 18,
         ' VAT 3.78 and grand total 21.78.
