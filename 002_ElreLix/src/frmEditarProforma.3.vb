@@ -9,6 +9,11 @@ Partial Public Class frmEditarProforma
         lvListado.Height = 229
         lvListado.Enabled = True
         pnEditarPartida.Visible = False
+        ' The boxes are cleared so the next line opened does not keep these values where its own
+        ' are zero; the selected line's id stays for Modify and Delete.
+        Dim idPartida As String = lbidpartida.Text
+        limpiarPartida()
+        lbidpartida.Text = idPartida
     End Sub
     Private Sub btnModificarPartida_Click(sender As Object, e As EventArgs) Handles btnModificarPartida.Click
         modificarPartida()
@@ -89,22 +94,29 @@ Partial Public Class frmEditarProforma
             txtCantidadPartida.Focus()
             Exit Sub
         End Try
+        Dim precio As Double = 0
+        Dim subtotal As Double = 0
+        Dim dto As Double = 0
+        Dim total As Double = 0
+        Dim iva As Double = 0
+        Dim retencion As Double = 0
+        Try
+            ' Likewise for the other amounts: a text that is not a number is reported and the
+            ' editor stays open.
+            If txtPrecioPartida.Text <> "" Then precio = txtPrecioPartida.Text
+            If txtSubTotalPartida.Text <> "" Then subtotal = txtSubTotalPartida.Text
+            If txtDtoPartida.Text <> "" Then dto = txtDtoPartida.Text
+            If txtTotalPartida.Text <> "" Then total = txtTotalPartida.Text
+            If txtIvaPartida.Text <> "" Then iva = txtIvaPartida.Text
+            If txtRetPartida.Text <> "" Then retencion = txtRetPartida.Text
+        Catch ex As Exception
+            MsgBox("Los importes de la partida no son válidos", MsgBoxStyle.Information, "Aviso")
+            Exit Sub
+        End Try
         lvListado.Top = 41
         lvListado.Height = 229
         lvListado.Enabled = True
         pnEditarPartida.Visible = False
-        Dim precio As Double = 0
-        If txtPrecioPartida.Text <> "" Then precio = txtPrecioPartida.Text
-        Dim subtotal As Double = 0
-        If txtSubTotalPartida.Text <> "" Then subtotal = txtSubTotalPartida.Text
-        Dim dto As Double = 0
-        If txtDtoPartida.Text <> "" Then dto = txtDtoPartida.Text
-        Dim total As Double = 0
-        If txtTotalPartida.Text <> "" Then total = txtTotalPartida.Text
-        Dim iva As Double = 0
-        If txtIvaPartida.Text <> "" Then iva = txtIvaPartida.Text
-        Dim retencion As Double = 0
-        If txtRetPartida.Text <> "" Then retencion = txtRetPartida.Text
 
         If lbidpartida.Text = "" Then
             Dim maximo As Integer

@@ -210,6 +210,37 @@ Public Class VentasTests
         Assert.Equal("Portes|1", Dato("SELECT CONCAT(p.concepto, '|', o.numero) FROM ing_pedidospartidas p JOIN ing_pedidos o ON o.id=p.idpedido"))
     End Sub
 
+    ' A pro forma reopened from its listing: one line opened and its editing cancelled, then a
+    ' text-only line (no quantity, no price) opened and accepted keeps no quantity and no price.
+    <Fact>
+    Public Sub ProformaLineaSinImporteTrasCancelarOtra()
+        Dim abrir = Sub(f As Object, fila As Integer)
+                        Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                        lv.SelectedItems.Clear()
+                        lv.Items(fila).Selected = True
+                        Llamar(f, "lvListado_Click", lv, EventArgs.Empty)
+                        Clic(f, "btnModificarPartida")
+                    End Sub
+        Dim vistos = Usar({"INSERT INTO ing_proformas (id, fecha, numero, serie, idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idExencionIva, idactividad, papelera) " &
+                           "SELECT 1, CURDATE(), '1', '', 2, 'B11111111', 'Alfa', '', 'CONTADO', 0, '', '', '', '', '', 0, 0, id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
+                           "INSERT INTO ing_proformapartidas (idproforma, orden, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES " &
+                           "(1, 0, '', 'Arena', 2, 10, 20, 0, 20, 21, 4.2, 0, 0), (1, 1, '', 'Nota', 0, 0, 0, 0, 0, 21, 0, 0, 0)"},
+                          "frmPrincipal", Boton(6), "frmListadoProformas", Sub(f)
+                                                                              CType(Ctl(f, "lvListado"), ListView).Items(0).Selected = True
+                                                                              Clic(f, "btnModificar")
+                                                                          End Sub,
+                          "frmEditarProforma", Sub(f)
+                                                   abrir(f, 0)
+                                                   Clic(f, "btnCancelarPartida")
+                                                   abrir(f, 1)
+                                                   Clic(f, "btnAceptarPartida")
+                                                   f.Close()
+                                               End Sub,
+                          "frmListadoProformas", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("Arena 20.00|Nota 0.00", Dato("SELECT GROUP_CONCAT(CONCAT(concepto, ' ', ROUND(cantidad * precio, 2)) ORDER BY concepto SEPARATOR '|') FROM ing_proformapartidas"))
+    End Sub
+
     ' A box typed in, or a rate chosen from the list of the rates in force.
     Private Shared Sub Escribir(f As Object, nombre As String, valor As String)
         Dim c = Ctl(f, nombre)
