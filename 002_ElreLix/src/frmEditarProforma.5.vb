@@ -48,6 +48,7 @@ Partial Public Class frmEditarProforma
         rsparalb = modConexionServer.consultar("SELECT * FROM ing_albaranespartidas WHERE idalbaran=" & idalbaran & "", modConexionServer.bdEmpresaServer)
         If rsparalb.Rows.Count <> 0 Then
             For n = 0 To rsparalb.Rows.Count - 1
+                referencia = ""
                 If IsDBNull(rsparalb.Rows(n)("referencia")) = False Then
                     referencia = CStr(rsparalb.Rows(n)("referencia")).Replace("'", "''")
                 End If
@@ -127,7 +128,7 @@ Partial Public Class frmEditarProforma
                 If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
                 If .FileName <> "" Then
-                    destino = sfdPdf.FileName
+                    destino = If(.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase), .FileName.Substring(0, .FileName.Length - 4), .FileName)
                 End If
             End With
         Else
