@@ -19,8 +19,8 @@ Partial Public Class frmEditarProformaExt
                                               "GROUP BY serie ORDER BY serie", bdEmpresaServer)
         txtSerie.Items.Clear()
         For i As Integer = 0 To consulta.Rows.Count - 1
-            ' Underscores are removed from series names before they are listed.
-            txtSerie.Items.Add(consulta.Rows(i)("serie").ToString.Replace("_", ""))
+            ' Series names are listed exactly as stored.
+            txtSerie.Items.Add(consulta.Rows(i)("serie").ToString)
         Next
     End Sub
     Friend Sub cargarActividades(ByVal actividad As Integer)
@@ -88,10 +88,10 @@ Partial Public Class frmEditarProformaExt
                 ' Any failure while assigning the four instalment values is ignored, and boxes
                 ' filled before the failure keep their values.
                 Try
-                    txtPlazo1.Text = consulta.Rows(0)("pago1")
-                    txtPlazo2.Text = consulta.Rows(0)("pago2")
-                    txtPlazo3.Text = consulta.Rows(0)("pago3")
-                    txtPlazo4.Text = consulta.Rows(0)("pago4")
+                    txtPlazo1.Text = consulta.Rows(0)("pago1").ToString
+                    txtPlazo2.Text = consulta.Rows(0)("pago2").ToString
+                    txtPlazo3.Text = consulta.Rows(0)("pago3").ToString
+                    txtPlazo4.Text = consulta.Rows(0)("pago4").ToString
                 Catch ex As Exception
 
                 End Try
