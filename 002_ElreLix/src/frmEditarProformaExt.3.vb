@@ -25,7 +25,7 @@ Partial Public Class frmEditarProformaExt
             Dim porRet As Double
             Dim ire As Double
             If marcaRecargo Then
-                porRe = recargoValor(porIva, formatoFechaDb(txtFecha.Text), 0)
+                porRe = recargoValor(porIva, formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)), 0)
             Else
                 porRe = 0
             End If
@@ -212,7 +212,7 @@ Partial Public Class frmEditarProformaExt
     End Sub
 
     Private Sub lvListado_KeyDown(sender As Object, e As KeyEventArgs) Handles lvListado.KeyDown
-        If lvListado.Items.Count > 1 Then
+        If lvListado.Items.Count > 1 OrElse e.KeyData = Keys.Delete Then
             Select Case e.KeyData
                 Case Keys.Delete
                     eliminarPartida()
@@ -293,25 +293,25 @@ Partial Public Class frmEditarProformaExt
 
     Private Sub gravar()
 
-        If lvListado.Items.Count <> 0 Then
+        If lvListado.Items.Count <> 0 OrElse lbId.Text <> "" Then
             ' CARGA ESTÁTICA
             Dim idactividad As Integer = txtActividad.SelectedValue
             ' CARGA CABECERA
             Dim ffecha As String = formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text))
-            Dim fnumero As String = txtNumero.Text
-            Dim fserie As String = txtSerie.Text
+            Dim fnumero As String = textoSql(txtNumero.Text)
+            Dim fserie As String = textoSql(txtSerie.Text)
             Dim fidcliente As Integer = lbidcliente.Text
-            Dim fcif As String = txtCif.Text
-            Dim fcliente As String = txtNombreCliente.Text
-            Dim fformapago As String = txtFormaPago.Text
+            Dim fcif As String = textoSql(txtCif.Text)
+            Dim fcliente As String = textoSql(txtNombreCliente.Text)
+            Dim fformapago As String = textoSql(txtFormaPago.Text)
             Dim fnumpagos As Integer = txtPlazos.Value
-            Dim fpago1 As String = txtPlazo1.Text
-            Dim fpago2 As String = txtPlazo2.Text
-            Dim fpago3 As String = txtPlazo3.Text
-            Dim fpago4 As String = txtPlazo4.Text
+            Dim fpago1 As String = textoSql(txtPlazo1.Text)
+            Dim fpago2 As String = textoSql(txtPlazo2.Text)
+            Dim fpago3 As String = textoSql(txtPlazo3.Text)
+            Dim fpago4 As String = textoSql(txtPlazo4.Text)
             Dim fiban As String = txtCcc1.Text & txtCcc2.Text & txtCcc3.Text & txtCcc4.Text & txtCcc5.Text & txtCcc6.Text
             Dim fimprimircuentaempresa As Boolean = chImprIbam.Checked
-            Dim fExenta As String = txtObra.Text
+            Dim fExenta As String = textoSql(txtObra.Text)
             ' CARGA TOTALES
             Dim fbase As Double
             Dim fiva As Double
@@ -429,7 +429,7 @@ Partial Public Class frmEditarProformaExt
                         "iva, cuotaiva, retencion, cuotaretencion) " +
                         "VALUES " +
                         "(" & i & ", " & lbId.Text & ", " +
-                        "'" & pReferencia & "', '" & pconcepto & "', '" & pdetalle & "', '" & formatoDecimalDb(pcantidad) & "', " +
+                        "'" & textoSql(pReferencia) & "', '" & textoSql(pconcepto) & "', '" & textoSql(pdetalle) & "', '" & formatoDecimalDb(pcantidad) & "', " +
                         "'" & formatoDecimalDb(pprecio) & "', '" & formatoDecimalDb(psubtotal) & "', '" & formatoDecimalDb(pdto) & "', '" & formatoDecimalDb(ptotal) & "', " +
                         "'" & formatoDecimalDb(piva) & "', '" & formatoDecimalDb(cuotaiva) & "', '" & formatoDecimalDb(prec) & "', '" & formatoDecimalDb(cuotarec) & "')", bdEmpresaServer)
 
@@ -441,10 +441,18 @@ Partial Public Class frmEditarProformaExt
 
             ' ACTUALIZAR ESPECIFICACIONES
 
-            execSql("UPDATE empresas SET escificacionfactura='" & txtEspecificaciones.Text & "' WHERE  id=" & IDEMPRESAACTIVA & "", bdComunServer)
+            execSql("UPDATE empresas SET escificacionfactura='" & textoSql(txtEspecificaciones.Text) & "' WHERE  id=" & IDEMPRESAACTIVA & "", bdComunServer)
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' Doubles backslashes and single quotes so the value can be placed inside a single-quoted SQL
+    ''' literal.
+    ''' </summary>
+    Private Function textoSql(ByVal valor As String) As String
+        Return valor.Replace("\", "\\").Replace("'", "''")
+    End Function
 
     Private Sub frmEditarproformaExt_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
