@@ -94,10 +94,10 @@ Partial Public Class frmEditarProforma
                     ' An error here is swallowed. Plazo boxes after the failing one keep their old
                     ' values, and the IBAN is still loaded.
                     Try
-                        txtPlazo1.Text = dtCliente.Rows(0)("pago1")
-                        txtPlazo2.Text = dtCliente.Rows(0)("pago2")
-                        txtPlazo3.Text = dtCliente.Rows(0)("pago3")
-                        txtPlazo4.Text = dtCliente.Rows(0)("pago4")
+                        txtPlazo1.Text = dtCliente.Rows(0)("pago1").ToString
+                        txtPlazo2.Text = dtCliente.Rows(0)("pago2").ToString
+                        txtPlazo3.Text = dtCliente.Rows(0)("pago3").ToString
+                        txtPlazo4.Text = dtCliente.Rows(0)("pago4").ToString
                     Catch ex As Exception
 
                     End Try
