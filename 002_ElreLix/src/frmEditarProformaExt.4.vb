@@ -37,7 +37,7 @@ Partial Public Class frmEditarProformaExt
                 .Title = "Impresion de proforma en PDF"
                 .FileName = "proforma Num. " & numDoc & " - " & txtNombreCliente.Text
                 If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
-                If .FileName <> "" Then nomfich = sfdPdf.FileName
+                If .FileName <> "" Then nomfich = If(.FileName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase), .FileName.Substring(0, .FileName.Length - 4), .FileName)
             End With
         Else
             nomfich = "proforma Num. " & numDoc & " - " & txtNombreCliente.Text
