@@ -454,8 +454,8 @@ Public Class frmEditarAlbaranExt
     End Sub
 
     Private Sub lvListado_KeyDown(sender As Object, e As KeyEventArgs) Handles lvListado.KeyDown
-        ' Delete and reordering react only when there are at least two rows.
-        If lvListado.Items.Count > 1 Then
+        ' Reordering reacts only when there are at least two rows; Delete also removes a single row.
+        If lvListado.Items.Count > 1 OrElse e.KeyData = Keys.Delete Then
             Select Case e.KeyData
                 Case Keys.Delete
                     eliminarPartida()

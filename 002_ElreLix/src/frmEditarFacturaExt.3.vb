@@ -314,9 +314,9 @@ Partial Public Class frmEditarFacturaExt
     End Sub
 
     Private Sub lvListado_KeyDown(sender As Object, e As KeyEventArgs) Handles lvListado.KeyDown
-        ' These keys do nothing unless the list has at least two rows, so Delete does not work on
-        ' a single row.
-        If lvListado.Items.Count > 1 Then
+        ' The move keys do nothing unless the list has at least two rows; Delete also removes a
+        ' single row.
+        If lvListado.Items.Count > 1 OrElse e.KeyData = Keys.Delete Then
             Select Case e.KeyData
                 Case Keys.Delete
                     eliminarPartida()
