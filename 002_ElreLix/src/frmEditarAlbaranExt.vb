@@ -670,11 +670,11 @@ Public Class frmEditarAlbaranExt
 
     End Sub
     ''' <summary>
-    ''' Does nothing when there are no lines. Totals are read from lvTotales, so calcularTotal must
-    ''' already reflect the current lines.
+    ''' Does nothing for a new note with no lines; a saved note left with no lines is saved without
+    ''' them. Totals are read from lvTotales, so calcularTotal must already reflect the current lines.
     ''' </summary>
     Private Sub gravar()
-        If lvListado.Items.Count <> 0 Then
+        If lvListado.Items.Count <> 0 OrElse lbId.Text <> "" Then
 
 
             Dim fecha As String = formatoFechaDb(CDate(txtFecha.Text + lbejercicio.Text))
