@@ -126,7 +126,7 @@ Partial Public Class frmEditarFacturaExt
             If recargo = True Then
                 ' The surcharge rate is obtained from the line's IVA rate and the invoice date, so
                 ' changing txtFecha can change the grouping.
-                rec = modEjecuciones.recargoValor(iva, formatoFechaDb(txtFecha.Text), 0)
+                rec = modEjecuciones.recargoValor(iva, formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)), 0)
             Else
                 rec = 0
             End If
