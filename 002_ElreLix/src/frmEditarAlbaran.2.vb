@@ -160,6 +160,11 @@ Partial Public Class frmEditarAlbaran
         lvListado.Height = 229
         lvListado.Enabled = True
         pnEditarPartida.Visible = False
+        ' The boxes are cleared so the next line opened does not keep these values where its own
+        ' are zero; the selected line's id stays for Modify and Delete.
+        Dim idPartida As String = lbidpartida.Text
+        limpiarPartida()
+        lbidpartida.Text = idPartida
     End Sub
 
     Private Sub btnModificarPartida_Click(sender As Object, e As EventArgs) Handles btnModificarPartida.Click

@@ -225,6 +225,11 @@ Public Class frmEditarPedido
         lvListado.Enabled = True
 
         pnEditarPartida.Visible = False
+        ' The boxes are cleared so the next line opened does not keep these values where its own
+        ' are zero; the selected line's id stays for Modify and Delete.
+        Dim idPartida As String = lbidpartida.Text
+        limpiarPartida()
+        lbidpartida.Text = idPartida
 
     End Sub
 
