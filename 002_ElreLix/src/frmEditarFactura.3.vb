@@ -54,10 +54,10 @@ Partial Public Class frmEditarFactura
                     txtFormaPago.Text = dt.Rows(0).Item("formapago")
                     txtPlazos.Value = dt.Rows(0).Item("numpagos")
                     Try
-                        txtPlazo1.Text = dt.Rows(0).Item("pago1")
-                        txtPlazo2.Text = dt.Rows(0).Item("pago2")
-                        txtPlazo3.Text = dt.Rows(0).Item("pago3")
-                        txtPlazo4.Text = dt.Rows(0).Item("pago4")
+                        txtPlazo1.Text = dt.Rows(0).Item("pago1").ToString
+                        txtPlazo2.Text = dt.Rows(0).Item("pago2").ToString
+                        txtPlazo3.Text = dt.Rows(0).Item("pago3").ToString
+                        txtPlazo4.Text = dt.Rows(0).Item("pago4").ToString
                     Catch ex As Exception
                     End Try
                     txtCcc1.Text = Mid(dt.Rows(0).Item("iban"), 1, 4)

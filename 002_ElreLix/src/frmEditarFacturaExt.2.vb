@@ -94,10 +94,10 @@ Partial Public Class frmEditarFacturaExt
                     ' Any failing assignment stops the rest. For example, if pago2 cannot be
                     ' assigned, boxes 2 to 4 keep their previous values.
                     Try
-                        txtPlazo1.Text = dtCliente.Rows(0)("pago1")
-                        txtPlazo2.Text = dtCliente.Rows(0)("pago2")
-                        txtPlazo3.Text = dtCliente.Rows(0)("pago3")
-                        txtPlazo4.Text = dtCliente.Rows(0)("pago4")
+                        txtPlazo1.Text = dtCliente.Rows(0)("pago1").ToString
+                        txtPlazo2.Text = dtCliente.Rows(0)("pago2").ToString
+                        txtPlazo3.Text = dtCliente.Rows(0)("pago3").ToString
+                        txtPlazo4.Text = dtCliente.Rows(0)("pago4").ToString
                     Catch ex As Exception
                     End Try
 

@@ -58,10 +58,10 @@ Partial Public Class frmEditarFacturaPiezas
                     ' Any failure while reading the four terms is ignored, and the rest of the
                     ' payment data still loads.
                     Try
-                        txtPlazo1.Text = consulta.Rows(0).Item("pago1")
-                        txtPlazo2.Text = consulta.Rows(0).Item("pago2")
-                        txtPlazo3.Text = consulta.Rows(0).Item("pago3")
-                        txtPlazo4.Text = consulta.Rows(0).Item("pago4")
+                        txtPlazo1.Text = consulta.Rows(0).Item("pago1").ToString
+                        txtPlazo2.Text = consulta.Rows(0).Item("pago2").ToString
+                        txtPlazo3.Text = consulta.Rows(0).Item("pago3").ToString
+                        txtPlazo4.Text = consulta.Rows(0).Item("pago4").ToString
                     Catch ex As Exception
                     End Try
                     ' The stored IBAN is split into six groups of four characters, 24 characters
