@@ -123,7 +123,7 @@ Partial Public Class frmEditarReserva
 
                     If lvHuespedes.Items(i).SubItems(5).Text = "x" Then titularContrato = True
 
-                    execSql("INSERT INTO hpd_huespedes (idreserva, idcliente, cif, nombre, apellido1, apellido2, titularContrato, telefono, telefono2, email, parentesco) VALUES (" & lbid.Text & "," & idcc & ", '" & cif & "', '" & nombre & "', '" & apellido1 & "', '" & apellido2 & "', " & titularContrato & ", '" & telefono & "', '" & telefono2 & "', '" & email & "', '" & parentesco & "')", bdEmpresaServer)
+                    execSql("INSERT INTO hpd_huespedes (idreserva, idcliente, cif, nombre, apellido1, apellido2, titularContrato, telefono, telefono2, email, parentesco) VALUES (" & lbid.Text & "," & idcc & ", '" & textoSql(cif) & "', '" & textoSql(nombre) & "', '" & textoSql(apellido1) & "', '" & textoSql(apellido2) & "', " & titularContrato & ", '" & textoSql(telefono) & "', '" & textoSql(telefono2) & "', '" & textoSql(email) & "', '" & textoSql(parentesco) & "')", bdEmpresaServer)
                 Next
 
             End If
@@ -191,7 +191,7 @@ Partial Public Class frmEditarReserva
                 If lvHuespedes.Items(i).SubItems(5).Text = "x" Then titularContrato = True
 
                 If cif <> "" OrElse nombre <> "" Then
-                    execSql("INSERT INTO hpd_huespedes (idreserva, idcliente, cif, nombre, apellido1, apellido2, titularContrato, telefono, telefono2, email, parentesco) VALUES (" & lbid.Text & "," & idcc & ", '" & cif & "', '" & nombre & "', '" & apellido1 & "', '" & apellido2 & "', " & titularContrato & ", '" & telefono & "', '" & telefono2 & "', '" & email & "', '" & parentesco & "')", bdEmpresaServer)
+                    execSql("INSERT INTO hpd_huespedes (idreserva, idcliente, cif, nombre, apellido1, apellido2, titularContrato, telefono, telefono2, email, parentesco) VALUES (" & lbid.Text & "," & idcc & ", '" & textoSql(cif) & "', '" & textoSql(nombre) & "', '" & textoSql(apellido1) & "', '" & textoSql(apellido2) & "', " & titularContrato & ", '" & textoSql(telefono) & "', '" & textoSql(telefono2) & "', '" & textoSql(email) & "', '" & textoSql(parentesco) & "')", bdEmpresaServer)
                 End If
             Next
         End If
