@@ -155,7 +155,7 @@ Partial Public Class frmEditarReserva
             For i As Integer = 1 To arrayHabitaciones.Count - 1
                 Dim sinc As String = formatoFechaHoraDb(Date.Now)
                 execSql("INSERT INTO hpd_reservas (fecha, numero, entrada, salida, idhabitacion, regimen, idcliente, cliente, nombreCliente, apellido1Cliente, apellido2Cliente, telefono, email, formapago, adultos, otras, checkin, checkout, deposito, idmediador, idVinculo, sincronizado)VALUES ('" & fechaDb & "', " & numero & ",  '" & formatoFechaDb(fechaEntrada) & "', '" & formatoFechaDb(fechaSalida) & "', " & arrayHabitaciones(i) & ", '" & regimen & "', " & idcliente & ", '" &
-                            txtCliente.Text & "', '" & nombreCliente & "', '" & ap1Cliente & "', '" & ap2Cliente & "', '" & txtTelefono.Text & "', '" & txtEmail.Text & "', '" & txtFormaPago.Text & "', " & udHuespedes.Value & ", '" & txtOtras.Text & "', '" & checkinDatabase & "', '" & checkoutDatabase & "', '" & deposito & "', " & txtMediador.SelectedValue & ", " & idvinculo & ",  '" & sinc & "')", bdEmpresaServer)
+                            textoSql(txtCliente.Text) & "', '" & textoSql(nombreCliente) & "', '" & textoSql(ap1Cliente) & "', '" & textoSql(ap2Cliente) & "', '" & textoSql(txtTelefono.Text) & "', '" & textoSql(txtEmail.Text) & "', '" & textoSql(txtFormaPago.Text) & "', " & udHuespedes.Value & ", '" & textoSql(txtOtras.Text) & "', '" & checkinDatabase & "', '" & checkoutDatabase & "', '" & deposito & "', " & txtMediador.SelectedValue & ", " & idvinculo & ",  '" & sinc & "')", bdEmpresaServer)
 
 
                 '-Añadimos a array de reservas
