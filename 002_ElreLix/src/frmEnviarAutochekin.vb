@@ -161,7 +161,7 @@ Public Class frmEnviarAutochekin
 
         ' Name, link, phone and email are escaped because they can contain & or =, which would
         ' split the form fields.
-        Dim postData As String = $"telefonoDestino={telefonoDestino}&empresa={Uri.EscapeDataString(nombreEmpresa)}&urlChekin={Uri.EscapeDataString(urlChekin)}&telefonoEmpresa={Uri.EscapeDataString(telefonoEmpresa)}&emailEmpresa={Uri.EscapeDataString(emailEmpresa)}&token={token}&idTelefonoWhatsapp={idTelefonoWhatsapp}"
+        Dim postData As String = $"telefonoDestino={Uri.EscapeDataString(telefonoDestino)}&empresa={Uri.EscapeDataString(nombreEmpresa)}&urlChekin={Uri.EscapeDataString(urlChekin)}&telefonoEmpresa={Uri.EscapeDataString(telefonoEmpresa)}&emailEmpresa={Uri.EscapeDataString(emailEmpresa)}&token={token}&idTelefonoWhatsapp={idTelefonoWhatsapp}"
 
         Dim request As System.Net.HttpWebRequest = System.Net.HttpWebRequest.Create(apiUrl)
         request.Method = "POST"
