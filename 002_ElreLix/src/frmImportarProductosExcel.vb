@@ -295,51 +295,51 @@ Public Class frmImportarProductosExcel
                 precio = hojaTmp(txtColPrecio.Text & fila).Value.ToString()
             End If
             Dim margen As Double = 0.0
-            If txtMargenPrecio.Text <> "" Then
+            If txtColMargen.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColMargen.Text & fila).Value) Then
                 margen = hojaTmp(txtColMargen.Text & fila).Value.ToString()
             End If
             Dim precio1 As Double = 0.0
-            If txtPrecio1.Text <> "" Then
+            If txtColPrecio1.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColPrecio1.Text & fila).Value) Then
                 precio1 = hojaTmp(txtColPrecio1.Text & fila).Value.ToString()
             End If
             Dim margen1 As Double = 0.0
-            If txtMargenPrecio1.Text <> "" Then
+            If txtColMargenTarifa1.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColMargenTarifa1.Text & fila).Value) Then
                 margen1 = hojaTmp(txtColMargenTarifa1.Text & fila).Value.ToString()
             End If
             Dim precio2 As Double = 0.0
-            If txtPrecio2.Text <> "" Then
+            If txtColPrecio2.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColPrecio2.Text & fila).Value) Then
                 precio2 = hojaTmp(txtColPrecio2.Text & fila).Value.ToString()
             End If
             Dim margen2 As Double = 0.0
-            If txtMargenPrecio2.Text <> "" Then
+            If txtColMargenTarifa2.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColMargenTarifa2.Text & fila).Value) Then
                 margen2 = hojaTmp(txtColMargenTarifa2.Text & fila).Value.ToString()
             End If
             Dim precio3 As Double = 0.0
-            If txtPrecio3.Text <> "" Then
+            If txtColPrecio3.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColPrecio3.Text & fila).Value) Then
                 precio3 = hojaTmp(txtColPrecio3.Text & fila).Value.ToString()
             End If
             Dim margen3 As Double = 0.0
-            If txtMargenPrecio3.Text <> "" Then
+            If txtColMargenTarifa3.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColMargenTarifa3.Text & fila).Value) Then
                 margen3 = hojaTmp(txtColMargenTarifa3.Text & fila).Value.ToString()
             End If
             Dim precio4 As Double = 0.0
-            If txtPrecio4.Text <> "" Then
+            If txtColPrecio4.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColPrecio4.Text & fila).Value) Then
                 precio4 = hojaTmp(txtColPrecio4.Text & fila).Value.ToString()
             End If
             Dim margen4 As Double = 0.0
-            If txtMargenPrecio4.Text <> "" Then
+            If txtColMargenTarifa4.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColMargenTarifa4.Text & fila).Value) Then
                 margen4 = hojaTmp(txtColMargenTarifa4.Text & fila).Value.ToString()
             End If
             Dim precio5 As Double = 0.0
-            If txtPrecio5.Text <> "" Then
+            If txtColPrecio5.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColPrecio5.Text & fila).Value) Then
                 precio5 = hojaTmp(txtColPrecio5.Text & fila).Value.ToString()
             End If
             Dim margen5 As Double = 0.0
-            If txtMargenPrecio5.Text <> "" Then
+            If txtColMargenTarifa5.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColMargenTarifa5.Text & fila).Value) Then
                 margen5 = hojaTmp(txtColMargenTarifa5.Text & fila).Value.ToString()
             End If
             Dim dto As Double = 0.0
-            If txtDto.Text <> "" Then
+            If txtColDto.Text <> "" AndAlso Not IsNothing(hojaTmp(txtColDto.Text & fila).Value) Then
                 dto = hojaTmp(txtColDto.Text & fila).Value.ToString()
             End If
             Dim tipoIva As String = ""
