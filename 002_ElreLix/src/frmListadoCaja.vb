@@ -212,6 +212,7 @@ Public Class frmListadoCaja
 
         ' This also runs when the export throws, so the progress window always closes.
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then MsgBox(e.Error.Message, MsgBoxStyle.Critical, "Error")
 
     End Sub
 
