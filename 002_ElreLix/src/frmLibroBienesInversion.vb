@@ -3,8 +3,8 @@ Public Class frmLibroBienesInversion
     Dim activarBusqueda As Boolean = False
     Friend permisoEscritura As Boolean = False
     Public Sub cargarListado()
-        formatoFechaDb(txtDesdeFecha.Text & lbDesdeEjercicio.Text)
-        formatoFechaDb(txtHastaFecha.Text & lbHastaEjercicio.Text)
+        formatoFechaDb(If(txtDesdeFecha.Text = "", "01/01", txtDesdeFecha.Text) & lbDesdeEjercicio.Text)
+        formatoFechaDb(If(txtHastaFecha.Text = "", "31/12", txtHastaFecha.Text) & lbHastaEjercicio.Text)
         Dim filtroActividad As String
         If frmListadoLibros.txtActividad.SelectedValue = 0 Then filtroActividad = "" Else filtroActividad = " AND cont_asientos.idactividad='" & frmListadoLibros.txtActividad.SelectedValue & "'"
         Dim filtroBusqueda As String

@@ -6,8 +6,8 @@ Public Class frmLibroGastos
     Friend permisoEscritura As Boolean = False
     Dim sqlOrden As String = "ORDER BY cont_asientos.fecha ASC, cont_asientos.documento ASC, cont_apuntes.iva DESC"
     Public Sub cargarListado()
-        formatoFechaDb(CDate(txtDesdeFecha.Text & lbDesdeEjercicio.Text))
-        formatoFechaDb(CDate(txtHastaFecha.Text & lbHastaEjercicio.Text))
+        formatoFechaDb(CDate(If(txtDesdeFecha.Text = "", "01/01", txtDesdeFecha.Text) & lbDesdeEjercicio.Text))
+        formatoFechaDb(CDate(If(txtHastaFecha.Text = "", "31/12", txtHastaFecha.Text) & lbHastaEjercicio.Text))
         Dim actividadFiltro As String
         If frmListadoLibros.txtActividad.SelectedValue = 0 Then
             actividadFiltro = ""

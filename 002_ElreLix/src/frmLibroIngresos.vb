@@ -4,8 +4,8 @@ Public Class frmLibroIngresos
     Friend permisoEscritura As Boolean = False
 
     Public Sub cargarListado()
-        formatoFechaDb(CDate(txtDesdeFecha.Text & lbDesdeEjercicio.Text))
-        formatoFechaDb(CDate(txtHastaFecha.Text & lbHastaEjercicio.Text))
+        formatoFechaDb(CDate(If(txtDesdeFecha.Text = "", "01/01", txtDesdeFecha.Text) & lbDesdeEjercicio.Text))
+        formatoFechaDb(CDate(If(txtHastaFecha.Text = "", "31/12", txtHastaFecha.Text) & lbHastaEjercicio.Text))
 
         Dim filtroActividad As String
         ' A selected value of 0 means all activities, so no activity condition is added.

@@ -22,8 +22,8 @@ Public Class frmLibroNominas
     End Sub
 
     Friend Sub cargarListado()
-        Dim fecha_desde As String = formatoFechaDb(CDate(txtDesdeFecha.Text & lbDesdeEjercicio.Text))
-        Dim fecha_hasta As String = formatoFechaDb(CDate(txtHastaFecha.Text & lbHastaEjercicio.Text))
+        Dim fecha_desde As String = formatoFechaDb(CDate(If(txtDesdeFecha.Text = "", "01/01", txtDesdeFecha.Text) & lbDesdeEjercicio.Text))
+        Dim fecha_hasta As String = formatoFechaDb(CDate(If(txtHastaFecha.Text = "", "31/12", txtHastaFecha.Text) & lbHastaEjercicio.Text))
 
 
         Dim categoria As String = ""
