@@ -376,7 +376,7 @@ Public Class frmEditarCompraProductos
             End If
             lvListado.Items(idItem).SubItems.Add(idproducto)
             lvListado.Items(idItem).SubItems.Add(yh)
-            lvListado.Items(idItem).SubItems.Add(FormatNumber(udsConversion))
+            lvListado.Items(idItem).SubItems.Add(FormatNumber(udsConversion, 3))
             If Not IsNothing(colorAviso) Then lvListado.Items(idItem).BackColor = colorAviso
             Try
                 lvListado.Items(lvListado.Items.Count - 1).EnsureVisible()
@@ -421,7 +421,7 @@ Public Class frmEditarCompraProductos
             End If
 
             lvListado.Items(f).SubItems(10).Text = idproducto
-            lvListado.Items(f).SubItems(12).Text = FormatNumber(udsConversion)
+            lvListado.Items(f).SubItems(12).Text = FormatNumber(udsConversion, 3)
             If Not IsNothing(colorAviso) Then lvListado.Items(f).BackColor = colorAviso
             ' Column 11 is never overwritten on edit; yh takes the stored coordinates instead of
             ' the argument.
