@@ -99,9 +99,13 @@ Public Class frmEditarReciboNomina
             lbpte.BackColor = Color.Red
             execSql("UPDATE rrhh_recibos SET situacion='Pte de pago', fechapago=null WHERE id=" & lbidRecibo.Text & "", bdEmpresaServer)
         Else
-            Dim fecha As String = consultar("SELECT idrecibo, Max(fecha) AS MaxDefecha FROM rrhh_pagos GROUP BY idrecibo HAVING rrhh_pagos.idrecibo=" & lbidRecibo.Text & "", bdEmpresaServer).Rows(0)("MaxDefecha")
             lbpte.BackColor = Color.Green
-            execSql("UPDATE rrhh_recibos SET situacion='Pagado', fechapago='" & formatoFechaDb(fecha) & "' WHERE id=" & lbidRecibo.Text & "", bdEmpresaServer)
+            If DtPagos.Rows.Count = 0 Then
+                execSql("UPDATE rrhh_recibos SET situacion='Pagado', fechapago=null WHERE id=" & lbidRecibo.Text & "", bdEmpresaServer)
+            Else
+                Dim fecha As String = consultar("SELECT idrecibo, Max(fecha) AS MaxDefecha FROM rrhh_pagos GROUP BY idrecibo HAVING rrhh_pagos.idrecibo=" & lbidRecibo.Text & "", bdEmpresaServer).Rows(0)("MaxDefecha")
+                execSql("UPDATE rrhh_recibos SET situacion='Pagado', fechapago='" & formatoFechaDb(fecha) & "' WHERE id=" & lbidRecibo.Text & "", bdEmpresaServer)
+            End If
         End If
     End Sub
     Private Sub btnModificarCobro_Click(sender As Object, e As EventArgs) Handles btnModificarPago.Click
