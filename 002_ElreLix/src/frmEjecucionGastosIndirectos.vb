@@ -209,10 +209,10 @@ Public Class frmEjecucionGastosIndirectos
 
                 If CBool(tbGastos.Rows(fila).Item("prorrateo")) Then
                     flag = "x"
-                    ' The daily share is rounded by FormatNumber before it is multiplied. Example:
-                    ' 120 / 20 = 6, × 5 days = 30. Results can differ slightly from
-                    ' recalcularProrrateos, which rounds only for display.
-                    coste = FormatNumber(coste / diasTrabajoEfectivo)
+                    ' The daily share is not rounded before it is multiplied, as in
+                    ' recalcularProrrateos, which rounds only for display. Example: 120 / 20 = 6,
+                    ' × 5 days = 30.
+                    coste = coste / diasTrabajoEfectivo
                     coste = coste * udDias.Value
                 End If
 
