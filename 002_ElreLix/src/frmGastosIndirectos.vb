@@ -209,7 +209,7 @@ Public Class frmGastosIndirectos
         If resp = 6 Then
             ' Lines come from all projects, one per tipo and concepto, with the largest uds,
             ' precio and afeccion.
-            Dim rw As DataTable = modConexionServer.consultar("SELECT tipo, concepto, MAX(uds) uds, MAX(precio) precio, MAX(afeccion) afeccion, prorrateo FROM pyt_proyectos_GastosIndirectos GROUP BY tipo, concepto", modConexionServer.bdEmpresaServer)
+            Dim rw As DataTable = modConexionServer.consultar("SELECT tipo, concepto, MAX(uds) uds, MAX(precio) precio, MAX(afeccion) afeccion, MAX(prorrateo) prorrateo FROM pyt_proyectos_GastosIndirectos GROUP BY tipo, concepto", modConexionServer.bdEmpresaServer)
             ' Clearing first keeps Items(i) in step with row i.
             lvGastos.Items.Clear()
             For i As Integer = 0 To rw.Rows.Count - 1
