@@ -308,6 +308,7 @@ Public Class frmEditarEjecucionProyecto
         End If
     End Sub
     Friend Sub calcularFechaFin()
+        If txtFechaInicio.Text = "" Then Exit Sub
         Dim fechaInicio As Date = txtFechaInicio.Text
 
         ' End = start + days, the inverse of the count in cargarTotales. For example, 01/03 plus 4
