@@ -184,6 +184,11 @@ Public Class frmEditarParteTrabajo
             Exit Sub
         End If
 
+        If txtNombreComercial.SelectedValue Is Nothing Then
+            MsgBox("Debe seleccionar el local", vbInformation, "Aviso")
+            Exit Sub
+        End If
+
         Dim idMaquina As Integer = 0
         If lbIdMaquina.Text <> "" Then
             idMaquina = lbIdMaquina.Text
@@ -211,7 +216,7 @@ Public Class frmEditarParteTrabajo
 
         If lbid.Text = "" Then
 
-            modConexionServer.execSql("INSERT INTO ing_partestrabajo(" & _
+            lbid.Text = modConexionServer.consultar("INSERT INTO ing_partestrabajo(" & _
                               "fecha, " & _
                               "numero, " & _
                               "serie, " & _
@@ -229,9 +234,7 @@ Public Class frmEditarParteTrabajo
                               "precioservicio, " & _
                               "idactividad, " & _
                               "sincronizado)" & _
-                              "VALUES ('" & modFunciones_comunes.formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', '" & textoSql(txtNumero.Text) & "', '" & textoSql(txtSerie.Text) & "', " & lbIdObrero.Text & ", " & txtNombreComercial.SelectedValue & ", " & idMaquina & ", " & antiguedad & ", " & finGarantia & ", " & chAutorizaReciclajeMaquina.Checked & ", " & chSolicitudDevolucionMaquina.Checked & ", '" & textoSql(txtObservaciones.Text) & "', '" & textoSql(txtHoraInicio.Text) & "', '" & textoSql(txtHoraFin.Text) & "',  '" & modFunciones_comunes.formatoDecimalDb(horasservicio) & "', '" & modFunciones_comunes.formatoDecimalDb(precioservicio) & "', " & txtActividad.SelectedValue & ", '" & modFunciones_comunes.formatoFechaHoraDb(Date.Now) & "')", modConexionServer.bdEmpresaServer)
-
-            lbid.Text = modConexionServer.consultar("SELECT MAX(id) maxid FROM ing_partestrabajo", modConexionServer.bdEmpresaServer).Rows(0)("maxid")
+                              "VALUES ('" & modFunciones_comunes.formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', '" & textoSql(txtNumero.Text) & "', '" & textoSql(txtSerie.Text) & "', " & lbIdObrero.Text & ", " & txtNombreComercial.SelectedValue & ", " & idMaquina & ", " & antiguedad & ", " & finGarantia & ", " & chAutorizaReciclajeMaquina.Checked & ", " & chSolicitudDevolucionMaquina.Checked & ", '" & textoSql(txtObservaciones.Text) & "', '" & textoSql(txtHoraInicio.Text) & "', '" & textoSql(txtHoraFin.Text) & "',  '" & modFunciones_comunes.formatoDecimalDb(horasservicio) & "', '" & modFunciones_comunes.formatoDecimalDb(precioservicio) & "', " & txtActividad.SelectedValue & ", '" & modFunciones_comunes.formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID()", modConexionServer.bdEmpresaServer).Rows(0)(0)
 
         Else
             modConexionServer.execSql("UPDATE ing_partestrabajo SET " & _
@@ -422,6 +425,7 @@ Public Class frmEditarParteTrabajo
     End Sub
 
     Private Sub cargarObrero()
+        If lbIdObrero.Text = "" Then Exit Sub
         Dim dt As DataTable = modConexionServer.consultar("SELECT * FROM rrhh_obreros WHERE id=" & lbIdObrero.Text & "", modConexionServer.bdEmpresaServer)
         If dt.Rows.Count > 0 Then
             txtCifObrero.Text = dt.Rows(0)("cif")
@@ -513,6 +517,7 @@ Public Class frmEditarParteTrabajo
     End Sub
 
     Private Sub modificarMaterial()
+        If lvListadoMaterial.SelectedIndices.Count = 0 Then Exit Sub
         pnEditarMaterial.Top = 0
         pnEditarMaterial.Visible = True
         lvListadoMaterial.Enabled = False
