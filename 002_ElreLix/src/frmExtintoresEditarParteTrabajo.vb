@@ -144,6 +144,11 @@ Public Class frmExtintoresEditarParteTrabajo
         ' On close, the order is saved only when it is unlocked and the notes are not empty.
         If chBloqueo.Checked = False Then
             If txtObservaciones.Text <> "" Then
+                If txtNombreComercial.SelectedValue Is Nothing Then
+                    MsgBox("Seleccione un local del cliente", MsgBoxStyle.Information, "Aviso")
+                    e.Cancel = True
+                    Exit Sub
+                End If
                 gravarParte()
             End If
         End If
