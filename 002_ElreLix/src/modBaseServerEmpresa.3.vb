@@ -908,7 +908,7 @@ Partial Module modBaseServerEmpresa
         frmProgreso.progreso(indice)
         tabla = "ing_clientes"
         actualizartablas(tabla)
-        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN agruparpartidas BOOLEAN DEFAULT False", version)
+        actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN agruparpartidas INT DEFAULT 0", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN apellido1 VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN apellido2 VARCHAR(150) DEFAULT ''", version)
         actualizarCampos("ALTER TABLE " & tabla & " ADD COLUMN cif VARCHAR(150) DEFAULT ''", version)

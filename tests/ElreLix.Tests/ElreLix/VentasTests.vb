@@ -421,6 +421,33 @@ Public Class VentasTests
         Assert.Equal("5.20|126.20,5.20|126.20", Dato("SELECT GROUP_CONCAT(CONCAT_WS('|', recargo, total) ORDER BY id) FROM ing_facturas"))
     End Sub
 
+    ' Two delivery notes of a client who groups by product, invoiced together to that client: the
+    ' same line of both notes becomes one line with the quantities added, and both notes are billed.
+    <Fact>
+    Public Sub AlbaranesFacturadosAgrupadosPorProducto()
+        Dim vistos = Usar({"UPDATE ing_clientes SET agruparpartidas=1 WHERE id=2",
+                           "INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT n.id, CURDATE(), n.id + 6, '', 'B11111111', 'Alfa', 2, 2, '', '', a.id, 0 FROM (SELECT 1 id UNION SELECT 2) n, " & Usuario & "_god_comun.empresa_actividades a WHERE a.idempresa=38",
+                           "INSERT INTO ing_albaranespartidas (idalbaran, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, '', 'Arena', 1, 100, 100, 0, 100, 21, 21, 0, 0), (2, '', 'Arena', 1, 100, 100, 0, 100, 21, 21, 0, 0)"},
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f)
+                                                                               Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                                                                               lv.Focus()
+                                                                               For Each fila As ListViewItem In lv.Items
+                                                                                   fila.Checked = True
+                                                                               Next
+                                                                               Clic(f, "btnFacturacionAlbaranes")
+                                                                           End Sub,
+                          "frmFacturarAlbaranes", Sub(f)
+                                                      ' What Aceptar starts once a client is chosen.
+                                                      CType(Ctl(f, "lbidcliente"), Control).Text = "2"
+                                                      CType(Instancia("frmProgreso"), Form).Show()
+                                                      CType(Ctl(f, "bwFacturarAgrupado"), System.ComponentModel.BackgroundWorker).RunWorkerAsync()
+                                                  End Sub,
+                          "frmListadoAlbaranes", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("Arena|2.0000|200.00", Dato("SELECT IFNULL(GROUP_CONCAT(CONCAT_WS('|', concepto, cantidad, total) ORDER BY id), '-') FROM ing_facturaspartidas"))
+        Assert.Equal("FACTURADO,FACTURADO", Dato("SELECT GROUP_CONCAT(estado ORDER BY id) FROM ing_albaranes"))
+    End Sub
+
     ' A saved delivery note reopened from its listing; at the point of sale, a ticket of the note
     ' printed ("Cobrar") and an invoice made ("Facturar y cobrar") for a client.
     <Fact>
