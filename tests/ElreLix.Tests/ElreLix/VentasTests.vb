@@ -163,6 +163,23 @@ Public Class VentasTests
                End Sub
     End Function
 
+    ' Two delivery notes (ids 1 and 2, numbers 7 and 8) of client 2, with no lines.
+    Private Shared Function DosAlbaranes() As String
+        Return "INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT n.id, CURDATE(), n.id + 6, '', 'B11111111', 'Alfa', 2, 2, '', '', a.id, 0 FROM (SELECT 1 id UNION SELECT 2) n, " & Usuario & "_god_comun.empresa_actividades a WHERE a.idempresa=38"
+    End Function
+
+    ' The delivery-note listing with every row ticked, and "Facturación" pressed.
+    Private Shared Function TodosAFacturar() As Action(Of Object)
+        Return Sub(f)
+                   Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                   lv.Focus()
+                   For Each fila As ListViewItem In lv.Items
+                       fila.Checked = True
+                   Next
+                   Clic(f, "btnFacturacionAlbaranes")
+               End Sub
+    End Function
+
     ' The tab's button of the given form, pressed on the main window.
     Private Shared Function Boton(indice As Integer) As Action(Of Object)
         Return Sub(p)
@@ -401,16 +418,8 @@ Public Class VentasTests
     <Fact>
     Public Sub AlbaranesFacturadosUnoPorUnoConRecargo()
         Dim vistos = Usar({"UPDATE ing_clientes SET recargo=1 WHERE id=2",
-                           "INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT n.id, CURDATE(), n.id + 6, '', 'B11111111', 'Alfa', 2, 2, '', '', a.id, 0 FROM (SELECT 1 id UNION SELECT 2) n, " & Usuario & "_god_comun.empresa_actividades a WHERE a.idempresa=38",
-                           "INSERT INTO ing_albaranespartidas (idalbaran, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, '', 'Arena', 1, 100, 100, 0, 100, 21, 21, 0, 0), (2, '', 'Grava', 1, 100, 100, 0, 100, 21, 21, 0, 0)"},
-                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f)
-                                                                               Dim lv = CType(Ctl(f, "lvListado"), ListView)
-                                                                               lv.Focus()
-                                                                               For Each fila As ListViewItem In lv.Items
-                                                                                   fila.Checked = True
-                                                                               Next
-                                                                               Clic(f, "btnFacturacionAlbaranes")
-                                                                           End Sub,
+                           DosAlbaranes(), "INSERT INTO ing_albaranespartidas (idalbaran, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, '', 'Arena', 1, 100, 100, 0, 100, 21, 21, 0, 0), (2, '', 'Grava', 1, 100, 100, 0, 100, 21, 21, 0, 0)"},
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", TodosAFacturar(),
                           "frmFacturarAlbaranes", Sub(f)
                                                       ' What "Yes" to one invoice per note starts.
                                                       CType(Instancia("frmProgreso"), Form).Show()
@@ -426,16 +435,8 @@ Public Class VentasTests
     <Fact>
     Public Sub AlbaranesFacturadosAgrupadosPorProducto()
         Dim vistos = Usar({"UPDATE ing_clientes SET agruparpartidas=1 WHERE id=2",
-                           "INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT n.id, CURDATE(), n.id + 6, '', 'B11111111', 'Alfa', 2, 2, '', '', a.id, 0 FROM (SELECT 1 id UNION SELECT 2) n, " & Usuario & "_god_comun.empresa_actividades a WHERE a.idempresa=38",
-                           "INSERT INTO ing_albaranespartidas (idalbaran, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, '', 'Arena', 1, 100, 100, 0, 100, 21, 21, 0, 0), (2, '', 'Arena', 1, 100, 100, 0, 100, 21, 21, 0, 0)"},
-                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f)
-                                                                               Dim lv = CType(Ctl(f, "lvListado"), ListView)
-                                                                               lv.Focus()
-                                                                               For Each fila As ListViewItem In lv.Items
-                                                                                   fila.Checked = True
-                                                                               Next
-                                                                               Clic(f, "btnFacturacionAlbaranes")
-                                                                           End Sub,
+                           DosAlbaranes(), "INSERT INTO ing_albaranespartidas (idalbaran, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, '', 'Arena', 1, 100, 100, 0, 100, 21, 21, 0, 0), (2, '', 'Arena', 1, 100, 100, 0, 100, 21, 21, 0, 0)"},
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", TodosAFacturar(),
                           "frmFacturarAlbaranes", Sub(f)
                                                       ' What Aceptar starts once a client is chosen.
                                                       CType(Ctl(f, "lbidcliente"), Control).Text = "2"
