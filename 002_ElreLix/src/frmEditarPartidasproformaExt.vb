@@ -206,6 +206,13 @@ Public Class frmEditarPartidasproformaExt
         referencia = txtReferencia.Text
         concepto = txtConcepto.Text
         detalle = txtDetalle.Text
+        For Each txt As Control In New Control() {txtCantidad, txtPrecio, txtDto}
+            If txt.Text <> "" AndAlso Not IsNumeric(txt.Text) Then
+                MsgBox("Valor numérico no válido.")
+                txt.Focus()
+                Exit Sub
+            End If
+        Next
         If txtCantidad.Text <> "" Then cantidad = txtCantidad.Text
         If txtPrecio.Text <> "" Then precio = txtPrecio.Text
         If txtSubTotal.Text <> "" Then subTotal = txtSubTotal.Text
