@@ -239,13 +239,7 @@ Public Class frmEditarPartidasFacturaExt
         Dim concepto As String = Me.txtConcepto.Text
         Dim detalle As String = Me.txtDetalle.Text
 
-        For Each txt As Control In New Control() {txtCantidad, txtPrecio, txtDto}
-            If txt.Text <> "" AndAlso Not IsNumeric(txt.Text) Then
-                MsgBox("Valor numérico no válido.")
-                txt.Focus()
-                Exit Sub
-            End If
-        Next
+        If Not cajasNumericas(txtCantidad, txtPrecio, txtDto) Then Exit Sub
 
         Dim cantidad As Double
         If txtCantidad.Text <> "" Then cantidad = txtCantidad.Text

@@ -223,13 +223,7 @@ Public Class frmEditarPartidasalbaranExt
         Dim referencia As String = txtReferencia.Text
         Dim concepto As String = txtConcepto.Text
         Dim detalle As String = txtDetalle.Text
-        For Each txt As Control In New Control() {txtCantidad, txtPrecio, txtDto}
-            If txt.Text <> "" AndAlso Not IsNumeric(txt.Text) Then
-                MsgBox("Valor numérico no válido.")
-                txt.Focus()
-                Exit Sub
-            End If
-        Next
+        If Not cajasNumericas(txtCantidad, txtPrecio, txtDto) Then Exit Sub
         Dim cantidad As Double
         If txtCantidad.Text <> "" Then
             cantidad = CDbl(txtCantidad.Text)

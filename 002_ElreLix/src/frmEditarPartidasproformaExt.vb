@@ -206,13 +206,7 @@ Public Class frmEditarPartidasproformaExt
         referencia = txtReferencia.Text
         concepto = txtConcepto.Text
         detalle = txtDetalle.Text
-        For Each txt As Control In New Control() {txtCantidad, txtPrecio, txtDto}
-            If txt.Text <> "" AndAlso Not IsNumeric(txt.Text) Then
-                MsgBox("Valor numérico no válido.")
-                txt.Focus()
-                Exit Sub
-            End If
-        Next
+        If Not cajasNumericas(txtCantidad, txtPrecio, txtDto) Then Exit Sub
         If txtCantidad.Text <> "" Then cantidad = txtCantidad.Text
         If txtPrecio.Text <> "" Then precio = txtPrecio.Text
         If txtSubTotal.Text <> "" Then subTotal = txtSubTotal.Text

@@ -447,6 +447,21 @@ Module modFunciones_comunes
 
     End Function
 
+    ''' <summary>
+    ''' True when each box is empty or holds a number. Otherwise it says so, puts the focus on the
+    ''' first box that doesn't, and returns False.
+    ''' </summary>
+    Friend Function cajasNumericas(ParamArray cajas() As Control) As Boolean
+        For Each txt As Control In cajas
+            If txt.Text <> "" AndAlso Not IsNumeric(txt.Text) Then
+                MsgBox("Valor numérico no válido.")
+                txt.Focus()
+                Return False
+            End If
+        Next
+        Return True
+    End Function
+
     Friend Function formatoDecimalDb(numero As String) As String
         If IsNothing(numero) = True Then
             numero = 0
