@@ -338,32 +338,17 @@ Public Class ModelosTests
     ' una cuenta que ningún apartado recoge: activo y pasivo suman lo mismo.
     <Fact>
     Public Sub BalanceDeSituacionCuadraConLasCuentasSinClasificar()
-        PruebasBd.Empresa("balance")
-        For Each orden In {"CREATE TABLE cont_cuentas (cuenta VARCHAR(3), descripcion VARCHAR(100))",
-                           "CREATE TABLE cont_subcuentas (id INT PRIMARY KEY, subcuenta VARCHAR(15))",
-                           "CREATE TABLE cont_asientos (id INT PRIMARY KEY, fecha DATE, origen VARCHAR(30), idactividad INT)",
-                           "CREATE TABLE cont_apuntes (idasiento INT, idsubcuenta INT, importe DECIMAL(12,2))",
-                           "INSERT INTO cont_cuentas VALUES ('572', 'Bancos'), ('100', 'Capital social'), ('400', 'Proveedores')",
-                           "INSERT INTO cont_subcuentas VALUES (1, '57200000'), (2, '99900000'), (3, '10000000'), (4, '40000001'), (5, '60000000'), (6, '70000000')",
-                           "INSERT INTO cont_asientos VALUES (1, '2026-03-01', 'Apertura', 0), (2, '2026-12-31', 'Cierre', 0)",
-                           "INSERT INTO cont_apuntes VALUES (1, 1, 1500), (1, 2, 100), (1, 3, -1000), (1, 4, -400), (1, 5, 200), (1, 6, -400), (2, 1, -1500)"}
-            PruebasBd.Sql(orden)
-        Next
-        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("es-ES")
-        Try
-            Dim frm = formulario("frmInformBs", "txtDesdeFecha=01/01|lbDesdeEjercicio=/2026|txtHastaFecha=31/12|lbHastaEjercicio=/2026")
-            frm.cargarListado()
-            Dim control = Function(nombre As String) frm.GetType().GetProperty(nombre, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
-            ' Activo: 1500 en bancos y 100 sin clasificar; pasivo: 1000 de capital, 400 de
-            ' proveedores y 200 de resultado (700 menos 600).
-            Assert.Equal(FormatNumber(1600), control("lbTotalActivo").Text)
-            Assert.Equal(FormatNumber(1600), control("lbTotalPasivo").Text)
-            Assert.Contains(DirectCast(control("lvListadoActivo"), Windows.Forms.ListView).Items.Cast(Of Windows.Forms.ListViewItem), Function(i) i.SubItems(1).Text.Contains("(99900000) Sin clasificar"))
-            frm.Dispose()
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = cultura
-        End Try
+        BalanceDeSituacion("balance", {"INSERT INTO cont_cuentas VALUES ('572', 'Bancos'), ('100', 'Capital social'), ('400', 'Proveedores')",
+                                       "INSERT INTO cont_subcuentas VALUES (1, '57200000'), (2, '99900000'), (3, '10000000'), (4, '40000001'), (5, '60000000'), (6, '70000000')",
+                                       "INSERT INTO cont_asientos VALUES (1, '2026-03-01', 'Apertura', 0), (2, '2026-12-31', 'Cierre', 0)",
+                                       "INSERT INTO cont_apuntes VALUES (1, 1, 1500), (1, 2, 100), (1, 3, -1000), (1, 4, -400), (1, 5, 200), (1, 6, -400), (2, 1, -1500)"},
+                           Sub(control)
+                               ' Activo: 1500 en bancos y 100 sin clasificar; pasivo: 1000 de capital, 400 de
+                               ' proveedores y 200 de resultado (700 menos 600).
+                               Assert.Equal(FormatNumber(1600), control("lbTotalActivo").Text)
+                               Assert.Equal(FormatNumber(1600), control("lbTotalPasivo").Text)
+                               Assert.Contains(DirectCast(control("lvListadoActivo"), Windows.Forms.ListView).Items.Cast(Of Windows.Forms.ListViewItem), Function(i) i.SubItems(1).Text.Contains("(99900000) Sin clasificar"))
+                           End Sub)
     End Sub
 
     ' Inversión a corto plazo en una empresa del grupo (5303) con su deterioro (593, acreedor) y una
@@ -371,14 +356,24 @@ Public Class ModelosTests
     ' pasivo, así que activo y pasivo suman lo mismo.
     <Fact>
     Public Sub BalanceDeSituacionRestaElDeterioroDeInversionesDelGrupo()
-        PruebasBd.Empresa("balancegrupo")
+        BalanceDeSituacion("balancegrupo", {"INSERT INTO cont_subcuentas VALUES (1, '57200000'), (2, '53030000'), (3, '59300000'), (4, '55230000'), (5, '10000000'), (6, '69800000')",
+                                            "INSERT INTO cont_asientos VALUES (1, '2026-03-01', 'Apertura', 0)",
+                                            "INSERT INTO cont_apuntes VALUES (1, 1, 800), (1, 2, 1000), (1, 3, -100), (1, 4, -300), (1, 5, -1500), (1, 6, 100)"},
+                           Sub(control)
+                               ' Activo: 800 en bancos y 900 de inversiones (1000 menos 100); pasivo: 1500 de capital,
+                               ' 300 de la 5523 y -100 de resultado.
+                               Assert.Equal({FormatNumber(1700), FormatNumber(1700)}, {control("lbTotalActivo").Text, control("lbTotalPasivo").Text})
+                           End Sub)
+    End Sub
+
+    ' El balance de situación (frmInformBs) de 2026 de una empresa con sus propias tablas de cuentas,
+    ' subcuentas, asientos y apuntes, con las filas dadas, listado en es-ES; comprobar lee sus controles.
+    Private Shared Sub BalanceDeSituacion(empresa As String, datos As String(), comprobar As Action(Of Func(Of String, Object)))
+        PruebasBd.Empresa(empresa)
         For Each orden In {"CREATE TABLE cont_cuentas (cuenta VARCHAR(3), descripcion VARCHAR(100))",
                            "CREATE TABLE cont_subcuentas (id INT PRIMARY KEY, subcuenta VARCHAR(15))",
                            "CREATE TABLE cont_asientos (id INT PRIMARY KEY, fecha DATE, origen VARCHAR(30), idactividad INT)",
-                           "CREATE TABLE cont_apuntes (idasiento INT, idsubcuenta INT, importe DECIMAL(12,2))",
-                           "INSERT INTO cont_subcuentas VALUES (1, '57200000'), (2, '53030000'), (3, '59300000'), (4, '55230000'), (5, '10000000'), (6, '69800000')",
-                           "INSERT INTO cont_asientos VALUES (1, '2026-03-01', 'Apertura', 0)",
-                           "INSERT INTO cont_apuntes VALUES (1, 1, 800), (1, 2, 1000), (1, 3, -100), (1, 4, -300), (1, 5, -1500), (1, 6, 100)"}
+                           "CREATE TABLE cont_apuntes (idasiento INT, idsubcuenta INT, importe DECIMAL(12,2))"}.Concat(datos)
             PruebasBd.Sql(orden)
         Next
         Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
@@ -386,10 +381,7 @@ Public Class ModelosTests
         Try
             Dim frm = formulario("frmInformBs", "txtDesdeFecha=01/01|lbDesdeEjercicio=/2026|txtHastaFecha=31/12|lbHastaEjercicio=/2026")
             frm.cargarListado()
-            Dim control = Function(nombre As String) frm.GetType().GetProperty(nombre, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
-            ' Activo: 800 en bancos y 900 de inversiones (1000 menos 100); pasivo: 1500 de capital,
-            ' 300 de la 5523 y -100 de resultado.
-            Assert.Equal({FormatNumber(1700), FormatNumber(1700)}, {control("lbTotalActivo").Text, control("lbTotalPasivo").Text})
+            comprobar(Function(nombre As String) frm.GetType().GetProperty(nombre, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm))
             frm.Dispose()
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = cultura

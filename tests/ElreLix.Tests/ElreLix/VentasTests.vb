@@ -163,6 +163,15 @@ Public Class VentasTests
                End Sub
     End Function
 
+    ' At the point of sale: client 2, the code "TORN", and "Cobrar" pressed.
+    Private Shared Function VentaTpv() As Action(Of Object)
+        Return Sub(f)
+                   Llamar(f, "cargarCliente", 2)
+                   Llamar(f, "addProducto", "TORN")
+                   Clic(f, "btnCobrar")
+               End Sub
+    End Function
+
     ' Two delivery notes (ids 1 and 2, numbers 7 and 8) of client 2, with no lines.
     Private Shared Function DosAlbaranes() As String
         Return "INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT n.id, CURDATE(), n.id + 6, '', 'B11111111', 'Alfa', 2, 2, '', '', a.id, 0 FROM (SELECT 1 id UNION SELECT 2) n, " & Usuario & "_god_comun.empresa_actividades a WHERE a.idempresa=38"
@@ -455,11 +464,6 @@ Public Class VentasTests
     Public Sub AlbaranReabiertoYTicketYFacturaDelTpv()
         Dim carpeta = Path.Combine(Path.GetTempPath(), "ElreLix.Informes"), desde = Date.Now
         Dim numero As String = Nothing
-        Dim venta = Sub(f As Object)
-                        Llamar(f, "cargarCliente", 2)
-                        Llamar(f, "addProducto", "TORN")
-                        Clic(f, "btnCobrar")
-                    End Sub
         Dim vistos = Usar({"INSERT INTO ing_albaranes (fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT CURDATE(), '7', '', 'B11111111', 'Alfa', 2, 2, '', '', id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
                            "INSERT INTO alm_productos (referencia, concepto, precio, dto, tipoiva, tiporetencion, peso, papelera) VALUES ('TORN', 'Tornillos', 2.5, 0, 'GENERAL', '', 0, 0)"},
                           "frmPrincipal", Boton(5), "frmListadoAlbaranes", PrimeraFila(),
@@ -468,8 +472,8 @@ Public Class VentasTests
                                                      f.Close()
                                                  End Sub,
                           "frmListadoAlbaranes", Sub(f) f.Close(),
-                          "frmPrincipal", Boton(4), "frmEditarTpv", venta, "frmCobrarTpv", Sub(f) Clic(f, "btnCobrar"),
-                          "frmEditarTpv", venta, "frmCobrarTpv", Sub(f) Clic(f, "btnFacturarCobrar"))
+                          "frmPrincipal", Boton(4), "frmEditarTpv", VentaTpv(), "frmCobrarTpv", Sub(f) Clic(f, "btnCobrar"),
+                          "frmEditarTpv", VentaTpv(), "frmCobrarTpv", Sub(f) Clic(f, "btnFacturarCobrar"))
         Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
         Assert.Equal("7", numero)
         Assert.Equal("2|3.03", Dato("SELECT CONCAT_WS('|', idcliente, total) FROM ing_facturas"))
@@ -533,11 +537,7 @@ Public Class VentasTests
     Public Sub FacturaDelTpvConLosDosApellidos()
         Dim vistos = Usar({"UPDATE ing_clientes SET apellido1='D''Ors', apellido2='Gil' WHERE id=2",
                            "INSERT INTO alm_productos (referencia, concepto, precio, dto, tipoiva, tiporetencion, peso, papelera) VALUES ('TORN', 'Tornillos', 2.5, 0, 'GENERAL', '', 0, 0)"},
-                          "frmPrincipal", Boton(4), "frmEditarTpv", Sub(f)
-                                                                       Llamar(f, "cargarCliente", 2)
-                                                                       Llamar(f, "addProducto", "TORN")
-                                                                       Clic(f, "btnCobrar")
-                                                                   End Sub,
+                          "frmPrincipal", Boton(4), "frmEditarTpv", VentaTpv(),
                           "frmCobrarTpv", Sub(f) Clic(f, "btnFacturarCobrar"))
         Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
         Assert.Equal("Alfa D'Ors Gil|3.03", Dato("SELECT CONCAT_WS('|', cliente, total) FROM ing_facturas"))
@@ -548,11 +548,7 @@ Public Class VentasTests
     <Fact>
     Public Sub TpvAñadeElProductoDeReferenciaIgualAlCodigo()
         Dim vistos = Usar({"INSERT INTO alm_productos (referencia, concepto, precio, dto, tipoiva, tiporetencion, peso, papelera) VALUES ('TORN8', 'Tornillos de 8', 9, 0, 'GENERAL', '', 0, 0), ('TORN', 'Tornillos', 2.5, 0, 'GENERAL', '', 0, 0)"},
-                          "frmPrincipal", Boton(4), "frmEditarTpv", Sub(f)
-                                                                       Llamar(f, "cargarCliente", 2)
-                                                                       Llamar(f, "addProducto", "TORN")
-                                                                       Clic(f, "btnCobrar")
-                                                                   End Sub,
+                          "frmPrincipal", Boton(4), "frmEditarTpv", VentaTpv(),
                           "frmCobrarTpv", Sub(f) Clic(f, "btnFacturarCobrar"))
         Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
         Assert.Equal("Tornillos|3.03", Dato("SELECT CONCAT_WS('|', p.concepto, f.total) FROM ing_facturas f JOIN ing_facturaspartidas p ON p.idfactura=f.id"))
