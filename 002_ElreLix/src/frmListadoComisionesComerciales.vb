@@ -47,6 +47,9 @@ Public Class frmListadoComisionesComerciales
             desdeFecha = formatoFechaDb(Me.txtDesdeFecha.Text & Me.lbDesdeEjercicio.Text)
             hastaFecha = formatoFechaDb(Me.txtHastaFecha.Text & Me.lbHastaEjercicio.Text)
         Catch ex As Exception
+            Me.lvListado.Items.Clear()
+            txtTotalTotales.Text = FormatNumber(0)
+            MsgBox("Fecha no valida: " & ex.Message, vbOKOnly + vbExclamation, "Aviso")
             Exit Sub
         End Try
 
