@@ -136,6 +136,8 @@ Public Class frmListadoContratosMantenimiento
                     txtDesdeFecha.Text = "01/01"
                 End If
             End If
+        Else
+            txtDesdeFecha.Text = "01/01"
         End If
     End Sub
 
@@ -153,6 +155,8 @@ Public Class frmListadoContratosMantenimiento
                     txtHastaFecha.Text = "31/12"
                 End If
             End If
+        Else
+            txtHastaFecha.Text = "31/12"
         End If
     End Sub
 
@@ -220,8 +224,12 @@ Public Class frmListadoContratosMantenimiento
         eliminarContrato()
     End Sub
     Public Sub eliminarContrato()
+        If lvListado.SelectedItems.Count = 0 Then
+            MsgBox("Seleccione el contrato que quiere eliminar", vbInformation, "Aviso")
+            Exit Sub
+        End If
         If MsgBox("¿Seguro que deseas eliminar el contrato seleccionado?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Pregunta") = MsgBoxResult.Yes Then
-            execSql("UPDATE extintor_contratomantenimiento SET papelera=True, sincronizado='" & modFunciones_comunes.formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbid.Text & "", bdEmpresaServer)
+            execSql("UPDATE extintor_contratomantenimiento SET papelera=True, sincronizado='" & modFunciones_comunes.formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lvListado.SelectedItems(0).Text & "", bdEmpresaServer)
             lbid.Text = ""
         End If
         cargarListado()
