@@ -75,6 +75,7 @@ Public Class frmListadoCuentasBanco
         Dim destinoDatos = lbDestino.Text
         Select Case destinoDatos
             Case "editar_subcuenta"
+                If lvCuentas.SelectedIndices.Count = 0 Then Exit Sub
                 frmEditarSubCuenta.lbidOrigen.Text = lbId.Text
                 With lvCuentas
                     ' Each displayed block and its space take 5 characters, so the blocks start at
