@@ -12,7 +12,7 @@ Public Class frmListadoIncidenciasContables
             Case "fecha"
                 strOrden = " ORDER BY fecha"
             Case "cuenta"
-                strOrden = " ORDER BY CONCAT('(',subcuenta,') ',concepto, fecha)"
+                strOrden = " ORDER BY cuenta, fecha"
             Case "concepto"
                 strOrden = " ORDER BY concepto, fecha"
             Case "importe"
@@ -293,7 +293,9 @@ Public Class frmListadoIncidenciasContables
             .FileName = "Incidencias contables"
         End With
 
-        sfdPdf.ShowDialog()
+        If sfdPdf.ShowDialog() <> DialogResult.OK Then
+            Exit Sub
+        End If
 
         documento = sfdPdf.FileName
         If documento = "" Then

@@ -324,6 +324,22 @@ Public Class ContabilidadTests
         Assert.Equal("2 cobro_factura|Falta la factura", filas & " " & String.Join(",", Consulta("SELECT CONCAT(incidencia, '|', notasincidencia) FROM cont_apuntes WHERE id=1").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())))
     End Sub
 
+    ' Incidencias contables (frmListadoIncidenciasContables) ordenadas al pulsar la columna de la cuenta.
+    <Fact>
+    Public Sub IncidenciasOrdenadasPorLaCuenta()
+        Preparar("incidencias", 1847, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco'), (2, '43000002', 'Vins de Loire')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1)",
+                 "INSERT INTO cont_apuntes (id, idasiento, linea, concepto, importe, idsubcuenta, incidencia, notasincidencia, solucionIncidencia) VALUES (1, 1, 0, 'Pago', 100, 1, 'pago_factura', 'Falta la factura', NULL), (2, 1, 1, 'Cobro', -100, 2, 'cobro_factura', 'Falta el recibo', NULL)")
+        Dim cuentas As String = Nothing
+        EnSta(Sub()
+                  Using frm As Form = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmListadoIncidenciasContables")), Form)
+                      Llamar(frm, "lvListado_ColumnClick", Nothing, New ColumnClickEventArgs(2))
+                      cuentas = String.Join(",", DirectCast(Miembro(frm, "lvListado"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
+                  End Using
+              End Sub)
+        Assert.Equal("(43000002) Vins de Loire,(57200000) Banco", cuentas)
+    End Sub
+
     ' Listado de asientos con la fecha desde vaciada: lista desde el 1 de enero; una búsqueda sin
     ' resultados deja sin asiento elegido (Eliminar no tiene a cuál).
     <Fact>
