@@ -31,8 +31,8 @@ Public Class frmListadoInspeccionExtintores
     End Sub
     Private Sub cargarListado()
         Dim filtro As String
-        Dim desdeFecha As String = formatoFechaDb(CDate(txtDesdeFecha.Text & lbDesdeEjercicio.Text))
-        Dim hastaFecha As String = formatoFechaDb(CDate(txtHastaFecha.Text & lbHastaEjercicio.Text))
+        Dim desdeFecha As String = formatoFechaDb(CDate(If(txtDesdeFecha.Text = "", "01/01", txtDesdeFecha.Text) & lbDesdeEjercicio.Text))
+        Dim hastaFecha As String = formatoFechaDb(CDate(If(txtHastaFecha.Text = "", "31/12", txtHastaFecha.Text) & lbHastaEjercicio.Text))
         Dim filtroActividad As String
         If txtActividad.SelectedValue = 0 Then
             filtroActividad = ""
