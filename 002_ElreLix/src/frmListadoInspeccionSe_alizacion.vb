@@ -88,7 +88,7 @@ Public Class frmListadoInspeccionSeñalizacion
             Next
             lvListado.HideSelection = True
         Catch ex As Exception
-
+            MsgBox("Error al cargar el listado: " & ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
     Private Sub btnModificar_Click(sender As Object, e As EventArgs) Handles btnModificar.Click
