@@ -254,12 +254,13 @@ Partial Public Class frmListadoLibros
 
                 Dim base As New DataColumn("base")
                 base.DataType = Type.GetType("System.Decimal")
+                base.DefaultValue = 0D
                 tabla.Columns.Add(base)
 
                 Dim tipoiva As New DataColumn("tipoiva")
                 tipoiva.DataType = Type.GetType("System.Decimal")
-                ' Default 0 stands in for the empty cells that the loop below skips. "base" has no
-                ' default, so an empty base cell leaves DBNull in that row.
+                ' Default 0 stands in for the empty cells that the loop below skips, as it does for
+                ' "base" and the other amount columns.
                 tipoiva.DefaultValue = 0D
                 tabla.Columns.Add(tipoiva)
 
