@@ -24,6 +24,8 @@ Partial Public Class frmListadoLibros
                         cargarLibro("Ingresos", udEjercicio.Value, False)
                     Case "frmLibroGastos"
                         cargarLibro("Gastos", udEjercicio.Value, False)
+                    Case "frmLibroBienesInversion"
+                        cargarLibro("Bienes Inversion", udEjercicio.Value, False)
                     ' Any other open book is left as it is.
                     Case Else
                         Return

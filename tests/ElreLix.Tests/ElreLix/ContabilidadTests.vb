@@ -135,6 +135,26 @@ Public Class ContabilidadTests
         Assert.Equal({"R-1|Servicios profesionales", "R-2|Servicios profesionales", "R-3|Compras"}, filas)
     End Sub
 
+    ' Libro de bienes de inversión abierto y otra actividad elegida en su desplegable: el libro se
+    ' carga de nuevo con la compra de esa actividad.
+    <Fact>
+    Public Sub LibroDeBienesDeInversionCambiaConLaActividad()
+        Preparar("bienes", 1806, "UPDATE cont_cuentas SET codigo='0'", "INSERT INTO " & Usuario & "_god_comun.empresa_actividades (idempresa, epigrafe, descripcion, principal, regimen) VALUES (1806, '691.3', 'Tienda', 0, 'GENERAL')",
+                 "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '21300000', 'Maquinaria')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, idsujeto, idactividad, documento) VALUES (1, '2026-02-01', 'Fact. Recibida', 1, 1806, 'B-1'), (2, '2026-03-01', 'Fact. Recibida', 1, 0, 'B-2')", "UPDATE cont_asientos SET idactividad=(SELECT id FROM " & Usuario & "_god_comun.empresa_actividades WHERE descripcion='Tienda' AND idempresa=1806) WHERE id=2",
+                 "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, re, ret, basecalculo, modelos, idtipooperacion) VALUES (1, 1, 1000, 21, 0, 0, 1, '303', 10), (2, 1, 2000, 21, 0, 0, 1, '303', 10)")
+        Dim filas As New List(Of String)
+        Libros(1806, Sub(f)
+                         filas.AddRange(Pulsar(f, "btnFacturasBienesInversion").Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
+                         Dim actividad = DirectCast(Miembro(f, "txtActividad"), ComboBox)
+                         actividad.Focus()
+                         actividad.SelectedIndex = actividad.Items.Cast(Of DataRowView).ToList().FindIndex(Function(r) r("actividad").ToString().EndsWith("Tienda"))
+                         Dim libro = DirectCast(Miembro(f, "PnLibro"), Panel).Controls(0)
+                         filas.AddRange(DirectCast(Miembro(libro, "lvListado"), ListView).Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
+                     End Sub)
+        Assert.Equal({"B-1", "B-2"}, filas)
+    End Sub
+
     ' El resumen del Excel: una fila por tipo de IVA y otra por retención, y el TOTAL debajo de todas.
     <Fact>
     Public Sub ExcelDeFacturasRecibidasSumaElTotal()
