@@ -39,7 +39,7 @@ Partial Public Class frmListadoLibros
                         .cargarListado()
                     End With
                 Else
-                    PnLibro.Controls.Clear()
+                    liberarLibroActual()
                     Dim frmLibroFacturasEmitidas As New frmLibroFacturasEmitidas
                     With frmLibroFacturasEmitidas
                         ' A Form can only be added to another control's Controls collection once
@@ -83,7 +83,7 @@ Partial Public Class frmListadoLibros
                         .cargarListado()
                     End With
                 Else
-                    PnLibro.Controls.Clear()
+                    liberarLibroActual()
                     Dim frmLibroFacturasRecibidas As New frmLibroFacturasRecibidas
                     With frmLibroFacturasRecibidas
                         .TopLevel = False
@@ -119,7 +119,7 @@ Partial Public Class frmListadoLibros
                         .cargarListado()
                     End With
                 Else
-                    PnLibro.Controls.Clear()
+                    liberarLibroActual()
                     Dim frmLibroNominas As New frmLibroNominas
                     frmLibroNominas.TopLevel = False
                     frmLibroNominas.permisoEscritura = permisoEscritura
@@ -151,7 +151,7 @@ Partial Public Class frmListadoLibros
                         .cargarListado()
                     End With
                 Else
-                    PnLibro.Controls.Clear()
+                    liberarLibroActual()
                     Dim frmLibroIngresos As New frmLibroIngresos
                     frmLibroIngresos.TopLevel = False
                     frmLibroIngresos.permisoEscritura = permisoEscritura
@@ -182,7 +182,7 @@ Partial Public Class frmListadoLibros
                         .cargarListado()
                     End With
                 Else
-                    PnLibro.Controls.Clear()
+                    liberarLibroActual()
                     Dim frmLibroGastos As New frmLibroGastos
                     frmLibroGastos.TopLevel = False
                     frmLibroGastos.permisoEscritura = permisoEscritura
@@ -213,7 +213,7 @@ Partial Public Class frmListadoLibros
                         .cargarListado()
                     End With
                 Else
-                    PnLibro.Controls.Clear()
+                    liberarLibroActual()
                     Dim frmLibroBienesInversion As New frmLibroBienesInversion
                     frmLibroBienesInversion.TopLevel = False
                     frmLibroBienesInversion.permisoEscritura = permisoEscritura
@@ -272,6 +272,7 @@ Partial Public Class frmListadoLibros
             End Try
             ' Expects a book already embedded in PnLibro. Reloads that same book for the new year,
             ' with revision False.
+            If PnLibro.Controls.Count = 0 Then Exit Sub
             Dim anoControl As String = PnLibro.Controls.Item(0).Name.ToString
 
             Select Case anoControl
@@ -289,6 +290,15 @@ Partial Public Class frmListadoLibros
                     cargarLibro("Bienes Inversion", udEjercicio.Value, False)
             End Select
         End If
+    End Sub
+
+    Private Sub liberarLibroActual()
+        Dim anteriores(PnLibro.Controls.Count - 1) As System.Windows.Forms.Control
+        PnLibro.Controls.CopyTo(anteriores, 0)
+        PnLibro.Controls.Clear()
+        For Each anterior As System.Windows.Forms.Control In anteriores
+            anterior.Dispose()
+        Next
     End Sub
 
     Private Sub frmListadoLibros_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
