@@ -216,12 +216,15 @@ Partial Public Class frmListadoLibros
                 End With
 
                 ' The totals are taken from the book's total boxes, not summed from the table's
-                ' rows. If a total box is empty or not numeric, CDbl throws here and the progress
-                ' window below is never closed.
-                Call ImprimirFacturasRecibidas(tabla3, libro.txtDesdeFecha.Text + libro.lbDesdeEjercicio.Text, libro.txtHastaFecha.Text + libro.lbHastaEjercicio.Text, CDbl(libro.txtTotalBases.Text), CDbl(libro.txtTotalIvas.Text), CDbl(libro.txtTotalRecargos.Text), CDbl(libro.txtTotalretenciones.Text), CDbl(libro.txtTotalTotales.Text))
-                ' Closing comes after printing, so the progress window stays open while the report
-                ' runs.
-                frmProgreso.Close()
+                ' rows. If a total box is empty or not numeric, CDbl throws here, and the progress
+                ' window below is still closed.
+                Try
+                    Call ImprimirFacturasRecibidas(tabla3, libro.txtDesdeFecha.Text + libro.lbDesdeEjercicio.Text, libro.txtHastaFecha.Text + libro.lbHastaEjercicio.Text, CDbl(libro.txtTotalBases.Text), CDbl(libro.txtTotalIvas.Text), CDbl(libro.txtTotalRecargos.Text), CDbl(libro.txtTotalretenciones.Text), CDbl(libro.txtTotalTotales.Text))
+                Finally
+                    ' Closing comes after printing, so the progress window stays open while the report
+                    ' runs.
+                    frmProgreso.Close()
+                End Try
 
             Case "frmLibroNominas"
 
@@ -397,8 +400,11 @@ Partial Public Class frmListadoLibros
 
                 ' The print call receives the same argument shape as the invoice books: a table,
                 ' two date strings and five totals converted with CDbl.
-                Call ImprimirIngresos(tabla5, libro.txtDesdeFecha.Text + libro.lbDesdeEjercicio.Text, libro.txtHastaFecha.Text + libro.lbHastaEjercicio.Text, CDbl(libro.txtTotalBases.Text), CDbl(libro.txtTotalIvas.Text), CDbl(libro.txtTotalRecargos.Text), CDbl(libro.txtTotalretenciones.Text), CDbl(libro.txtTotalTotales.Text))
-                frmProgreso.Close()
+                Try
+                    Call ImprimirIngresos(tabla5, libro.txtDesdeFecha.Text + libro.lbDesdeEjercicio.Text, libro.txtHastaFecha.Text + libro.lbHastaEjercicio.Text, CDbl(libro.txtTotalBases.Text), CDbl(libro.txtTotalIvas.Text), CDbl(libro.txtTotalRecargos.Text), CDbl(libro.txtTotalretenciones.Text), CDbl(libro.txtTotalTotales.Text))
+                Finally
+                    frmProgreso.Close()
+                End Try
 
             Case "frmLibroGastos"
 
@@ -491,8 +497,11 @@ Partial Public Class frmListadoLibros
 
                 End With
 
-                Call ImprimirGastos(tabla6, libro.txtDesdeFecha.Text + libro.lbDesdeEjercicio.Text, libro.txtHastaFecha.Text + libro.lbHastaEjercicio.Text, CDbl(libro.txtTotalBases.Text), CDbl(libro.txtTotalIvas.Text), CDbl(libro.txtTotalRecargos.Text), CDbl(libro.txtTotalretenciones.Text), CDbl(libro.txtTotalTotales.Text))
-                frmProgreso.Close()
+                Try
+                    Call ImprimirGastos(tabla6, libro.txtDesdeFecha.Text + libro.lbDesdeEjercicio.Text, libro.txtHastaFecha.Text + libro.lbHastaEjercicio.Text, CDbl(libro.txtTotalBases.Text), CDbl(libro.txtTotalIvas.Text), CDbl(libro.txtTotalRecargos.Text), CDbl(libro.txtTotalretenciones.Text), CDbl(libro.txtTotalTotales.Text))
+                Finally
+                    frmProgreso.Close()
+                End Try
 
             Case "frmLibroBienesInversion"
 
@@ -586,8 +595,11 @@ Partial Public Class frmListadoLibros
 
                 ' The module qualifier is needed because the bare name frmLibroBienesInversion
                 ' refers to the form class used in the Dim above, not to the print routine.
-                Call modLibros.frmLibroBienesInversion(tabla7, libro.txtDesdeFecha.Text + libro.lbDesdeEjercicio.Text, libro.txtHastaFecha.Text + libro.lbHastaEjercicio.Text, CDbl(libro.txtTotalBases.Text), CDbl(libro.txtTotalIvas.Text), CDbl(libro.txtTotalRecargos.Text), CDbl(libro.txtTotalretenciones.Text), CDbl(libro.txtTotalTotales.Text))
-                frmProgreso.Close()
+                Try
+                    Call modLibros.frmLibroBienesInversion(tabla7, libro.txtDesdeFecha.Text + libro.lbDesdeEjercicio.Text, libro.txtHastaFecha.Text + libro.lbHastaEjercicio.Text, CDbl(libro.txtTotalBases.Text), CDbl(libro.txtTotalIvas.Text), CDbl(libro.txtTotalRecargos.Text), CDbl(libro.txtTotalretenciones.Text), CDbl(libro.txtTotalTotales.Text))
+                Finally
+                    frmProgreso.Close()
+                End Try
         End Select
 
     End Sub
