@@ -135,6 +135,19 @@ Partial Public Class frmListadoLibros
                     End If
                 End With
 
+            Case "frmLibroNominas"
+                Dim fr As frmLibroNominas = PnLibro.Controls(0)
+                If fr.lbid.Text = "" Then Exit Sub
+                With frmEditarAsiento
+                    .Text = "Modificar Asiento"
+                    .chBloqueo.Visible = permisoEscritura
+                    .chBloqueo.Checked = True
+                    .cargarActividades(0)
+                    .cargarAsiento(fr.lbid.Text, 0, False)
+                    .ShowDialog()
+                    fr.cargarListado()
+                End With
+
             Case "frmLibroIngresos"
                 Dim fr As frmLibroIngresos = PnLibro.Controls(0)
                 ' An empty lbid means no entry is selected in this book.
