@@ -255,9 +255,10 @@ Partial Public Class frmListadoLibros
 
             column = New DataColumn
             column.DataType = Type.GetType("System.Decimal")
-            ' "base" has no DefaultValue, unlike the amounts after it. An empty base therefore
-            ' stays DBNull instead of 0.
+            ' "base" defaults to 0, like the amounts after it. An empty base therefore
+            ' stays 0.
             column.ColumnName = "base"
+            column.DefaultValue = 0D
             table.Columns.Add(column)
 
             column = New DataColumn
@@ -357,8 +358,8 @@ Partial Public Class frmListadoLibros
                     row("concepto") = .Items.Item(num).SubItems(3).Text
                     row("proveedor") = .Items.Item(num).SubItems(15).Text
                     row("cif") = .Items.Item(num).SubItems(14).Text
-                    ' Empty text leaves the column at its default: 0 for the amounts that have
-                    ' one, DBNull for "base".
+                    ' Empty text leaves the column at its default, which is 0 for every
+                    ' amount, "base" included.
                     If .Items.Item(num).SubItems(5).Text <> "" Then
                         row("base") = .Items.Item(num).SubItems(5).Text
                     End If
