@@ -7,6 +7,7 @@ Public Class frmListadoNominasVisor
     Dim tbnominas As DataTable
     Dim imagenActual As Drawing.Image
     Dim ultimoIdAsientoCargado As Integer = 0
+    Dim solicitudDocumento As Integer = 0
 
     ''' <summary>
     ''' Escapes text for use inside a quoted SQL literal: backslashes are doubled first, then single
@@ -112,9 +113,16 @@ GROUP BY cont_asientos.id, cont_asientos.fecha", bdEmpresaServer)
             ' just above.
             idNominaSincronizada = CInt(consultar("SELECT Max(id) AS MaxDeid FROM rrhh_nominas WHERE sincronizado='" & marcaTemporal & "'", bdEmpresaServer).Rows(0)("MaxDeid"))
             'Genera recibos
-            generarRecibos(idNominaSincronizada, fecha, formapago, iban, liquido, numpagos, pago1, pago2, pago3, pago4, idactividad)
-            ' The entry is marked last. If an earlier step throws, it keeps idNominaSincronizada=0
-            ' and is selected again on the next load.
+            Try
+                generarRecibos(idNominaSincronizada, fecha, formapago, iban, liquido, numpagos, pago1, pago2, pago3, pago4, idactividad)
+            Catch
+                execSql("DELETE FROM rrhh_recibos WHERE idnomina=@p0", bdEmpresaServer, idNominaSincronizada)
+                execSql("DELETE FROM rrhh_nominas WHERE id=@p0", bdEmpresaServer, idNominaSincronizada)
+                frmProgreso.Close()
+                Throw
+            End Try
+            ' The entry is marked last. If receipt generation throws, the new payroll is removed,
+            ' the entry keeps idNominaSincronizada=0 and is selected again on the next load.
             execSql("UPDATE cont_asientos SET idNominaSincronizada=" & idNominaSincronizada & " WHERE id=" & llave & "", bdEmpresaServer)
             frmProgreso.progreso(i)
         Next
@@ -475,6 +483,8 @@ GROUP BY cont_asientos.id, cont_asientos.fecha", bdEmpresaServer)
     End Sub
 
     Private Async Function cargarDocumentoAsync(url As String) As Task
+        solicitudDocumento += 1
+        Dim solicitud As Integer = solicitudDocumento
         Try
             ' Liberar imagen anterior
             If imagenActual IsNot Nothing Then
@@ -489,6 +499,7 @@ GROUP BY cont_asientos.id, cont_asientos.fecha", bdEmpresaServer)
             Using cliente As New WebClient()
                 bytes = Await cliente.DownloadDataTaskAsync(url)
             End Using
+            If solicitud <> solicitudDocumento Then Return
 
             Using stream As New MemoryStream(bytes)
                 Dim pdf As New PdfDocument()

@@ -104,6 +104,26 @@ Public Class NominasTests
         Assert.Equal(0, DirectCast(Llamar("modConexionServer", "consultar", "SELECT id FROM rrhh_nominas", PruebasBd.Usuario & "_god_emp_pruebas_nominas"), DataTable).Rows.Count)
     End Sub
 
+    ' Un asiento de nómina de contabilidad de una trabajadora con el plazo de pago escrito como
+    ' «30 días»: sus recibos fallan al sincronizar y no queda una nómina sin enlazar al asiento,
+    ' que cada carga del visor volvería a crear.
+    <Fact>
+    Public Sub NominaDeContabilidadQueFallaNoQuedaSinEnlazar()
+        empresaConNominas()
+        For Each orden In {"UPDATE rrhh_obreros SET formapago='TRANSFERENCIA', numpagos=1, pago1='30 días', pago2='', pago3='', pago4='', iban='' WHERE id=1",
+                           "INSERT INTO cont_subcuentas (subcuenta, concepto) VALUES ('46599999', 'Remuneraciones'), ('64099999', 'Sueldos')",
+                           "INSERT INTO cont_asientos (id, fecha, origen, idsujeto, idactividad, documento, idNominaSincronizada) VALUES (1, '2026-03-31', 'nomina', 1, 0, 'N-1', 0)",
+                           "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe) SELECT 1, id, IF(subcuenta LIKE '465%', -1500, 1500) FROM cont_subcuentas WHERE subcuenta IN ('46599999', '64099999')"}
+            PruebasBd.Sql(orden)
+        Next
+        PruebasBd.EnSta(Sub()
+                            Dim frm = formulario("frmListadoNominasVisor")
+                            Assert.ThrowsAny(Of Exception)(Sub() ejecutar(frm, "sincronizarContabilidad"))
+                            DirectCast(frm, IDisposable).Dispose()
+                        End Sub)
+        Assert.Equal(0, DirectCast(Llamar("modConexionServer", "consultar", "SELECT id FROM rrhh_nominas", PruebasBd.Usuario & "_god_emp_pruebas_nominas"), DataTable).Rows.Count)
+    End Sub
+
     ' Asiento de una nómina guardada (modContabilidad.nomina, como al guardar el cálculo del mes): la
     ' Seguridad Social de la empresa va a gasto (642), la 476 recoge el TC1 entero y el IRPF va a la 4751.
     <Fact>
