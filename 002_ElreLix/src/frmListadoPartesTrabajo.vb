@@ -177,6 +177,11 @@ Public Class frmListadoPartesTrabajo
 
     Sub eliminarpresupuesto()
 
+        If lvListado.SelectedItems.Count = 0 Then
+            MsgBox("Seleccione el Parte de trabajo que quiere eliminar", 64, "Aviso")
+            Exit Sub
+        End If
+        lbid.Text = lvListado.SelectedItems(0).Text
         If MsgBox("¿Seguro que deseas eliminar el Parte de trabajo seleccionado?", 36, "Pregunta") = 6 Then
             execSql("DELETE FROM ing_partestrabajo WHERE id=" & lbid.Text & "", bdEmpresaServer)
             lbid.Text = ""
@@ -269,7 +274,7 @@ Public Class frmListadoPartesTrabajo
                 .Filter = "" 'Establecemos el filtro.
                 .Title = "Listado de partes de trabajo" 'Le damos un titulo.
                 .FileName = Me.Text 'Ponemos un nombre por defecto.
-                .ShowDialog() 'Mostramos el formulario.
+                If .ShowDialog() <> DialogResult.OK Then Exit Sub 'Mostramos el formulario.
                 If .FileName <> "" Then
                     rutaSave = sfdPdf.FileName
                 End If
