@@ -41,6 +41,10 @@ Public Class frmListadoPatrocinadores
         Dim a As Integer = 0
         ' With nothing selected, the first row is sent.
         If lvListado.SelectedItems.Count > 0 Then a = lvListado.SelectedIndices(0)
+        If lvListado.Items.Count = 0 Then
+            Me.Dispose()
+            Exit Sub
+        End If
 
         Dim destinoF = destino.Text
         ' destino is set by the caller; any other value closes without passing data.
