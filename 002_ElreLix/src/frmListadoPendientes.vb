@@ -76,7 +76,7 @@ Public Class frmListadoPendientes
 
             lvListado.Items(y).SubItems.Add(If(total <> 0, FormatNumber(total), ""))
 
-            Dim iva As Decimal = CDec(dtListado.Rows(y)("valorIva"))
+            Dim iva As Decimal = If(IsDBNull(dtListado.Rows(y)("valorIva")), 0D, CDec(dtListado.Rows(y)("valorIva")))
             lvListado.Items(y).SubItems.Add(If(iva <> 0, FormatNumber(iva), ""))
 
 
@@ -151,7 +151,7 @@ Public Class frmListadoPendientes
     End Sub
 
     Private Sub lvListado_Click(sender As Object, e As System.EventArgs) Handles lvListado.Click
-        lbId.Text = Me.lvListado.SelectedItems(0).Text
+        If Me.lvListado.SelectedItems.Count > 0 Then lbId.Text = Me.lvListado.SelectedItems(0).Text
     End Sub
 
     Private Sub lvListado_DoubleClick(sender As Object, e As System.EventArgs) Handles lvListado.DoubleClick
