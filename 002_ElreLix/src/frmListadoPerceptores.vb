@@ -137,7 +137,7 @@ Partial Public Class frmListadoPerceptores
 
         cargarListado(0)
 
-        txtbusca.Focus()
+        ActiveControl = txtbusca
     End Sub
 
     '''<summary>Carga en el listview los perceptores no borrados que correspondan a la
