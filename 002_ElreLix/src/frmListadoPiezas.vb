@@ -27,8 +27,8 @@ Public Class frmListadoPiezas
         lvMateriales.Items.Clear()
         Dim i As Integer
         i = filtradoMateriales.Rows.Count
+        lbid.Text = ""
         If Not i = 0 Then
-            lbid.Text = filtradoMateriales.Rows(0).Item("id")
             frmProgreso.Show()
             frmProgreso.pbProceso.Maximum = i
             For j As Integer = 0 To filtradoMateriales.Rows.Count - 1
@@ -110,7 +110,7 @@ Public Class frmListadoPiezas
                 frmEditarAlbaranPiezas.lbidpieza.Text = lvMateriales.Items(row).Text
                 Me.Dispose()
             Case "editarFacturaPieza"
-                frmEditarFacturaPiezas.txtConceptoPartida.Text = lvMateriales.Items(row).SubItems(2).Text
+                frmEditarFacturaPiezas.txtConceptoPartida.Text = lvMateriales.Items(row).SubItems(1).Text
                 Me.Dispose()
         End Select
     End Sub
@@ -179,7 +179,7 @@ Public Class frmListadoPiezas
     End Sub
 
     Private Sub lvMateriales_KeyDown(sender As Object, e As KeyEventArgs) Handles lvMateriales.KeyDown
-        If lvMateriales.Items.Count <= 1 Then
+        If lvMateriales.Items.Count <= 1 AndAlso e.KeyData <> Keys.Delete Then
             Exit Sub
         End If
         Select Case e.KeyData
