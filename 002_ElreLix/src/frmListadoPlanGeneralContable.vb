@@ -63,6 +63,7 @@ Public Class frmListadoPlanGeneralContable
                 End With
 
             Case "EditarSubcuenta_Contrapartida"
+                If lvListado.SelectedItems.Count = 0 Then Exit Sub
                 With frmEditarSubCuenta
                     .txtSubcuentaContrapartida.Text = lvListado.SelectedItems(0).SubItems(1).Text
                     Me.Dispose()
