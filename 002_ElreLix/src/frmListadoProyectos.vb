@@ -152,6 +152,7 @@ WHERE p.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31'
     End Sub
 
     Private Sub btnDuplicar_Click(sender As Object, e As EventArgs) Handles btnDuplicar.Click
+        If bgwDuplicarTarea.IsBusy Then Exit Sub
         If lvListado.SelectedItems.Count = 0 Then Exit Sub
         Dim idx As Integer = lvListado.SelectedIndices(0)
         If MsgBox("¿Quieres duplicar el proyecto seleccionado?", vbYesNo + vbInformation, "Aviso") = vbYes Then
