@@ -37,9 +37,9 @@ Public Class frmListadoRecibos
             Dim filtroSituacion As String = ""
             Select Case txtSituacion.Text
                 Case "Pte de cobro"
-                    filtroSituacion = " AND cap.idcontejo=0 AND (r.importe-COALESCE(rc.cobrados,0))<>0"
+                    filtroSituacion = " AND COALESCE(cap.idcontejo,0)=0 AND (r.importe-COALESCE(rc.cobrados,0))<>0"
                 Case "Cobrado"
-                    filtroSituacion = " AND cap.idcontejo<>0"
+                    filtroSituacion = " AND (COALESCE(cap.idcontejo,0)<>0 OR (r.importe-COALESCE(rc.cobrados,0))=0)"
             End Select
             tbRecibos = modConexionServer.consultar("
         SELECT  
@@ -249,6 +249,10 @@ Public Class frmListadoRecibos
         eliminar()
     End Sub
     Public Sub eliminar()
+        If lbid.Text = "" Then
+            MsgBox("Seleccione el recibo que quiere eliminar", vbInformation, "Aviso")
+            Exit Sub
+        End If
         If MsgBox("¿Seguro que deseas eliminar el recibo seleccionado?", vbQuestion + vbYesNo, "Pregunta") = vbYes Then
             execSql("DELETE FROM ing_recibos WHERE id=" & lbid.Text & "", bdEmpresaServer)
             lbid.Text = ""
@@ -290,9 +294,9 @@ Public Class frmListadoRecibos
 
     Private Sub udEjercicio_ValueChanged(sender As Object, e As EventArgs) Handles udEjercicio.ValueChanged
         Dim fechas As Date = Date.Parse(txtDesdeFecha.Text)
-        Me.txtDesdeFecha.Text = New Date(Convert.ToInt32(udEjercicio.Value), fechas.Month, fechas.Day).ToString("dd/MM/yyyy")
+        Me.txtDesdeFecha.Text = New Date(Convert.ToInt32(udEjercicio.Value), fechas.Month, Math.Min(fechas.Day, Date.DaysInMonth(Convert.ToInt32(udEjercicio.Value), fechas.Month))).ToString("dd/MM/yyyy")
         fechas = Date.Parse(txtHastaFecha.Text)
-        Me.txtHastaFecha.Text = New Date(Convert.ToInt32(udEjercicio.Value), fechas.Month, fechas.Day).ToString("dd/MM/yyyy")
+        Me.txtHastaFecha.Text = New Date(Convert.ToInt32(udEjercicio.Value), fechas.Month, Math.Min(fechas.Day, Date.DaysInMonth(Convert.ToInt32(udEjercicio.Value), fechas.Month))).ToString("dd/MM/yyyy")
         If activarBusqueda = True Then cargarListado()
     End Sub
 
@@ -339,7 +343,7 @@ Public Class frmListadoRecibos
             fichsfd.Filter = " archivos pdf (*.pdf)|*.pdf"
             fichsfd.Title = "Seleccionar una archivo"
             fichsfd.FileName = Me.Text
-            fichsfd.ShowDialog()
+            If fichsfd.ShowDialog() <> DialogResult.OK Then Exit Sub
             If fichsfd.FileName <> "" Then archivo = sfdPdf.FileName
 
         End If
@@ -357,6 +361,7 @@ Public Class frmListadoRecibos
     End Sub
 
     Private Sub btnSincronizar_Click(sender As Object, e As EventArgs) Handles btnSincronizar.Click
+        If bgwSincronizar.IsBusy Then Exit Sub
         Dim rutasExternas As DataTable = modConexionApp.consultar("SELECT * FROM rutas_externas WHERE año=" & udEjercicio.Value & "")
 
         If rutasExternas.Rows.Count > 0 Then
@@ -368,6 +373,7 @@ Public Class frmListadoRecibos
             Dim con1 As New OleDbConnection
             If con1.State = ConnectionState.Open Then con1.Close()
             con1.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & rutabd & ""
+            Try
             con1.Open()
             Dim da As New OleDbDataAdapter
 
@@ -381,7 +387,12 @@ Public Class frmListadoRecibos
             da = New OleDbDataAdapter(sql, con1)
             da.Fill(ds)
             tbFacturasSincronizacion = ds.Tables(0)
-            con1.Close()
+            Catch
+                frmProgreso.Close()
+                Throw
+            Finally
+                con1.Close()
+            End Try
 
             Dim total As Integer = tbFacturasSincronizacion.Rows.Count
 
@@ -425,8 +436,12 @@ Public Class frmListadoRecibos
     End Sub
 
     Private Sub bgwSincronizar_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwSincronizar.RunWorkerCompleted
-        notificarDespacho("Facturas emitidas")
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, vbCritical, "Error")
+        Else
+            notificarDespacho("Facturas emitidas")
+        End If
         cargarListado()
     End Sub
 

@@ -98,6 +98,43 @@ Public Class ListadosTests
               End Sub)
     End Sub
 
+    ' With receipts kept in step with the accounts, «Pte de cobro» lists the unpaid receipt of an
+    ' invoice with no entry yet, and «Cobrado» the one paid in full through its payments.
+    <Fact>
+    Public Sub RecibosPendientesYCobradosDeFacturasSinAsiento()
+        PrepararBase()
+        Sql("CREATE TABLE ing_facturas (id INT AUTO_INCREMENT PRIMARY KEY, numero VARCHAR(20), cif VARCHAR(20), cliente VARCHAR(100))",
+            "CREATE TABLE ing_recibos (id INT AUTO_INCREMENT PRIMARY KEY, idfactura INT, vencimiento DATE, importe DECIMAL(12,2), formapago VARCHAR(30), idactividad INT)",
+            "CREATE TABLE ing_reciboscobros (id INT AUTO_INCREMENT PRIMARY KEY, idrecibo INT, fecha DATE, importe DECIMAL(12,2))",
+            "CREATE TABLE cont_asientos (id INT AUTO_INCREMENT PRIMARY KEY, fecha DATE, origen VARCHAR(30), idorigen INT)",
+            "CREATE TABLE cont_apuntes (id INT AUTO_INCREMENT PRIMARY KEY, idasiento INT, linea INT, idcontejo INT)",
+            "INSERT INTO ing_facturas (numero, cif, cliente) VALUES ('1', 'B01', 'Ñandú SL'), ('2', 'B02', 'Peña SL')",
+            "INSERT INTO ing_recibos (idfactura, vencimiento, importe, formapago, idactividad) VALUES (1, '2024-03-01', 100, 'EFECTIVO', 1), (2, '2024-04-01', 50, 'EFECTIVO', 1)",
+            "INSERT INTO ing_reciboscobros (idrecibo, fecha, importe) VALUES (2, '2024-04-02', 50)")
+        Dim empresa As New DataTable
+        empresa.Columns.Add("sincronizarRecibosContabilidad", GetType(Boolean))
+        Dim globales As New GlobalesPrevias
+        globales.Poner("modComunes", "RWEMPRESA", empresa.Rows.Add(True))
+        Try
+            EnSta(Sub()
+                      Dim listado As New ElreLix.frmListadoRecibos
+                      CType(Miembro(listado, "txtDesdeFecha"), TextBox).Text = "01/01/2024"
+                      CType(Miembro(listado, "txtHastaFecha"), TextBox).Text = "31/12/2024"
+                      CType(Miembro(listado, "txtFormaPago"), ComboBox).SelectedItem = "Todas"
+                      Dim vistos As New List(Of String)
+                      For Each situacion In {"Pte de cobro", "Cobrado"}
+                          CType(Miembro(listado, "txtSituacion"), ComboBox).SelectedItem = situacion
+                          Llamar(listado, "cargarListado")
+                          vistos.Add(String.Join(",", Filas(CType(Miembro(listado, "lvListado"), ListView)).Select(Function(f) f.Split("|"c)(1) & " " & f.Split("|"c)(5))))
+                      Next
+                      Assert.Equal({"1 Pte de cobro", "2 Cobrado"}, vistos.ToArray())
+                      listado.Dispose()
+                  End Sub)
+        Finally
+            globales.Devolver()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub IvaVigenteEnLaFechaYCacheVaciadaAlCambiarLosIvas()
         PrepararBase()
