@@ -21,12 +21,12 @@ Public Class frmListadoRutas
         Try
             Select Case txtCriterioBusqueda.Text
                 Case "orden alfabetico"
-                    filtrado = consultar("SELECT log_rutas.id, log_rutas.nombre, COUNT(log_rutas.id) cant_rutas" _
+                    filtrado = consultar("SELECT log_rutas.id, log_rutas.nombre, COUNT(log_rutasparadas.idruta) cant_rutas" _
                                                                                         & " FROM log_rutas LEFT JOIN log_rutasparadas ON log_rutas.id=log_rutasparadas.idruta WHERE nombre LIKE '" & txtbusca.Text.Replace("\", "\\").Replace("'", "''") & "%' AND log_rutas.papelera=0" _
                                                                                & " GROUP BY log_rutas.id, log_rutas.nombre ORDER BY " _
                                                                                & "nombre", bdEmpresaServer)
                 Case "contenido"
-                    filtrado = consultar("SELECT log_rutas.id, log_rutas.nombre, COUNT(log_rutas.id) cant_rutas" _
+                    filtrado = consultar("SELECT log_rutas.id, log_rutas.nombre, COUNT(log_rutasparadas.idruta) cant_rutas" _
                                                                                         & " FROM log_rutas LEFT JOIN log_rutasparadas ON log_rutas.id=log_rutasparadas.idruta WHERE nombre LIKE '%" & txtbusca.Text.Replace("\", "\\").Replace("'", "''") & "%' AND log_rutas.papelera=0" _
                                                                                & " GROUP BY log_rutas.id, log_rutas.nombre ORDER BY " _
                                                                                & "nombre", bdEmpresaServer)
@@ -45,7 +45,7 @@ Public Class frmListadoRutas
             lvListado.HideSelection = True
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbExclamation, "Aviso")
         End Try
     End Sub
     Private Sub btnEliminar_Click(sender As Object, e As EventArgs) Handles btnEliminar.Click
