@@ -16,18 +16,18 @@ Public Class frmListadoServicios
         ' Arrivals on the chosen date. Nights are departure minus arrival, so staying from the
         ' 10th to the 13th gives 3. Rows with papelera non-zero are left out here and in the other
         ' two queries.
-        sql += "SELECT hpd_habitaciones.nombre AS habitacion, CONCAT('ENTRADA huesped ',hpd_reservas.cliente,' por una estancia de ', DATEDIFF(hpd_reservas.salida, hpd_reservas.entrada), ' noches') AS concepto " &
+        sql += "SELECT hpd_habitaciones.nombre AS habitacion, CONCAT('ENTRADA huesped ',hpd_reservas.cliente,' por una estancia de ', DATEDIFF(hpd_reservas.salida, hpd_reservas.entrada), ' noches') AS concepto, hpd_reservas.idhabitacion AS idhabitacion " &
         "FROM hpd_reservas JOIN hpd_habitaciones ON hpd_reservas.idhabitacion=hpd_habitaciones.id " &
         "WHERE hpd_reservas.entrada='" & fecha & "' AND hpd_reservas.papelera=0"
 
-        sql += union & "SELECT hpd_habitaciones.nombre AS habitacion, CONCAT('SALIDA huesped ',hpd_reservas.cliente,' por una estancia de ', DATEDIFF(hpd_reservas.salida, hpd_reservas.entrada), ' noches') AS concepto " &
+        sql += union & "SELECT hpd_habitaciones.nombre AS habitacion, CONCAT('SALIDA huesped ',hpd_reservas.cliente,' por una estancia de ', DATEDIFF(hpd_reservas.salida, hpd_reservas.entrada), ' noches') AS concepto, hpd_reservas.idhabitacion AS idhabitacion " &
         " FROM hpd_reservas JOIN hpd_habitaciones ON hpd_reservas.idhabitacion=hpd_habitaciones.id " &
         "WHERE hpd_reservas.salida='" & fecha & "' AND hpd_reservas.papelera=0"
 
         ' Ongoing stays use strict bounds, so the arrival and departure days, already listed
         ' above, are left out. The night number counts from arrival: arriving on the 10th, the
         ' 12th is night 2.
-        sql += union & "SELECT hpd_habitaciones.nombre habitacion, CONCAT('ESTANCIA del huesped ',hpd_reservas.cliente,' de la noche ', DATEDIFF('" & fecha & "', hpd_reservas.entrada),' de ', DATEDIFF(hpd_reservas.salida, hpd_reservas.entrada),' noches') concepto " &
+        sql += union & "SELECT hpd_habitaciones.nombre habitacion, CONCAT('ESTANCIA del huesped ',hpd_reservas.cliente,' de la noche ', DATEDIFF('" & fecha & "', hpd_reservas.entrada),' de ', DATEDIFF(hpd_reservas.salida, hpd_reservas.entrada),' noches') concepto, hpd_reservas.idhabitacion idhabitacion " &
         "FROM hpd_reservas JOIN hpd_habitaciones ON hpd_reservas.idhabitacion=hpd_habitaciones.id " &
         "WHERE hpd_reservas.entrada<'" & fecha & "' AND hpd_reservas.salida>'" & fecha & "' AND hpd_reservas.papelera=0"
 
@@ -56,7 +56,7 @@ Public Class frmListadoServicios
     End Sub
 
     Private Sub lvListado_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvListado.Click
-        lbid.Text = lvListado.SelectedItems(0).Text
+        lbid.Text = CStr(tbOrdenanza.Rows(CInt(lvListado.SelectedItems(0).Text)).Item("idhabitacion"))
     End Sub
 
     Private Sub lvListado_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvListado.DoubleClick

@@ -174,6 +174,30 @@ Public Class HospedajeTallerTests
         Assert.Equal({"Ana O'Neil|2"}, Filas("SELECT cliente, DATEDIFF(entrada, CURDATE()) FROM hpd_reservas"))
     End Sub
 
+    ' En la ordenanza del día, el doble clic en la entrada de una reserva abre su habitación.
+    <Fact>
+    Public Sub OrdenanzaAbreLaHabitacionDeLaReserva()
+        empresa("hpd_ordenanza")
+        PruebasBd.Sql("INSERT INTO hpd_tipos (id, tipo) VALUES (1, 'Doble')")
+        PruebasBd.Sql("INSERT INTO hpd_habitaciones (id, nombre, idtipo, adultos, idLocal) VALUES (5, '105', 1, 2, 1)")
+        PruebasBd.Sql("INSERT INTO hpd_reservas (fecha, numero, entrada, salida, idhabitacion, cliente, idcliente, papelera, idVinculo) VALUES (CURDATE(), 1, CURDATE(), CURDATE() + INTERVAL 2 DAY, 5, 'Ana Gil', 1, 0, 0)")
+        Dim abierta = ""
+        EnSta(Sub()
+                  Dim listado As New ElreLix.frmListadoServicios
+                  C(Of Label)(listado, "lbDestino").Text = "principal"
+                  listado.Show()
+                  Llamar(listado, "cargarListado")
+                  Dim lv = C(Of ListView)(listado, "lvListado")
+                  lv.Items(0).Selected = True
+                  Llamar(listado, "lvListado_Click", lv, EventArgs.Empty)
+                  Dialogo("frmEditarHabitacion", Sub(f)
+                                                     abierta = C(Of TextBox)(f, "txtNombre").Text
+                                                     f.Close()
+                                                 End Sub, Sub() Llamar(listado, "lvListado_DoubleClick", lv, EventArgs.Empty))
+              End Sub)
+        Assert.Equal("105", abierta)
+    End Sub
+
     ' Una estancia del 30 de diciembre al 2 de enero cobra sus tres noches con la temporada de
     ' todo el año.
     <Fact>
