@@ -55,6 +55,9 @@ Public Class frmMod111_190
 
         ' The panel is cleared first so the new form ends up at index 0, which the toolbar
         ' handlers read.
+        While pnModelo.Controls.Count > 0
+            pnModelo.Controls(0).Dispose()
+        End While
         pnModelo.Controls.Clear()
         If periodo = "190" Then
             Dim frmAux = New frmMod190()
@@ -77,8 +80,9 @@ Public Class frmMod111_190
 
     Private Sub btnPresentacionTemenatica_Click(sender As Object, e As EventArgs) Handles btnPresentacionTemenatica.Click
 
-        ' This assumes a period has already been chosen. cargarModelo always leaves exactly one
+        ' Nothing is done until a period has been chosen. cargarModelo always leaves exactly one
         ' form in pnModelo, so Controls(0) is the current return.
+        If pnModelo.Controls.Count = 0 Then Return
         Dim formularioAux = pnModelo.Controls(0).Name
         If formularioAux = "frmModelo111" Then
             Dim formTrimestres As frmModelo111 = pnModelo.Controls(0)
@@ -127,7 +131,7 @@ Public Class frmMod111_190
     Private Sub udEjercicio_ValueChanged(sender As Object, e As EventArgs) Handles udEjercicio.ValueChanged
         ' Only a year change made by the user reloads the form. The designer sets Value to 2015
         ' during initialisation, and that change must not load a form before any period is picked.
-        If udEjercicio.Focused = False Then Return
+        If udEjercicio.Focused = False OrElse String.IsNullOrEmpty(periodo) Then Return
         cargarModelo()
 
     End Sub
@@ -137,6 +141,7 @@ Public Class frmMod111_190
         Dim ejercicio As String
         Dim cif As String
 
+        If pnModelo.Controls.Count = 0 Then Return
         Dim formularioAux = pnModelo.Controls(0).Name
         Select Case formularioAux
 
@@ -162,6 +167,7 @@ Public Class frmMod111_190
     Private Sub chModeloPresentado_Click(sender As Object, e As EventArgs) Handles chModeloPresentado.Click
 
         ' Any form other than frmMod190 is treated as frmModelo111.
+        If pnModelo.Controls.Count = 0 Then Return
         If pnModelo.Controls(0).Name = "frmMod190" Then
             Dim frmMod190 As frmMod190 = pnModelo.Controls(0)
 
