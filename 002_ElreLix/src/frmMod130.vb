@@ -432,6 +432,11 @@ Public Class frmMod130
         Return formatoDecimalDb(texto)
     End Function
 
+    Private Function valorNumerico(ByVal texto As String) As Double
+        If IsNumeric(texto) Then Return CDbl(texto)
+        Return 0
+    End Function
+
     Private Sub txtCasilla01_KeyUp(sender As Object, e As KeyEventArgs) Handles txtCasilla01.KeyUp, txtCasilla02.KeyUp, txtCasilla03.KeyUp, txtCasilla04.KeyUp, txtCasilla05.KeyUp, txtCasilla06.KeyUp, txtCasilla07.KeyUp, txtCasilla08.KeyUp, txtCasilla09.KeyUp, txtCasilla10.KeyUp,
         txtCasilla11.KeyUp, txtCasilla12.KeyUp, txtCasilla13.KeyUp, txtCasilla14.KeyUp, txtCasilla15.KeyUp, txtCasilla16.KeyUp, txtCasilla17.KeyUp, txtCasilla18.KeyUp, txtCasilla19.KeyUp
         calculoManual()
@@ -444,11 +449,11 @@ Public Class frmMod130
         Dim casilla13, casilla14, casilla15, casilla16 As Double
         Dim casilla17, casilla18, casilla19 As Double
 
-        If txtCasilla01.Text <> "" Then casilla1 = txtCasilla01.Text
-        If txtCasilla02.Text <> "" Then casilla2 = txtCasilla02.Text
+        If txtCasilla01.Text <> "" Then casilla1 = valorNumerico(txtCasilla01.Text)
+        If txtCasilla02.Text <> "" Then casilla2 = valorNumerico(txtCasilla02.Text)
 
-        If txtCasilla05.Text <> "" Then casilla5 = txtCasilla05.Text
-        If txtCasilla06.Text <> "" Then casilla6 = txtCasilla06.Text
+        If txtCasilla05.Text <> "" Then casilla5 = valorNumerico(txtCasilla05.Text)
+        If txtCasilla06.Text <> "" Then casilla6 = valorNumerico(txtCasilla06.Text)
 
         casilla3 = casilla1 - casilla2
         If casilla3 > 0 Then
@@ -458,8 +463,8 @@ Public Class frmMod130
         End If
         casilla7 = casilla4 - casilla5 - casilla6
 
-        If txtCasilla08.Text <> "" Then casilla8 = txtCasilla08.Text
-        If txtCasilla10.Text <> "" Then casilla10 = txtCasilla10.Text
+        If txtCasilla08.Text <> "" Then casilla8 = valorNumerico(txtCasilla08.Text)
+        If txtCasilla10.Text <> "" Then casilla10 = valorNumerico(txtCasilla10.Text)
 
         If casilla8 > 0 Then
             casilla9 = (casilla8 * 2) / 100
@@ -468,10 +473,10 @@ Public Class frmMod130
         End If
         casilla11 = casilla9 - casilla10
 
-        If txtCasilla13.Text <> "" Then casilla13 = txtCasilla13.Text
-        If txtCasilla15.Text <> "" Then casilla15 = txtCasilla15.Text
-        If txtCasilla16.Text <> "" Then casilla16 = txtCasilla16.Text
-        If txtCasilla18.Text <> "" Then casilla18 = txtCasilla18.Text
+        If txtCasilla13.Text <> "" Then casilla13 = valorNumerico(txtCasilla13.Text)
+        If txtCasilla15.Text <> "" Then casilla15 = valorNumerico(txtCasilla15.Text)
+        If txtCasilla16.Text <> "" Then casilla16 = valorNumerico(txtCasilla16.Text)
+        If txtCasilla18.Text <> "" Then casilla18 = valorNumerico(txtCasilla18.Text)
 
         casilla12 = casilla7 + casilla11
         casilla14 = casilla12 - casilla13

@@ -228,6 +228,19 @@ Public Class ModelosTests
         Assert.Equal("00000000000050000" & Space(14) & "ES9121000418450200051332", p.Substring(11 + 97 + 18 * 17, 55))
     End Sub
 
+    ' Con 1000 de gastos, el signo menos con que empiezan unos ingresos negativos cuenta como 0 al
+    ' soltar la tecla: rendimiento de -1000.
+    <Fact>
+    Public Sub Modelo130SoloConElSignoMenosEnUnaCasilla()
+        Using frm = DirectCast(Activator.CreateInstance(PruebasBd.Programa.GetType("ElreLix.frmMod130")), Windows.Forms.Form)
+            Miembro(frm, "txtCasilla02").Text = "1000"
+            Dim ingresos = DirectCast(Miembro(frm, "txtCasilla01"), Windows.Forms.TextBox)
+            ingresos.Text = "-"
+            GetType(Windows.Forms.Control).GetMethod("OnKeyUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ingresos, {New Windows.Forms.KeyEventArgs(Windows.Forms.Keys.OemMinus)})
+            Assert.Equal(FormatNumber(-1000), Miembro(frm, "txtCasilla03").Text)
+        End Using
+    End Sub
+
     ' Primer trimestre de 2026: ventas al 21 % y al 10 %, una compra al 21 %, dos nóminas y la
     ' factura de un profesional con retención (la venta de abril queda fuera).
     Private Shared Sub contabilidad()
