@@ -48,12 +48,14 @@ Public Class frmMod180
 
         ' Returns one row per supplier, with the year's 115-tagged base amounts from received
         ' invoices summed, dates inclusive. codProvincia is the first two characters of the postal
-        ' code and modalidad is always 1.
+        ' code and modalidad is always 1. The premises join repeats each entry once per premises
+        ' of the landlord, so the base is divided by that count, and the rate is the average
+        ' weighted by base, so base × rate gives the summed withholding.
         tbRetenciones = consultar("SELECT gast_proveedores.cif, gast_proveedores.nombre, gast_proveedores.apellido1, gast_proveedores.apellido2 , " &
                                           "SUBSTRING(gast_proveedores.codigopostal, 1, 2) codProvincia, " &
                                           "1 modalidad, " &
-                                          "SUM(cont_apuntes.importe) base, " &
-                                          "cont_apuntes.ret, " &
+                                          "SUM(cont_apuntes.importe) / GREATEST((SELECT COUNT(*) FROM " & USUARIOSERVIDOR & "_god_comun.empresa_locales lc WHERE lc.idArrendador=gast_proveedores.id AND lc.idempresa=" & IDEMPRESAACTIVA & "), 1) base, " &
+                                          "COALESCE(SUM(cont_apuntes.importe * cont_apuntes.ret) / SUM(cont_apuntes.importe), MAX(cont_apuntes.ret)) ret, " &
                                           "localEmpresa.* " &
                                       "FROM cont_asientos " &
                                       "JOIN cont_apuntes ON cont_asientos.id=cont_apuntes.idasiento " &

@@ -75,6 +75,21 @@ Public Class ModelosTests
         Assert.Equal("1234567AB1234C0001XY", r2.Substring(117, 20))
     End Sub
 
+    ' El primer arrendador con un segundo local de la empresa y su alquiler de mayo al 15 %: cada
+    ' apunte cuenta una vez y cada base retiene a su tipo (1000 al 19 %, 1000 al 15 % y 500 al 19 %).
+    <Fact>
+    Public Sub Modelo180ConDosLocalesYDosTiposDelMismoArrendador()
+        arrendamientos()
+        For Each orden In {"INSERT INTO " & PruebasBd.Usuario & "_god_comun.empresa_locales (idempresa, idArrendador, referenciaCatastral, via, direccion, numero, poblacion, codigopostal) VALUES (115, 1, '7654321AB1234C0001XY', 'CL', 'Mayor', '3', 'Madrid', '28001')",
+                           "UPDATE cont_apuntes SET ret=15 WHERE idasiento=3 AND basecalculo=1"}
+            PruebasBd.Sql(orden)
+        Next
+        Dim frm As Object = Activator.CreateInstance(PruebasBd.Programa.GetType("ElreLix.frmMod180"))
+        Llamar(frm, "cargarDatos")
+        Assert.Equal({"2", FormatNumber(2500), FormatNumber(435)}, {"txtCasilla01", "txtCasilla02", "txtCasilla03"}.Select(Function(c) CStr(Miembro(frm, c).Text)).ToArray())
+        frm.Dispose()
+    End Sub
+
     ' Nóminas de 2026 de un trabajador (3800 con 480 retenidos) y de otro sin retribución, y la
     ' factura de un profesional al 21 % de IVA con el 7 % de retención (tipo de operación 17).
     <Fact>
