@@ -13,6 +13,10 @@ Public Class frmMod303_390
     Friend Sub cargarModelo(ByVal periodo As String)
         ' Only one model form is ever kept here, so the other handlers can read the current one as
         ' Controls(0).
+        Me.periodo = periodo
+        For i As Integer = pnModelo.Controls.Count - 1 To 0 Step -1
+            pnModelo.Controls(i).Dispose()
+        Next
         pnModelo.Controls.Clear()
         If periodo = "390" Then
             Dim frmMenu390 As New frmModelo390
