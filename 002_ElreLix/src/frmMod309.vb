@@ -306,6 +306,8 @@ Public Class frmMod309
         ' Commits the cell being edited so the new value is used in the recalculation.
         gLiquidacion.EndEdit()
         For Each fila As DataRow In tbLiquidacion.Rows
+            If IsDBNull(fila("base")) Then fila("base") = 0D
+            If IsDBNull(fila("tipo")) Then fila("tipo") = 0D
             ' Every quota is rebuilt from its base and rate, which replaces any quota loaded from
             ' a saved return.
             fila("cuota") = Math.Round(CDec(fila("base")) * CDec(fila("tipo")) / 100, 2, MidpointRounding.AwayFromZero)
