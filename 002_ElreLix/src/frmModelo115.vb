@@ -88,8 +88,8 @@ Public Class frmModelo115
             cas04 = txtCasilla04.Text
         End If
 
-        ' Casilla 05 is 03 plus 04; e.g. 150 and 25 give 175.
-        cas05 = cas03 + cas04
+        ' Casilla 05 is 03 minus 04; e.g. 150 and 25 give 125.
+        cas05 = cas03 - cas04
 
         ' Zero shows as blank rather than 0.
         If cas05 <> 0 Then
