@@ -19,12 +19,13 @@ Partial Public Class frmModelo390
             ' An unassigned String compares equal to "" in VB, so the first operation id adds the
             ' leading AND and every later id adds OR.
             If wheres = "" Then
-                wheres += " AND "
+                wheres += " AND ("
             Else
                 wheres += " OR "
             End If
             wheres = wheres & " cont_apuntes.idtipooperacion=" & tbOperacionesFiscales.Rows(i)("id") & ""
         Next
+        If wheres <> "" Then wheres += ")"
         tbOperacionesexentassinderechoadeduccion =
              consultar("SELECT SUM(cont_apuntes.importe) base FROM cont_asientos JOIN cont_apuntes ON cont_asientos.id=cont_apuntes.idasiento JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id WHERE cont_asientos.fecha BETWEEN '" & año & "-01-01' AND '" & año & "-12-31' " & wheres & " And cont_apuntes.basecalculo=1",
                         bdEmpresaServer)
@@ -37,7 +38,7 @@ Partial Public Class frmModelo390
     End Sub
     Private Sub exportacionesyotrasoperacionesexentasconderechoadeducción(año As Integer)
         Dim wheres As String
-        Dim tbOperacionesFiscales As DataTable = modConexionServer.consultar("SELECT * FROM operaciones_fiscales WHERE descripcion='Exportaciones' Or descripcion='Exentas con derecho a deducción' And origen='Fact. Expedida'",
+        Dim tbOperacionesFiscales As DataTable = modConexionServer.consultar("SELECT * FROM operaciones_fiscales WHERE (descripcion='Exportaciones' Or descripcion='Exentas con derecho a deducción') And origen='Fact. Expedida'",
                                                                   modConexionServer.bdComunServer)
         For i = 0 To tbOperacionesFiscales.Rows.Count - 1
             If wheres = "" Then
@@ -308,8 +309,14 @@ Partial Public Class frmModelo390
         Dim tbOperacionesFiscales As DataTable = modConexionServer.consultar("SELECT * FROM operaciones_fiscales WHERE descripcion='Interiores Sujetas a I.V.A.' AND origen='Fact. Expedida'",
                                                                   modConexionServer.bdComunServer)
         For i = 0 To tbOperacionesFiscales.Rows.Count - 1
-            wheres = wheres & " AND cont_apuntes.idtipooperacion=" & tbOperacionesFiscales.Rows(i)("id") & ""
+            If wheres = "" Then
+                wheres += " AND ("
+            Else
+                wheres += " OR "
+            End If
+            wheres = wheres & " cont_apuntes.idtipooperacion=" & tbOperacionesFiscales.Rows(i)("id") & ""
         Next
+        If wheres <> "" Then wheres += ")"
         query = "SELECT cont_apuntes.re, SUM(cont_apuntes.importe) cuotaRe FROM cont_asientos JOIN cont_apuntes ON cont_asientos.id=cont_apuntes.idasiento JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id WHERE cont_asientos.fecha BETWEEN '" & año & "-01-01' AND '" & año & "-12-31' " & wheres & " AND cont_apuntes.re<>0 " &
                                                                   "And cont_subcuentas.subcuenta Like '477%' AND cont_apuntes.modelos LIKE '%303%' And cont_apuntes.importe>0 GROUP BY cont_apuntes.re ORDER BY cont_apuntes.re DESC "
         ' This local table hides the field of the same name, so the field tbModificacionBases is
