@@ -14,12 +14,13 @@ Partial Public Class frmModelo390
             ' String comparison treats Nothing as equal to "", so the first id is prefixed with
             ' AND and each later id with OR.
             If condiciontipooperacion = "" Then
-                condiciontipooperacion &= " AND "
+                condiciontipooperacion &= " AND ("
             Else
                 condiciontipooperacion &= " OR "
             End If
             condiciontipooperacion &= " cont_apuntes.idtipooperacion=" & tbtipooperacion.Rows(i).Item("id") & ""
         Next
+        If condiciontipooperacion <> "" Then condiciontipooperacion &= ")"
         ' Only 477 accounts tagged for model 303 and dated within the calendar year are summed,
         ' grouped by rate.
         tbOtrasOperacionIverSujetoPasivo = consultar("SELECT cont_apuntes.iva, SUM(cont_apuntes.importe) cuotaIva FROM cont_asientos JOIN cont_apuntes ON cont_asientos.id=cont_apuntes.idasiento JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id WHERE cont_asientos.fecha BETWEEN '" & año & "-01-01' AND '" & año & "-12-31' AND cont_subcuentas.subcuenta Like '477%' AND cont_apuntes.modelos LIKE '%303%' " & condiciontipooperacion & " GROUP BY cont_apuntes.iva ORDER BY cont_apuntes.iva DESC", bdEmpresaServer)
@@ -58,7 +59,7 @@ Partial Public Class frmModelo390
             End If
             condiciontipooperacion &= " cont_apuntes.idtipooperacion=" & tbtipooperacion.Rows(i).Item("id") & ""
         Next
-        condiciontipooperacion &= ")"
+        If condiciontipooperacion = "" Then condiciontipooperacion = " AND 1=0" Else condiciontipooperacion &= ")"
         ' basecalculo=1 keeps only base lines. The quota is computed from base and rate, not read
         ' from the 472/477 accounts.
         tbAdquisicionesIntracomunitariasServicios = consultar("SELECT SUM(cont_apuntes.importe) base, cont_apuntes.iva FROM cont_asientos JOIN cont_apuntes ON cont_asientos.id=cont_apuntes.idasiento JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id WHERE cont_asientos.fecha BETWEEN '" & año & "-01-01' AND '" & año & "-12-31' And cont_apuntes.basecalculo=1 And cont_apuntes.modelos Like '%303%' " & condiciontipooperacion & " GROUP BY cont_apuntes.iva ORDER BY cont_apuntes.iva DESC", bdEmpresaServer)
@@ -106,7 +107,7 @@ Partial Public Class frmModelo390
             End If
             condiciontipooperacion &= " cont_apuntes.idtipooperacion=" & tbtipooperacion.Rows(i).Item("id") & ""
         Next
-        condiciontipooperacion &= ")"
+        If condiciontipooperacion = "" Then condiciontipooperacion = " AND 1=0" Else condiciontipooperacion &= ")"
         tbAdquisicionesIntracomunitariasBienes = consultar("SELECT SUM(cont_apuntes.importe) base, cont_apuntes.iva FROM cont_asientos JOIN cont_apuntes ON cont_asientos.id=cont_apuntes.idasiento JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id WHERE cont_asientos.fecha  BETWEEN '" & año & "-01-01' AND '" & año & "-12-31' And cont_apuntes.basecalculo=1 And cont_apuntes.modelos Like '%303%' " & condiciontipooperacion & " GROUP BY cont_apuntes.iva ORDER BY cont_apuntes.iva DESC", bdEmpresaServer)
         Dim baseimponible, iva, cuotaiva As Double
         For i = 0 To tbAdquisicionesIntracomunitariasBienes.Rows.Count - 1
@@ -137,8 +138,14 @@ Partial Public Class frmModelo390
         Dim condiciontipooperacion As String
         Dim tbtipooperacion = consultar("SELECT * FROM operaciones_fiscales WHERE descripcion='Interiores Sujetas a I.V.A.' AND origen='Fact. Expedida'", bdComunServer)
         For i = 0 To tbtipooperacion.Rows.Count - 1
-            condiciontipooperacion &= " AND cont_apuntes.idtipooperacion=" & tbtipooperacion.Rows(i).Item("id") & ""
+            If condiciontipooperacion = "" Then
+                condiciontipooperacion &= " AND ("
+            Else
+                condiciontipooperacion &= " OR "
+            End If
+            condiciontipooperacion &= " cont_apuntes.idtipooperacion=" & tbtipooperacion.Rows(i).Item("id") & ""
         Next
+        If condiciontipooperacion <> "" Then condiciontipooperacion &= ")"
         ' importe<0 keeps only credit lines. re<>0 keeps a zero divisor out of the base
         ' calculation below.
         Dim tbtipooperacionre = consultar("SELECT cont_apuntes.re, SUM(cont_apuntes.importe) cuotaRe FROM cont_asientos JOIN cont_apuntes ON cont_asientos.id=cont_apuntes.idasiento JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id WHERE cont_asientos.fecha BETWEEN '" & año & "-01-01' AND '" & año & "-12-31' " & condiciontipooperacion & " AND cont_apuntes.importe<0 AND cont_apuntes.re<>0 And cont_subcuentas.subcuenta Like '477%' AND cont_apuntes.modelos LIKE '%303%' GROUP BY cont_apuntes.re ORDER BY cont_apuntes.re DESC ", bdEmpresaServer)
