@@ -18,6 +18,7 @@ Public Class frmModeloAeat
     Private _apellidosFichero As String = ""
     Private _nombrePilaFichero As String = ""
     Private _cargando As Boolean = False
+    Private _negrita As Font
 
     Private ReadOnly _colorApartado As Color = Color.FromArgb(225, 233, 245)
     Private ReadOnly _colorTotal As Color = Color.FromArgb(245, 245, 245)
@@ -231,6 +232,7 @@ Public Class frmModeloAeat
 
     Private Sub ConstruirRejilla()
         dgvCasillas.Rows.Clear()
+        If _negrita Is Nothing Then _negrita = New Font(dgvCasillas.Font, FontStyle.Bold)
         For Each apartado As ApartadoModelo In Def.Apartados
             ' Section rows get no Tag, so value display and editing skip them.
             Dim i As Integer = dgvCasillas.Rows.Add(apartado.Titulo, "", "", "", "", "", "")
@@ -239,7 +241,7 @@ Public Class frmModeloAeat
                 .DefaultCellStyle.BackColor = _colorApartado
                 .DefaultCellStyle.SelectionBackColor = _colorApartado
                 .DefaultCellStyle.SelectionForeColor = Color.Black
-                .DefaultCellStyle.Font = New Font(dgvCasillas.Font, FontStyle.Bold)
+                .DefaultCellStyle.Font = _negrita
             End With
             For Each fila As FilaModelo In apartado.Filas
                 ' Box numbers appear in brackets. The rate number is left out when rates are
@@ -255,7 +257,7 @@ Public Class frmModeloAeat
                     .Tag = fila
                     If fila.Total OrElse fila.Destacar Then
                         .DefaultCellStyle.BackColor = _colorTotal
-                        .DefaultCellStyle.Font = New Font(dgvCasillas.Font, FontStyle.Bold)
+                        .DefaultCellStyle.Font = _negrita
                     End If
                     If fila.Destacar Then .DefaultCellStyle.ForeColor = Color.FromArgb(45, 85, 140)
                     If fila.Base Is Nothing Then .Cells(COL_BASE).Style.BackColor = Color.FromArgb(250, 250, 250)
@@ -572,6 +574,13 @@ Public Class frmModeloAeat
 
     Private Sub frmModeloAeat_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         Me.Dispose()
+    End Sub
+
+    Private Sub frmModeloAeat_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        If _negrita IsNot Nothing Then
+            _negrita.Dispose()
+            _negrita = Nothing
+        End If
     End Sub
 
 End Class
