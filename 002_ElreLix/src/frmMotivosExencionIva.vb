@@ -25,6 +25,7 @@ Public Class frmMotivosExencionIva
     End Sub
 
     Private Sub lvListado_Click(sender As Object, e As EventArgs) Handles lvListado.Click
+        If lvListado.SelectedIndices.Count = 0 Then Exit Sub
         Dim indice As Integer = lvListado.SelectedIndices(0)
         lbid.Text = lvListado.Items(indice).Text
         ' Subitem 3 is the hidden mencion column; 0 is id, 1 nombre, 2 descripcion.
