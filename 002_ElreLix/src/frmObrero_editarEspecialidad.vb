@@ -96,10 +96,10 @@ Public Class frmObrero_editarEspecialidad
         Me.Dispose()
     End Sub
     Private Sub guardar()
-        frmEmpresa_editarDocente.lvDocentes.Items.Clear()
+        frmEditarObrero.lvEspecialidades.Items.Clear()
         For cont As Integer = 0 To lvListado.Items.Count - 1
             If lvListado.Items(cont).Checked Then
-                ' Ticked trades are appended after any items already in the worker screen's list.
+                ' Ticked trades replace the items in the worker screen's list.
                 With frmEditarObrero.lvEspecialidades
                     .Items.Add(lvListado.Items(cont).Text)
                     .Items(.Items.Count - 1).SubItems.Add(lvListado.Items(cont).SubItems(1).Text)
