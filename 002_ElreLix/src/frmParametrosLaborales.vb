@@ -90,9 +90,12 @@ Public Class frmParametrosLaborales
     ''' </summary>
     Private Sub copiarAnterior()
         Dim ej As Integer = CInt(udEjercicio.Value)
-        ' Only rrhh_parametros is checked: if it already has rows for the year, none of the four
+        ' If any of the four tables already has rows for the year, none of the four
         ' tables is copied.
-        If consultar("SELECT id FROM rrhh_parametros WHERE ejercicio=" & ej & " LIMIT 1", bdComunServer).Rows.Count > 0 Then
+        If consultar("SELECT id FROM rrhh_parametros WHERE ejercicio=" & ej & " LIMIT 1", bdComunServer).Rows.Count > 0 _
+            OrElse consultar("SELECT ejercicio FROM rrhh_param_grupos WHERE ejercicio=" & ej & " LIMIT 1", bdComunServer).Rows.Count > 0 _
+            OrElse consultar("SELECT ejercicio FROM rrhh_param_escala_irpf WHERE ejercicio=" & ej & " LIMIT 1", bdComunServer).Rows.Count > 0 _
+            OrElse consultar("SELECT ejercicio FROM rrhh_tarifa_at WHERE ejercicio=" & ej & " LIMIT 1", bdComunServer).Rows.Count > 0 Then
             MsgBox(String.Format("El ejercicio {0} ya tiene parámetros.", ej), MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Aviso")
             Return
         End If

@@ -63,6 +63,36 @@ Public Class NominasTests
         Assert.Equal(1772.97D, CDec(fila("liquido")))
     End Sub
 
+    ' Parámetros laborales (frmParametrosLaborales): copiar los de 2026 a 2027, que ya tiene su escala
+    ' de IRPF puesta a mano, no repite la escala.
+    <Fact>
+    Public Sub CopiarParametrosNoRepiteLaEscalaYaPuesta()
+        empresaConNominas()
+        Dim comun = PruebasBd.Usuario & "_god_comun."
+        For Each t In {"rrhh_parametros", "rrhh_param_grupos", "rrhh_param_escala_irpf", "rrhh_tarifa_at"}
+            PruebasBd.Sql("DELETE FROM " & comun & t & " WHERE ejercicio=2027")
+        Next
+        PruebasBd.Sql("INSERT INTO " & comun & "rrhh_param_escala_irpf (ejercicio, desde, cuotaDesde, tipo) VALUES (2027, 0, 0, 19)")
+        EnSta(Sub()
+                  Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", Todo).GetValue(Nothing)
+                  Dim principal = formularios.GetType().GetProperty("frmPrincipal").GetValue(formularios)
+                  DirectCast(principal.GetType().GetProperty("udEjercicio", Todo).GetValue(principal), Windows.Forms.NumericUpDown).Value = 2027
+                  Dim frm = formulario("frmParametrosLaborales")
+                  ' Sí a lo que pregunte.
+                  Using reloj As New Windows.Forms.Timer With {.Interval = 300}
+                      AddHandler reloj.Tick, Sub()
+                                                 For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToArray()
+                                                     f.DialogResult = Windows.Forms.DialogResult.Yes
+                                                 Next
+                                             End Sub
+                      reloj.Start()
+                      ejecutar(frm, "copiarAnterior")
+                  End Using
+                  frm.Dispose()
+              End Sub)
+        Assert.Equal(1L, CLng(DirectCast(Llamar("modConexionServer", "consultar", "SELECT COUNT(*) FROM " & comun & "rrhh_param_escala_irpf WHERE ejercicio=2027", ""), DataTable).Rows(0)(0)))
+    End Sub
+
     ' Finiquito (frmFiniquitos) por despido objetivo a 31 de marzo: 28000 al año con las pagas son
     ' 76,71 diarios, y tres meses de servicio dan 5 días (20 por año).
     <Fact>
