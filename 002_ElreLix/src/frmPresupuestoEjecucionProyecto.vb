@@ -30,21 +30,25 @@ Public Class frmPresupuestoEjecucionProyecto
     Private Sub bgwEjecucion_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwEjecucion.RunWorkerCompleted
         My.Forms.frmProgreso.Close()
         Dim idEjecucion As Integer = e.Result
-        With My.Forms.frmEditarEjecucionProyecto
-            .cargarActividades(0)
-            .lbid.Text = idEjecucion
-            .cargarProyecto()
-            .chBloqueo.Checked = False
-            .ShowDialog()
-        End With
+        If idEjecucion = 0 Then
+            MsgBox("El presupuesto no tiene proyecto", MsgBoxStyle.Information, "Aviso")
+        Else
+            With My.Forms.frmEditarEjecucionProyecto
+                .cargarActividades(0)
+                .lbid.Text = idEjecucion
+                .cargarProyecto()
+                .chBloqueo.Checked = False
+                .ShowDialog()
+            End With
+        End If
         ' This form is disposed only after the edit dialog has been closed.
         Me.Dispose()
     End Sub
 
     Private Function convertirEjecucion(bgwEjecucion As System.ComponentModel.BackgroundWorker) As Integer
         Dim dtProyecto As DataTable = consultar("SELECT * FROM pyt_proyectos WHERE idPresupuesto=" & lbIdPresupuesto.Text & "", bdEmpresaServer)
-        ' With no project for this budget nothing is inserted and the function returns 0, which is
-        ' then opened as the record id.
+        ' With no project for this budget nothing is inserted and the function returns 0, which the
+        ' caller treats as no record.
         If dtProyecto.Rows.Count <> 0 Then
             Dim rwProyecto As DataRow = dtProyecto.Rows(0)
             Dim idProyecto As Integer = rwProyecto("id")
