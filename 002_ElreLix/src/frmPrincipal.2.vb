@@ -113,10 +113,7 @@ Partial Public Class frmPrincipal
             ' The update check is skipped for demonstration connections.
             If PERMISO_CONEXION_DEMOSTRACION = False Then
                 Dim HILO_SUBIRREGISTRO1 As New System.Threading.Thread(AddressOf buscarActualizacion)
-                ' buscarActualizacion sets labels and panel visibility from the worker thread.
-                ' This flag stops WinForms throwing on those cross-thread calls, so it must be set
-                ' before Start.
-                Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
+                ' buscarActualizacion reads and sets its controls on the UI thread through Invoke.
                 HILO_SUBIRREGISTRO1.Start("Setup_ElreLix")
             End If
         End If
@@ -136,12 +133,15 @@ Partial Public Class frmPrincipal
         Next
     End Function
     Friend Sub buscarActualizacion(ficheroActualizacion As String)
-        Dim fichero As String = modActualizaciones.BuscarNuevaActualizacion(Me.lbVersion.Text, ficheroActualizacion)
+        Dim version As String = CStr(Me.Invoke(New Func(Of String)(Function() lbVersion.Text)))
+        Dim fichero As String = modActualizaciones.BuscarNuevaActualizacion(version, ficheroActualizacion)
         ' An empty result means no update is available, and the panel stays hidden.
         If fichero <> "" Then
-            lbNotificaActualizacion.Text = "Existen nuevas actualizaciones para su aplicación."
-            lbFicheroActualizacion.Text = fichero
-            pnActualizacion.Visible = True
+            Me.Invoke(New MethodInvoker(Sub()
+                                            lbNotificaActualizacion.Text = "Existen nuevas actualizaciones para su aplicación."
+                                            lbFicheroActualizacion.Text = fichero
+                                            pnActualizacion.Visible = True
+                                        End Sub))
         End If
     End Sub
     Private Sub btnDescargarActualizacion_Click(sender As Object, e As EventArgs) Handles btnDescargarActualizacion.Click
@@ -158,11 +158,14 @@ Partial Public Class frmPrincipal
     ''' Runs on a worker thread started by btnDescargarActualizacion_Click.
     ''' </summary>
     Public Sub hiloActualizacion()
-        descargarActualizacion(lbFicheroActualizacion.Text)
-        btnEjecutarActualizacion.Visible = True
-        pbDescarga.Visible = False
-        lbNotificaDescargaActualizacion.Left = pbDescarga.Left
-        lbNotificaDescargaActualizacion.Text = "La descarga ha finalizado, ya puede ejecutar la actualización"
+        Dim fichero As String = CStr(Me.Invoke(New Func(Of String)(Function() lbFicheroActualizacion.Text)))
+        descargarActualizacion(fichero)
+        Me.Invoke(New MethodInvoker(Sub()
+                                        btnEjecutarActualizacion.Visible = True
+                                        pbDescarga.Visible = False
+                                        lbNotificaDescargaActualizacion.Left = pbDescarga.Left
+                                        lbNotificaDescargaActualizacion.Text = "La descarga ha finalizado, ya puede ejecutar la actualización"
+                                    End Sub))
 
     End Sub
     Private Sub btnEjecutarActualizacion_Click(sender As Object, e As EventArgs) Handles btnEjecutarActualizacion.Click
