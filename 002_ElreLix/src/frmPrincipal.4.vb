@@ -24,13 +24,14 @@ Partial Public Class frmPrincipal
     End Sub
 
     Private Sub clicbtnObligaciones349(sender As Object, e As EventArgs)
-        ' The quarter comes from the current month minus one, so February to April give "1T" and
-        ' November and December give "4T". In January the value is 0, no case matches and
-        ' cargarDatos is not called before the dialog opens.
-        Dim trimestres = Date.Now.Month - 1
+        ' The quarter comes from the previous month, so February to April give "1T" and
+        ' November, December and January give "4T". In January that is 4T of the previous year,
+        ' as in frmMod309.
+        Dim trimestres = Date.Now.AddMonths(-1).Month
 
         With frmMod349
             .udEjercicio.Value = udEjercicio.Value
+            If Date.Now.Month = 1 Then .udEjercicio.Value = Date.Now.Year - 1
 
             Select Case True
                 Case trimestres >= 1 And trimestres <= 3
@@ -517,6 +518,7 @@ Partial Public Class frmPrincipal
             ' FindBySubjectName matches any subject that contains the CIF. With validOnly False,
             ' expired or untrusted certificates also count as present.
             fcs = my_store_context.Certificates.Find(System.Security.Cryptography.X509Certificates.X509FindType.FindBySubjectName, RWEMPRESA.Item("cif"), False)
+            my_store_context.Close()
 
             If fcs.Count > 0 Then
                 CERTIFICADOELECTRONICOEMPRESA = True
