@@ -243,7 +243,7 @@ GROUP BY idempresa", bdComunServer)
                 ' culture. A date-only value lands in exactly one band: past, yesterday, today,
                 ' tomorrow or later.
                 If CDate(fecha) < Date.Now.AddDays(-1).ToShortDateString Then
-                    lvNotificaciones.Items(index).SubItems.Add("Hace " & (DateDiff(DateInterval.Day, CDate(fecha), Date.Now) - 1) & " dias")
+                    lvNotificaciones.Items(index).SubItems.Add("Hace " & DateDiff(DateInterval.Day, CDate(fecha), Date.Today) & " dias")
                     lvNotificaciones.Items(index).ForeColor = Color.IndianRed
                 End If
                 If CDate(fecha) = Date.Now.AddDays(-1).ToShortDateString Then

@@ -291,6 +291,26 @@ Public Class VentanaPrincipalTests
         Assert.Equal(0L, restantes)
     End Sub
 
+    ' Una cita pendiente de anteayer se avisa como de hace dos días.
+    <Fact>
+    Public Sub CitaDeAnteayerDiceHace2Dias()
+        Dim dias As String = Nothing
+        EnVentana(Sub(principal)
+                      Dim bd = Miembro("modConexionServer", "bdEmpresaServer") & ".tareas"
+                      Ejecutar("DELETE FROM " & bd)
+                      Ejecutar("INSERT INTO " & bd & " (fecha, descripcion, notas, origen, idorigen, realizada) VALUES (CURDATE() - INTERVAL 2 DAY, 'Cita H55', '', 'tarea', 0, 0)")
+                      Dim lv = CType(principal.Controls.Find("lvNotificaciones", True)(0), ListView)
+                      Dim id = Ejecutar("SELECT MAX(id) FROM " & bd).ToString()
+                      Dim cita = Function() lv.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(x) x.SubItems(3).Text = id)
+                      Esperar(Function()
+                                  Llamar(principal, "cargarNotificaciones")
+                                  Return cita() IsNot Nothing
+                              End Function)
+                      dias = cita()?.SubItems(1).Text
+                  End Sub, contabilidad:=False)
+        Assert.Equal("Hace 2 dias", dias)
+    End Sub
+
     ' Al guardar, la empresa pide al servicio web, que aquí no hay, que quite su certificado: el
     ' programa avisa de que no conecta y sigue.
     <Fact>
