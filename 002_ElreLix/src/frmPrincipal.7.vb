@@ -519,7 +519,7 @@ Partial Public Class frmPrincipal
 
             .txtMes.Text = StrConv(Format(Date.Now, "MMMM"), VbStrConv.ProperCase)
 
-            FECHASDEMES(.txtMes, .txtDesdeFecha, .txtHastaFecha, Convert.ToInt32(frmListadoLibros.udEjercicio.Value))
+            FECHASDEMES(.txtMes, .txtDesdeFecha, .txtHastaFecha, Convert.ToInt32(udEjercicio.Value))
             .udEjercicio.Value = udEjercicio.Value
 
             .cargarListado(0)
@@ -537,7 +537,7 @@ Partial Public Class frmPrincipal
             .udEjercicio.Value = udEjercicio.Value
 
             .txtMes.Text = StrConv(Format(Date.Now, "MMMM"), VbStrConv.ProperCase)
-            FECHASDEMES(.txtMes, .txtDesdeFecha, .txtHastaFecha, Convert.ToInt32(frmListadoLibros.udEjercicio.Value))
+            FECHASDEMES(.txtMes, .txtDesdeFecha, .txtHastaFecha, Convert.ToInt32(udEjercicio.Value))
 
 
             .cargarListado(0)
