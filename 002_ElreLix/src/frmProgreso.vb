@@ -1,6 +1,6 @@
 Public Class frmProgreso
     Public Sub progreso(ByVal valor As Integer)
         pbProceso.Value = valor
-        lbEstado.Text = Int(100 / pbProceso.Maximum * valor + 1) & "% Completado"
+        lbEstado.Text = Int(100.0 * valor / pbProceso.Maximum) & "% Completado"
     End Sub
 End Class
