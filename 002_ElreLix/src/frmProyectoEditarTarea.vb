@@ -177,11 +177,11 @@ Public Class frmProyectoEditarTarea
     End Sub
     Private Sub calcularCosteTotal()
         Dim mObra As Decimal
-        If txtTotalCosteMObra.Text <> "" Then mObra = txtTotalCosteMObra.Text
+        If IsNumeric(txtTotalCosteMObra.Text) Then mObra = txtTotalCosteMObra.Text
         Dim externo As Decimal
-        If txtTotalCosteExternos.Text <> "" Then externo = txtTotalCosteExternos.Text
+        If IsNumeric(txtTotalCosteExternos.Text) Then externo = txtTotalCosteExternos.Text
         Dim materiales As Decimal
-        If txtTotalCosteMateriales.Text <> "" Then materiales = txtTotalCosteMateriales.Text
+        If IsNumeric(txtTotalCosteMateriales.Text) Then materiales = txtTotalCosteMateriales.Text
         Dim total As Decimal = mObra + externo + materiales
         txtTotalCostes.Text = FormatNumber(total)
 
@@ -386,7 +386,7 @@ Public Class frmProyectoEditarTarea
     End Sub
 
     Private Sub udDuracion_ValueChanged(sender As Object, e As EventArgs) Handles udDuracion.ValueChanged
-        If udDuracion.Focused Then
+        If udDuracion.Focused AndAlso IsDate(txtFechaIncio.Text) Then
             Dim FIni As Date = txtFechaIncio.Text
             Dim FFin As Date = FIni.AddDays(udDuracion.Value)
             txtFechaFin.Text = FFin.ToShortDateString
