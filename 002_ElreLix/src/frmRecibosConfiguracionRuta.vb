@@ -23,6 +23,7 @@ Public Class frmRecibosConfiguracionRuta
     End Sub
 
     Private Sub btnAñadirPartida_Click(sender As System.Object, e As System.EventArgs) Handles btnAñadirPartida.Click
+        limpiarPartida()
         pnEditarPartida.Top = 0
         pnEditarPartida.Visible = True
         ' Moves the list 20 pixels down and makes it 20 shorter, so its bottom stays at 270 while
@@ -70,6 +71,7 @@ Public Class frmRecibosConfiguracionRuta
         If lbidpartida.Text <> "" Then
             If MsgBox("¿Seguro que desea eliminar la ruta seleccionada?", vbQuestion + vbYesNo, "Pregunta") = MsgBoxResult.Yes Then
                 execSql("DELETE FROM rutas_externas WHERE id=" & lbidpartida.Text & "")
+                lbidpartida.Text = ""
             End If
             cargarRutas()
         End If

@@ -45,6 +45,28 @@ Public Class BaseAppTests
         Assert.Equal(3306, fila("puertoservidor"))
     End Sub
 
+    ' Rutas externas de los recibos (frmRecibosConfiguracionRuta): con una ruta elegida en la lista,
+    ' Añadir guarda otra ruta aparte.
+    <Fact>
+    Public Sub RutaAñadidaTrasElegirOtraSeGuardaAparte()
+        Carpeta()
+        Llamar("modConexionApp", "conexionBdApp")
+        Llamar("modConexionApp", "execSql", "DELETE FROM rutas_externas", New Object() {})
+        Llamar("modConexionApp", "execSql", "INSERT INTO rutas_externas (año, rutabd) VALUES (2024, 'C:\rutas\2024.mdb')", New Object() {})
+        Using frm As New ElreLix.frmRecibosConfiguracionRuta()
+            frm.Show()
+            Dim lv = CType(Miembro(frm, "lvListado"), Windows.Forms.ListView)
+            lv.Items(0).Selected = True
+            Llamar(frm, "lvListado_Click", lv, EventArgs.Empty)
+            Llamar(frm, "btnAñadirPartida_Click", frm, EventArgs.Empty)
+            Miembro(frm, "txtañoPartida").Value = 2025D
+            Miembro(frm, "txtRutaPartida").Text = "C:\rutas\2025.mdb"
+            Llamar(frm, "gravar")
+        End Using
+        Dim rutas = DirectCast(Llamar("modConexionApp", "consultar", "SELECT * FROM rutas_externas ORDER BY año"), DataTable)
+        Assert.Equal({"2024 C:\rutas\2024.mdb", "2025 C:\rutas\2025.mdb"}, rutas.Rows.Cast(Of DataRow).Select(Function(r) r("año") & " " & r("rutabd")))
+    End Sub
+
     ' Behind the licence check: conectar with what frmEditarConexion saves, then frmPrincipal_Load's
     ' upgrade of a new common database with the version stored in control.
     Private Shared Function Conectar() As String
