@@ -20,6 +20,7 @@ Public Class frmRegistroJornadaObrero
             Dim RWOBRERO As DataRow = consultar("SELECT * FROM rrhh_obreros WHERE id =" & CLng(lbIdObrero.Text) & " ", bdEmpresaServer).Rows(0)
 
             Dim aplicacion As New Excel.Application
+            Try
             ' Values are written to whole ranges before Merge, so every cell holds text. With
             ' alerts on, Excel would stop at each merge to ask about discarding all but the
             ' upper-left value.
@@ -63,7 +64,7 @@ Public Class frmRegistroJornadaObrero
                 .Font.Bold = True
             End With
             With libro.Range("C" & indiceExcel & ":" & "I" & indiceExcel)
-                .Value = (RWEMPRESA("nombre") & " " & RWEMPRESA("apellido1") & " " & RWEMPRESA("apellido1")).ToString.Trim
+                .Value = (RWEMPRESA("nombre") & " " & RWEMPRESA("apellido1") & " " & RWEMPRESA("apellido2")).ToString.Trim
                 .Merge(True)
             End With
 
@@ -116,7 +117,7 @@ Public Class frmRegistroJornadaObrero
 
             End With
             With libro.Range("C" & indiceExcel & ":" & "I" & indiceExcel)
-                .Value = (RWOBRERO("nombre") & " " & RWOBRERO("apellido1") & " " & RWOBRERO("apellido1")).ToString.Trim
+                .Value = (RWOBRERO("nombre") & " " & RWOBRERO("apellido1") & " " & RWOBRERO("apellido2")).ToString.Trim
                 .Merge(True)
             End With
 
@@ -321,7 +322,7 @@ Public Class frmRegistroJornadaObrero
             frmProgreso.progreso(indiceExcel)
             With libro.Range("A" & indiceExcel & ":" & "E" & indiceExcel)
                 .Merge(True)
-                .Value = "Don/Doña.-" & (RWOBRERO("nombre") & " " & RWOBRERO("apellido1") & " " & RWOBRERO("apellido1")).ToString.Trim
+                .Value = "Don/Doña.-" & (RWOBRERO("nombre") & " " & RWOBRERO("apellido1") & " " & RWOBRERO("apellido2")).ToString.Trim
                 .Font.Bold = True
             End With
             With libro.Range("G" & indiceExcel & ":" & "I" & indiceExcel)
@@ -407,6 +408,12 @@ Public Class frmRegistroJornadaObrero
             libro = Nothing
             GC.Collect()
             GC.WaitForPendingFinalizers()
+            Catch
+                frmProgreso.Close()
+                aplicacion.Quit()
+                Runtime.InteropServices.Marshal.ReleaseComObject(aplicacion)
+                Throw
+            End Try
         End If
     End Sub
 

@@ -113,6 +113,31 @@ Public Class ExcelTests
         End Using
     End Sub
 
+    ' Registro de jornada de un trabajador (frmRegistroJornadaObrero): empresa y trabajador con sus
+    ' dos apellidos.
+    <Fact>
+    Public Sub RegistroDeJornadaConLosDosApellidos()
+        Empresa("CREATE TABLE rrhh_obreros (id INT PRIMARY KEY, cif VARCHAR(9), nombre VARCHAR(50), apellido1 VARCHAR(50), apellido2 VARCHAR(50), nss VARCHAR(15), entradaManana VARCHAR(5), entradaTarde VARCHAR(5))",
+                "INSERT INTO rrhh_obreros VALUES (1, '12345678Z', 'Luis', 'Pérez', 'Mora', '281234567890', '', '')")
+        Dim t As New DataTable
+        For Each c In {"cif", "nombre", "apellido1", "apellido2", "NSS"}
+            t.Columns.Add(c)
+        Next
+        Fijar("modComunes", "RWEMPRESA", t.Rows.Add("23456789D", "Ana", "Gil", "Sanz", "28111"))
+        Dim archivo = Path.Combine(Path.GetTempPath(), "Libro1.xlsx")
+        File.Delete(archivo)
+        Dim frm = Formulario("frmRegistroJornadaObrero", "udEjercicio", 2025D)
+        Miembro(frm, "txtMes").Text = "Marzo"
+        Miembro(frm, "lbIdObrero").Text = "1"
+        Llamar(frm, "generarRegistro")
+
+        Using libro As New ExcelPackage(New FileInfo(archivo))
+            Dim hoja = libro.Workbook.Worksheets(1)
+            Assert.Equal("Ana Gil Sanz", hoja.Cells("C2").Value)
+            Assert.Equal("Luis Pérez Mora", hoja.Cells("C6").Value)
+        End Using
+    End Sub
+
     ' Listado de clientes (frmListadoClientes): el libro no se guarda, se muestra; al mostrarse queda
     ' en la carpeta temporal con una fila por cliente.
     <Fact>
