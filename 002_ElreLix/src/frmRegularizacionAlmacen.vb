@@ -54,6 +54,7 @@ Public Class frmRegularizacionAlmacen
   End Sub
 
   Public Sub gravar()
+    If lbIdProducto.Text = "" OrElse Not IsNumeric(txtCantidad.Text) Then Exit Sub
     ' An empty lbFila adds a new row. Otherwise its text is the index of the row to overwrite.
     If lbFila.Text = "" Then
       With lvListado
@@ -115,6 +116,7 @@ Public Class frmRegularizacionAlmacen
           txtCantidad.Select()
         End If
       Else
+        lbIdProducto.Text = ""
         txtConcepto.Text = ""
         txtStock.Text = FormatNumber(0)
       End If
@@ -131,7 +133,7 @@ Public Class frmRegularizacionAlmacen
 
   Private Sub calcularRegularizacion()
     Dim cantidad As Double
-    If txtCantidad.Text <> "" Then
+    If IsNumeric(txtCantidad.Text) Then
       cantidad = CDbl(txtCantidad.Text)
     End If
     Dim stock As Double
