@@ -10,7 +10,7 @@ Public Class frmRegularizarProductoAlmacen
     ''' </summary>
     Private Sub calcularRegularizacion()
         Dim importe As Double
-        If txtCantidad.Text <> "" Then importe = txtCantidad.Text
+        If txtCantidad.Text <> "" Then Double.TryParse(txtCantidad.Text, importe)
         Dim stock As Double
         If txtStock.Text <> "" Then stock = txtStock.Text
         txtRegularizacion.Text = FormatNumber(importe - stock)

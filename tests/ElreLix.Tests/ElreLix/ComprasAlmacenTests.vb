@@ -167,6 +167,19 @@ Public Class ComprasAlmacenTests
                   Assert.Equal({"Tornillo " & FormatNumber(16), "Tuerca " & FormatNumber(3)}, Existencias())
               End Sub)
     End Sub
+
+    ' Regularizar un material desde su historial (frmRegularizarProductoAlmacen): una cantidad que se
+    ' empieza a teclear por la coma, como ",5", cuenta como 0 hasta que llega la cifra.
+    <Fact>
+    Public Sub RegularizarConCantidadQueEmpiezaPorLaComa()
+        EnSta(Sub()
+                  Dim f As New ElreLix.frmRegularizarProductoAlmacen
+                  Control(Of TextBox)(f, "txtStock").Text = FormatNumber(5)
+                  Control(Of TextBox)(f, "txtCantidad").Text = ","
+                  Assert.Equal(FormatNumber(-5), Control(Of TextBox)(f, "txtRegularizacion").Text)
+                  f.Dispose()
+              End Sub)
+    End Sub
     ' Una factura de proveedor nueva desde las facturas de la pestaña Gastos (frmEditarGasto): 121 con
     ' el 21 % y un solo vencimiento.
     Private Shared Sub FacturaProveedor(numero As String)
