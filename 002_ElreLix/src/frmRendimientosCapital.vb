@@ -388,11 +388,14 @@ Public Class frmRendimientosCapital
 
     ''' <summary>Lee un importe escrito con puntos de miles y coma decimal.</summary>
     Private Function leerImporte(t As TextBox) As Decimal
-        ' The Spanish format is tried first and the invariant format only if that fails. "1.234,56
-        ' €" reads as 1234.56. Empty or unreadable text gives 0, and saving rejects a gross amount
-        ' of 0.
+        ' Text without a comma whose last dot is not followed by exactly three characters is read
+        ' with the invariant format, so "12.5" reads as 12.5 while "1.000" stays 1000. Otherwise
+        ' the Spanish format is tried first and the invariant format only if that fails.
+        ' "1.234,56 €" reads as 1234.56. Empty or unreadable text gives 0, and saving rejects a
+        ' gross amount of 0.
         Dim texto As String = t.Text.Replace("€", "").Trim()
         Dim v As Decimal
+        If Not texto.Contains(",") AndAlso texto.Length - texto.LastIndexOf("."c) <> 4 AndAlso Decimal.TryParse(texto, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, v) Then Return v
         If Decimal.TryParse(texto, Globalization.NumberStyles.Number, es, v) Then Return v
         If Decimal.TryParse(texto, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, v) Then Return v
         Return 0

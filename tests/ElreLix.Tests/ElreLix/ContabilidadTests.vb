@@ -249,6 +249,17 @@ Public Class ContabilidadTests
         m193.Dispose()
     End Sub
 
+    ' En la liquidación, el porcentaje escrito con punto decimal (12.5) y el íntegro con punto de
+    ' miles (1.000) dan una retención de 125.
+    <Fact>
+    Public Sub RendimientosCapitalLeeElPuntoDecimalDelPorcentaje()
+        Using r = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmRendimientosCapital")), Form)
+            Miembro(r, "txtIntegro").Text = "1.000"
+            Miembro(r, "txtPorcentaje").Text = "12.5"
+            Assert.Equal("125,00", Miembro(r, "txtRetencion").Text)
+        End Using
+    End Sub
+
     ' El botón del intérprete de la pestaña de contabilidad lista, con la conexión local, los
     ' documentos de gastos del buzón de la empresa y abre el primero.
     <Fact>
