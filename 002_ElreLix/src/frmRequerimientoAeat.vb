@@ -36,13 +36,14 @@ Public Class frmRequerimientoAeat
         End If
 
         rwEmpresa = rwEmpresa
+        If bgwRequerimiento.IsBusy Then Exit Sub
         ' The progress window is shown modeless so the UI thread stays free to handle
         ' ProgressChanged.
         frmProgreso.Show()
         ' Reported progress uses this 0–5 scale; DoWork reports step 1 once the queries finish.
         frmProgreso.pbProceso.Maximum = 5
-        ' The path goes in as the worker argument. RunWorkerAsync raises InvalidOperationException
-        ' if the worker is still busy.
+        ' The path goes in as the worker argument. A press while the worker is still busy is
+        ' ignored above.
         bgwRequerimiento.RunWorkerAsync(txtRuta.Text)
 
     End Sub
@@ -105,6 +106,9 @@ Public Class frmRequerimientoAeat
         ' This also runs when DoWork throws, with the exception in e.Error, so the progress window
         ' is closed either way.
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical, "Error")
+        End If
         'Cierro la ventana
         Me.Dispose()
     End Sub
