@@ -7,6 +7,7 @@ Public Class frmSolicitarFacturasEmail
         Public Property Proveedor As String
         Public Property Email As String
         Public Property Pagos As String
+        Public Property PagosOrigen As String
     End Class
 
     Private tbsolicitudes As DataTable
@@ -82,9 +83,9 @@ Public Class frmSolicitarFacturasEmail
                 Dim partes As String() = pago.Split(New String() {" | "}, StringSplitOptions.None)
                 If partes.Length >= 6 Then
                     totalPagos += 1
-                    ' Index 4 is solicitadaEmail. Lines with fewer than six fields are not
+                    ' The next-to-last field is solicitadaEmail. Lines with fewer than six fields are not
                     ' counted.
-                    If partes(4).Trim() = "1" Then  ' El campo solicitadaEmail
+                    If partes(partes.Length - 2).Trim() = "1" Then  ' El campo solicitadaEmail
                         totalSolicitados += 1
                     End If
                 End If
@@ -144,14 +145,14 @@ Public Class frmSolicitarFacturasEmail
                     If partes.Length >= 5 Then
                         Dim item As New ListViewItem("")
                         item.SubItems.Add(partes(1).Trim())
-                        item.SubItems.Add(partes(2).Trim())
-                        item.SubItems.Add(partes(3).Trim())
+                        item.SubItems.Add(String.Join(" | ", partes, 2, partes.Length - 5).Trim())
+                        item.SubItems.Add(partes(partes.Length - 3).Trim())
 
                         ' "x" marks an already requested payment. actualizarPagos maps it back to
                         ' "1".
-                        Dim sol As String = If(partes(4).Trim() = "1", "x", "")
+                        Dim sol As String = If(partes(partes.Length - 2).Trim() = "1", "x", "")
                         item.SubItems.Add(sol)
-                        item.SubItems.Add(partes(5).Trim())
+                        item.SubItems.Add(partes(partes.Length - 1).Trim())
 
 
                         ' Usar el primer valor del split para determinar el check
@@ -249,6 +250,7 @@ Public Class frmSolicitarFacturasEmail
     End Sub
 
     Private Sub btnSolicitar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSolicitar.Click
+        If bgwSolicitar.IsBusy Then Exit Sub
         If MsgBox("¿Enviar solicitudes de facturas por email?", MsgBoxStyle.Information + MsgBoxStyle.YesNo, "Aviso") = MsgBoxResult.No Then Exit Sub
 
         ' For IDLICENCIA 18 the mail goes out with another company's data (see
@@ -268,15 +270,15 @@ Public Class frmSolicitarFacturasEmail
                 Dim email As String = item.SubItems(2).Text.Trim()
                 If Not String.IsNullOrWhiteSpace(email) Then
                     Dim pagosProveedor As String = tbsolicitudes.Rows(f)("pagos").ToString()
-                    ' Building the HTML already sets solicitadaEmail=1 in the database for every
-                    ' checked payment. This happens on the UI thread, before the email is sent,
-                    ' and whatever the send result turns out to be.
+                    ' Building the HTML does not touch the database. solicitadaEmail=1 is set for
+                    ' the checked payments only after their email has been sent successfully.
                     Dim pagosSeleccionados As String = obtenerPagosSeleccionados(pagosProveedor)
                     If Not String.IsNullOrWhiteSpace(pagosSeleccionados) Then
                         Dim solicitud As New SolicitudFactura With {
                             .Proveedor = item.SubItems(1).Text.Trim(),
                             .Email = email,
-                            .Pagos = pagosSeleccionados
+                            .Pagos = pagosSeleccionados,
+                            .PagosOrigen = pagosProveedor
                         }
                         solicitudesEnviar.Add(solicitud)
                     End If
@@ -310,6 +312,7 @@ Public Class frmSolicitarFacturasEmail
             Dim solicitud As SolicitudFactura = solicitudesEnviar(i)
             Try
                 If enviarSolicitudFactura(solicitud) Then
+                    marcarPagosSolicitados(solicitud.PagosOrigen)
                     enviadosCorrectos += 1
                 Else
                     enviadosError += 1
@@ -358,9 +361,9 @@ Public Class frmSolicitarFacturasEmail
             Dim partes As String() = pago.Split(New String() {" | "}, StringSplitOptions.None)
             If partes.Length >= 4 AndAlso (partes(0).Trim() = "1" OrElse partes(0).Trim().ToLower() = "true") Then
                 Dim fecha As String = partes(1).Trim()
-                Dim concepto As String = partes(2).Trim()
-                Dim importe As String = partes(3).Trim()
-                Dim idapunte As Integer = CInt(partes(5).Trim())
+                Dim concepto As String = String.Join(" | ", partes, 2, partes.Length - 5).Trim()
+                Dim importe As String = partes(partes.Length - 3).Trim()
+                Dim idapunte As Integer = CInt(partes(partes.Length - 1).Trim())
 
                 sb.AppendLine("<tr>" &
                           "<td nowrap=""nowrap"">" & WebUtility.HtmlEncode(fecha) & "</td>" &
@@ -369,12 +372,21 @@ Public Class frmSolicitarFacturasEmail
                           "<td width=""40"">&nbsp;</td>" &
                           "<td nowrap=""nowrap"" align=""right"">" & WebUtility.HtmlEncode(importe) & " €</td>" &
                       "</tr>")
-
-                execSql("UPDATE cont_apuntes SET solicitadaEmail=1 WHERE id=" & idapunte, bdEmpresaServer)
             End If
         Next
         Return sb.ToString()
     End Function
+
+    Private Sub marcarPagosSolicitados(ByVal pagos As String)
+        If String.IsNullOrWhiteSpace(pagos) Then Exit Sub
+        For Each pago As String In pagos.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            Dim partes As String() = pago.Split(New String() {" | "}, StringSplitOptions.None)
+            If partes.Length >= 4 AndAlso (partes(0).Trim() = "1" OrElse partes(0).Trim().ToLower() = "true") Then
+                Dim idapunte As Integer = CInt(partes(partes.Length - 1).Trim())
+                execSql("UPDATE cont_apuntes SET solicitadaEmail=1 WHERE id=" & idapunte, bdEmpresaServer)
+            End If
+        Next
+    End Sub
 
     Private Function enviarSolicitudFactura(ByVal solicitud As SolicitudFactura) As Boolean
         ' Trim only removes outer spaces, so an empty apellido1 with apellido2 present leaves a
