@@ -19,11 +19,18 @@ Public Class frmSolicitudesContratoAsesoria
     ''' <summary>Para no recargarla varias veces en el arranque.</summary>
     Private iniciado As Boolean = False
 
+    ''' <summary>Fuente de las filas pendientes, compartida por todas las celdas.</summary>
+    Private ReadOnly fuentePendiente As New Font("Segoe UI Semibold", 9)
+
     Public Sub New()
         InitializeComponent()
         estiloAsesoria(Me)
         ' Por defecto lo más útil: pendientes y en curso
         cbFiltro.SelectedIndex = 0
+    End Sub
+
+    Private Sub frmSolicitudesContratoAsesoria_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        fuentePendiente.Dispose()
     End Sub
 
     Private Sub frmSolicitudesContratoAsesoria_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -155,7 +162,7 @@ Public Class frmSolicitudesContratoAsesoria
         ' Every cell of a pending row gets the bolder font, not just Estado.
         Dim estado As String = CStr(grid.Rows(e.RowIndex).Cells("Estado").Value)
         If estado = "Pendiente" Then
-            e.CellStyle.Font = New Font("Segoe UI Semibold", 9)
+            e.CellStyle.Font = fuentePendiente
         End If
         If grid.Columns(e.ColumnIndex).Name = "Estado" Then
             Select Case estado
