@@ -23,6 +23,10 @@ Public Class frmSubirDocumento
         ' index, shown in the zero-width first column.
         Dim indice As Integer = lvListado.Items.Count
         For i As Integer = 0 To Files.Count - 1
+            If tipoDocumentacion = "Extrato banco" AndAlso GetExtension(Files(i)) <> ".xlsx" Then
+                MsgBox("Solo se acepta extenciones .xlsx cuando se trata de extrato bancario, abra el archivo y guardelo en 'Guardar como -> Tipo: Libro de Excel (*.slsx)'", vbInformation, "Aviso")
+                Continue For
+            End If
             lvListado.Items.Add(indice)
             lvListado.Items(indice).SubItems.Add(Files(i))
 
@@ -392,7 +396,7 @@ Public Class frmSubirDocumento
         Dim ficheros() As String = ofdBuscar.FileNames
         For Each fichero In ficheros
             ' The comparison is case-sensitive, so ".XLSX" is rejected. Files added by
-            ' drag-and-drop are not checked.
+            ' drag-and-drop get the same check.
             If tipoDocumentacion = "Extrato banco" AndAlso GetExtension(fichero) <> ".xlsx" Then
                 MsgBox("Solo se acepta extenciones .xlsx cuando se trata de extrato bancario, abra el archivo y guardelo en 'Guardar como -> Tipo: Libro de Excel (*.slsx)'", vbInformation, "Aviso")
             Else
