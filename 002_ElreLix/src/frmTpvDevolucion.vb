@@ -198,10 +198,10 @@ Public Class frmTpvDevolucion
             End If
 
             'comprobar si el item origen ya existe en el listview de destino
-            Dim toItem As ListViewItem = EncontrarItemPorID(toListView, fromItem.SubItems(0).Text)
+            Dim toItem As ListViewItem = EncontrarItemIgual(toListView, fromItem)
 
-            ' Lines are matched by product id only, so the unit joins the first destination line
-            ' with that id.
+            ' Lines are matched by product id, price, discount and VAT rate, so the unit joins the
+            ' first destination line with those same values.
             If toItem IsNot Nothing Then
                 ' Si el item existe, incrementar la cantidad en el ListView de destino en 1
                 Dim cantidad As Integer = Integer.Parse(toItem.SubItems(1).Text)
@@ -223,11 +223,12 @@ Public Class frmTpvDevolucion
     End Sub
 
     ''' <summary>
-    ''' Returns the first item whose id text matches exactly, or Nothing when there is none.
+    ''' Returns the first item with the same id, price, discount and VAT rate texts, or Nothing
+    ''' when there is none.
     ''' </summary>
-    Private Function EncontrarItemPorID(ByVal toListView As ListView, ByVal idProducto As String) As ListViewItem
+    Private Function EncontrarItemIgual(ByVal toListView As ListView, ByVal fromItem As ListViewItem) As ListViewItem
         For Each item As ListViewItem In toListView.Items
-            If item.SubItems(0).Text = idProducto Then
+            If item.SubItems(0).Text = fromItem.SubItems(0).Text AndAlso item.SubItems(4).Text = fromItem.SubItems(4).Text AndAlso item.SubItems(6).Text = fromItem.SubItems(6).Text AndAlso item.SubItems(8).Text = fromItem.SubItems(8).Text Then
                 Return item
             End If
         Next
