@@ -5,6 +5,7 @@ Public Class frmTraspasarACuenta
         ' The box is emptied before the list opens, so after the dialog only a value written back
         ' by the list counts as a pick.
         txtSubCuentaDestino.Text = ""
+        lbIdSubCuentaDestino.Text = ""
         buscarSubCuentaDestino(strSubCuenta)
     End Sub
     Private Sub buscarSubCuentaDestino(subCuenta As String)
@@ -120,21 +121,27 @@ Public Class frmTraspasarACuenta
     End Sub
 
     Private Sub btnAceptar_Click(sender As Object, e As EventArgs) Handles btnAceptar.Click
-        If lbIdSubCuentaDestino.Text <> "" Then
+        If lbIdSubCuentaDestino.Text <> "" AndAlso Not bgwTraspaso.IsBusy Then
             frmProgreso.Show()
             ' Maximum is set before RunWorkerAsync so every count the worker reports stays within
             ' the bar's range.
             frmProgreso.pbProceso.Maximum = lvExtrato.Items.Count
-            bgwTraspaso.RunWorkerAsync()
+            Dim idsApuntes As New List(Of String)
+            For Each item As ListViewItem In lvExtrato.Items
+                idsApuntes.Add(item.Text)
+            Next
+            bgwTraspaso.RunWorkerAsync(New Object() {lbIdSubCuentaDestino.Text, idsApuntes, txtSubCuentaDestino.Text})
         End If
     End Sub
 
     Private Sub bgwTraspaso_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bgwTraspaso.DoWork
-        Dim idSubCuenta = CInt(lbIdSubCuentaDestino.Text)
-        For i = 0 To lvExtrato.Items.Count - 1
+        Dim args = CType(e.Argument, Object())
+        Dim idSubCuenta = CInt(args(0))
+        Dim idsApuntes = CType(args(1), List(Of String))
+        For i = 0 To idsApuntes.Count - 1
             ' The first column, hidden with width 0, holds the entry id. CInt throws if that text
             ' is not numeric.
-            Dim idApunte As Integer = CInt(lvExtrato.Items(i).Text)
+            Dim idApunte As Integer = CInt(idsApuntes(i))
             ' Each moved entry also has its incidence mark and incidence notes cleared.
             execSql("UPDATE cont_apuntes SET idsubcuenta=" & idSubCuenta & ", incidencia='', notasIncidencia=NULL  WHERE id=" & idApunte & "", bdEmpresaServer)
             ' The value reported is the count of entries moved so far, not a percentage. It
@@ -143,7 +150,7 @@ Public Class frmTraspasarACuenta
             bgwTraspaso.ReportProgress(i + 1)
         Next
 
-        Dim strSubCuenta = txtSubCuentaDestino.Text
+        Dim strSubCuenta = CStr(args(2))
         If strSubCuenta.StartsWith("430") OrElse strSubCuenta.StartsWith("440") OrElse strSubCuenta.StartsWith("400") OrElse strSubCuenta.StartsWith("410") Then
             'Si se mueve un apunte a una subcuenta 400, 410, 430 ó 440 desmarcamos la casilla de revisado
             'para que aparezcan los cambios en los borradores
@@ -157,6 +164,10 @@ Public Class frmTraspasarACuenta
 
     Private Sub bgwTraspaso_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwTraspaso.RunWorkerCompleted
         frmProgreso.Close()
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, vbCritical, "Error")
+            Return
+        End If
         ' Disposing here closes the dialog once every entry has been moved.
         Me.Dispose()
     End Sub
