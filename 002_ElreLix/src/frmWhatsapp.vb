@@ -117,7 +117,7 @@ Public Class frmWhatsapp
         txtMensaje.Text = ""
         txtMensaje.Select()
 
-        Console.WriteLine(ResponderWhatsappPendientes())
+        System.Threading.Tasks.Task.Run(Sub() Console.WriteLine(ResponderWhatsappPendientes()))
     End Sub
 
     Private Sub txtMensaje_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtMensaje.KeyPress
@@ -144,10 +144,11 @@ Public Class frmWhatsapp
     ''' </summary>
     Private Sub cargarChat()
         flpChat.SuspendLayout()
+        LiberarControles(flpChat.Controls)
         flpChat.Controls.Clear()
 
 
-        Dim waId As String = lbWaId.Text.Replace("'", "''") ' Evitar inyección SQL
+        Dim waId As String = lbWaId.Text.Replace("\", "\\").Replace("'", "''") ' Evitar inyección SQL
 
         ' consultar mensajes del chat seleccionado
         ' Se ordena por fecha, o por fecha de creación si no hay fecha
@@ -339,10 +340,25 @@ Public Class frmWhatsapp
         Using fs As New FileStream(ruta, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
             Using ms As New MemoryStream()
                 fs.CopyTo(ms)
-                Return Image.FromStream(ms)
+                Using img As Image = Image.FromStream(ms)
+                    Return New Bitmap(img)
+                End Using
             End Using
         End Using
     End Function
+
+    Private Sub LiberarControles(controles As Control.ControlCollection)
+        For i As Integer = controles.Count - 1 To 0 Step -1
+            Dim c As Control = controles(i)
+            LiberarControles(c.Controls)
+            Dim pic As PictureBox = TryCast(c, PictureBox)
+            If pic IsNot Nothing AndAlso pic.Image IsNot Nothing AndAlso pic.Image IsNot logoCliente AndAlso pic.Image IsNot logoEmpresa Then
+                pic.Image.Dispose()
+                pic.Image = Nothing
+            End If
+            c.Dispose()
+        Next
+    End Sub
 
 
     ''' <summary>
@@ -369,12 +385,12 @@ Public Class frmWhatsapp
         Dim byteArray As Byte() = Encoding.UTF8.GetBytes(postData)
         request.ContentLength = byteArray.Length
 
-        Using dataStream As Stream = request.GetRequestStream()
-            dataStream.Write(byteArray, 0, byteArray.Length)
-        End Using
         ' Obtener respuesta del servidor
         Dim mensajeDesdeServidor As String
         Try
+            Using dataStream As Stream = request.GetRequestStream()
+                dataStream.Write(byteArray, 0, byteArray.Length)
+            End Using
             Using response As HttpWebResponse = DirectCast(request.GetResponse(), HttpWebResponse)
                 Using reader As New StreamReader(response.GetResponseStream())
                     mensajeDesdeServidor = reader.ReadToEnd()
