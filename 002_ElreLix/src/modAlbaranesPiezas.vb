@@ -4,7 +4,7 @@ Module modAlbaranesPiezas
     ''' </summary>
     Dim impresorapredeterminada As New Printing.PrinterSettings()
     Friend Sub listadoAlbaranesPiezas(ByVal tabla As DataTable, ByVal fechaDesde As String, ByVal fechaHasta As String)
-        Dim informe As New rptListadoAlbaranes()
+        Dim informe As New rptListadoAlbaranesPiezas()
         informe.SetDataSource(tabla)
 
         ' The table must have at least one row, because the logo is looked up from the first row's
@@ -22,6 +22,7 @@ Module modAlbaranesPiezas
 
         ' Prints one copy, uncollated. Start and end page 0 mean all pages.
         informe.PrintToPrinter(1, False, 0, 0)
+        informe.Close()
 
     End Sub
 
@@ -29,7 +30,7 @@ Module modAlbaranesPiezas
         Dim opciondestino As New InformesCrystal.DiskFileDestinationOptions()
         'Formato PDF y fichero destino.
         Dim formatoPDF As New InformesCrystal.PdfRtfWordFormatOptions()
-        Dim informe As New rptListadoAlbaranes()
+        Dim informe As New rptListadoAlbaranesPiezas()
         informe.SetDataSource(tabla)
 
         informe.SetParameterValue("img", obtenerLogo(tabla(0)("idactividad")))
@@ -66,8 +67,10 @@ Module modAlbaranesPiezas
                     informe.Export()
                 Catch ex As Exception
                     ' The export fails if a PDF with the same name is still open. Execution then
-                    ' goes on to open the path anyway.
-                    MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation, "Aviso")
+                    ' stops without opening the path.
+                    MsgBox("Cierre el documento anteriormente abierto, para poder abrir este" & vbCrLf & ex.Message, vbInformation, "Aviso")
+                    informe.Close()
+                    Exit Sub
                 End Try
 
                 Dim miproceso As New Process()
