@@ -1,6 +1,7 @@
 Imports System.ComponentModel
 Imports Microsoft.Office.Interop
 Imports System.Runtime.InteropServices
+Imports System.Linq
 
 Module modAsientos
     '****************************************************
@@ -60,6 +61,7 @@ ORDER BY cont_asientos.fecha, cont_asientos.orden, cont_asientos.id, cont_apunte
         Dim x_Libro As Excel.Workbook
         Dim x_Hoja As Excel.Worksheet
         x_Aplicacion = CrearExcel()
+        Try
         x_Aplicacion.Visible = False
         x_Libro = x_Aplicacion.Workbooks.Add
         x_Hoja = x_Libro.Worksheets(1)
@@ -128,6 +130,7 @@ ORDER BY cont_asientos.fecha, cont_asientos.orden, cont_asientos.id, cont_apunte
                     ' becomes "52". Nothing trims an importe longer than four characters.
                     numero = CDbl(tablaconta.Rows(i).Item("re"))
                     comatotal = numero.ToString.Replace(",", "")
+                    letra = ""
                     If comatotal = "0" Then
                         numero = CDbl(tablaconta.Rows(i).Item("iva"))
                         letra = numero.ToString
@@ -320,10 +323,12 @@ ORDER BY cont_asientos.fecha, cont_asientos.orden, cont_asientos.id, cont_apunte
         ' With Local:=True, Excel writes the CSV using the regional list separator and decimal
         ' symbol instead of the US ones.
         x_Libro.SaveAs(direccion, Excel.XlFileFormat.xlCSV, Local:=True)
+        Finally
+        If x_Libro IsNot Nothing Then x_Libro.Close(False)
         x_Aplicacion.Quit()
 
-        Marshal.ReleaseComObject(x_Hoja)
-        Marshal.ReleaseComObject(x_Libro)
+        If x_Hoja IsNot Nothing Then Marshal.ReleaseComObject(x_Hoja)
+        If x_Libro IsNot Nothing Then Marshal.ReleaseComObject(x_Libro)
         Marshal.ReleaseComObject(x_Aplicacion)
 
         x_Hoja = Nothing
@@ -334,6 +339,7 @@ ORDER BY cont_asientos.fecha, cont_asientos.orden, cont_asientos.id, cont_apunte
         ' and waiting for finalizers frees them, so the Excel process can exit after Quit.
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        End Try
         ' dir.csv is saved and its Excel instance released before the other two files are written.
         ' Explorer opens the folder only once all three files exist.
         ExportarExcelContaplusSubcuentas(bgwExportarContaplus, fechaDesde, fechaHasta, idActividad, directorio)
@@ -551,7 +557,8 @@ ORDER BY cont_subcuentas.subcuenta;
             fila2.HorizontalAlignment = Excel.Constants.xlCenter
             fila = fila + 1
             fila2 = .Range("A" & fila)
-            fila2.Value = frmPrincipal.lbCif.Text & "  " & frmPrincipal.lbNombre.Text
+            Dim principal As frmPrincipal = Application.OpenForms.OfType(Of frmPrincipal)().First()
+            fila2.Value = CStr(principal.Invoke(New Func(Of String)(Function() principal.lbCif.Text & "  " & principal.lbNombre.Text)))
             fila2.Font.Bold = True
             fila = fila + 1
             fila2 = .Range("B" & fila & ":E" & fila)
