@@ -235,7 +235,7 @@ Module modAsientosInterprete1
                     If retencion <> "" Then
                         frmInterprete.lbInterprete.Text = retencion
                         ' A zero withholding rate leaves the box empty.
-                        If frmInterprete.lbInterprete.Text <> 0 Then
+                        If IsNumeric(frmInterprete.lbInterprete.Text) AndAlso frmInterprete.lbInterprete.Text <> 0 Then
                             txtRetencion.Text = frmInterprete.lbInterprete.Text
                         Else
                             txtRetencion.Text = ""
@@ -544,11 +544,16 @@ Module modAsientosInterprete1
                 If interpretacion <> "" Then interpretacion = depurarInterpretacion(interpretacion, frmInterprete.gbInterprete.Text)
             End If
             If interpretacion = "" Then interpretacion = interpretarFagmentos()
-            If limpiarControles Then pbInterprete.Controls.Clear()
+            If limpiarControles Then limpiarMarcadores(pbInterprete)
             pbInterprete.Refresh()
         End If
         Return interpretacion
     End Function
+    Private Sub limpiarMarcadores(pb As PictureBox)
+        While pb.Controls.Count > 0
+            pb.Controls(0).Dispose()
+        End While
+    End Sub
     Friend Function interpretarFagmentos()
         Dim interpretacion As String = ""
         ' Every Panel on the picture box is read, so all markers present at this point end up in
@@ -811,6 +816,7 @@ Module modAsientosInterprete1
                             Try
                                 If interpretacion(n) = "," Then
                                     interpretacion = interpretacion.Remove(n, 1)
+                                    cc += 1
                                     If countComas2 - 1 = cc Then Exit For
                                 End If
                             Catch ex As Exception

@@ -550,6 +550,14 @@ Public Class ContabilidadTests
         Assert.Equal({"", "303"}, modelos)
     End Sub
 
+    ' El intérprete lee un total con coma de miles y coma decimal (1,234,56): queda 1.234,56.
+    <Fact>
+    Public Sub InterpreteLeeUnTotalConComaDeMilesYComaDecimal()
+        Dim total As String = Nothing
+        EnSta(Sub() total = CStr(Llamar("modAsientosInterprete1", "depurarInterpretacion", "1,234,56", "Total")))
+        Assert.Equal("1.234,56", total)
+    End Sub
+
     ' Una factura recibida por revisar con dos bases sale una sola vez en la lista del intérprete.
     <Fact>
     Public Sub RevisionDelInterpreteListaUnaVezLaFacturaDeDosBases()
