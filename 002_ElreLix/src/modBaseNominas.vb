@@ -126,13 +126,16 @@ Module modBaseNominas
 
     '''<summary>Siembra el juego de tablas del ejercicio 2026 si aun no existe</summary>
     Private Sub sembrarParametros2026()
+        Dim sembrando As Boolean = False
         Try
 
             ' Presence of any 2026 row in rrhh_parametros is the only check. If a later insert
-            ' throws, the Catch ends the seed, and later runs see this row and never retry the
-            ' remaining parameters, groups or IRPF brackets.
+            ' throws, the Catch removes the 2026 rows written so far, so a later run seeds the
+            ' parameters, groups and IRPF brackets again from the start.
             Dim datos = modConexionServer.consultar("SELECT id FROM rrhh_parametros WHERE ejercicio=2026 LIMIT 1", modConexionServer.bdComunServer)
             If datos.Rows.Count > 0 Then Exit Sub
+
+            sembrando = True
 
             Dim fps = RepositorioNominas.ParametrosComoFilas(Nominas.ParametrosCotizacion.Ejercicio2026(), Nominas.ParametrosIrpf.Ejercicio2026())
 
@@ -155,6 +158,14 @@ Module modBaseNominas
             Next
 
         Catch ex As Exception
+            If sembrando Then
+                Try
+                    modConexionServer.execSql("DELETE FROM rrhh_parametros WHERE ejercicio=2026", modConexionServer.bdComunServer)
+                    modConexionServer.execSql("DELETE FROM rrhh_param_grupos WHERE ejercicio=2026", modConexionServer.bdComunServer)
+                    modConexionServer.execSql("DELETE FROM rrhh_param_escala_irpf WHERE ejercicio=2026", modConexionServer.bdComunServer)
+                Catch ex2 As Exception
+                End Try
+            End If
         End Try
     End Sub
 
