@@ -27,7 +27,7 @@ Partial Module modBaseServerEmpresa
             modConexionServer.execSql(sql, bdEmpresa)
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
@@ -102,7 +102,7 @@ Partial Module modBaseServerEmpresa
         ' current code.
         Dim dt As DataTable = modConexionServer.consultar("SELECT " & vbCrLf &
             "    ing_clientes.codigopostal, " & vbCrLf &
-            "    cp.codMunicipio " & vbCrLf &
+            "    MAX(cp.codMunicipio) AS codMunicipio " & vbCrLf &
             "FROM " & vbCrLf &
             "    ing_clientes " & vbCrLf &
             "JOIN " & vbCrLf &
