@@ -213,11 +213,13 @@ Module modCertificadoOperaciones
         End If
         report.SetParameterValue("prmDireccionEmpresa", direc2empresa)
 
-        report.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
-        ' One copy, not collated; start and end page 0 print every page.
-        report.PrintToPrinter(1, False, 0, 0)
-
-        report.Close()
+        Try
+            report.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
+            ' One copy, not collated; start and end page 0 print every page.
+            report.PrintToPrinter(1, False, 0, 0)
+        Finally
+            report.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -397,19 +399,21 @@ Module modCertificadoOperaciones
         End If
         report.SetParameterValue("prmDireccionEmpresa", direc2empresa)
 
-        diskOpts.DiskFileName = ruta
+        Try
+            diskOpts.DiskFileName = ruta
 
-        ' Destination, format and destination type must all be set before Export, which reads them
-        ' from ExportOptions.
-        With report.ExportOptions
-            .DestinationOptions = diskOpts
-            .ExportFormatType = ExportFormatType.PortableDocFormat
-            .ExportDestinationType = ExportDestinationType.DiskFile
-        End With
+            ' Destination, format and destination type must all be set before Export, which reads them
+            ' from ExportOptions.
+            With report.ExportOptions
+                .DestinationOptions = diskOpts
+                .ExportFormatType = ExportFormatType.PortableDocFormat
+                .ExportDestinationType = ExportDestinationType.DiskFile
+            End With
 
-        report.Export()
-
-        report.Close()
+            report.Export()
+        Finally
+            report.Close()
+        End Try
 
     End Sub
 
