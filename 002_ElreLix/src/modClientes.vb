@@ -157,8 +157,10 @@ Module modClientes
         Dim i As Integer = 3
 
         Dim xls As Excel.Application = CrearExcel()
+        Dim libro As Excel.Workbook = Nothing
+        Try
         'Abre un workbook para trabajar con el excel
-        Dim libro As Excel.Workbook = xls.Workbooks.Open(ruta)
+        libro = xls.Workbooks.Open(ruta)
         'crea un worksheet para movernos a través de las filas
         Dim hoja As Excel.Worksheet = CType(libro.Worksheets(1), Excel.Worksheet)
         With hoja
@@ -227,8 +229,11 @@ Module modClientes
             End While
         End With
 
-        ' Only the workbook is closed here. The Excel application instance is left as is.
-        libro.Close()
+        Finally
+            ' The workbook is closed and the Excel application instance is quit, also on errors.
+            If libro IsNot Nothing Then libro.Close()
+            xls.Quit()
+        End Try
 
         Return True
     End Function
