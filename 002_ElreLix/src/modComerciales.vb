@@ -25,7 +25,7 @@ Module modComerciales
         Dim fecha As DateTime = Date.Now()
         Dim ejecucion As Integer = fecha.Year
 
-        Dim numero As Integer = 1
+        Dim numero As Integer = modConexionServer.consultar("SELECT IFNULL(MAX(numero),0)+1 FROM rrhh_Comercialesfacturas WHERE idComercial=@p0 AND serie=@p1", bdEmpresaServer, idComercial, comercial.Item("serie")).Rows(0)(0)
         ' These fields are assigned straight to String, so a DBNull in any of them throws
         ' InvalidCastException before the header is inserted.
         Dim serie As String = comercial.Item("serie")
@@ -37,9 +37,9 @@ Module modComerciales
 
         Dim formapago As String = comercial.Item("formapago")
         modConexionServer.execSql("INSERT INTO rrhh_Comercialesfacturas (fecha, numero, serie, idComercial, formapago, pago1, pago2, pago3, pago4, iban) VALUES ('" & modFunciones_comunes.formatoFechaDb(fecha.ToShortDateString) & "', " & numero & ", '" & MySqlHelper.EscapeString(serie) & "', " & idComercial & ", '" & MySqlHelper.EscapeString(formapago) & "', '" & MySqlHelper.EscapeString(pago1) & "', '" & MySqlHelper.EscapeString(pago2) & "', '" & MySqlHelper.EscapeString(pago3) & "', '" & MySqlHelper.EscapeString(pago4) & "', '" & MySqlHelper.EscapeString(iban) & "')", bdEmpresaServer)
-        ' Takes the highest id in the table as the new invoice's id, so it must run directly after
-        ' the header insert above.
-        Dim idfactura As Integer = modConexionServer.consultar("SELECT MAX(id) FROM rrhh_Comercialesfacturas", bdEmpresaServer).Rows(0)(0)
+        ' Takes the highest id with this agent, series and number as the new invoice's id, so it
+        ' must run after the header insert above.
+        Dim idfactura As Integer = modConexionServer.consultar("SELECT MAX(id) FROM rrhh_Comercialesfacturas WHERE idComercial=@p0 AND numero=@p1 AND serie=@p2", bdEmpresaServer, idComercial, numero, serie).Rows(0)(0)
 
         Dim descripcion As String
         Dim cantidad As Decimal
@@ -68,7 +68,7 @@ Module modComerciales
 
             ' orden follows the commission row order starting at 0. Discount and retention are
             ' stored as zero.
-            modConexionServer.execSql("INSERT INTO rrhh_Comercialesfacturaspartidas (orden, idfactura, referencia, concepto, detalle, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (" & i & ", " & idfactura & ", '', '" & MySqlHelper.EscapeString(descripcion) & "', '', '" & modFunciones_comunes.formatoDecimalDb(cantidad) & "', '" & modFunciones_comunes.formatoDecimalDb(base) & "', '" & total & "', '0.00', '" & total & "', '" & modFunciones_comunes.formatoDecimalDb(iva) & "', '" & modFunciones_comunes.formatoDecimalDb(cuotaiva) & "', '0.00', '0.00')", bdEmpresaServer)
+            modConexionServer.execSql("INSERT INTO rrhh_Comercialesfacturaspartidas (orden, idfactura, referencia, concepto, detalle, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (" & i & ", " & idfactura & ", '', '" & MySqlHelper.EscapeString(descripcion) & "', '', '" & modFunciones_comunes.formatoDecimalDb(cantidad) & "', '" & modFunciones_comunes.formatoDecimalDb(base) & "', '" & modFunciones_comunes.formatoDecimalDb(total) & "', '0.00', '" & modFunciones_comunes.formatoDecimalDb(total) & "', '" & modFunciones_comunes.formatoDecimalDb(iva) & "', '" & modFunciones_comunes.formatoDecimalDb(cuotaiva) & "', '0.00', '0.00')", bdEmpresaServer)
         Next
 
         ' Header totals are summed from the stored lines rather than from the loop variables.
@@ -101,6 +101,7 @@ Module modComerciales
         End With
         ' Writes the PDF to ruta.
         informe.Export()
+        informe.Close()
     End Sub
 
     ''' <summary>
@@ -378,6 +379,7 @@ Module modComerciales
             .ExportDestinationType = ExportDestinationType.DiskFile
         End With
         informe.Export()
+        informe.Close()
 
     End Sub
 
@@ -411,6 +413,7 @@ Module modComerciales
             .ExportDestinationType = ExportDestinationType.DiskFile
         End With
         informe.Export()
+        informe.Close()
     End Sub
 
     Friend Sub imprimirComercialComisiones(nombreComercial As String, tbcomisiones As DataTable, fecha As DateTime)

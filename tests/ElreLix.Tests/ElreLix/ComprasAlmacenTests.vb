@@ -305,6 +305,15 @@ Public Class ComprasAlmacenTests
               End Sub)
         Assert.Equal("C 20.00 24.20", Tabla("SELECT CONCAT(serie, ' ', base, ' ', total) FROM rrhh_Comercialesfacturas").Rows(0)(0))
     End Sub
+    ' Dos liquidaciones del mismo comercial facturadas una tras otra: sus autofacturas van seguidas.
+    <Fact>
+    Public Sub DosAutofacturasDeUnComercialVanSeguidas()
+        PruebasBd.Sql("INSERT INTO rrhh_comerciales (id, nombre, serie) VALUES (5, 'Eva', 'C')")
+        PruebasBd.Sql("INSERT INTO rrhh_comisionesComercialespartidas (idComisionComercial, idComercial, cliente, comision) VALUES (1, 5, 'Obras Ruiz', 20), (2, 5, 'Obras Ruiz', 30)")
+        Llamar("modComerciales", "generarAutofactura", 1, 5)
+        Llamar("modComerciales", "generarAutofactura", 2, 5)
+        Assert.Equal("C1 C2", Tabla("SELECT GROUP_CONCAT(CONCAT(serie, numero) ORDER BY id SEPARATOR ' ') FROM rrhh_Comercialesfacturas").Rows(0)(0))
+    End Sub
     ' Una compra nueva desde las compras de la pestaña Gastos (frmEditarCompraProductos) con una factura
     ' escaneada en el buzón del servicio web: el OCR halla al proveedor por su CIF, y la compra de dos
     ' materiales se guarda al cerrarla y sube el almacén.
