@@ -113,6 +113,7 @@ Module modComunes
         Dim pathPdfFile As String = ruta.Replace(IO.Path.GetExtension(ruta), ".pdf")
         Dim [Nothing] As Object = System.Reflection.Missing.Value
 
+        Try
         Dim pathObj As Object = CObj(pathDocFile)
         Dim pathObj2 As Object = System.Reflection.Missing.Value
         app.Documents.Open(pathObj, [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], pathObj2)
@@ -120,7 +121,9 @@ Module modComunes
         pathDocFile = pathObj
         Dim filePdfObj As Object = Word.WdSaveFormat.wdFormatPDF
         app.ActiveDocument.SaveAs(pathPdfFile, filePdfObj, [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing], [Nothing])
-        app.Quit([Nothing], [Nothing], [Nothing])
+        Finally
+            app.Quit([Nothing], [Nothing], [Nothing])
+        End Try
 
         Return pathPdfFile
     End Function
@@ -432,6 +435,8 @@ Module modComunes
     End Function
 
     Public Function Num2Text(ByVal importe As Double) As String
+        If importe < 0 Then Return "MENOS " + Num2Text(-importe)
+        importe = Int(importe)
         Select Case importe
             Case 0
                 Return "CERO"
@@ -636,6 +641,7 @@ Module modComunes
             .ExportDestinationType = InformesCrystal.ExportDestinationType.DiskFile
         End With
         archivo.Export()
+        archivo.Close()
     End Sub
 
     Private Function documentoNotificaciones(tabla As DataTable, fechaImpresion As String)
