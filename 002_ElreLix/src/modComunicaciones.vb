@@ -378,15 +378,22 @@ Module modComunicaciones
                         If wc.ResponseHeaders IsNot Nothing AndAlso wc.ResponseHeaders(Net.HttpResponseHeader.ContentType)?.StartsWith("text/plain") = True Then
                             ' Respuesta simple OK
                         End If
+
+                        If Not respuesta.Trim().Equals("OK", StringComparison.OrdinalIgnoreCase) Then
+                            MsgBox("Respuesta del servidor: " & If(respuesta.Trim() = "", "(vacía)", respuesta.Trim()))
+                        End If
                     End Using
 
                 Catch wEx As System.Net.WebException
+                    Dim mensaje As String = wEx.Message
                     Try
                         Using r = New IO.StreamReader(wEx.Response.GetResponseStream())
                             Dim body = r.ReadToEnd()
+                            If Not String.IsNullOrWhiteSpace(body) Then mensaje &= " - " & body.Trim()
                         End Using
                     Catch
                     End Try
+                    MsgBox(mensaje)
 
                 Catch ex As Exception
                     ' Failures other than WebException are shown to the user in a message box.
