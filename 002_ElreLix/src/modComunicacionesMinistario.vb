@@ -142,6 +142,7 @@ Module modComunicacionesMinistario
             ' The certificate lookup is the same as in enviarMinisterio: CIF against the subject
             ' name, first match taken.
             Dim certs As X509Certificate2Collection = store.Certificates.Find(X509FindType.FindBySubjectName, cifEmpresa, False)
+            store.Close()
             If certs.Count = 0 Then Return "❌ Error: Certificado no encontrado."
             Dim cert As X509Certificate2 = certs(0)
 
@@ -185,6 +186,7 @@ Module modComunicacionesMinistario
         Catch ex As WebException
             ' An HTTP error status still carries the registry's body, and it is returned so the
             ' rejection reason is visible.
+            If ex.Response Is Nothing Then Return $"⚠️ Excepción: {ex.Message}"
             Using response As HttpWebResponse = CType(ex.Response, HttpWebResponse)
                 Using reader As New StreamReader(response.GetResponseStream())
                     Dim errorText As String = reader.ReadToEnd()
@@ -216,6 +218,7 @@ Module modComunicacionesMinistario
         ' current user's personal store. The first match is used, and because validOnly is False,
         ' certificates that fail validation are also candidates.
         Dim certificados As X509Certificate2Collection = store.Certificates.Find(X509FindType.FindBySubjectName, cifEmpresa, False)
+        store.Close()
 
         If certificados.Count = 0 Then
             Console.WriteLine("Certificado no encontrado.")
