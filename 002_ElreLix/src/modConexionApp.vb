@@ -19,7 +19,8 @@ Class modConexionApp
 
         Catch ex As System.Exception
             actualizaBaseApp(connectionString)
-            Call conexionBdApp()
+            conexion.ConnectionString = connectionString
+            conexion.Open()
         End Try
     End Sub
     Public Shared Function consultar(ByVal sql As String) As DataTable
