@@ -55,13 +55,19 @@ Module modConexionServer
                 MsgBox("1-" & ex.Message)
                 frmEditarConexion.ShowDialog()
                 reiniciarConfiguracion()
-                conectar()
+                intentosConexion += 1
+                If intentosConexion < 3 Then
+                    conectar()
+                Else
+                    End
+                End If
                 Exit Sub
             End Try
 
             SyncLock _bloqueoConfiguracion
                 _cadenasPorBase.Clear()
-                _cadenaBase = "Server=" & SERVIDORSERVIDOR & "; Uid=" & USUARIOSERVIDOR & "; Pwd=" & CONTRASEÑASERVIDOR _
+                Dim clave As New MySqlConnectionStringBuilder With {.Password = CONTRASEÑASERVIDOR}
+                _cadenaBase = "Server=" & SERVIDORSERVIDOR & "; Uid=" & USUARIOSERVIDOR & "; " & clave.ConnectionString _
                     & "; Port=" & PUERTODB & "; old guids=true; Charset=utf8mb4; Connection Timeout=120;"
                 _configuracionCargada = True
             End SyncLock
@@ -156,7 +162,8 @@ Module modConexionServer
                     End Using
                 End Using
             Catch ex As System.Exception
-                MsgBox("Logotipo demasiado grande, reduzca el tamaño")
+                MsgBox("Error al guardar la imagen: " & ex.Message)
+                Throw
             End Try
         End Using
     End Sub
