@@ -28,6 +28,7 @@ Module modContabilidadSubcuentas
 
         informe.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         informe.PrintToPrinter(1, False, 0, 0)
+        informe.Close()
     End Sub
 
 
@@ -78,6 +79,7 @@ Module modContabilidadSubcuentas
 
         informe.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         informe.PrintToPrinter(1, False, 0, 0)
+        informe.Close()
     End Sub
 
     Friend Sub extratoPdf(tabla As DataTable, descripcionSubcuenta As String, totaldebe As String, totalhaber As String, saldo As String, fechaDesde As String, fechaHasta As String, ruta As String)
@@ -120,7 +122,7 @@ Module modContabilidadSubcuentas
         ' The logo is fetched once and reused for every report in the loop.
         Dim logo As String = modComunes.obtenerLogo(0)
 
-        If ruta <> "" Then
+        If ruta <> "" AndAlso Not System.IO.Directory.Exists(ruta) Then
             MkDir(ruta)
         End If
 
