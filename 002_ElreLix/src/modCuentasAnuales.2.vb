@@ -33,8 +33,8 @@ FROM cont_subcuentas s JOIN cont_apuntes a ON s.id = a.idsubcuenta JOIN cont_asi
 WHERE asn.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' AND asn.origen <> 'Cierre'", bdEmpresaServer)
         ' The summed importe is negated before it is written. For example, a sum of -1500 is
         ' written as 1500.
-        Dim cortoPlazo As Decimal = -bd.Rows(0)!cortoPlazo
-        Dim largoPlazo As Decimal = -bd.Rows(0)!largoPlazo
+        Dim cortoPlazo As Decimal = -importeSuma(bd.Rows(0)!cortoPlazo)
+        Dim largoPlazo As Decimal = -importeSuma(bd.Rows(0)!largoPlazo)
         ' For example, a short term of 1500 and a long term of 3000 give 4500 under 94207.
         Dim totalPlazo As Decimal = cortoPlazo + largoPlazo
         documentoXml.WriteStartElement("Clave")
@@ -58,8 +58,8 @@ FROM cont_subcuentas s JOIN cont_apuntes a ON s.id = a.idsubcuenta JOIN cont_asi
 WHERE asn.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' AND asn.origen <> 'Cierre'", bdEmpresaServer)
         ' These figures feed only codes 9421x and are not added into the 9429x totals further
         ' down.
-        Dim cortoPlazoOtro As Decimal = -deo.Rows(0)!cortoPlazo
-        Dim largoPlazoOtro As Decimal = -deo.Rows(0)!largoPlazo
+        Dim cortoPlazoOtro As Decimal = -importeSuma(deo.Rows(0)!cortoPlazo)
+        Dim largoPlazoOtro As Decimal = -importeSuma(deo.Rows(0)!largoPlazo)
         Dim totalPlazoOtro = cortoPlazoOtro + largoPlazoOtro
         documentoXml.WriteStartElement("Clave")
         documentoXml.WriteElementString("Codigo", "94211")
@@ -79,10 +79,9 @@ WHERE asn.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' 
         SUM(CASE WHEN c.cuenta LIKE '161%' OR c.cuenta LIKE '163%' OR c.cuenta LIKE '171%' OR c.cuenta LIKE '172%' OR c.cuenta LIKE '173%' OR c.cuenta LIKE '175%' OR c.cuenta LIKE '176%' OR c.cuenta LIKE '177%' OR c.cuenta LIKE '178%' OR c.cuenta LIKE '179%' OR c.cuenta LIKE '180%' OR c.cuenta LIKE '185%' OR c.cuenta LIKE '189%' THEN a.importe ELSE 0 END) AS largoPlazo
         FROM cont_subcuentas s JOIN cont_apuntes a ON s.id = a.idsubcuenta JOIN cont_asientos asn ON a.idasiento = asn.id JOIN cont_cuentas c ON SUBSTRING(s.subcuenta,1,3) = c.cuenta
         WHERE asn.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' AND asn.origen <> 'Cierre';", bdEmpresaServer)
-        ' Unlike the other groups, these sums are written with the sign they have after summing,
-        ' with no negation.
-        Dim cortoPlazoOtroActivo As Decimal = re.Rows(0)!cortoPlazo
-        Dim largoPlazoOtroActivo As Decimal = re.Rows(0)!largoPlazo
+        ' As in the other groups, the summed importe is negated before it is written.
+        Dim cortoPlazoOtroActivo As Decimal = -importeSuma(re.Rows(0)!cortoPlazo)
+        Dim largoPlazoOtroActivo As Decimal = -importeSuma(re.Rows(0)!largoPlazo)
         Dim totalPlazoOtroActivo As Decimal = cortoPlazoOtroActivo + largoPlazoOtroActivo
         documentoXml.WriteStartElement("Clave")
         documentoXml.WriteElementString("Codigo", "94221")
@@ -103,8 +102,8 @@ WHERE asn.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' 
         Dim bdr As DataTable = consultar("SELECT SUM(CASE WHEN c.cuenta LIKE '510%' OR c.cuenta LIKE '511%' OR c.cuenta LIKE '512%' OR c.cuenta LIKE '513%' OR c.cuenta LIKE '514%' OR c.cuenta LIKE '552%' OR c.cuenta LIKE '556%' THEN a.importe ELSE 0 END) AS cortoPlazo, SUM(CASE WHEN c.cuenta LIKE '160%' OR c.cuenta LIKE '161%' OR c.cuenta LIKE '162%' OR c.cuenta LIKE '163%' THEN a.importe ELSE 0 END) AS largoPlazo
         FROM cont_subcuentas s JOIN cont_apuntes a ON s.id = a.idsubcuenta JOIN cont_asientos asn ON a.idasiento = asn.id JOIN cont_cuentas c ON SUBSTRING(s.subcuenta,1,3) = c.cuenta
         WHERE asn.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' AND asn.origen <> 'Cierre';", bdEmpresaServer)
-        Dim cortoPlazoOtroPasivo As Decimal = -bdr.Rows(0)!cortoPlazo
-        Dim largoPlazooPasivo As Decimal = -bdr.Rows(0)!largoPlazo
+        Dim cortoPlazoOtroPasivo As Decimal = -importeSuma(bdr.Rows(0)!cortoPlazo)
+        Dim largoPlazooPasivo As Decimal = -importeSuma(bdr.Rows(0)!largoPlazo)
         Dim totalPlazooPasivo As Decimal = cortoPlazoOtroPasivo + largoPlazooPasivo
         documentoXml.WriteStartElement("Clave")
         documentoXml.WriteElementString("Codigo", "94231")
@@ -124,7 +123,7 @@ WHERE asn.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' 
         Dim bec As DataTable = consultar("SELECT SUM(CASE WHEN c.cuenta LIKE '400%' OR c.cuenta LIKE '401%' OR c.cuenta LIKE '403%' OR c.cuenta LIKE '404%' OR c.cuenta LIKE '405%' OR c.cuenta LIKE '406%' THEN a.importe ELSE 0 END) AS cortoPlazo, 0 AS largoPlazo
 FROM cont_subcuentas s JOIN cont_apuntes a ON s.id = a.idsubcuenta JOIN cont_asientos asn ON a.idasiento = asn.id JOIN cont_cuentas c ON SUBSTRING(s.subcuenta,1,3) = c.cuenta
 WHERE asn.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' AND asn.origen <> 'Cierre'", bdEmpresaServer)
-        Dim cortoPlazoProveedoresEntidades As Decimal = -bec.Rows(0)!cortoPlazo
+        Dim cortoPlazoProveedoresEntidades As Decimal = -importeSuma(bec.Rows(0)!cortoPlazo)
         Dim largoPlazoProveedoresEntidades As Decimal = -bec.Rows(0)!largoPlazo
         Dim totalPlazoProveedoresEntidades As Decimal = cortoPlazoProveedoresEntidades + largoPlazoProveedoresEntidades
         ' These running totals collect only the suppliers group (9426x) and the creditors group
@@ -152,7 +151,7 @@ WHERE asn.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' 
         Dim ben As DataTable = consultar("SELECT SUM(CASE WHEN c.cuenta LIKE '41%' OR c.cuenta LIKE '438%' OR c.cuenta LIKE '465%' OR c.cuenta LIKE '466%' OR c.cuenta LIKE '475%' OR c.cuenta LIKE '476%' OR c.cuenta LIKE '477%' THEN a.importe ELSE 0 END) AS cortoPlazo, 0 AS largoPlazo
 FROM cont_subcuentas s JOIN cont_apuntes a ON s.id = a.idsubcuenta JOIN cont_asientos asn ON a.idasiento = asn.id JOIN cont_cuentas c ON SUBSTRING(s.subcuenta,1,3) = c.cuenta
 WHERE asn.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' AND asn.origen <> 'Cierre'", bdEmpresaServer)
-        Dim cortoPlazoAcreedores As Decimal = -ben.Rows(0)!cortoPlazo
+        Dim cortoPlazoAcreedores As Decimal = -importeSuma(ben.Rows(0)!cortoPlazo)
         Dim largoPlazoAcreedores As Decimal = -ben.Rows(0)!largoPlazo
         Dim totalPlazoAcreedores As Decimal = cortoPlazoAcreedores + largoPlazoAcreedores
         pasivosTotalesCortoPlazo = pasivosTotalesCortoPlazo + cortoPlazoAcreedores
@@ -232,5 +231,13 @@ No existen traspasos ni reclasificaciones entre las diferentes categorías de ac
         documentoXml.WriteElementString("Valor", texto)
         documentoXml.WriteEndElement()
     End Sub
+
+    ''' <summary>
+    ''' Returns the value of a SUM column as Decimal, taking a database null as 0.
+    ''' </summary>
+    Private Function importeSuma(valor As Object) As Decimal
+        If IsDBNull(valor) Then Return 0D
+        Return CDec(valor)
+    End Function
 
 End Module

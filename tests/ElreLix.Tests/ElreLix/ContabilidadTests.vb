@@ -463,6 +463,29 @@ Public Class ContabilidadTests
         Assert.Equal({-200.0, 800.0}, {CDbl(hoja.Range("H" & fila("(593)")).Value), CDbl(hoja.Range("H" & fila("TOTAL ACTIVO")).Value)})
     End Sub
 
+    ' Depósito de cuentas: las claves que escribe una parte, dentro de un Claves.
+    Private Shared Function Deposito(parte As String, ParamArray args() As Object) As Xml.XmlDocument
+        Dim texto As New StringWriter
+        Using w As New Xml.XmlTextWriter(texto)
+            w.WriteStartElement("Claves")
+            Llamar("modCuentasAnuales", parte, New Object() {w}.Concat(args).ToArray())
+            w.WriteEndElement()
+        End Using
+        Dim d As New Xml.XmlDocument
+        d.LoadXml(texto.ToString())
+        Return d
+    End Function
+
+    ' Memoria del depósito de un ejercicio sin asientos: la nota de pasivos financieros sale con sus
+    ' importes vacíos (las sumas del ejercicio son nulas).
+    <Fact>
+    Public Sub MemoriaDelDepositoDeUnEjercicioSinAsientos()
+        Preparar("memoria", 1858)
+        Dim d = Deposito("memoriaApartado6", 2026)
+        Assert.Equal(25, d.SelectNodes("//Clave").Count)
+        Assert.Equal("", d.SelectSingleNode("//Clave[Codigo='94297']/Valor").InnerText)
+    End Sub
+
     ' Contabilizar cobros: el cobro de un cliente que aún no tiene subcuenta contable se lista
     ' igual, con la subcuenta del cliente vacía.
     <Fact>
