@@ -278,7 +278,7 @@ Partial Module modCuentasAnuales
 
             bgwLegalizacion.ReportProgress(77)
 
-            dt = sqlPyg("670,671,672,690,691,692,770,771,772,791,792", ejercicio)
+            dt = sqlPyg("670,671,672,690,691,692,770,771,772,790,791,792", ejercicio)
             If Not IsDBNull(dt.Rows(0)("ejer_1")) Then
                 ejer_1 = formatoDecimalDb(CStr(-dt.Rows(0)("ejer_1")))
                 totalEJER_1P += -dt.Rows(0)("ejer_1")
