@@ -240,9 +240,8 @@ Partial Module modCuentasAnuales
             If cuenta = "129" Then
                 'ignoramos las cuentas que tengan saldos negativos
                 If tbApuntes.Rows(i)("importe") <= 0 Then
-                    ' Because 129 rows are sorted first, leaving the loop here skips every later
-                    ' account as well. All amounts then stay 0.
-                    Exit For
+                    ' Only this row is skipped; the remaining accounts are still read.
+                    Continue For
                 End If
 
                 ' Assignment, not addition: when several rows share an account, the last one read
@@ -332,14 +331,14 @@ Partial Module modCuentasAnuales
         'SEGUN ENUNCIADO
         tbApuntes = consultar("SELECT cs.subcuenta, ca.importe FROM cont_apuntes ca JOIN cont_subcuentas cs ON ca.idsubcuenta = cs.id JOIN cont_asientos a ON ca.idasiento = a.id WHERE a.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' AND a.origen = '' AND a.id IN ( SELECT ca2.idasiento FROM cont_apuntes ca2 JOIN cont_subcuentas cs2 ON ca2.idsubcuenta = cs2.id WHERE cs2.subcuenta LIKE '129%') ORDER BY cs.subcuenta DESC", bdEmpresaServer)
 
-        ' Same rules as the first pass: sort order, early exit on a non-positive 129, last row
+        ' Same rules as the first pass: sort order, skip of a non-positive 129, last row
         ' wins, sign flip.
         For i = 0 To tbApuntes.Rows.Count - 1
             Dim cuenta As String = tbApuntes.Rows(i)("subcuenta").ToString.Substring(0, 3)
             If cuenta = "129" Then
                 'ignoramos las cuentas que tengan saldos negativos
                 If tbApuntes.Rows(i)("importe") <= 0 Then
-                    Exit For
+                    Continue For
                 End If
 
                 reservaLegal = tbApuntes.Rows(i)("importe")
