@@ -103,7 +103,7 @@ Partial Module modCuentasAnuales
         For n As Integer = 0 To carray.Length - 1
             ' Each code matches as a prefix of the account, and the codes are joined with OR.
             If n > 0 Then sqlcuentas = sqlcuentas & " OR "
-            sqlcuentas = sqlcuentas & "cont_cuentas.cuenta Like '" & carray(n) & "%'"
+            sqlcuentas = sqlcuentas & "cont_subcuentas.subcuenta Like '" & carray(n) & "%'"
         Next
 
         Dim sql As String

@@ -486,6 +486,19 @@ Public Class ContabilidadTests
         Assert.Equal("", d.SelectSingleNode("//Clave[Codigo='94297']/Valor").InnerText)
     End Sub
 
+    ' Pérdidas y ganancias del depósito: 300 de variación de existencias en la 6930 y 200 de
+    ' reversión del deterioro del inmovilizado intangible (790) llegan a sus líneas y al resultado
+    ' de explotación.
+    <Fact>
+    Public Sub PerdidasYGananciasDelDepositoLlevanLa6930YLa790()
+        Preparar("pyg", 1859, "INSERT INTO cont_cuentas (cuenta, grupo, subgrupo, descripcion) SELECT c, LEFT(c, 1), LEFT(c, 2), c FROM (SELECT '693' c UNION SELECT '790') n WHERE c NOT IN (SELECT cuenta FROM cont_cuentas)",
+                 "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco'), (2, '69300000', 'Variación'), (3, '79000000', 'Reversión')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-06-30', 'Apunte', 1)",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Existencias', 300, 2), (1, 1, 'Reversión', -200, 3), (1, 2, 'Banco', -100, 1)")
+        Dim d = Deposito("cuentaPyG", 2026, New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True})
+        Assert.Equal({"-300.00", "200.00", "-100.00"}, {"40200", "41100", "49100"}.Select(Function(c) d.SelectSingleNode("//Clave[Codigo='" & c & "']/Valor").InnerText).ToArray())
+    End Sub
+
     ' Contabilizar cobros: el cobro de un cliente que aún no tiene subcuenta contable se lista
     ' igual, con la subcuenta del cliente vacía.
     <Fact>
