@@ -67,6 +67,7 @@ WHERE idempresa=" & CInt(rwEmpresa.Item("id")) & "", bdComunServer)
         'Generar el Nuevo Documento
         Dim rutaXml As String = Path.Combine(rutaRaiz, "DEPOSITO.XML")
         Dim documentoXml As New XmlTextWriter(rutaXml, System.Text.Encoding.UTF8)
+        Try
         With documentoXml
             .Formatting = Formatting.Indented
             'Encabezado lista
@@ -135,6 +136,9 @@ WHERE idempresa=" & CInt(rwEmpresa.Item("id")) & "", bdComunServer)
             .Flush()	'volcar el buffer
             .Close()	'cerrar documento 
         End With
+        Finally
+            documentoXml.Close()
+        End Try
     End Sub
 
     Private Sub huellaDigital(documentoXml As XmlTextWriter, rwEmpresa As DataRow)
@@ -161,7 +165,7 @@ WHERE idempresa=" & CInt(rwEmpresa.Item("id")) & "", bdComunServer)
 
     Private Sub solicitudPresentacionRegistro(documentoXml As XmlTextWriter, rwEmpresa As DataRow, ejercicio As Integer)
         ' Only the first obligations row is used. If the company has none, Rows(0) throws and the
-        ' deposit file is never closed.
+        ' deposit file is left incomplete.
         Dim rwObligaciones As DataRow = consultar("SELECT * FROM empresa_obligaciones WHERE idempresa=" & CInt(rwEmpresa.Item("id")) & "", bdComunServer).Rows(0)
         With documentoXml
             'Código Registro
