@@ -84,7 +84,7 @@ Partial Module modD2
             If i > 0 Then
                 where &= " OR "
             End If
-            where &= "cont_cuentas.cuenta Like '" & vector(i) & "%'"
+            where &= "cont_subcuentas.subcuenta Like '" & vector(i) & "%'"
         Next
 
         Dim sql As String
@@ -110,7 +110,7 @@ Partial Module modD2
             If i > 0 Then
                 where &= " OR "
             End If
-            where &= "cont_cuentas.cuenta Like '" & vector(i) & "%'"
+            where &= "cont_subcuentas.subcuenta Like '" & vector(i) & "%'"
         Next
 
         Dim sql As String
@@ -655,7 +655,7 @@ Partial Module modD2
         ' 14,500.00.
         Dim acumuladoActivoAct As Double = acumuladoSubactivoCorrienteAct + acumuladoSubactivoAct
         Dim acumuladoActivoAnt As Double = acumuladoSubactivoCorrienteAnt + acumuladoSubactivoAnt
-        If acumuladoSubactivoCorrienteAct <> 0 Then
+        If acumuladoActivoAct <> 0 Then
             With docXBRL
                 .WriteStartElement("pgc-07-c-bs:" & etiqueta)
                 .WriteAttributeString("decimals", "2")
@@ -666,7 +666,7 @@ Partial Module modD2
             End With
         End If
 
-        If acumuladoSubactivoCorrienteAnt <> 0 Then
+        If acumuladoActivoAnt <> 0 Then
             With docXBRL
                 .WriteStartElement("pgc-07-c-bs:" & etiqueta)
                 .WriteAttributeString("decimals", "2")
@@ -826,7 +826,7 @@ Partial Module modD2
         End If
 
         etiqueta = "PatrimonioNetoFondosPropios"
-        If acumuladoSubactivoCorrienteAct <> 0 Then
+        If acumuladoPatrimonioNetoFP <> 0 Then
             With docXBRL
                 .WriteStartElement("pgc-07-c-bs:" & etiqueta)
                 .WriteAttributeString("decimals", "2")
@@ -838,7 +838,7 @@ Partial Module modD2
             acumuladoPatrimonioNeto += acumuladoPatrimonioNetoFP
         End If
 
-        If acumuladoSubactivoCorrienteAnt <> 0 Then
+        If acumuladoPatrimonioNetoFPAnt <> 0 Then
             With docXBRL
                 .WriteStartElement("pgc-07-c-bs:" & etiqueta)
                 .WriteAttributeString("decimals", "2")
@@ -1385,7 +1385,7 @@ Partial Module modD2
             With docXBRL
                 .WriteStartElement("pgc-07-c-bs:" & etiqueta)
                 .WriteAttributeString("decimals", "2")
-                .WriteAttributeString("contextRef", "I.ACTUAL")
+                .WriteAttributeString("contextRef", "D.ACTUAL")
                 .WriteAttributeString("unitRef", "euro")
                 .WriteString(formatoDecimalDb(acumuladoImporteNetoCifraAct))
                 .WriteEndElement()
@@ -1396,7 +1396,7 @@ Partial Module modD2
             With docXBRL
                 .WriteStartElement("pgc-07-c-bs:" & etiqueta)
                 .WriteAttributeString("decimals", "2")
-                .WriteAttributeString("contextRef", "I.ANTERIOR")
+                .WriteAttributeString("contextRef", "D.ANTERIOR")
                 .WriteAttributeString("unitRef", "euro")
                 .WriteString(formatoDecimalDb(acumuladoImporteNetoCifraAnt))
                 .WriteEndElement()
@@ -1462,7 +1462,7 @@ Partial Module modD2
             With docXBRL
                 .WriteStartElement("pgc-07-c-bs:" & etiqueta)
                 .WriteAttributeString("decimals", "2")
-                .WriteAttributeString("contextRef", "I.ACTUAL")
+                .WriteAttributeString("contextRef", "D.ACTUAL")
                 .WriteAttributeString("unitRef", "euro")
                 .WriteString(formatoDecimalDb(acumuladoIngresosFinancierosAct))
                 .WriteEndElement()
@@ -1473,7 +1473,7 @@ Partial Module modD2
             With docXBRL
                 .WriteStartElement("pgc-07-c-bs:" & etiqueta)
                 .WriteAttributeString("decimals", "2")
-                .WriteAttributeString("contextRef", "I.ANTERIOR")
+                .WriteAttributeString("contextRef", "D.ANTERIOR")
                 .WriteAttributeString("unitRef", "euro")
                 .WriteString(formatoDecimalDb(acumuladoIngresosFinancierosAnt))
                 .WriteEndElement()
@@ -1489,7 +1489,7 @@ Partial Module modD2
             With docXBRL
                 .WriteStartElement("pgc-07-c-bs:" & etiqueta)
                 .WriteAttributeString("decimals", "2")
-                .WriteAttributeString("contextRef", "I.ACTUAL")
+                .WriteAttributeString("contextRef", "D.ACTUAL")
                 .WriteAttributeString("unitRef", "euro")
                 .WriteString(formatoDecimalDb(acumuladoPerdidasGananciasResultadoAntesImpuestosAct))
                 .WriteEndElement()
@@ -1500,7 +1500,7 @@ Partial Module modD2
             With docXBRL
                 .WriteStartElement("pgc-07-c-bs:" & etiqueta)
                 .WriteAttributeString("decimals", "2")
-                .WriteAttributeString("contextRef", "I.ANTERIOR")
+                .WriteAttributeString("contextRef", "D.ANTERIOR")
                 .WriteAttributeString("unitRef", "euro")
                 .WriteString(formatoDecimalDb(acumuladoPerdidasGananciasResultadoAntesImpuestosAnt))
                 .WriteEndElement()
@@ -1516,7 +1516,7 @@ Partial Module modD2
             With docXBRL
                 .WriteStartElement("pgc-07-c-bs:" & etiqueta)
                 .WriteAttributeString("decimals", "2")
-                .WriteAttributeString("contextRef", "I.ACTUAL")
+                .WriteAttributeString("contextRef", "D.ACTUAL")
                 .WriteAttributeString("unitRef", "euro")
                 .WriteString(formatoDecimalDb(acumuladoResultadoEjercicioAct))
                 .WriteEndElement()
@@ -1527,7 +1527,7 @@ Partial Module modD2
             With docXBRL
                 .WriteStartElement("pgc-07-c-bs:" & etiqueta)
                 .WriteAttributeString("decimals", "2")
-                .WriteAttributeString("contextRef", "I.ANTERIOR")
+                .WriteAttributeString("contextRef", "D.ANTERIOR")
                 .WriteAttributeString("unitRef", "euro")
                 .WriteString(formatoDecimalDb(acumuladoResultadoEjercicioAnt))
                 .WriteEndElement()
@@ -1879,7 +1879,7 @@ Partial Module modD2
                 .WriteAttributeString("decimals", "2")
                 .WriteAttributeString("contextRef", "D.ACTUAL")
                 .WriteAttributeString("unitRef", "euro")
-                .WriteString(acumuladoResultadoEjercicioAct)
+                .WriteString(formatoDecimalDb(acumuladoResultadoEjercicioAct))
                 .WriteEndElement()
             End If
 
@@ -1912,7 +1912,7 @@ Partial Module modD2
                 .WriteAttributeString("decimals", "2")
                 .WriteAttributeString("contextRef", "D.ACTUAL")
                 .WriteAttributeString("unitRef", "euro")
-                .WriteString(baseRepartoAct)
+                .WriteString(formatoDecimalDb(baseRepartoAct))
                 .WriteEndElement()
             End If
 
@@ -2037,7 +2037,7 @@ Partial Module modD2
 
             .WriteStartElement("pgc07mc-bs:AplicacionResultadosPropuestaAplicacionACompensacionPerdidasEjerciciosAnteriores")
             .WriteAttributeString("decimals", "2")
-            .WriteAttributeString("contextRef", "D.ACTUAL")
+            .WriteAttributeString("contextRef", "D.ANTERIOR")
             .WriteAttributeString("unitRef", "euro")
             .WriteString(0)
             .WriteEndElement()
@@ -2046,18 +2046,18 @@ Partial Module modD2
             .WriteAttributeString("decimals", "2")
             .WriteAttributeString("contextRef", "D.ANTERIOR")
             .WriteAttributeString("unitRef", "euro")
-            .WriteString(60)
+            .WriteString(0)
             .WriteEndElement()
 
             .WriteStartElement("pgc07mc-bs:PeriodoMedioPagoPeriodoMedioPagoProveedores")
             .WriteAttributeString("decimals", "2")
             .WriteAttributeString("contextRef", "D.ANTERIOR")
             .WriteAttributeString("unitRef", "euro")
-            .WriteString(0)
+            .WriteString(60)
             .WriteEndElement()
 
             .WriteStartElement("link:footnoteLink")
-            .WriteAttributeString("xlink:Type", "extended")
+            .WriteAttributeString("xlink:type", "extended")
             .WriteAttributeString("xlink:role", "http://www.xbrl.org/2003/role/link")
             .WriteEndElement()
         End With

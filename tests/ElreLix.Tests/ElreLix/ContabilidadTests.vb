@@ -427,6 +427,27 @@ Public Class ContabilidadTests
         Assert.Contains("Pérdidas y ganancias", inventario)
     End Sub
 
+    ' Depósito de cuentas (D2): una participación a largo plazo en una empresa del grupo (2403)
+    ' entra en su línea del activo.
+    <Fact>
+    Public Sub DepositoDeCuentasLlevaLasCuentasDeCuatroCifras()
+        Preparar("d2", 1810, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '24030000', 'Participaciones'), (2, '57200000', 'Banco')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1)",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Compra', 1000, 1), (1, 1, 'Compra', -1000, 2)",
+                 "UPDATE " & Usuario & "_god_comun.empresas SET email='' WHERE id=1810")
+        globales.Poner("modComunes", "IDEMPRESAACTIVA", 1810)
+        Dim ruta = Path.Combine(Path.GetTempPath(), "d2_" & Usuario)
+        If Directory.Exists(ruta) Then Directory.Delete(ruta, True)
+        Directory.CreateDirectory(ruta)
+        Dim frm As Object = Activator.CreateInstance(Programa.GetType("ElreLix.frmLegalicacion"))
+        Miembro(frm, "cbDiario").Checked = True
+        Miembro(frm, "cbMemoria").Checked = False
+        Miembro(frm, "udEjercicio").Value = 2026
+        Miembro(frm, "txtRutaFichero").Text = ruta
+        Llamar(frm, "generarD2", Miembro(frm, "bgwLegalizacion"))
+        Assert.Contains(">1000.00</pgc-07-c-bs:ActivoNoCorrienteInversionesEmpresasGrupoEmpresasAsociadasLargoPlazo>", File.ReadAllText(Path.Combine(ruta, "DEPOSITO.xbrl")))
+    End Sub
+
     ' Plan trimestral de un bien de 1200 al 40 % dado de alta el 15 de febrero: la primera fila
     ' amortiza los 45 días hasta el 31 de marzo y las siguientes un trimestre cada una, sin saltarse ninguno.
     <Fact>
