@@ -14,6 +14,7 @@ Module modDatos
         Dim iRow As Integer
 
         libroTrabajo = modExcel.CrearExcel.Workbooks.Open(ruta)
+        Try
         Hoja_trabajo = libroTrabajo.Worksheets(1)
 
         iRow = 3
@@ -116,8 +117,10 @@ Module modDatos
             End If
         Loop
 
+        Finally
         Hoja_trabajo = Nothing
         libroTrabajo.Close()
+        End Try
         Return True
 
     End Function
