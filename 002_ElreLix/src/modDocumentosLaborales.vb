@@ -473,9 +473,9 @@ Module modDocumentosLaborales
             "IFNULL(SUM(n.cuotaTrabajador),0) AS ss, " &
             "IFNULL(SUM(n.totalDevengado),0) AS devengado, " &
             "IFNULL((SELECT SUM(l.importe) FROM rrhh_nominas_lineas l INNER JOIN rrhh_nominas x ON x.id=l.idnomina " &
-            "WHERE x.idobrero=" & idObrero & " AND x.periodoAnio=" & ejercicio & " AND l.codigo='ESP'),0) AS especie, " &
+            "WHERE x.idobrero=" & idObrero & " AND x.periodoAnio=" & ejercicio & " AND x.calculada=1 AND l.codigo='ESP'),0) AS especie, " &
             "IFNULL((SELECT SUM(l.importe) FROM rrhh_nominas_lineas l INNER JOIN rrhh_nominas x ON x.id=l.idnomina " &
-            "WHERE x.idobrero=" & idObrero & " AND x.periodoAnio=" & ejercicio & " AND l.codigo='050'),0) AS exentas " &
+            "WHERE x.idobrero=" & idObrero & " AND x.periodoAnio=" & ejercicio & " AND x.calculada=1 AND l.codigo='050'),0) AS exentas " &
             "FROM rrhh_nominas n WHERE n.idobrero=" & idObrero & " AND n.periodoAnio=" & ejercicio &
             " AND n.calculada=1", bdEmpresaServer).Rows(0)
     End Function

@@ -98,6 +98,29 @@ Public Class NominasJornadaTests
             Fijar("modComunes", "IDEMPRESAACTIVA", previo)
         End Try
     End Sub
+    ' El certificado de retenciones cuenta la especie de las nóminas calculadas, no la de un borrador.
+    <Fact>
+    Public Sub CertificadoDeRetencionesSinLaEspecieDeUnBorrador()
+        empresa()
+        Dim previo = Miembro("modComunes", "IDEMPRESAACTIVA")
+        Fijar("modComunes", "IDEMPRESAACTIVA", 9020)
+        PruebasBd.Sql("DELETE FROM " & PruebasBd.Usuario & "_god_comun.empresas WHERE id=9020")
+        PruebasBd.Sql("INSERT INTO " & PruebasBd.Usuario & "_god_comun.empresas (id, nombre, cif) VALUES (9020, 'Jornada SL', 'B20202020')")
+        PruebasBd.Sql("INSERT INTO rrhh_nominas (id, idobrero, periodoAnio, baseIRPF, calculada) VALUES (1, 1, 2026, 2000, 1), (2, 1, 2026, 2000, 0)")
+        PruebasBd.Sql("INSERT INTO rrhh_nominas_lineas (idnomina, codigo, importe) VALUES (1, 'ESP', 100), (2, 'ESP', 100)")
+        Try
+            Dim ruta = IO.Path.GetTempFileName()
+            Llamar("modDocumentosLaborales", "CertificadoRetencionesPdf", ruta, 2026, {1})
+            Using pdf = UglyToad.PdfPig.PdfDocument.Open(ruta)
+                Dim texto = String.Join(" ", pdf.GetPage(1).GetWords().Select(Function(w) w.Text))
+                Assert.Contains("íntegras 1.900,00", texto)
+                Assert.Contains("(valoración) 100,00", texto)
+            End Using
+        Finally
+            PruebasBd.Sql("DELETE FROM " & PruebasBd.Usuario & "_god_comun.empresas WHERE id=9020")
+            Fijar("modComunes", "IDEMPRESAACTIVA", previo)
+        End Try
+    End Sub
 
     ' El calendario abierto como lo abre btnCalendario pinta el día fichado como presente.
     <Fact>
