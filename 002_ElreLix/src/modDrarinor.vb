@@ -19,7 +19,7 @@ Module modDrarinor
 
         If idPieza = 0 Then
             execSql("INSERT INTO alm_productos ( concepto, tipo, unidad, precio, fechaPrecio, tipoiva, conceptoConfirmado, sincronizado) VALUES ('" & concepto & "',  'Material', 'Uds.', '" & precio & "', '" & formatoFechaDb(fechaActual) & "', '" & tipoIva & "', " & conceptoConfirmado & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
-            idPieza = consultar("SELECT id FROM alm_productos WHERE concepto='" & concepto & "'", bdEmpresaServer).Rows(0)("id")
+            idPieza = consultar("SELECT MAX(id) id FROM alm_productos WHERE concepto='" & concepto & "'", bdEmpresaServer).Rows(0)("id")
         Else
             Dim codFechaPrecio As String = ""
             If origen = "albaran" Then
@@ -32,6 +32,7 @@ Module modDrarinor
 
     Friend Sub exportarAlbaranesExcel(ByVal bgwExportarExcel As System.ComponentModel.BackgroundWorker, ByVal ruta As String, ByVal lvListado As ListView, ByVal fechaInicio As String, ByVal fechaFin As String)
         Dim xlApp As New Application()
+        Try
         xlApp.DisplayAlerts = False
         Dim xlWorkBook As Workbook = xlApp.Workbooks.Add()
         Dim xlWorkSheet As Worksheet = CType(xlWorkBook.Sheets(1), Worksheet)
@@ -247,8 +248,8 @@ Module modDrarinor
         rAr.NumberFormat = "###0.00"
         rAr.Font.Bold = True
         rAR = Nothing
-        rAr = xlWorkSheet.Range("H" & fila)
-        rAr.Value = "=SUM(H" & itemInicio & ":H" & itemFin & ")"
+        rAr = xlWorkSheet.Range("I" & fila)
+        rAr.Value = "=SUM(I" & itemInicio & ":I" & itemFin & ")"
         rAr.NumberFormat = "###0.00"
         rAr.Font.Bold = True
         rAR = Nothing
@@ -272,6 +273,11 @@ Module modDrarinor
 
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        Catch
+            xlApp.Quit()
+            Marshal.ReleaseComObject(xlApp)
+            Throw
+        End Try
     End Sub
 
     Friend Sub importarExcelAlbaranes(ByVal xlWorkSheet As Worksheet, ByVal bgwImportarExcel As System.ComponentModel.BackgroundWorker)
@@ -347,6 +353,7 @@ Module modDrarinor
 
         Dim doc = documentoFactura(idfactura, titulosAlbaran)
 
+        Try
         Select Case accion
             Case "Guardar"
                 DiscoDestino.DiskFileName = ruta
@@ -384,7 +391,9 @@ Module modDrarinor
                 End With
                 procInforme.Start()
         End Select
+        Finally
         doc.Close()
+        End Try
 
     End Sub
 
