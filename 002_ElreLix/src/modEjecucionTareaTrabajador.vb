@@ -11,6 +11,7 @@ Module modEjecucionTareaTrabajador
         End With
     End Sub
     Friend Sub btnModificarTrabajador_Click()
+        modificarTrabajador()
         With frmEjecucionProyectoEditarTarea
             .pnManoObra.Top = 0
             .pnManoObra.Visible = True
@@ -164,11 +165,11 @@ Module modEjecucionTareaTrabajador
         ' Empty fields count as zero, so the total updates while the user is still typing.
         Dim Uds As Double = 0
         If frmEjecucionProyectoEditarTarea.txtUdsTrabajador.Text <> "" Then
-            Uds = CDbl(frmEjecucionProyectoEditarTarea.txtUdsTrabajador.Text)
+            Double.TryParse(frmEjecucionProyectoEditarTarea.txtUdsTrabajador.Text, Uds)
         End If
         Dim Precio As Double = 0
         If frmEjecucionProyectoEditarTarea.txtPrecioTrabajador.Text <> "" Then
-            Precio = CDbl(frmEjecucionProyectoEditarTarea.txtPrecioTrabajador.Text)
+            Double.TryParse(frmEjecucionProyectoEditarTarea.txtPrecioTrabajador.Text, Precio)
         End If
         Dim Total As Double = Uds * Precio
         frmEjecucionProyectoEditarTarea.txtTotalTrabajador.Text = FormatNumber(Total)

@@ -496,6 +496,28 @@ Public Class HospedajeTallerTests
         Assert.Equal("(1) Hostal", actividad)
     End Sub
 
+    ' En la mano de obra de una tarea en ejecución, «modificar» con una línea elegida la cambia al
+    ' aceptar, sin añadir otra.
+    <Fact>
+    Public Sub ManoDeObraCambiadaDesdeElBotonModificar()
+        Dim lineas = ""
+        EnSta(Sub()
+                  Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                  Dim t = CType(formularios.GetType().GetProperty("frmEjecucionProyectoEditarTarea").GetValue(formularios), Form)
+                  t.Show()
+                  C(Of TextBox)(t, "txtFechaIncio").Text = Date.Today.ToShortDateString()
+                  Dim lv = C(Of ListView)(t, "lvManoObra")
+                  lv.Items.Add("3").SubItems.AddRange({"Íñigo Peña", FormatNumber(8), FormatNumber(15), FormatNumber(120)})
+                  lv.Items(0).Selected = True
+                  Llamar("modEjecucionTareaTrabajador", "btnModificarTrabajador_Click")
+                  C(Of TextBox)(t, "txtUdsTrabajador").Text = FormatNumber(4)
+                  SinAvisos(Sub() Llamar("modEjecucionTareaTrabajador", "btnAceptarTrabajdor_Click"))
+                  lineas = String.Join(";", lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text & " " & i.SubItems(4).Text))
+                  t.Dispose()
+              End Sub)
+        Assert.Equal("Íñigo Peña " & FormatNumber(60), lineas)
+    End Sub
+
     ' La autofacturación de piezas de la actividad elegida, con la serie «A»: una factura por cada
     ' cliente con albaranes de esa actividad, numeradas 1 y 2 en la serie; el albarán de otra
     ' actividad no se lista ni se factura.
