@@ -22,9 +22,13 @@ Module modEmpresas
         'Enviamos los datos del reporte para que lo ejecute
         rptlisto.SetDataSource(tabla)
 
-        rptlisto.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
-        ' One copy, not collated. Start and end page 0 print the whole report.
-        rptlisto.PrintToPrinter(1, False, 0, 0)
+        Try
+            rptlisto.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
+            ' One copy, not collated. Start and end page 0 print the whole report.
+            rptlisto.PrintToPrinter(1, False, 0, 0)
+        Finally
+            rptlisto.Close()
+        End Try
 
     End Sub
 
@@ -32,8 +36,12 @@ Module modEmpresas
 
         Dim rptlisto = ListadoObligaciones(tabla)
 
-        rptlisto.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
-        rptlisto.PrintToPrinter(1, False, 0, 0)
+        Try
+            rptlisto.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
+            rptlisto.PrintToPrinter(1, False, 0, 0)
+        Finally
+            rptlisto.Close()
+        End Try
 
     End Sub
 
@@ -44,16 +52,19 @@ Module modEmpresas
         Dim pdfFmtOpts As New InformesCrystal.PdfRtfWordFormatOptions
         Dim myReportDocument = ListadoObligaciones(tabla)
 
-        DiskOpts.DiskFileName = ruta
+        Try
+            DiskOpts.DiskFileName = ruta
 
-        With myReportDocument.ExportOptions
-            .DestinationOptions = DiskOpts
-            .ExportFormatType = InformesCrystal.ExportFormatType.PortableDocFormat
-            .ExportDestinationType = InformesCrystal.ExportDestinationType.DiskFile
-        End With
-        myReportDocument.Export()
-        ' Close releases the report after the file is written.
-        myReportDocument.Close()
+            With myReportDocument.ExportOptions
+                .DestinationOptions = DiskOpts
+                .ExportFormatType = InformesCrystal.ExportFormatType.PortableDocFormat
+                .ExportDestinationType = InformesCrystal.ExportDestinationType.DiskFile
+            End With
+            myReportDocument.Export()
+        Finally
+            ' Close releases the report after the file is written or the export fails.
+            myReportDocument.Close()
+        End Try
     End Sub
 
     Private Function ListadoObligaciones(ByVal tabla As DataTable)
@@ -334,7 +345,9 @@ Module modEmpresas
 
             Using ms As New IO.MemoryStream(bytes)
                 '' Copia: el original queda ligado al MemoryStream
-                Return New Bitmap(Image.FromStream(ms))
+                Using original As Image = Image.FromStream(ms)
+                    Return New Bitmap(original)
+                End Using
             End Using
         Catch
             Return Nothing
@@ -460,11 +473,8 @@ Module modEmpresas
     Friend Sub EliminarFirmaRepresentante(idEmpresa As Integer, cif As String)
         Dim nombre As String = NombreFirmaRepresentante(cif)
         If idEmpresa = 0 OrElse nombre = "" Then Return
-        Try
-            ' Errors are swallowed, so callers cannot tell whether the file was removed.
-            eliminarArchivosServidor("emp_" & idEmpresa & "/" & nombre)
-        Catch
-        End Try
+        ' Errors reach the caller, which keeps the row pending when the file could not be removed.
+        eliminarArchivosServidor("emp_" & idEmpresa & "/" & nombre)
     End Sub
 
     ''' <summary>
@@ -492,6 +502,17 @@ Module modEmpresas
             '' o ninguna si la firma se ha borrado
             Dim imagen As Image = If(estado.Cambiada, estado.Imagen, If(archivoActual <> "", CargarFirmaRepresentante(idEmpresa, estado.CifGuardado), Nothing))
 
+            '' Si la firma anterior no se ha podido leer pero existe, se reintenta en el próximo guardado
+            If imagen Is Nothing AndAlso Not estado.Cambiada AndAlso archivoActual <> "" Then
+                Dim existente As Byte() = Nothing
+                Try
+                    existente = LeerFirmaServidor(idEmpresa, archivoActual)
+                Catch
+                    Continue For
+                End Try
+                If existente IsNot Nothing AndAlso existente.Length > 0 Then Continue For
+            End If
+
             If imagen IsNot Nothing AndAlso archivoNuevo <> "" Then
                 Dim errorGuardado As String = GuardarFirmaRepresentante(idEmpresa, cifActual, imagen)
                 If errorGuardado <> "" Then
@@ -505,7 +526,15 @@ Module modEmpresas
 
             '' Elimina la firma del servidor si procede: la firma se ha borrado o pertenecía a otro NIF
             If archivoActual <> "" AndAlso (archivoActual <> archivoNuevo OrElse imagen Is Nothing) Then
-                EliminarFirmaRepresentante(idEmpresa, estado.CifGuardado)
+                Try
+                    EliminarFirmaRepresentante(idEmpresa, estado.CifGuardado)
+                Catch ex As IO.DirectoryNotFoundException
+                    '' Sin carpeta de la empresa no hay firma que borrar
+                Catch ex As Exception
+                    Dim nombreRep As String = If(item.SubItems.Count > 2, (item.SubItems(1).Text & " " & item.SubItems(2).Text).Trim, "")
+                    avisos.Add((If(nombreRep = "", estado.CifGuardado, nombreRep)) & ": " & ex.Message)
+                    Continue For
+                End Try
             End If
 
             ' This marks the row as in sync, so saving the company again does nothing more for it.
