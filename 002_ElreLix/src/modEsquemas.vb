@@ -20,6 +20,7 @@ Module modEsquemas
 
         ' A file with the same name in that folder is overwritten.
         documentoXml = New System.Xml.XmlTextWriter(rutaFichero & "\" & nombrefichero & ".xml", Text.Encoding.UTF8)
+        Try
         documentoXml.Formatting = System.Xml.Formatting.Indented
         ' Passing True adds standalone="yes" to the XML declaration.
         documentoXml.WriteStartDocument(True)
@@ -76,8 +77,8 @@ Module modEsquemas
             .WriteEndElement()
             .WriteElementString("SeqTp", "RCUR")
             .WriteEndElement()
-            ' The requested collection date is always the day the file is built.
-            .WriteElementString("ReqdColltnDt", Format(Date.Now, "yyyy-MM-dd"))
+            ' The requested collection date is the one given in fecha.
+            .WriteElementString("ReqdColltnDt", Format(CDate(fecha), "yyyy-MM-dd"))
             .WriteStartElement("Cdtr")
             .WriteElementString("Nm", (empresa("nombre") & " " & empresa("apellido1") & " " & empresa("apellido2")).ToString.Trim)
             .WriteStartElement("PstlAdr")
@@ -171,6 +172,12 @@ Module modEsquemas
             .WriteEndDocument()
             .Close()
         End With
+        Catch
+            documentoXml.Close()
+            IO.File.Delete(rutaFichero & "\" & nombrefichero & ".xml")
+            frmProgreso.Close()
+            Throw
+        End Try
         contador = contador + 2
         frmProgreso.progreso(contador)
         Threading.Thread.Sleep(progress)
@@ -193,6 +200,7 @@ Module modEsquemas
         contador = 0
 
         documentoXml = New System.Xml.XmlTextWriter(rutaFichero & "\" & nombrefichero & ".xml", Text.Encoding.UTF8)
+        Try
         documentoXml.Formatting = System.Xml.Formatting.Indented
         documentoXml.WriteStartDocument(True)
         frmProgreso.pbProceso.Value = 10
@@ -240,7 +248,7 @@ Module modEsquemas
             .WriteEndElement()
             .WriteElementString("SeqTp", "RCUR")
             .WriteEndElement()
-            .WriteElementString("ReqdColltnDt", Format(Date.Now, "yyyy-MM-dd"))
+            .WriteElementString("ReqdColltnDt", Format(CDate(fecha), "yyyy-MM-dd"))
             .WriteStartElement("Cdtr")
             .WriteElementString("Nm", (empresa("nombre") & " " & empresa("apellido1") & " " & empresa("apellido2")))
             .WriteStartElement("PstlAdr")
@@ -329,6 +337,12 @@ Module modEsquemas
             .WriteEndDocument()
             .Close()
         End With
+        Catch
+            documentoXml.Close()
+            IO.File.Delete(rutaFichero & "\" & nombrefichero & ".xml")
+            frmProgreso.Close()
+            Throw
+        End Try
         contador = contador + 2
         frmProgreso.progreso(contador)
         Threading.Thread.Sleep(progress)

@@ -345,6 +345,30 @@ Public Class VentasTests
         buzon.Stop()
     End Sub
 
+    ' A direct-debit remittance, new from its listing, dated five days ahead: the bank file asks
+    ' for the collection on that date.
+    <Fact>
+    Public Sub RemesaConFechaPedidaParaElCobro()
+        Dim fecha = Date.Today.AddDays(5), xml As String = Nothing
+        Dim vistos = Usar({"INSERT INTO " & Usuario & "_god_comun.cuentasbancarias (idempresa, cuentabanco, sufijo, pordefecto) VALUES (38, 'ES9121000418450200051332', '000', 1)",
+                           "INSERT INTO ing_recibos (id, numero, idcliente, fecha, vencimiento, importe, iban, concepto, situacion, formapago) VALUES (1, '1', 2, CURDATE(), CURDATE(), 50, 'ES7921000813610123456789', 'Cuota', 'Pte de cobro', 'DOMICILIACION')"},
+                          "frmPrincipal", Boton(9), "frmListadoRemesas", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarRemesa", Sub(f)
+                                                 CType(Ctl(f, "txtFecha"), Control).Text = Format(fecha, "dd/MM/yyyy")
+                                                 Llamar(f, "txtFecha_LostFocus", f, EventArgs.Empty)
+                                                 CType(Ctl(f, "chTodos"), CheckBox).Checked = True
+                                                 CType(Ctl(f, "txtRutaFichero"), Control).Text = Path.GetTempPath().TrimEnd("/"c)
+                                                 CType(Ctl(f, "txtNombreFichero"), Control).Text = "remesa_" & Usuario
+                                                 Clic(f, "btnAceptarPartida")
+                                             End Sub,
+                          "frmListadoRemesas", Sub(f)
+                                                   xml = File.ReadAllText(Path.Combine(Path.GetTempPath(), "remesa_" & Usuario & ".xml"))
+                                                   f.Close()
+                                               End Sub)
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Contains("<ReqdColltnDt>" & Format(fecha, "yyyy-MM-dd") & "</ReqdColltnDt>", xml)
+    End Sub
+
     ' A work report, new from its listing, saved when closed; a pending item saved, and edited
     ' from its listing with its activity kept.
     <Fact>
