@@ -188,6 +188,7 @@ Module modExtintores
         'INFORME
         informe.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         informe.PrintToPrinter(copias, False, 0, 0)
+        informe.Close()
     End Sub
 
 
