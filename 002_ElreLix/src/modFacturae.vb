@@ -23,6 +23,7 @@ Module modFacturae
 
         ' The extension is appended here, so nombrefichero must come without one.
         Dim xmlWriter As XmlTextWriter = New XmlTextWriter(nombrefichero & ".xsig", Text.Encoding.UTF8)
+        Try
         xmlWriter.Formatting = Formatting.Indented
         ' True writes standalone="yes" in the XML declaration.
         xmlWriter.WriteStartDocument(True)
@@ -337,6 +338,9 @@ Module modFacturae
             .WriteEndDocument()
             .Close()
         End With
+        Finally
+            xmlWriter.Close()
+        End Try
         frmProgreso.Close()
     End Sub
 
@@ -346,7 +350,7 @@ Module modFacturae
     End Function
 
     Private Function nombreCompletoCliente(ByVal rwCliente As DataRow) As String
-        Return (rwCliente("nombre") & " " & rwCliente("apellido1") & " " & rwCliente("apellido1")).ToString.Trim
+        Return (rwCliente("nombre") & " " & rwCliente("apellido1") & " " & rwCliente("apellido2")).ToString.Trim
     End Function
 
     ''' <summary>
@@ -378,7 +382,7 @@ Module modFacturae
     End Function
 
     Private Function nomreCompletoEmpresa() As String
-        Return (RWEMPRESA("nombre") & " " & RWEMPRESA("apellido1") & " " & RWEMPRESA("apellido1")).ToString.Trim
+        Return (RWEMPRESA("nombre") & " " & RWEMPRESA("apellido1") & " " & RWEMPRESA("apellido2")).ToString.Trim
     End Function
 
     ''' <summary>
