@@ -11,6 +11,7 @@ Module modFicheroMinisterio
         ' Creates or overwrites the same path on every call, so an earlier file is lost unless it
         ' was used first.
         Dim xmlDoc As XmlTextWriter = New XmlTextWriter(archivoXML, System.Text.Encoding.UTF8)
+        Try
 
         xmlDoc.Formatting = Formatting.Indented
         With (xmlDoc)
@@ -79,8 +80,10 @@ Module modFicheroMinisterio
 
         ' The file must be flushed and closed before the returned path is read, or the content may
         ' be incomplete and the file still locked.
-        xmlDoc.Flush()
-        xmlDoc.Close()
+            xmlDoc.Flush()
+        Finally
+            xmlDoc.Close()
+        End Try
 
         Return archivoXML
     End Function
@@ -93,6 +96,7 @@ Module modFicheroMinisterio
         Dim archivoXML As String = CarpetaDatos() & "\fichero_hosped_parte.xml"
         Dim codigoEstablecimiento As String = consultar("SELECT * FROM empresas WHERE id=" & IDEMPRESAACTIVA & "", bdComunServer).Rows(0)("hpd_codigoestablecimiento")
         Dim xmlDoc As XmlTextWriter = New XmlTextWriter(archivoXML, System.Text.Encoding.UTF8)
+        Try
         xmlDoc.Formatting = Formatting.Indented
         With (xmlDoc)
             .WriteStartDocument(True)
@@ -121,9 +125,8 @@ Module modFicheroMinisterio
                             .WriteElementString("tipoDocumento", tipoDocumento(tbHuespedes.Rows(i)("tipodocumento")))
                             .WriteElementString("numeroDocumento", tbHuespedes.Rows(i)("cif"))
                             .WriteElementString("soporteDocumento", "")
-                            ' The column value is converted implicitly to text, so a date value
-                            ' comes out in the current culture's format.
-                            .WriteElementString("fechaNacimiento", tbHuespedes.Rows(i)("fechanacimiento"))
+                            ' The column value is written in the database date format.
+                            .WriteElementString("fechaNacimiento", formatoFechaDb(CDate(tbHuespedes.Rows(i)("fechanacimiento"))))
 
                             ' This one code fills nacionalidad and pais and decides whether
                             ' municipio elements are written.
@@ -164,8 +167,10 @@ Module modFicheroMinisterio
             xmlDoc.WriteEndDocument()
         End With
 
-        xmlDoc.Flush()
-        xmlDoc.Close()
+            xmlDoc.Flush()
+        Finally
+            xmlDoc.Close()
+        End Try
 
         Return archivoXML
     End Function
@@ -269,7 +274,7 @@ Module modFicheroMinisterio
             .WriteElementString("fechaSalida", formatoFechaDb(CDate(itemReserva.SubItems(5).Text)))
             .WriteElementString("numPersonas", itemReserva.SubItems(6).Text)
             .WriteElementString("numHabitaciones", itemReserva.SubItems(7).Text)
-            .WriteElementString("internet", False)
+            .WriteElementString("internet", "false")
             .WriteStartElement("pago")
             .WriteElementString("tipoPago", indicadorPago)
             ' The first call closes pago and the second closes contrato; they must stay in this
