@@ -42,6 +42,7 @@ Module modGastos
 
         ' One copy, not collated; start and end page 0 mean every page.
         rptlistadoProveedores.PrintToPrinter(1, False, 0, 0)
+        rptlistadoProveedores.Close()
     End Sub
     Friend Sub listadoProveedoresPdf(tabla As DataTable, ruta As String)
         'Exportación del listado a pdf
@@ -62,9 +63,12 @@ Module modGastos
             .ExportDestinationType = ExportDestinationType.DiskFile
         End With
 
-        ' Export writes the PDF to ruta. Close then releases the report once the file is written.
-        objReportTick.Export()
-        objReportTick.Close()
+        ' Export writes the PDF to ruta. Close then releases the report, whether or not the export succeeded.
+        Try
+            objReportTick.Export()
+        Finally
+            objReportTick.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' The purchase listing uses the expense report layout, so both must keep the same columns and
