@@ -32,6 +32,7 @@ Module modIncidencias
         informe.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         ' One copy, uncollated; a 0 to 0 page range prints the whole report.
         informe.PrintToPrinter(1, False, 0, 0)
+        informe.Close()
     End Sub
 
     Friend Sub pdf(tabla As DataTable, ruta As String)
