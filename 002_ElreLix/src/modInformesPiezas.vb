@@ -21,6 +21,7 @@ Module modInformesPiezas
         objrpt.SetParameterValue("prmCifEmpresa", frmPrincipal.lbCif.Text)
         objrpt.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         objrpt.PrintToPrinter(1, False, 0, 0)
+        objrpt.Close()
     End Sub
 
     Friend Sub pdfPiezasFabricadas(tabla As DataTable, ruta As String, accion As String)
@@ -66,7 +67,9 @@ Module modInformesPiezas
                     End With
                     objrpt.Export()
                 Catch ex As Exception
-                    MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", MsgBoxStyle.Information, "Aviso")
+                    MsgBox("No se pudo generar el informe." & vbCrLf & ex.Message, MsgBoxStyle.Information, "Aviso")
+                    objrpt.Close()
+                    Exit Sub
                 End Try
 
                 ' UseShellExecute lets Windows open the PDF with its associated viewer.
