@@ -26,6 +26,7 @@ Module modInformesProyectos
             .ExportDestinationType = ExportDestinationType.DiskFile
         End With
         document.Export()
+        document.Close()
     End Sub
 
     Friend Sub listadoProyectoImprimir(tbProyectos As DataTable, idActividad As Integer)
@@ -71,6 +72,7 @@ Module modInformesProyectos
             .ExportDestinationType = ExportDestinationType.DiskFile
         End With
         document.Export()
+        document.Close()
     End Sub
     Friend Sub imformeProyectoImprimir(rwProyecto As DataRow, tbBalance As DataTable, tbTareas As DataTable, totalEstudio As String, totalEjecucion As String, desfase As String, rendimiento As String)
         Dim document = documentoInformeProyecto(rwProyecto, tbBalance, tbTareas, totalEstudio, totalEjecucion, desfase, rendimiento)
