@@ -50,9 +50,10 @@ Partial Module modIngresos
                     rpt.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", MsgBoxStyle.Information, "Aviso")
+                    rpt.Close()
+                    Exit Sub
                 End Try
-                ' This still runs after a failed export and opens whatever file is already at that
-                ' path.
+                ' This only runs after a successful export, so the file at that path is the new one.
                 Dim myprocess As New System.Diagnostics.Process()
                 With myprocess.StartInfo
                     .CreateNoWindow = False
@@ -60,7 +61,9 @@ Partial Module modIngresos
                     ' Needed so the PDF opens in its associated viewer.
                     .UseShellExecute = True
                 End With
+                rpt.Close()
                 myprocess.Start()
+                Exit Sub
         End Select
         rpt.Close()
     End Sub
