@@ -4,13 +4,16 @@ Module modIngresos
 
     Friend Sub imprimirAlbaran(idAlbaran As Integer, copias As Integer)
         Dim informe = documentoAlbaran(idAlbaran)
+        Try
         ' impresorapredeterminada must be assigned before this is called.
         informe.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         informe.PrintToPrinter(copias, False, 0, 0)
+        Finally
         informe.Close()
         ' A missing signature file is skipped rather than raising an error.
         Dim rutaFirmaCliente As String = modProcesos.CarpetaDatos() & "\firmaCliente"
         If IO.File.Exists(rutaFirmaCliente) Then IO.File.Delete(rutaFirmaCliente)
+        End Try
     End Sub
 
     Friend Sub albaranPdf(idAlbaran As Integer, ByVal ruta As String, accion As String)
@@ -18,6 +21,7 @@ Module modIngresos
         Dim opcionesDeDisco As New DiskFileDestinationOptions
         Dim opcionesFormato As New PdfRtfWordFormatOptions
         Dim informe = documentoAlbaran(idAlbaran)
+        Try
         ' The match is case-sensitive. Any other accion exports nothing but still closes the
         ' report and deletes the signature file.
         Select Case accion
@@ -47,8 +51,9 @@ Module modIngresos
                     informe.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation, "Aviso")
+                    Return
                 End Try
-                Dim proceso As New System.Diagnostics.Process()
+                Using proceso As New System.Diagnostics.Process()
                 With proceso
                     .StartInfo.CreateNoWindow = False
                     .StartInfo.FileName = ruta
@@ -57,10 +62,13 @@ Module modIngresos
                     .StartInfo.UseShellExecute = True
                     .Start()
                 End With
+                End Using
         End Select
+        Finally
         informe.Close()
         Dim rutaFirmaCliente As String = modProcesos.CarpetaDatos() & "\firmaCliente"
         If IO.File.Exists(rutaFirmaCliente) Then IO.File.Delete(rutaFirmaCliente)
+        End Try
 
     End Sub
 
