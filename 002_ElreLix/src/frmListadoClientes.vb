@@ -37,7 +37,7 @@ Public Class frmListadoClientes
         ' Returns one row per client/local pair, with the client id and local id aliased apart.
         ' The typed text is escaped and matched as a substring. Rows with papelera=1
         ' (soft-deleted) are excluded.
-        filtrado = consultar("SELECT ing_clientes.id idcliente, CONCAT(ing_clientes.nombre, ' ', ing_clientes.apellido1, ' ', ing_clientes.apellido2) nombre, ing_clientes.cif, ing_clientes.telefono, ing_clientes.email, (ing_clientes_locales.id) idClienteLocal, ing_clientes_locales.* FROM ing_clientes LEFT JOIN ing_clientes_locales ON ing_clientes.id=ing_clientes_locales.idcliente WHERE  CONCAT(ing_clientes_locales.nombrecomercial,' ',ing_clientes.cif,' ',ing_clientes.nombre,' ',ing_clientes.apellido1, ' ', ing_clientes.apellido2) Like'%" & escaparSql(txtbusca.Text) & "%' AND ing_clientes.papelera=0  #AND ing_clientes_locales.papelera=0 ORDER BY ing_clientes_locales.nombrecomercial, CONCAT(ing_clientes.nombre, ' ', ing_clientes.apellido1, ' ', ing_clientes.apellido2)", bdEmpresaServer)
+        filtrado = consultar("SELECT ing_clientes.id idcliente, CONCAT(ing_clientes.nombre, ' ', ing_clientes.apellido1, ' ', ing_clientes.apellido2) nombre, ing_clientes.cif, ing_clientes.telefono, ing_clientes.email, (ing_clientes_locales.id) idClienteLocal, ing_clientes_locales.* FROM ing_clientes LEFT JOIN ing_clientes_locales ON ing_clientes.id=ing_clientes_locales.idcliente WHERE  CONCAT(ing_clientes_locales.nombrecomercial,' ',ing_clientes.cif,' ',ing_clientes.nombre,' ',ing_clientes.apellido1, ' ', ing_clientes.apellido2) Like'%" & escaparSql(txtbusca.Text) & "%' AND ing_clientes.papelera=0  /*AND ing_clientes_locales.papelera=0*/ ORDER BY ing_clientes_locales.nombrecomercial, CONCAT(ing_clientes.nombre, ' ', ing_clientes.apellido1, ' ', ing_clientes.apellido2)", bdEmpresaServer)
         ' lbid is preloaded with the first row so Enter or enviarDatos with nothing selected still
         ' has a client. lbIdLocal is left unchanged when the first row has no local.
         If filtrado.Rows.Count > 0 Then
@@ -78,10 +78,10 @@ Public Class frmListadoClientes
         Next
         lvListado.HideSelection = True
 
-        ' filaSeleccion must be a valid index in the reloaded list. modificar passes the old
-        ' index, so it assumes the list did not shrink.
+        ' filaSeleccion is limited to the last row of the reloaded list. modificar passes the old
+        ' index, and the list may have shrunk.
         If lvListado.Items.Count > 0 Then
-            lvListado.Items(filaSeleccion).Selected = True
+            lvListado.Items(Math.Min(filaSeleccion, lvListado.Items.Count - 1)).Selected = True
         End If
 
     End Sub
@@ -148,6 +148,7 @@ Public Class frmListadoClientes
     Sub enviarDatos()
         If lvListado.SelectedItems.Count > 0 Then
             lbid.Text = lvListado.SelectedItems(0).Text
+            lbIdLocal.Text = lvListado.SelectedItems(0).SubItems(1).Text
         End If
         ' Branches differ in the key they pass: lbid is the client id, while lbIdLocal and
         ' SubItems(1) are the local id. Those reading SelectedIndices(0) need a selected row.
@@ -323,7 +324,7 @@ Public Class frmListadoClientes
             Case "principal"
                 ' In the main window, choosing a client opens it for editing, except on a
                 ' "CLIENTES" row.
-                If lvListado.SelectedItems(0).SubItems(2).Text <> "CLIENTES" Then
+                If lvListado.SelectedItems.Count > 0 AndAlso lvListado.SelectedItems(0).SubItems(2).Text <> "CLIENTES" Then
                     modificar()
                 End If
 
@@ -471,8 +472,7 @@ Public Class frmListadoClientes
         With ofdImportarExcel
             .Filter = "Archivo de excel (*.xlsx)|*.xlsx"
             .Title = "Selecionar el archivo de excel para extraer datos"
-            .ShowDialog()
-            If .FileName <> "" Then
+            If .ShowDialog() = DialogResult.OK AndAlso .FileName <> "" Then
                 ' The list is reloaded only when the import reports success.
                 If modClientes.importarExcel(ofdImportarExcel.FileName) Then
                     cargarListado(0)

@@ -154,8 +154,8 @@ Public Class ExcelTests
             Dim hoja = libro.Workbook.Worksheets(1)
             Dim fila = Function(r As Integer) String.Join("|", From c In "ABCDEFGHIJKLMN" Select Convert.ToString(hoja.Cells(c & r).Value))
             Assert.Equal("Listado de clientes", hoja.Cells("A1").Value)
-            Assert.Equal("B11111111|Recambios del Sur|Recambios Sur|C/|Feria|12||1|B|41003|Sevilla|Sevilla|España|955000111", fila(4))
-            Assert.Equal("12345678Z|Ana Gil Sanz|Academia Ana|||||||||||600222333", fila(5))
+            Assert.Equal("12345678Z|Ana Gil Sanz|Academia Ana|||||||||||600222333", fila(4))
+            Assert.Equal("B11111111|Recambios del Sur|Recambios Sur|C/|Feria|12||1|B|41003|Sevilla|Sevilla|España|955000111", fila(5))
             Assert.Null(hoja.Cells("A6").Value)
         End Using
     End Sub
