@@ -16,12 +16,14 @@ Public Class frmListadoDatos
 
     Sub cargarListado()
         ' Matches the escaped search text anywhere in cif plus full name. MySQL CONCAT yields NULL
-        ' when any part is NULL, so such rows never match a non-empty search and get a NULL Dato.
-        filtrado = consultar("SELECT *, CONCAT(nombre,' ',apellido1,' ',apellido2) Dato FROM datos WHERE CONCAT(cif,' ', nombre,' ',apellido1,' ',apellido2) LIKE '%" & MySqlClient.MySqlHelper.EscapeString(txtbusca.Text) & "%' ORDER BY CONCAT(nombre,' ',apellido1,' ',apellido2)", bdComunServer)
+        ' when any part is NULL, so such rows get a NULL Dato; the filter uses CONCAT_WS, which skips NULL parts.
+        filtrado = consultar("SELECT *, CONCAT(nombre,' ',apellido1,' ',apellido2) Dato FROM datos WHERE CONCAT_WS(' ', cif, nombre, apellido1, apellido2) LIKE '%" & MySqlClient.MySqlHelper.EscapeString(txtbusca.Text) & "%' ORDER BY CONCAT(nombre,' ',apellido1,' ',apellido2)", bdComunServer)
         If filtrado.Rows.Count <> 0 Then
             ' Preselects the first result so Delete, Enter and Modificar act on it without a
-            ' click. With no rows, lbid keeps its previous id.
+            ' click. With no rows, lbid is cleared.
             lbid.Text = filtrado.Rows(0)("id")
+        Else
+            lbid.Text = ""
         End If
         lvListado.Items.Clear()
         For i = 0 To filtrado.Rows.Count - 1
@@ -91,6 +93,7 @@ Public Class frmListadoDatos
         ' Empty lbDestino means the form was opened standalone, so Enter and double-click edit the
         ' record. Otherwise the record's cif is copied into the named form and this picker is
         ' disposed.
+        If lbid.Text = "" Then Exit Sub
         Select Case lbDestino.Text
             Case ""
                 modificar()
