@@ -30,8 +30,8 @@ Public Class frmListadoGastos
         txtTotalTotales.Text = "0,00"
         Dim tipoBusqueda As String
         Dim textoBuscar As String = txtBuscar.Text.Replace("\", "\\").Replace("'", "''")
-        Dim desdeFecha As String = formatoFechaDb(CDate(txtDesdeFecha.Text & lbDesdeEjercicio.Text))
-        Dim hastaFecha As String = formatoFechaDb(CDate(txtHastaFecha.Text & lbHastaEjercicio.Text))
+        Dim desdeFecha As String = formatoFechaDb(CDate(If(txtDesdeFecha.Text = "", "01/01", txtDesdeFecha.Text) & lbDesdeEjercicio.Text))
+        Dim hastaFecha As String = formatoFechaDb(CDate(If(txtHastaFecha.Text = "", "31/12", txtHastaFecha.Text) & lbHastaEjercicio.Text))
         Dim filtroActividad As String
         If txtActividad.SelectedValue = 0 Then
             filtroActividad = ""
@@ -166,6 +166,10 @@ Public Class frmListadoGastos
     End Sub
 
     Sub eliminarCompra()
+        If lbid.Text = "" Then
+            MsgBox("Seleccione la compra que quiere eliminar", vbInformation, "Aviso")
+            Exit Sub
+        End If
         If MsgBox("¿Seguro que deseas eliminar la compra seleccionada?", vbQuestion + vbYesNo, "Pregunta") = vbYes Then
             execSql("DELETE FROM gast_gastos WHERE id=" & lbid.Text & "", bdEmpresaServer)
             execSql("DELETE FROM cont_asientos WHERE idorigen=" & lbid.Text & " And origen='Fact. Recibida'", bdEmpresaServer)

@@ -266,6 +266,20 @@ Public Class ComprasAlmacenTests
                   f.Dispose()
               End Sub)
     End Sub
+    ' Las facturas de proveedor de la pestaña Gastos con la fecha desde vaciada: el listado va desde
+    ' el 1 de enero.
+    <Fact>
+    Public Sub FacturasDeProveedorSinFechaDesde()
+        EnSta(Sub()
+                  FacturaProveedor("F-1")
+                  Dim listado As New ElreLix.frmListadoGastos
+                  listado.Show()
+                  Control(Of TextBox)(listado, "txtDesdeFecha").Text = ""
+                  Llamar(listado, "cargarListado")
+                  Assert.Equal({"F-1"}, Filas(Control(Of ListView)(listado, "lvListado"), 2))
+                  listado.Dispose()
+              End Sub)
+    End Sub
     ' Un comercial nuevo de la pestaña Comerciales con el 10 % sobre sus ventas; su cliente tiene una
     ' factura de 200. La liquidación nueva lo calcula, el listado lo muestra y se le hace su factura.
     <Fact>
