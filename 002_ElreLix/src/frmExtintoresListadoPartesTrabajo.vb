@@ -24,8 +24,8 @@ Public Class frmExtintoresListadoPartesTrabajo
         ' The boxes hold day/month and the label holds "/year", so "31/12" plus "/" and the year
         ' parses only under a day-first culture, since CDate follows the current culture. BETWEEN
         ' includes both ends of the range.
-        Dim filtroFechaDesdeDb As String = modFunciones_comunes.formatoFechaDb(CDate(txtDesdeFecha.Text & lbDesdeEjercicio.Text))
-        Dim filtroFechaHastaDb As String = modFunciones_comunes.formatoFechaDb(CDate(txtHastaFecha.Text & lbHastaEjercicio.Text))
+        Dim filtroFechaDesdeDb As String = modFunciones_comunes.formatoFechaDb(CDate(If(txtDesdeFecha.Text = "", "01/01", txtDesdeFecha.Text) & lbDesdeEjercicio.Text))
+        Dim filtroFechaHastaDb As String = modFunciones_comunes.formatoFechaDb(CDate(If(txtHastaFecha.Text = "", "31/12", txtHastaFecha.Text) & lbHastaEjercicio.Text))
         Dim condicion As String
         Dim filtro As String
         ' EscapeString lets the text sit inside a quoted literal. Any % or _ the user types still

@@ -34,8 +34,8 @@ Public Class frmListadoInspeccionAlarmas
     Private Sub cargarListado()
         Dim criterio As String
         Dim filActividad As String
-        Dim desdeFecha As String = formatoFechaDb(CDate(txtDesdeFecha.Text & lbDesdeEjercicio.Text))
-        Dim hastaFecha As String = formatoFechaDb(CDate(txtHastaFecha.Text & lbHastaEjercicio.Text))
+        Dim desdeFecha As String = formatoFechaDb(CDate(If(txtDesdeFecha.Text = "", "01/01", txtDesdeFecha.Text) & lbDesdeEjercicio.Text))
+        Dim hastaFecha As String = formatoFechaDb(CDate(If(txtHastaFecha.Text = "", "31/12", txtHastaFecha.Text) & lbHastaEjercicio.Text))
         If txtActividad.SelectedValue = 0 Then
             filActividad = ""
         Else

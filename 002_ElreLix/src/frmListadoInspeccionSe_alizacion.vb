@@ -33,9 +33,9 @@ Public Class frmListadoInspeccionSeñalizacion
     Private Sub cargarListado()
         Try
             Dim filtroLocalizacion, filtroFechas, filtro_actividad As String
-            filtroFechas = formatoFechaDb(CDate(txtDesdeFecha.Text & lbDesdeEjercicio.Text)) 'formateamos la fecha de desde
+            filtroFechas = formatoFechaDb(CDate(If(txtDesdeFecha.Text = "", "01/01", txtDesdeFecha.Text) & lbDesdeEjercicio.Text)) 'formateamos la fecha de desde
             filtroFechas &= "' AND '"
-            filtroFechas &= formatoFechaDb(CDate(txtHastaFecha.Text & lbHastaEjercicio.Text)) 'formatemeos la fecha de hasta
+            filtroFechas &= formatoFechaDb(CDate(If(txtHastaFecha.Text = "", "31/12", txtHastaFecha.Text) & lbHastaEjercicio.Text)) 'formatemeos la fecha de hasta
             If txtActividad.SelectedValue = 0 Then
                 filtro_actividad = ""
             Else
