@@ -93,6 +93,7 @@ Module modGastos
         rptlistadoGastos.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
 
         rptlistadoGastos.PrintToPrinter(1, False, 0, 0)
+        rptlistadoGastos.Close()
     End Sub
     Friend Sub listadoComprasPdf(tabla As DataTable, fechaDesde As String, fechaHasta As String, ruta As String)
         'Exportación del listado a pdf
@@ -169,6 +170,7 @@ Module modGastos
         objReportTick.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
 
         objReportTick.PrintToPrinter(1, False, 0, 0)
+        objReportTick.Close()
     End Sub
 
 End Module
