@@ -40,7 +40,7 @@ Public Class frmListadoProductosExtincion
 
         End If
         If opReferencia.Checked Then
-            filtrado = consultar("SELECT * FROM alm_productos WHERE referencia LIKE'" & textoSql(txtbusca.Text) & "%' AND tipo='Extincion'", bdEmpresaServer)
+            filtrado = consultar("SELECT * FROM alm_productos WHERE referencia LIKE'" & textoSql(txtbusca.Text) & "%' AND tipo='Extincion' AND papelera=0", bdEmpresaServer)
         End If
 
 
@@ -48,6 +48,8 @@ Public Class frmListadoProductosExtincion
             ' The first row becomes the default target, so edit or delete without a click acts on
             ' the first listed product.
             lbid.Text = filtrado.Rows(0)("id")
+        Else
+            lbid.Text = ""
         End If
 
         lvListado.Items.Clear()
@@ -103,7 +105,7 @@ Public Class frmListadoProductosExtincion
             Dim answer As MsgBoxResult = MsgBox("¿Seguro que desea eliminar el producto seleccionada?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Pregunta")
             If answer = MsgBoxResult.Yes Then
 
-                ' This is a soft delete. The name searches hide rows with papelera=1.
+                ' This is a soft delete. The searches hide rows with papelera=1.
                 execSql("UPDATE alm_productos SET papelera=1, sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbid.Text & "", bdEmpresaServer)
 
             End If
