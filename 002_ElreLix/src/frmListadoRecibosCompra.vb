@@ -154,7 +154,11 @@ Public Class frmListadoRecibosCompra
 
     Sub eliminar()
         Dim id As String
-        id = lbid.Text
+        If lvListado.SelectedItems.Count = 0 Then
+            MsgBox("Seleccione el recibo que quiere eliminar", MsgBoxStyle.Information, "Aviso")
+            Exit Sub
+        End If
+        id = lvListado.SelectedItems.Item(0).Text
 
         If MsgBox("¿Seguro que deseas eliminar el recibo seleccionado?", vbQuestion + vbYesNo, "Pregunta") = vbYes Then
             execSql("DELETE FROM gast_recibos WHERE id=" & id & "", bdEmpresaServer)

@@ -227,6 +227,31 @@ Public Class ComprasAlmacenTests
                   Assert.Equal(2, Tabla("SELECT a.id FROM cont_asientos a JOIN cont_apuntes p ON p.idasiento=a.id WHERE a.origen='Pago recibo'").Rows.Count)
               End Sub)
     End Sub
+    ' Un recibo de proveedor pulsado y la lista vuelta a cargar: «eliminar», sin recibo elegido,
+    ' no lo borra aunque se responda que sí.
+    <Fact>
+    Public Sub EliminarSinReciboElegidoNoBorraElPulsadoAntes()
+        EnSta(Sub()
+                  FacturaProveedor("F-1")
+                  Dim listado As New ElreLix.frmListadoRecibosCompra
+                  listado.Show()
+                  Dim lv = Control(Of ListView)(listado, "lvListado")
+                  lv.Items(0).Selected = True
+                  Llamar(listado, "lvListado_Click", lv, EventArgs.Empty)
+                  Llamar(listado, "cargarListado")
+                  Using si As New Windows.Forms.Timer With {.Interval = 100}
+                      AddHandler si.Tick, Sub()
+                                              For Each m In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToArray()
+                                                  m.DialogResult = DialogResult.Yes
+                                              Next
+                                          End Sub
+                      si.Start()
+                      Llamar(listado, "btnEliminar_Click", listado, EventArgs.Empty)
+                  End Using
+                  listado.Dispose()
+              End Sub)
+        Assert.Equal(1, Tabla("SELECT id FROM gast_recibos").Rows.Count)
+    End Sub
     ' En la ficha de un recibo de proveedor, aceptar un pago sin fecha avisa y deja abierto el panel
     ' del pago para ponerla.
     <Fact>
