@@ -4,6 +4,7 @@ Public Class frmListadoRecibosIngresos_contabilidad
  
     Sub cargarListado()
  
+        If Not IsDate(txtDesdeFecha.Text & lbDesdeEjercicio.Text) OrElse Not IsDate(txtHastaFecha.Text & lbHastaEjercicio.Text) Then Exit Sub
         Dim total As Double
         Dim fecha1 As String = formatoFechaDb(CDate(txtDesdeFecha.Text & lbDesdeEjercicio.Text))
         Dim fecha2 As String = formatoFechaDb(CDate(txtHastaFecha.Text & lbHastaEjercicio.Text))
@@ -84,6 +85,7 @@ Public Class frmListadoRecibosIngresos_contabilidad
         udEjercicio.Value = Format(DateTime.Now, "yyyy")
         cargarActividades()
         cargarListado()
+        activarBusqueda = True
         txtBuscar.Select()
 
     End Sub
@@ -139,6 +141,10 @@ Public Class frmListadoRecibosIngresos_contabilidad
 
     End Sub
     Sub eliminar()
+        If lbid.Text = "" Then
+            MsgBox("Seleccione el recibo que quiere eliminar", MsgBoxStyle.Information, "Aviso")
+            Exit Sub
+        End If
         If MsgBox("¿Seguro que deseas eliminar el recibo seleccionado?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Pregunta") = MsgBoxResult.Yes Then
             execSql("DELETE FROM ing_recibos WHERE id=" & Me.lbid.Text & "", bdEmpresaServer)
             lbid.Text = ""
@@ -242,7 +248,8 @@ Public Class frmListadoRecibosIngresos_contabilidad
     Private Sub lvListado_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles lvListado.KeyDown
         Select Case e.KeyCode
             Case Keys.Delete
-                eliminar()
+                Dim permisos() As String = traducirPermiso(CStr(RWUSUARIOACTIVO.Item("permisoIngresos")), 5).Split(",")
+                If CBool(permisos(1)) Then eliminar()
 
         End Select
 
