@@ -102,6 +102,7 @@ Public Class frmListadoRecibosNomina
         eliminar()
     End Sub
     Public Sub eliminar()
+        If lbid.Text = "" Then Exit Sub
         If MsgBox("¿Seguro que deseas eliminar el recibo seleccionado?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Pregunta") = MsgBoxResult.Yes Then
             execSql("DELETE FROM rrhh_recibos WHERE id=" & lbid.Text & "", bdEmpresaServer)
             lbid.Text = ""
@@ -183,6 +184,7 @@ Public Class frmListadoRecibosNomina
     Private Sub lvListado_KeyDown(sender As Object, e As KeyEventArgs) Handles lvListado.KeyDown
         Select Case e.KeyCode
             Case System.Windows.Forms.Keys.Delete
+                If lvListado.SelectedItems.Count > 0 Then lbid.Text = lvListado.SelectedItems(0).Text
                 eliminar()
         End Select
     End Sub
