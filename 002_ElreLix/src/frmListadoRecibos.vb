@@ -321,7 +321,8 @@ Public Class frmListadoRecibos
     Private Sub lvListado_KeyDown(sender As Object, e As KeyEventArgs) Handles lvListado.KeyDown
         Select Case e.KeyCode
             Case Keys.Delete
-                eliminar()
+                Dim permisos As String() = traducirPermiso(RWUSUARIOACTIVO("permisoIngresos"), 5).Split(",")
+                If permisos(1) Then eliminar()
         End Select
     End Sub
 

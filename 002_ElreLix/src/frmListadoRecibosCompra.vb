@@ -248,7 +248,8 @@ Public Class frmListadoRecibosCompra
     Private Sub lvListado_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles lvListado.KeyDown
         Select Case e.KeyCode
             Case Keys.Delete
-                eliminar()
+                Dim permisos() As String = modLogin.traducirPermiso(CStr(RWUSUARIOACTIVO("permisoGastos")), 2).Split(",")
+                If CType(permisos(1), Boolean) Then eliminar()
         End Select
     End Sub
 
