@@ -184,6 +184,7 @@ Public Class frmListadoPiezas
         End If
         Select Case e.KeyData
             Case Keys.Delete
+                If lvMateriales.SelectedItems.Count > 0 Then lbid.Text = lvMateriales.SelectedItems(0).Text
                 eliminar()
             Case Keys.Up Or Keys.Control
                 MoverSeleccion(Function(index) index = 0, Function(index) index - 1)

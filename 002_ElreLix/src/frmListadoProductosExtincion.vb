@@ -191,6 +191,7 @@ Public Class frmListadoProductosExtincion
     Private Sub lvListado_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles lvListado.KeyDown
         Select Case e.KeyCode
             Case Keys.Delete
+                If lvListado.SelectedItems.Count > 0 Then lbid.Text = lvListado.SelectedItems(0).Text
                 eliminar()
         End Select
     End Sub

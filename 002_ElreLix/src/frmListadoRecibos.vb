@@ -321,6 +321,7 @@ Public Class frmListadoRecibos
     Private Sub lvListado_KeyDown(sender As Object, e As KeyEventArgs) Handles lvListado.KeyDown
         Select Case e.KeyCode
             Case Keys.Delete
+                If lvListado.SelectedItems.Count > 0 Then lbid.Text = lvListado.SelectedItems(0).Text
                 Dim permisos As String() = traducirPermiso(RWUSUARIOACTIVO("permisoIngresos"), 5).Split(",")
                 If permisos(1) Then eliminar()
         End Select

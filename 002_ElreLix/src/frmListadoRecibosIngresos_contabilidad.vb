@@ -248,6 +248,7 @@ Public Class frmListadoRecibosIngresos_contabilidad
     Private Sub lvListado_KeyDown(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles lvListado.KeyDown
         Select Case e.KeyCode
             Case Keys.Delete
+                If lvListado.SelectedItems.Count > 0 Then lbid.Text = lvListado.SelectedItems(0).Text
                 Dim permisos() As String = traducirPermiso(CStr(RWUSUARIOACTIVO.Item("permisoIngresos")), 5).Split(",")
                 If CBool(permisos(1)) Then eliminar()
 
