@@ -33,7 +33,7 @@ Public Class frmListadoRutas
             End Select
 
 
-            If filtrado.Rows.Count <> 0 Then lbid.Text = filtrado.Rows(0).Item("id")
+            If filtrado.Rows.Count <> 0 Then lbid.Text = filtrado.Rows(0).Item("id") Else lbid.Text = ""
             lvListado.Items.Clear()
 
             For i = 0 To filtrado.Rows.Count - 1
