@@ -157,8 +157,8 @@ Public Class frmEditarEjecucionProyecto
     End Sub
     Private Sub calcularCosteTotal()
         Dim costeIndirecto As Decimal
-        ' An empty box counts as 0. Any other text must convert to Decimal.
-        If txtTotalCosteIndirecto.Text <> "" Then costeIndirecto = txtTotalCosteIndirecto.Text
+        ' An empty box, or one not yet holding a number, counts as 0.
+        If IsNumeric(txtTotalCosteIndirecto.Text) Then costeIndirecto = txtTotalCosteIndirecto.Text
         Dim costeManoObra As Decimal
         If txtTotalCosteManoObra.Text <> "" Then costeManoObra = txtTotalCosteManoObra.Text
         Dim costeExternos As Decimal

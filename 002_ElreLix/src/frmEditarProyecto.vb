@@ -125,7 +125,7 @@ Public Class frmEditarProyecto
     End Sub
     Private Sub calcularCosteTotal()
         Dim costeIndirecto As Decimal
-        If txtTotalCosteIndirecto.Text <> "" Then
+        If IsNumeric(txtTotalCosteIndirecto.Text) Then
             costeIndirecto = txtTotalCosteIndirecto.Text
         End If
         Dim costeManoObra As Decimal
