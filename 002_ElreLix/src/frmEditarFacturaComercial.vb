@@ -632,7 +632,7 @@ Public Class frmEditarFacturaComercial
             execSql(sql, bdEmpresaServer)
             ' Once lbidfactura is set, later saves from this form update the row instead of
             ' inserting it, and the lines below are attached to this id.
-            lbidfactura.Text = consultar("SELECT MAX(id) FROM rrhh_Comercialesfacturas", bdEmpresaServer).Rows(0)(0)
+            lbidfactura.Text = consultar("SELECT MAX(id) FROM rrhh_Comercialesfacturas WHERE idComercial=@p0 AND serie=@p1 AND numero=@p2", bdEmpresaServer, lbidComercial.Text, txtSerie.Text, txtNumero.Text).Rows(0)(0)
         Else
             sql = "UPDATE rrhh_Comercialesfacturas SET  fecha='" & fecha & "', numero='" & textoSql(txtNumero.Text) & "', serie='" & textoSql(txtSerie.Text) _
                 & "', idComercial=" & lbidComercial.Text & ", base='" & formatoDecimalDb(baseTotal) & "', iva='" & formatoDecimalDb(ivaTotal) _
