@@ -1811,7 +1811,7 @@ Module modLegalizacionCuentas
             If i > 0 Then
                 condCuentas += " OR "
             End If
-            condCuentas += "cont_cuentas.cuenta Like '" & arrCuentas(i) & "%'"
+            condCuentas += "cont_subcuentas.subcuenta Like '" & arrCuentas(i) & "%'"
         Next
         c += condCuentas & ") ORDER BY cont_cuentas.cuenta"
         dt = modConexionServer.consultar(c, modConexionServer.bdEmpresaServer)

@@ -105,9 +105,9 @@ Partial Module modLegalizaciones
         Dim w As String
         For i = 0 To CC.Length - 1
             If i > 0 Then w += " OR "
-            w += "cont_cuentas.cuenta Like '" & CC(i).Replace("'", "''") & "%'"
+            w += "cont_subcuentas.subcuenta Like '" & CC(i).Replace("'", "''") & "%'"
         Next
-        ' Accounts are matched on the first three digits of the subaccount. Regularization entries
+        ' Rows are grouped by the first three digits of the subaccount. Regularization entries
         ' are also left out, so the year's income and expense totals are not cancelled.
         Dim consulta As String = "SELECT cont_cuentas.cuenta, cont_cuentas.descripcion, SUM(Case When YEAR(cont_asientos.fecha)=" & (ejercicio - 1) & " Then cont_apuntes.importe Else 0 End) ejer_0, SUM(Case When YEAR(cont_asientos.fecha)=" & ejercicio & " Then cont_apuntes.importe Else 0 End) ejer_1 FROM cont_subcuentas JOIN cont_apuntes ON cont_subcuentas.id = cont_apuntes.idsubcuenta JOIN cont_asientos ON cont_apuntes.idasiento=cont_asientos.id JOIN cont_cuentas ON SUBSTRING(cont_subcuentas.subcuenta,1,3)=cont_cuentas.cuenta WHERE cont_asientos.fecha Between '" & (ejercicio - 1) & "-01-01' And '" & ejercicio & "-12-31' And cont_asientos.origen<>'Cierre' AND cont_asientos.origen<>'Regularizacion' And (" & w & ") GROUP BY cont_cuentas.cuenta, cont_cuentas.descripcion ORDER BY cont_cuentas.cuenta"
         Dim dt As DataTable = consultar(consulta, bdEmpresaServer)

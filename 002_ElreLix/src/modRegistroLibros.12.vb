@@ -239,7 +239,7 @@ Partial Module modRegistroLibros
             If i > 0 Then
                 cadCuentas += " OR "
             End If
-            cadCuentas += "cont_cuentas.cuenta Like '" & aCuentas(i).Replace("\", "\\").Replace("'", "''") & "%'"
+            cadCuentas += "cont_subcuentas.subcuenta Like '" & aCuentas(i).Replace("\", "\\").Replace("'", "''") & "%'"
         Next
 
         ' Regularization entries are also excluded because they move the income and expense
