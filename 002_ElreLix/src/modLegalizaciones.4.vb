@@ -440,7 +440,7 @@ Partial Module modLegalizaciones
         End If
         ' This is the 6xx and 7xx mixed list for the next operating section. Its subtotal also
         ' feeds A).
-        dtCuentas = sqlPyg("670,671,672,690,691,692,770,771,772,791,792", ejercicio)
+        dtCuentas = sqlPyg("670,671,672,690,691,692,770,771,772,790,791,792", ejercicio)
         Dim intDeterioroResultadoInmovilizado As Integer
         If dtCuentas.Rows.Count <> 0 Then
             With exHoja

@@ -399,7 +399,7 @@ Partial Module modRegistroLibros
         bgwLegalizacion.ReportProgress(83)
 
         '11. Deterioro y resultado por enajenaciones del inmovilizdo.
-        tbDatos = sqlPyg("670,671,672,690,691,692,770,771,772,791,792", ejercicio)
+        tbDatos = sqlPyg("670,671,672,690,691,692,770,771,772,790,791,792", ejercicio)
         If tbDatos.Rows.Count <> 0 Then
             With exHoja
                 fila = fila + 1
