@@ -57,6 +57,9 @@ Partial Module modIngresos
                     rDoc.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation, "Aviso")
+                    rDoc.Close()
+                    If File.Exists(carpetaDatos() & "\firmaCliente") Then File.Delete(carpetaDatos() & "\firmaCliente")
+                    Exit Sub
                 End Try
                 Dim targetTabla As New ProcessStartInfo(ruta)
                 ' Shell execute opens the PDF in the program associated with the file type.

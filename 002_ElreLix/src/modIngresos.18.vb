@@ -55,6 +55,8 @@ Partial Module modIngresos
                     ' a viewer.
                     MsgBox(ex.Message, vbApplicationModal)
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation, "Aviso")
+                    rptDocumento.Close()
+                    Exit Sub
                 End Try
                 Dim p As New Process()
                 p.StartInfo.CreateNoWindow = False

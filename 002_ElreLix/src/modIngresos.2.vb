@@ -57,6 +57,8 @@ Partial Module modIngresos
                     reporte.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation, "Aviso")
+                    reporte.Close()
+                    Exit Sub
                 End Try
                 Dim lanzarHtml As New Process
                 lanzarHtml.StartInfo.CreateNoWindow = False
@@ -106,6 +108,8 @@ Partial Module modIngresos
                     reporte.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation, "Aviso")
+                    reporte.Close()
+                    Exit Sub
                 End Try
                 Dim lanzarHtml As New Process
                 lanzarHtml.StartInfo.CreateNoWindow = False
@@ -269,6 +273,8 @@ Partial Module modIngresos
                     reporte.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation, "Aviso")
+                    reporte.Close()
+                    Exit Sub
                 End Try
                 Dim lanzarHtml As New Process
                 lanzarHtml.StartInfo.CreateNoWindow = False

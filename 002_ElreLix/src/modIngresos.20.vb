@@ -62,6 +62,8 @@ Partial Module modIngresos
                     informe.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", MsgBoxStyle.Information, "Aviso")
+                    informe.Close()
+                    Exit Sub
                 End Try
                 Dim p As Process
                 p = New Process()

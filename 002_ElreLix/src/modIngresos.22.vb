@@ -84,6 +84,8 @@ Partial Module modIngresos
                     oInforme.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", MsgBoxStyle.Information, "Aviso")
+                    oInforme.Close()
+                    Exit Sub
                 End Try
                 Dim proceso As New Process()
                 proceso.StartInfo.CreateNoWindow = False
@@ -163,6 +165,8 @@ Partial Module modIngresos
                     oInforme.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", MsgBoxStyle.Information, "Aviso")
+                    oInforme.Close()
+                    Exit Sub
                 End Try
                 Dim proceso As New Process()
                 proceso.StartInfo.CreateNoWindow = False
@@ -373,6 +377,8 @@ Partial Module modIngresos
                     oInforme.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", MsgBoxStyle.Information, "Aviso")
+                    oInforme.Close()
+                    Exit Sub
                 End Try
                 Dim proceso As New Process()
                 proceso.StartInfo.CreateNoWindow = False
@@ -445,6 +451,8 @@ Partial Module modIngresos
                     oInforme.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", MsgBoxStyle.Information, "Aviso")
+                    oInforme.Close()
+                    Exit Sub
                 End Try
                 Dim proceso As New Process()
                 proceso.StartInfo.CreateNoWindow = False
@@ -516,6 +524,8 @@ Partial Module modIngresos
                     oInforme.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", MsgBoxStyle.Information, "Aviso")
+                    oInforme.Close()
+                    Exit Sub
                 End Try
                 Dim proceso As New Process()
                 proceso.StartInfo.CreateNoWindow = False

@@ -72,9 +72,11 @@ Partial Module modIngresos
 
 
                 Catch e As Exception
-                    ' The export fails when a viewer still holds this same file open. The process
-                    ' below still starts, opening whatever file is left at that path.
+                    ' The export fails when a viewer still holds this same file open. The report is
+                    ' then closed and nothing is opened.
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation, "Aviso")
+                    rpt.Close()
+                    Exit Sub
                 End Try
 
                 pr = New Process()

@@ -57,10 +57,11 @@ Partial Module modIngresos
                     documento.Export()
 
                 Catch ex As Exception
-                    ' A failed export, usually because the viewer still holds the same file, only
-                    ' shows this notice; the viewer below still opens whatever file already sits
-                    ' at ruta.
+                    ' A failed export, usually because the viewer still holds the same file, shows
+                    ' this notice, closes the report and opens nothing.
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation + vbOKOnly, "Aviso")
+                    documento.Close()
+                    Exit Sub
                 End Try
 
 

@@ -52,9 +52,10 @@ Partial Module modIngresos
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", MsgBoxStyle.Information,
                            "Aviso")
+                    report.Close()
+                    Exit Sub
                 End Try
-                ' This runs even when the export failed, so whatever file is already at ruta gets
-                ' opened.
+                ' This runs only after a successful export, so the file at ruta is the new one.
                 Dim pr As New Process
                 pr.StartInfo.CreateNoWindow = False
                 pr.StartInfo.FileName = ruta

@@ -56,6 +56,8 @@ Partial Module modIngresos
                     documento.Export()
                 Catch ex As Exception 'Por si el documento esta abierto, que no genere una aplicacion de errores
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation + vbOKOnly, "Aviso")
+                    documento.Close()
+                    Exit Sub
                 End Try
 
                 Dim proceso As New Process 'Declaramos el proceso

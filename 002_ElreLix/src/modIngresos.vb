@@ -59,6 +59,8 @@ Partial Module modIngresos
                     informe.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", MsgBoxStyle.Information, "Aviso")
+                    informe.Close()
+                    Exit Sub
                 End Try
                 Dim visor As New Process
                 With visor
@@ -231,6 +233,8 @@ Partial Module modIngresos
                     informe.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", MsgBoxStyle.Information, "Aviso")
+                    informe.Close()
+                    Exit Sub
                 End Try
                 Dim visor As New Process
                 With visor

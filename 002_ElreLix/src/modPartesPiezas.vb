@@ -68,6 +68,8 @@ Module modPartesPiezas
                     Informe.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation + vbOKOnly, "Aviso")
+                    Informe.Close()
+                    Exit Sub
                 End Try
 
                 Dim documento As New Process()
