@@ -461,7 +461,7 @@ Public Class frmSoporteIngresosFacturas
                 ' index.
                 lvListado.Items.Add(filtrado.Rows(i).Item("id"))
                 lvListado.Items(i).SubItems.Add(filtrado.Rows(i).Item("fecha"))
-                lvListado.Items(i).SubItems.Add(filtrado.Rows(i).Item("documento"))
+                lvListado.Items(i).SubItems.Add(filtrado.Rows(i).Item("documento").ToString())
                 lvListado.Items(i).SubItems.Add(filtrado.Rows(i).Item("concepto"))
                 lvListado.Items(i).SubItems.Add(filtrado.Rows(i).Item("cif") & "  " & filtrado.Rows(i).Item("sujeto"))
 
@@ -568,6 +568,12 @@ Public Class frmSoporteIngresosFacturas
             ' Scrolls to the last entry. The Count > 0 check above keeps the index valid.
             lvListado.Items.Item(lvListado.Items.Count - 1).EnsureVisible()
 
+        Else
+            txtTotalBases.Text = FormatNumber(totalImporte)
+            txtTotalIvas.Text = FormatNumber(totalIva)
+            txtTotalRecargos.Text = FormatNumber(totalRe)
+            txtTotalretenciones.Text = FormatNumber(totalRet)
+            txtTotalTotales.Text = FormatNumber(totalImporte + totalIva + totalRe + totalRet)
         End If
     End Sub
 

@@ -174,6 +174,32 @@ Public Class ContabilidadTests
         End Using
     End Sub
 
+    ' Soporte de ingresos: tras listar una factura emitida de 121, un periodo sin facturas deja el
+    ' total a cero.
+    <Fact>
+    Public Sub SoporteDeIngresosSinFacturasEnElPeriodoDejaElTotalACero()
+        Preparar("soporte56", 1857, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '70000000', 'Ventas')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, idsujeto, idactividad) VALUES (1, '2026-03-04', 'Fact. Expedida', 2, 1857)",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, iva, re, ret, basecalculo, idsubcuenta) VALUES (1, 0, 'F', -100, 21, 0, 0, 1, 1)")
+        Dim filas As New List(Of String)
+        EnSta(Sub()
+                  Miembro(Forms("frmPrincipal"), "lbId").Text = "1857"
+                  Using frm As Form = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmSoporteIngresosFacturas")), Form)
+                      Miembro(frm, "udEjercicio").Value = 2026
+                      Miembro(frm, "opNumero").Checked = True
+                      Miembro(frm, "txtDesdeFecha").Text = "01/01"
+                      Miembro(frm, "txtHastaFecha").Text = "31/12"
+                      Llamar(frm, "cargarActividades")
+                      Llamar(frm, "cargarListado")
+                      filas.Add(Miembro(frm, "txtTotalTotales").Text)
+                      Miembro(frm, "txtDesdeFecha").Text = "01/06"
+                      Llamar(frm, "cargarListado")
+                      filas.Add(Miembro(frm, "txtTotalTotales").Text)
+                  End Using
+              End Sub)
+        Assert.Equal({"121,00", "0,00"}, filas)
+    End Sub
+
     ' Una compra a un profesional (21 % de IVA y 15 % de retención) y una venta al 21 %, escritas en
     ' el formulario de impuestos desde su libro solo con el total: cuadran y llevan sus modelos.
     <Fact>
