@@ -39,9 +39,11 @@ Public Class frmSoporteIngresosRecibo
 
         For i As Integer = 0 To lvCobros.Items.Count - 1
             ' A saved row whose date is blank was emptied by btnEliminarCobro_Click, so its ledger
-            ' line is deleted here instead of being updated.
+            ' entry is deleted here instead of being updated.
             If lvCobros.Items(i).Text <> "" And lvCobros.Items(i).SubItems(2).Text = "" Then
-                execSql("DELETE FROM cont_apuntes WHERE id=" & lvCobros.Items(i).Text & "", bdEmpresaServer)
+                Dim idAsientoBorrado As Integer = consultar("SELECT idasiento FROM cont_apuntes WHERE id=" & lvCobros.Items(i).Text & "", bdEmpresaServer).Rows(0).Item("idasiento")
+                execSql("DELETE FROM cont_apuntes WHERE idasiento=" + idAsientoBorrado.ToString, bdEmpresaServer)
+                execSql("DELETE FROM cont_asientos WHERE id=" + idAsientoBorrado.ToString, bdEmpresaServer)
                 Continue For
             End If
             Dim idActividad As Integer = lbIdActividad.Text
@@ -50,18 +52,21 @@ Public Class frmSoporteIngresosRecibo
             Dim concepto As String = ("COBRO N/FACTURA " + txtNumero.Text.Trim + " " + lbCliente.Text).Replace("'", "''")
             Dim importe As Double = lvCobros.Items(i).SubItems(3).Text
 
-            execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, orden, idusuario, registro) VALUES ( '" + fecha + "', '', 0, " + idActividad.ToString + ", 1, " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "') ", bdEmpresaServer)
-            ' Takes the highest entry id for the active user as the entry just inserted. This
-            ' holds only while that user inserts no other entry in between.
-            Dim idAsiento As Integer = consultar("SELECT Max(cont_asientos.id) AS MaxDeid FROM cont_asientos WHERE idusuario=" & RWUSUARIOACTIVO("id") & "", bdEmpresaServer).Rows(0).Item("MaxDeid")
             If lvCobros.Items(i).Text = "" Then
+                execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, orden, idusuario, registro) VALUES ( '" + fecha + "', '', 0, " + idActividad.ToString + ", 1, " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "') ", bdEmpresaServer)
+                ' Takes the highest entry id for the active user as the entry just inserted. This
+                ' holds only while that user inserts no other entry in between.
+                Dim idAsiento As Integer = consultar("SELECT Max(cont_asientos.id) AS MaxDeid FROM cont_asientos WHERE idusuario=" & RWUSUARIOACTIVO("id") & "", bdEmpresaServer).Rows(0).Item("MaxDeid")
                 ' A new payment is posted as two lines: the invoice's own subaccount gets the
                 ' negated amount and the conciliation id, and 570 gets the positive amount with no
                 ' conciliation.
-                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta,  concepto, importe, idcontejo) VALUES (" + idAsiento.ToString + ", " + IdCuentaBanco.ToString + ",  '" + concepto + "', '" + formatoDecimalDb(-importe) + "', " + Conciliado.ToString + ") ", bdEmpresaServer)
+                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta,  concepto, importe, idcontejo) VALUES (" + idAsiento.ToString + ", " + IdCuentaBanco.ToString + ",  '" + concepto + "', '" + formatoDecimalDb(-importe) + "', " + lbid.Text + ") ", bdEmpresaServer)
                 execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta,  concepto, importe, idcontejo) VALUES (" + idAsiento.ToString + ", " + IdCuenta3430.ToString + ",  '" + concepto + "', '" + formatoDecimalDb(importe) + "', 0) ", bdEmpresaServer)
             Else
-                execSql("UPDATE cont_apuntes SET  importe='" + formatoDecimalDb(importe) + "', idcontejo=" + Conciliado.ToString + " WHERE id=" & lvCobros.Items(i).Text & "", bdEmpresaServer)
+                Dim idAsientoCobro As Integer = consultar("SELECT idasiento FROM cont_apuntes WHERE id=" & lvCobros.Items(i).Text & "", bdEmpresaServer).Rows(0).Item("idasiento")
+                execSql("UPDATE cont_asientos SET fecha='" + fecha + "' WHERE id=" + idAsientoCobro.ToString, bdEmpresaServer)
+                execSql("UPDATE cont_apuntes SET  importe='" + formatoDecimalDb(-importe) + "', idcontejo=" + lbid.Text + " WHERE id=" & lvCobros.Items(i).Text & "", bdEmpresaServer)
+                execSql("UPDATE cont_apuntes SET importe='" + formatoDecimalDb(importe) + "' WHERE idasiento=" + idAsientoCobro.ToString + " AND idsubcuenta=" + IdCuenta3430.ToString, bdEmpresaServer)
             End If
         Next
     End Sub
@@ -250,10 +255,10 @@ Public Class frmSoporteIngresosRecibo
         Dim fila As Integer = lvCobros.SelectedIndices(0)
         Dim Ffuente As String = lvCobros.Items(fila).SubItems(1).Text
         Dim fecha As String = lvCobros.Items(fila).SubItems(2).Text
-        Dim importe As Double = lvCobros.Items(fila).SubItems(3).Text
 
         ' Only cash rows can be edited. Any other row is ignored without a message.
         If Ffuente = "CAJA, EUROS" Then
+            Dim importe As Double = lvCobros.Items(fila).SubItems(3).Text
             btnAñadirCobro.Visible = False
             btnModificarCobro.Visible = False
             btnEliminarCobro.Visible = False
@@ -290,10 +295,6 @@ Public Class frmSoporteIngresosRecibo
             Exit Sub
         End If
 
-        ' Set before the 570 check, so the ledger is written on close even if this save is
-        ' abandoned.
-        contabilizarCobros = True
-
         If lbFila.Text = "" Then
             Dim subcuenta As String = formatoCuentaContable("570")
             If consultar("SELECT * FROM cont_subcuentas WHERE subcuenta='" & subcuenta & "'", bdEmpresaServer).Rows.Count = 0 Then
@@ -316,12 +317,15 @@ Public Class frmSoporteIngresosRecibo
             lvCobros.Items(fila).SubItems.Add(FormatNumber(txtImporteCobro.Text))
         Else
             With lvCobros
-                Dim fila = lbFila.Text
+                Dim fila As Integer = lbFila.Text
                 .Items(fila).SubItems.Item(1).Text = txtFuenteCobro.Text
                 .Items(fila).SubItems.Item(2).Text = txtFechaCobro.Text
                 .Items(fila).SubItems.Item(3).Text = FormatNumber(txtImporteCobro.Text)
             End With
         End If
+
+        ' Set once the row is in the list, so the ledger is written on close.
+        contabilizarCobros = True
 
         btnAñadirCobro.Visible = True
             btnModificarCobro.Visible = True
@@ -380,12 +384,12 @@ Public Class frmSoporteIngresosRecibo
     End Sub
 
     ''' <summary>
-    ''' Enter saves the payment. A period is replaced with a comma, the decimal separator the
+    ''' Enter saves the payment being edited. A period is replaced with a comma, the decimal separator the
     ''' amounts are shown with. Other characters outside digits, separators, minus and backspace are
     ''' blanked.
     ''' </summary>
     Private Sub txtImporteCobro_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtImporte.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = Chr(13) And pnEditarCobro.Visible Then
             gravarCobro()
             e.Handled = True
         End If

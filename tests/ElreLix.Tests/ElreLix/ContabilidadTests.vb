@@ -589,6 +589,37 @@ Public Class ContabilidadTests
         Assert.Equal({"Caja", "Banco"}, fuentes)
     End Sub
 
+    ' Soporte de ingresos: una factura emitida de 121 cobrada en parte por caja (50), y el cobro
+    ' corregido luego a 60: sigue en el recibo al abrirlo de nuevo, y su asiento cuadra.
+    <Fact>
+    Public Sub CobroParcialPorCajaSigueEnElReciboYSuAsientoCuadra()
+        Preparar("recibo56", 1856, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '43000002', 'Vins de Loire'), (2, '57000000', 'CAJA, EUROS')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, idsujeto, documento, idactividad) VALUES (1, '2026-02-10', 'Fact. Expedida', 2, 'F-1', 1856)",
+                 "INSERT INTO cont_apuntes (id, idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 1, 0, 'F-1', 121, 1)")
+        Dim cobros As New List(Of String)
+        EnSta(Sub()
+                  For Each cobro In {"50", "60"}
+                      Dim frm As Form = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmSoporteIngresosRecibo")), Form)
+                      frm.Show()
+                      Miembro(frm, "lbid").Text = "1"
+                      Llamar(frm, "cargarRecibo")
+                      Dim lista = DirectCast(Miembro(frm, "lvCobros"), ListView)
+                      cobros.AddRange(lista.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(3).Text))
+                      If lista.Items.Count = 0 Then
+                          Llamar(frm, "btnAñadirCobro_Click", Nothing, EventArgs.Empty)
+                      Else
+                          lista.Items(0).Selected = True
+                          Llamar(frm, "modificarCobro")
+                      End If
+                      Miembro(frm, "txtImporteCobro").Text = cobro
+                      Llamar(frm, "gravarCobro")
+                      Llamar(frm, "frmEditarRecibo_FormClosing", Nothing, New FormClosingEventArgs(CloseReason.UserClosing, False))
+                  Next
+              End Sub)
+        Assert.Equal({"50,00"}, cobros)
+        Assert.Equal("2 asientos: -60 1,60 0", Consulta("SELECT COUNT(*) FROM cont_asientos").Rows(0)(0) & " asientos: " & String.Join(",", Consulta("SELECT CONCAT(ROUND(importe), ' ', idcontejo) FROM cont_apuntes WHERE idasiento<>1 ORDER BY id").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())))
+    End Sub
+
     ' La compra al profesional por el total (1.060), con el total cambiado luego a 1.100 sin
     ' recalcular las líneas: el descuadre de -40 se avisa y el asiento no se guarda.
     <Fact>
