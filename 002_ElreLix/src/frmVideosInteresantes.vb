@@ -107,6 +107,10 @@ VALUES ('" & escaparSql(txtTitulo.Text) & "', '" & escaparSql(txtUrl.Text) & "')
             Dim contenido As String = "{""tipo"":""aviso"",""destino"":""videos interesantes""}"
 
             enviarNotificacionesPush(0, False, "Videos interesantes", mensaje, contenido)
+
+            For Each fila As DataRow In dtDatos.Rows
+                execSql("UPDATE videos_interesantes SET notificadoPush=1 WHERE id=@p0", bdComunServer, fila.Item("id"))
+            Next
         End If
 
         Me.Dispose()
