@@ -14,6 +14,7 @@ Module modActualizaciones
 
     Public Function BuscarNuevaActualizacion(versionActual As String, fichero As String) As String
         Dim nombrearchivo As String = ""
+        Dim versionMayor As Double = 0
         Using Sftp As New SftpClient(servidor, puerto, usuario, contraseña)
 
         Try
@@ -21,8 +22,9 @@ Module modActualizaciones
 
             For Each archivo As SftpFile In Sftp.ListDirectory(DIRECTORIOACTUALIZACIONES)
                 Dim idioma As String() = archivo.Name.Split("_")
-                If archivo.Name.Replace("_" & idioma(idioma.Length - 1), "") = fichero AndAlso CDbl(versionActual.Replace("Version: ", "")) < CDbl(idioma(idioma.Length - 1)) Then
+                If archivo.Name.Replace("_" & idioma(idioma.Length - 1), "") = fichero AndAlso CDbl(versionActual.Replace("Version: ", "")) < CDbl(idioma(idioma.Length - 1)) AndAlso (nombrearchivo = "" OrElse CDbl(idioma(idioma.Length - 1)) > versionMayor) Then
                     nombrearchivo = archivo.Name
+                    versionMayor = CDbl(idioma(idioma.Length - 1))
                 End If
             Next
             Sftp.Disconnect()
