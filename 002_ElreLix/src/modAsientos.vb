@@ -427,6 +427,7 @@ ORDER BY cont_subcuentas.subcuenta;
         Dim x_Libro As Excel.Workbook
         Dim x_Hoja As Excel.Worksheet
         x_Aplicacion = CrearExcel()
+        Try
         x_Aplicacion.Visible = False
         x_Libro = x_Aplicacion.Workbooks.Add
         x_Hoja = x_Libro.Worksheets(1)
@@ -518,11 +519,12 @@ ORDER BY cont_subcuentas.subcuenta;
         Next
         Dim direccion As String = directorio & "\" & "sub.csv"
         x_Libro.SaveAs(direccion, Excel.XlFileFormat.xlCSV, Local:=True)
-
+        Finally
+        If x_Libro IsNot Nothing Then x_Libro.Close(False)
         x_Aplicacion.Quit()
 
-        Marshal.ReleaseComObject(x_Hoja)
-        Marshal.ReleaseComObject(x_Libro)
+        If x_Hoja IsNot Nothing Then Marshal.ReleaseComObject(x_Hoja)
+        If x_Libro IsNot Nothing Then Marshal.ReleaseComObject(x_Libro)
         Marshal.ReleaseComObject(x_Aplicacion)
 
         x_Hoja = Nothing
@@ -531,6 +533,7 @@ ORDER BY cont_subcuentas.subcuenta;
 
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        End Try
 
     End Sub
 
