@@ -435,6 +435,8 @@ Public Class frmRendimientosCapital
         ' InputBox returns an empty string on Cancel, so Cancel leaves without changes.
         Dim texto As String = InputBox("Líquido que debe cobrar el perceptor:", "Calcular desde el líquido", txtLiquido.Text)
         If texto.Trim() = "" Then Exit Sub
+        ' As in leerImporte, a dot not followed by exactly three characters is the decimal mark.
+        If Not texto.Contains(",") AndAlso texto.Trim().Length - texto.Trim().LastIndexOf("."c) <> 4 Then texto = texto.Replace(".", ",")
         Dim liquido As Decimal
         If Not Decimal.TryParse(texto, Globalization.NumberStyles.Number, es, liquido) OrElse liquido <= 0 Then
             MsgBox("Importe no válido.", vbExclamation, "Aviso")
