@@ -327,9 +327,9 @@ Public Class frmEditarPerceptor
             Exit Sub
         End If
         Dim porcentaje As Decimal
-        ' The rate is parsed with Spanish culture, so "19,5" means 19.5. Zero is allowed, and 100
-        ' or more is rejected.
-        If Not Decimal.TryParse(txtPorcentaje.Text, NumberStyles.Number, es, porcentaje) OrElse
+        ' The rate is parsed with Spanish culture, with a dot read as the decimal mark, so "19,5"
+        ' and "19.5" mean 19.5. Zero is allowed, and 100 or more is rejected.
+        If Not Decimal.TryParse(txtPorcentaje.Text.Replace(".", ","), NumberStyles.Number, es, porcentaje) OrElse
        porcentaje < 0 OrElse porcentaje >= 100 Then
             tbPerceptor.SelectedTab = tpFiscal
             MsgBox("El porcentaje de retención no es válido.", MsgBoxStyle.Information, "Aviso")
