@@ -171,9 +171,9 @@ Module modEjecucionTareaExternos
         Dim unidades As Double = 0, precio As Double = 0, total As Double = 0
         ' An empty box counts as 0, so a partial entry shows a total of 0.
         If frmEjecucionProyectoEditarTarea.txtUdExterno.Text <> "" Then _
-        unidades = frmEjecucionProyectoEditarTarea.txtUdExterno.Text
+        Double.TryParse(frmEjecucionProyectoEditarTarea.txtUdExterno.Text, unidades)
         If frmEjecucionProyectoEditarTarea.txtPrecioExterno.Text <> "" Then _
-        precio = frmEjecucionProyectoEditarTarea.txtPrecioExterno.Text
+        Double.TryParse(frmEjecucionProyectoEditarTarea.txtPrecioExterno.Text, precio)
         total = unidades * precio
         frmEjecucionProyectoEditarTarea.txtTotalExterno.Text = FormatNumber(total)
     End Sub

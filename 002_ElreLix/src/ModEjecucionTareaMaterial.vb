@@ -205,9 +205,9 @@ Module modEjecucionTareaMaterial
         Dim unidades As Double = 0, precio As Double = 0, total As Double = 0
         ' An empty box counts as 0. E.g. 3 units at 12,50 gives 37,50.
         If frmEjecucionProyectoEditarTarea.txtUdsMaterial.Text <> "" Then _
-        unidades = frmEjecucionProyectoEditarTarea.txtUdsMaterial.Text
+        Double.TryParse(frmEjecucionProyectoEditarTarea.txtUdsMaterial.Text, unidades)
         If frmEjecucionProyectoEditarTarea.txtPrecioMaterial.Text <> "" Then _
-        precio = frmEjecucionProyectoEditarTarea.txtPrecioMaterial.Text
+        Double.TryParse(frmEjecucionProyectoEditarTarea.txtPrecioMaterial.Text, precio)
         total = unidades * precio
         frmEjecucionProyectoEditarTarea.txtTotalMaterial.Text = FormatNumber(total)
     End Sub

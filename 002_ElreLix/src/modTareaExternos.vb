@@ -179,11 +179,11 @@ Module modTareaExternos
         ' Empty fields count as 0, so the line total updates while only one field is filled.
         Dim ud As Double = 0
         If frmProyectoEditarTarea.txtUdExterno.Text <> "" Then
-            ud = frmProyectoEditarTarea.txtUdExterno.Text
+            Double.TryParse(frmProyectoEditarTarea.txtUdExterno.Text, ud)
         End If
         Dim precio As Double = 0
         If frmProyectoEditarTarea.txtPrecioExterno.Text <> "" Then
-            precio = frmProyectoEditarTarea.txtPrecioExterno.Text
+            Double.TryParse(frmProyectoEditarTarea.txtPrecioExterno.Text, precio)
         End If
         Dim total As Double = ud * precio
         frmProyectoEditarTarea.txtTotalExterno.Text = FormatNumber(total)

@@ -176,11 +176,11 @@ Module modTareaMaterial
     Private Sub calcularPartidaMaterial()
         Dim ud As Double = 0
         If frmProyectoEditarTarea.txtUdsMaterial.Text <> "" Then
-            ud = frmProyectoEditarTarea.txtUdsMaterial.Text
+            Double.TryParse(frmProyectoEditarTarea.txtUdsMaterial.Text, ud)
         End If
         Dim precio As Double = 0
         If frmProyectoEditarTarea.txtPrecioMaterial.Text <> "" Then
-            precio = frmProyectoEditarTarea.txtPrecioMaterial.Text
+            Double.TryParse(frmProyectoEditarTarea.txtPrecioMaterial.Text, precio)
         End If
         Dim total As Double = ud * precio
 

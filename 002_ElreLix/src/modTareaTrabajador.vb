@@ -40,11 +40,11 @@ Module modTareaTrabajador
         Dim uds As Double = 0
         ' Empty boxes count as zero, so the total updates while either box is still blank.
         If frmProyectoEditarTarea.txtUdsTrabajador.Text <> "" Then
-            uds = frmProyectoEditarTarea.txtUdsTrabajador.Text
+            Double.TryParse(frmProyectoEditarTarea.txtUdsTrabajador.Text, uds)
         End If
         Dim precio As Double = 0
         If frmProyectoEditarTarea.txtPrecioTrabajador.Text <> "" Then
-            precio = frmProyectoEditarTarea.txtPrecioTrabajador.Text
+            Double.TryParse(frmProyectoEditarTarea.txtPrecioTrabajador.Text, precio)
         End If
         Dim total As Double = uds * precio
         frmProyectoEditarTarea.txtTotalTrabajador.Text = FormatNumber(total)
