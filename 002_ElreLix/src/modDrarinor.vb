@@ -381,6 +381,7 @@ Module modDrarinor
                     doc.Export()
                 Catch ex As Exception
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", MsgBoxStyle.Information, "Aviso")
+                    Exit Sub
                 End Try
 
                 Dim procInforme As Process = New Process()
