@@ -126,7 +126,7 @@ Public Class frmListadoNominas
             Next
 
         Catch ex As Exception
-
+            MsgBox(ex.Message, vbExclamation, "Aviso")
         End Try
     End Sub
 
@@ -190,6 +190,11 @@ Public Class frmListadoNominas
     End Sub
 
     Sub eliminarCompra()
+        If lvListado.SelectedItems.Count = 0 Then
+            MsgBox("Seleccione la nomina que quiere eliminar", vbInformation, "Aviso")
+            Exit Sub
+        End If
+        lbid.Text = lvListado.SelectedItems(0).Text
         If MsgBox("¿Seguro que deseas eliminar la nomina seleccionada?", vbYesNo + vbQuestion, "Pregunta") = vbYes Then
             execSql("DELETE FROM rrhh_nominas WHERE id=" & lbid.Text & "", bdEmpresaServer)
             execSql("DELETE FROM cont_asientos WHERE idorigen=" & lbid.Text & " And origen='Nomina'", bdEmpresaServer)

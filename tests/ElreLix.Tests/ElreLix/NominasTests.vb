@@ -166,6 +166,36 @@ Public Class NominasTests
         Assert.Equal({"4650 -1535.77", "4751 -311.40", "4760 -896.00", "6400 2000.00", "6420 743.17"}, t.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToArray())
     End Sub
 
+    ' En el listado de nóminas, tras un clic en la primera, la segunda elegida con las flechas y
+    ' borrada con «Sí»: se borra la segunda, no la pulsada antes.
+    <Fact>
+    Public Sub NominaElegidaConFlechasEsLaQueSeBorra()
+        empresaConNominas()
+        PruebasBd.Sql("INSERT INTO rrhh_nominas (id, idobrero, fecha, liquidoPercibir, totalDevengado, tributacionIrpf, totalTc1, seguridadSocialEmpresa, idactividad) VALUES (1, 1, '2026-02-28', 1500, 2000, 300, 900, 700, 0), (2, 1, '2026-03-31', 1500, 2000, 300, 900, 700, 0)")
+        PruebasBd.EnSta(Sub()
+                            Dim frm = formulario("frmListadoNominas")
+                            DirectCast(miembro(frm, "udEjercicio"), Windows.Forms.NumericUpDown).Value = 2026
+                            ejecutar(frm, "cargarListado")
+                            Dim lv = DirectCast(miembro(frm, "lvListado"), Windows.Forms.ListView)
+                            Dim h = lv.Handle
+                            lv.Items(0).Selected = True
+                            Llamar(frm, "lvListado_Click", lv, EventArgs.Empty)
+                            lv.Items(0).Selected = False
+                            lv.Items(1).Selected = True
+                            Using t As New Windows.Forms.Timer With {.Interval = 100}
+                                AddHandler t.Tick, Sub()
+                                                       For Each m In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(x) x.GetType().Name = "MessageBoxForm").ToArray()
+                                                           m.DialogResult = Windows.Forms.DialogResult.Yes
+                                                       Next
+                                                   End Sub
+                                t.Start()
+                                ejecutar(frm, "eliminarCompra")
+                            End Using
+                            DirectCast(frm, IDisposable).Dispose()
+                        End Sub)
+        Assert.Equal({1}, DirectCast(Llamar("modConexionServer", "consultar", "SELECT id FROM rrhh_nominas", PruebasBd.Usuario & "_god_emp_pruebas_nominas"), DataTable).Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))).ToArray())
+    End Sub
+
     Private Shared Function nomina(salario As Decimal, duracion As DuracionContrato) As ResultadoNomina
         Dim d As New DatosNomina With {.Anio = 2026, .Mes = 3, .TipoIRPF = 12D}
         d.Contrato = New DatosContrato With {.GrupoCotizacion = 7, .Duracion = duracion, .TipoAtIT = 1.5D, .TipoAtIMS = 1D, .FechaAlta = New Date(2020, 1, 1)}
