@@ -129,6 +129,7 @@ Public Class frmListadoObreros
 
             Case "editarJornada"
                 Dim linea As Integer
+                If lvListado.SelectedIndices.Count = 0 Then Exit Sub
                 linea = lvListado.SelectedIndices(0)
                 With frmEditarJornadaTrabajadores
                     .lbidTrabajdor.Text = lvListado.Items(linea).Text
@@ -139,6 +140,7 @@ Public Class frmListadoObreros
 
             Case "editarCurso"
                 Dim linea As Integer
+                If lvListado.SelectedIndices.Count = 0 Then Exit Sub
                 linea = lvListado.SelectedIndices(0)
                 With frmEditarCurso.lvDocentes
                     Dim linea1 As Integer
@@ -247,7 +249,7 @@ Public Class frmListadoObreros
             With frmRegistroJornadaObrero
 
                 .txtMes.Text = StrConv(Format(Date.Now.AddMonths(-1), "MMMM"), vbProperCase)
-                .udEjercicio.Value = Date.Now.Year
+                .udEjercicio.Value = Date.Now.AddMonths(-1).Year
                 .lbIdObrero.Text = lvListado.SelectedItems(0).Text
                 .ShowDialog()
 
