@@ -76,7 +76,7 @@ Public Class frmListadoParteTrabajoPiezas
         txtObreros.Text = "Todos"
     End Sub
 
-    Private Sub lvListado_Click(sender As Object, e As System.EventArgs) Handles lvListado.Click
+    Private Sub lvListado_Click(sender As Object, e As System.EventArgs) Handles lvListado.Click, lvListado.SelectedIndexChanged
         If lvListado.SelectedItems.Count = 0 Then Exit Sub
         lbid.Text = lvListado.SelectedItems(0).Text
     End Sub
@@ -104,7 +104,7 @@ Public Class frmListadoParteTrabajoPiezas
         eliminarpresupuesto()
     End Sub
     Public Sub eliminarpresupuesto()
-        If MsgBox("¿Seguro que deseas eliminar el Parte de trabajo seleccionado?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Pregunta") = vbYes Then
+        If lbid.Text <> "" AndAlso MsgBox("¿Seguro que deseas eliminar el Parte de trabajo seleccionado?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Pregunta") = vbYes Then
             execSql("DELETE FROM ing_partestrabajo WHERE id=" & lbid.Text & "", bdEmpresaServer)
             lbid.Text = ""
         End If

@@ -618,6 +618,24 @@ Public Class HospedajeTallerTests
         Assert.Equal("99||True|" & FormatNumber(1.5), linea)
     End Sub
 
+    ' En el listado de partes de piezas, el segundo parte elegido con las flechas (sin clic) y
+    ' borrado con «Sí»: se borra ese, no el primero que el listado deja preseleccionado.
+    <Fact>
+    Public Sub ParteDePiezasElegidoConFlechasEsElQueSeBorra()
+        empresa("ing_listadopartespiezas")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO ing_partestrabajo (id, fecha, numero, idobrero) VALUES (1, CURDATE(), '1', 3), (2, CURDATE(), '2', 3)")
+        PruebasBd.Sql("INSERT INTO ing_partestrabajopiezas (idparte, idpieza, cantidad, total) VALUES (1, 1, 1, 1), (2, 1, 1, 1)")
+        EnSta(Sub()
+                  Dim f As New ElreLix.frmListadoParteTrabajoPiezas
+                  f.Show()
+                  C(Of ListView)(f, "lvListado").Items(1).Selected = True
+                  Dialogo("MessageBoxForm", Sub(m) m.DialogResult = DialogResult.Yes, Sub() Llamar(f, "eliminarpresupuesto"))
+                  f.Dispose()
+              End Sub)
+        Assert.Equal({"1"}, Filas("SELECT numero FROM ing_partestrabajo"))
+    End Sub
+
     ' Una ejecución guardada que aún no tiene tareas se abre desde su listado, con su nombre y su
     ' coste total a cero.
     <Fact>
