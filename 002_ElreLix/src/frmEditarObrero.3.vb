@@ -514,10 +514,10 @@ Partial Public Class frmEditarObrero
 
     Private Sub btnRegistroJornada_Click(sender As Object, e As EventArgs) Handles btnRegistroJornada.Click
         With frmRegistroJornadaObrero
-            ' Opens on the previous month's name in the current culture, proper-cased, with the
-            ' current year.
+            ' Opens on the previous month's name in the current culture, proper-cased, with that
+            ' month's year.
             .txtMes.Text = StrConv(Format(Date.Now.AddMonths(-1), "MMMM"), VbStrConv.ProperCase)
-            .udEjercicio.Value = Date.Now.Year
+            .udEjercicio.Value = Date.Now.AddMonths(-1).Year
             .lbIdObrero.Text = lbid.Text
             .ShowDialog()
         End With
