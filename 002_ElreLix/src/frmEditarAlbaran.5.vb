@@ -320,7 +320,7 @@ Partial Public Class frmEditarAlbaran
         cargarCobros()
     End Sub
     Private Sub lvCobros_Click(sender As System.Object, e As System.EventArgs) Handles lvCobros.Click
-        lbidCobro.Text = lvCobros.SelectedItems(0).Text
+        If lvCobros.SelectedItems.Count > 0 Then lbidCobro.Text = lvCobros.SelectedItems(0).Text
     End Sub
     Private Sub lvCobros_DoubleClick(sender As Object, e As System.EventArgs) Handles lvCobros.DoubleClick
         modificarCobro()

@@ -519,7 +519,7 @@ Public Class frmEditarAlbaranPiezas
         Me.Dispose()
     End Sub
     Private Sub lvListado_Click(sender As System.Object, e As System.EventArgs) Handles lvListado.Click
-        lbFilaPartida.Text = lvListado.SelectedItems(0).Text
+        If lvListado.SelectedItems.Count > 0 Then lbFilaPartida.Text = lvListado.SelectedItems(0).Text
     End Sub
     Private Sub btnEliminarPartida_Click(sender As System.Object, e As System.EventArgs) Handles btnEliminarPartida.Click
         eliminarPartida()

@@ -93,7 +93,7 @@ Partial Public Class frmEditarFactura
     End Sub
 
     Private Sub lvListado_Click(sender As Object, e As EventArgs) Handles lvListado.Click
-        lbidpartida.Text = lvListado.SelectedItems(0).Text
+        If lvListado.SelectedItems.Count > 0 Then lbidpartida.Text = lvListado.SelectedItems(0).Text
     End Sub
 
     Private Sub btnEliminarPartida_Click(sender As Object, e As EventArgs) Handles btnEliminarPartida.Click

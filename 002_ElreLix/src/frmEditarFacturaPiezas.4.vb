@@ -87,7 +87,7 @@ Partial Public Class frmEditarFacturaPiezas
     End Sub
 
     Private Sub lvListado_Click(sender As Object, e As System.EventArgs) Handles lvListado.Click
-        lbidpieza.Text = lvListado.SelectedItems(0).Text
+        If lvListado.SelectedItems.Count > 0 Then lbidpieza.Text = lvListado.SelectedItems(0).Text
     End Sub
 
     Private Sub btnEliminarPartida_Click(sender As System.Object, e As System.EventArgs) Handles btnEliminarPartida.Click

@@ -306,7 +306,7 @@ Public Class frmEditarRuta
     End Sub
 
     Private Sub lvListado_Click(sender As Object, e As EventArgs) Handles lvListado.Click
-        lbidparada.Text = lvListado.SelectedItems(0).Text
+        If lvListado.SelectedItems.Count > 0 Then lbidparada.Text = lvListado.SelectedItems(0).Text
     End Sub
 
     ''' <summary>

@@ -385,7 +385,7 @@ Public Class frmExtintoresEditarCertificadoOperaciones
     End Sub
 
     Private Sub lvListado_Click(sender As Object, e As EventArgs) Handles lvListado.Click
-        lbidpartida.Text = lvListado.SelectedItems.Item(0).Text
+        If lvListado.SelectedItems.Count > 0 Then lbidpartida.Text = lvListado.SelectedItems.Item(0).Text
     End Sub
 
 

@@ -373,7 +373,7 @@ Public Class frmListaProductos
     End Sub
 
     Private Sub lvMaquinaria_Click(sender As Object, e As EventArgs) Handles lvMaquinaria.Click
-        lbid.Text = lvMaquinaria.SelectedItems(0).Text
+        If lvMaquinaria.SelectedItems.Count > 0 Then lbid.Text = lvMaquinaria.SelectedItems(0).Text
 
     End Sub
 

@@ -44,7 +44,7 @@ Public Class frmListadoPlanGeneralContable
     End Sub
 
     Private Sub lvListado_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvListado.Click
-        lbid.Text = lvListado.SelectedItems(0).Text
+        If lvListado.SelectedItems.Count > 0 Then lbid.Text = lvListado.SelectedItems(0).Text
     End Sub
 
     Private Sub lvListado_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvListado.DoubleClick

@@ -164,7 +164,7 @@ Public Class frmListadoProductosExtincion
     End Sub
 
     Private Sub lvListado_Click(sender As System.Object, e As System.EventArgs) Handles lvListado.Click
-        lbid.Text = lvListado.SelectedItems(0).Text
+        If lvListado.SelectedItems.Count > 0 Then lbid.Text = lvListado.SelectedItems(0).Text
 
 
     End Sub

@@ -89,7 +89,7 @@ Public Class frmListadoRutas
     End Sub
 
     Private Sub lvListado_Click(sender As Object, e As EventArgs) Handles lvListado.Click
-        lbid.Text = lvListado.SelectedItems(0).Text
+        If lvListado.SelectedItems.Count > 0 Then lbid.Text = lvListado.SelectedItems(0).Text
 
     End Sub
 

@@ -56,7 +56,7 @@ Public Class frmListadoServicios
     End Sub
 
     Private Sub lvListado_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvListado.Click
-        lbid.Text = CStr(tbOrdenanza.Rows(CInt(lvListado.SelectedItems(0).Text)).Item("idhabitacion"))
+        If lvListado.SelectedItems.Count > 0 Then lbid.Text = CStr(tbOrdenanza.Rows(CInt(lvListado.SelectedItems(0).Text)).Item("idhabitacion"))
     End Sub
 
     Private Sub lvListado_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvListado.DoubleClick
