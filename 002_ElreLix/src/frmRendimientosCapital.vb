@@ -395,10 +395,15 @@ Public Class frmRendimientosCapital
         ' gross amount of 0.
         Dim texto As String = t.Text.Replace("€", "").Trim()
         Dim v As Decimal
-        If Not texto.Contains(",") AndAlso texto.Length - texto.LastIndexOf("."c) <> 4 AndAlso Decimal.TryParse(texto, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, v) Then Return v
+        If puntoDecimal(texto) AndAlso Decimal.TryParse(texto, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, v) Then Return v
         If Decimal.TryParse(texto, Globalization.NumberStyles.Number, es, v) Then Return v
         If Decimal.TryParse(texto, Globalization.NumberStyles.Number, Globalization.CultureInfo.InvariantCulture, v) Then Return v
         Return 0
+    End Function
+
+    ''' <summary>Sin coma, el último punto es el decimal si no le siguen exactamente tres caracteres.</summary>
+    Private Shared Function puntoDecimal(texto As String) As Boolean
+        Return Not texto.Contains(",") AndAlso texto.Length - texto.LastIndexOf("."c) <> 4
     End Function
 
     Private Function importesPantalla() As ImportesLiquidacion
@@ -435,8 +440,7 @@ Public Class frmRendimientosCapital
         ' InputBox returns an empty string on Cancel, so Cancel leaves without changes.
         Dim texto As String = InputBox("Líquido que debe cobrar el perceptor:", "Calcular desde el líquido", txtLiquido.Text)
         If texto.Trim() = "" Then Exit Sub
-        ' As in leerImporte, a dot not followed by exactly three characters is the decimal mark.
-        If Not texto.Contains(",") AndAlso texto.Trim().Length - texto.Trim().LastIndexOf("."c) <> 4 Then texto = texto.Replace(".", ",")
+        If puntoDecimal(texto.Trim()) Then texto = texto.Replace(".", ",")
         Dim liquido As Decimal
         If Not Decimal.TryParse(texto, Globalization.NumberStyles.Number, es, liquido) OrElse liquido <= 0 Then
             MsgBox("Importe no válido.", vbExclamation, "Aviso")
