@@ -239,15 +239,7 @@ Public Class ComprasAlmacenTests
                   lv.Items(0).Selected = True
                   Llamar(listado, "lvListado_Click", lv, EventArgs.Empty)
                   Llamar(listado, "cargarListado")
-                  Using si As New Windows.Forms.Timer With {.Interval = 100}
-                      AddHandler si.Tick, Sub()
-                                              For Each m In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToArray()
-                                                  m.DialogResult = DialogResult.Yes
-                                              Next
-                                          End Sub
-                      si.Start()
-                      Llamar(listado, "btnEliminar_Click", listado, EventArgs.Empty)
-                  End Using
+                  SinAvisos(Sub() Llamar(listado, "btnEliminar_Click", listado, EventArgs.Empty), DialogResult.Yes)
                   listado.Dispose()
               End Sub)
         Assert.Equal(1, Tabla("SELECT id FROM gast_recibos").Rows.Count)

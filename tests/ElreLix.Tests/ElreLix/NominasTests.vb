@@ -182,15 +182,7 @@ Public Class NominasTests
                             Llamar(frm, "lvListado_Click", lv, EventArgs.Empty)
                             lv.Items(0).Selected = False
                             lv.Items(1).Selected = True
-                            Using t As New Windows.Forms.Timer With {.Interval = 100}
-                                AddHandler t.Tick, Sub()
-                                                       For Each m In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(x) x.GetType().Name = "MessageBoxForm").ToArray()
-                                                           m.DialogResult = Windows.Forms.DialogResult.Yes
-                                                       Next
-                                                   End Sub
-                                t.Start()
-                                ejecutar(frm, "eliminarCompra")
-                            End Using
+                            PruebasBd.SinAvisos(Sub() ejecutar(frm, "eliminarCompra"), Windows.Forms.DialogResult.Yes)
                             DirectCast(frm, IDisposable).Dispose()
                         End Sub)
         Assert.Equal({1}, DirectCast(Llamar("modConexionServer", "consultar", "SELECT id FROM rrhh_nominas", PruebasBd.Usuario & "_god_emp_pruebas_nominas"), DataTable).Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))).ToArray())

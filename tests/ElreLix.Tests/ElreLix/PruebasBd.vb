@@ -130,12 +130,12 @@ Friend Module PruebasBd
         End Sub
     End Class
 
-    ' Cierra los avisos (MsgBox) que salgan mientras corre «accion».
-    Friend Sub SinAvisos(accion As Action)
+    ' Cierra los avisos (MsgBox) que salgan mientras corre «accion», o les da «respuesta» si la hay.
+    Friend Sub SinAvisos(accion As Action, Optional respuesta As Windows.Forms.DialogResult = Windows.Forms.DialogResult.None)
         Using t As New Windows.Forms.Timer With {.Interval = 300}
             AddHandler t.Tick, Sub()
                                    For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(x) x.GetType().Name.Contains("MessageBox")).ToArray()
-                                       f.Close()
+                                       If respuesta = Windows.Forms.DialogResult.None Then f.Close() Else f.DialogResult = respuesta
                                    Next
                                End Sub
             t.Start()
