@@ -7,7 +7,7 @@ Public Class frmSolicitarFacturasEmail
         Public Property Proveedor As String
         Public Property Email As String
         Public Property Pagos As String
-        Public Property PagosOrigen As String
+        Public Property IdsApuntes As List(Of Integer)
     End Class
 
     Private tbsolicitudes As DataTable
@@ -272,13 +272,14 @@ Public Class frmSolicitarFacturasEmail
                     Dim pagosProveedor As String = tbsolicitudes.Rows(f)("pagos").ToString()
                     ' Building the HTML does not touch the database. solicitadaEmail=1 is set for
                     ' the checked payments only after their email has been sent successfully.
-                    Dim pagosSeleccionados As String = obtenerPagosSeleccionados(pagosProveedor)
+                    Dim idsApuntes As New List(Of Integer)
+                    Dim pagosSeleccionados As String = obtenerPagosSeleccionados(pagosProveedor, idsApuntes)
                     If Not String.IsNullOrWhiteSpace(pagosSeleccionados) Then
                         Dim solicitud As New SolicitudFactura With {
                             .Proveedor = item.SubItems(1).Text.Trim(),
                             .Email = email,
                             .Pagos = pagosSeleccionados,
-                            .PagosOrigen = pagosProveedor
+                            .IdsApuntes = idsApuntes
                         }
                         solicitudesEnviar.Add(solicitud)
                     End If
@@ -312,7 +313,7 @@ Public Class frmSolicitarFacturasEmail
             Dim solicitud As SolicitudFactura = solicitudesEnviar(i)
             Try
                 If enviarSolicitudFactura(solicitud) Then
-                    marcarPagosSolicitados(solicitud.PagosOrigen)
+                    marcarPagosSolicitados(solicitud.IdsApuntes)
                     enviadosCorrectos += 1
                 Else
                     enviadosError += 1
@@ -353,7 +354,7 @@ Public Class frmSolicitarFacturasEmail
 
 
     ' Función para obtener los pagos seleccionados en formato HTML
-    Private Function obtenerPagosSeleccionados(ByVal pagos As String) As String
+    Private Function obtenerPagosSeleccionados(ByVal pagos As String, ByVal idsApuntes As List(Of Integer)) As String
         If String.IsNullOrWhiteSpace(pagos) Then Return ""
         Dim sb As New System.Text.StringBuilder()
         Dim pagosArray As String() = pagos.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -363,7 +364,7 @@ Public Class frmSolicitarFacturasEmail
                 Dim fecha As String = partes(1).Trim()
                 Dim concepto As String = String.Join(" | ", partes, 2, partes.Length - 5).Trim()
                 Dim importe As String = partes(partes.Length - 3).Trim()
-                Dim idapunte As Integer = CInt(partes(partes.Length - 1).Trim())
+                idsApuntes.Add(CInt(partes(partes.Length - 1).Trim()))
 
                 sb.AppendLine("<tr>" &
                           "<td nowrap=""nowrap"">" & WebUtility.HtmlEncode(fecha) & "</td>" &
@@ -377,14 +378,9 @@ Public Class frmSolicitarFacturasEmail
         Return sb.ToString()
     End Function
 
-    Private Sub marcarPagosSolicitados(ByVal pagos As String)
-        If String.IsNullOrWhiteSpace(pagos) Then Exit Sub
-        For Each pago As String In pagos.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.RemoveEmptyEntries)
-            Dim partes As String() = pago.Split(New String() {" | "}, StringSplitOptions.None)
-            If partes.Length >= 4 AndAlso (partes(0).Trim() = "1" OrElse partes(0).Trim().ToLower() = "true") Then
-                Dim idapunte As Integer = CInt(partes(partes.Length - 1).Trim())
-                execSql("UPDATE cont_apuntes SET solicitadaEmail=1 WHERE id=" & idapunte, bdEmpresaServer)
-            End If
+    Private Sub marcarPagosSolicitados(ByVal idsApuntes As List(Of Integer))
+        For Each idapunte As Integer In idsApuntes
+            execSql("UPDATE cont_apuntes SET solicitadaEmail=1 WHERE id=" & idapunte, bdEmpresaServer)
         Next
     End Sub
 
