@@ -1,7 +1,6 @@
 Imports System.ComponentModel
 Imports Microsoft.Office.Interop
 Imports System.Runtime.InteropServices
-Imports System.Linq
 
 Module modAsientos
     '****************************************************
