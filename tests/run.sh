@@ -16,8 +16,10 @@ cp ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/* tests/ElreLix.Tes
 runner=tests/ElreLix.Tests/out/xunit.console.exe
 envolver=""
 [ -n "${DISPLAY:-}" ] || envolver="xvfb-run -a"
+# -verbose names each test as it starts and ends, so a run cut short by the timeout names the one it
+# was in.
 # The program is Spanish: dates and amounts are read and written in the es-ES culture.
-LANG=es_ES.UTF-8 timeout 2400 $envolver mono "$runner" tests/ElreLix.Tests/out/ElreLix.Tests.dll -noshadow -noappdomain -parallel none 2>&1 | tee "$registro"
+LANG=es_ES.UTF-8 timeout 2400 $envolver mono "$runner" tests/ElreLix.Tests/out/ElreLix.Tests.dll -noshadow -noappdomain -parallel none -verbose 2>&1 | tee "$registro"
 total=$(grep -oE "Total: [0-9]+" "$registro" | tail -1 | grep -oE "[0-9]+")
 fallidos=$(( $(grep -oE "Failed: [0-9]+" "$registro" | tail -1 | grep -oE "[0-9]+" || echo 1) + $(grep -oE "Errors: [0-9]+" "$registro" | tail -1 | grep -oE "[0-9]+" || echo 0) ))
 [ -n "$total" ] || { total=0; fallidos=1; }
