@@ -141,7 +141,7 @@ Public Class ContabilidadTests
     Public Sub LibroDeBienesDeInversionCambiaConLaActividad()
         Preparar("bienes", 1806, "UPDATE cont_cuentas SET codigo='0'", "INSERT INTO " & Usuario & "_god_comun.empresa_actividades (id, idempresa, epigrafe, descripcion, principal, regimen) VALUES (18060, 1806, '691.3', 'Tienda', 0, 'GENERAL')",
                  "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '21300000', 'Maquinaria')",
-                 "INSERT INTO cont_asientos (id, fecha, origen, idsujeto, idactividad, documento) VALUES (1, '2026-02-01', 'Fact. Recibida', 1, 1806, 'B-1'), (2, '2026-03-01', 'Fact. Recibida', 1, 0, 'B-2')", "UPDATE cont_asientos SET idactividad=(SELECT id FROM " & Usuario & "_god_comun.empresa_actividades WHERE descripcion='Tienda' AND idempresa=1806) WHERE id=2",
+                 "INSERT INTO cont_asientos (id, fecha, origen, idsujeto, idactividad, documento) VALUES (1, '2026-02-01', 'Fact. Recibida', 1, 1806, 'B-1'), (2, '2026-03-01', 'Fact. Recibida', 1, 18060, 'B-2')",
                  "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, re, ret, basecalculo, modelos, idtipooperacion) VALUES (1, 1, 1000, 21, 0, 0, 1, '303', 10), (2, 1, 2000, 21, 0, 0, 1, '303', 10)")
         Dim filas As New List(Of String)
         Libros(1806, Sub(f)
