@@ -208,7 +208,7 @@ Partial Module modIngresos
         infDoc.SetParameterValue("prmPoblacionCliente", poblacionCliente)
         infDoc.SetParameterValue("prmCifCliente", "CIF: " & filaCliente("cif"))
 
-        If filaCliente("telefono") <> "" Then
+        If Not IsDBNull(filaCliente("telefono")) AndAlso filaCliente("telefono") <> "" Then
             infDoc.SetParameterValue("prmTelefonoCliente", "Telf.: " & filaCliente("telefono"))
         Else
             infDoc.SetParameterValue("prmTelefonoCliente", "")
@@ -221,6 +221,7 @@ Partial Module modIngresos
             Dim imgen As Image = Base64ToImage(filaAlbaran("firmaCliente"))
             Dim nombreFirma = modProcesos.CarpetaDatos & "\firmaCliente"
             imgen.Save(nombreFirma, ImageFormat.Png)
+            imgen.Dispose()
             infDoc.SetParameterValue("imgFirma", nombreFirma)
         Else
             infDoc.SetParameterValue("imgFirma", "")
@@ -228,7 +229,7 @@ Partial Module modIngresos
 
 
         Dim datosRegistro As String = ""
-        Dim leyenda As String = filaEmpresa("escificacionalbaran")
+        Dim leyenda As String = If(IsDBNull(filaEmpresa("escificacionalbaran")), "", filaEmpresa("escificacionalbaran"))
 
 
         infDoc.SetParameterValue("prmRegistro", datosRegistro)
