@@ -126,6 +126,7 @@ Partial Module modIngresos
             Dim imagenFirma As Drawing.Image = modComunes.Base64ToImage(dtAlbaranCab("firmaCliente"))
             Dim imagenFirmaGuardar = CarpetaDatos() & "\firmaCliente"
             imagenFirma.Save(imagenFirmaGuardar, System.Drawing.Imaging.ImageFormat.Png)
+            imagenFirma.Dispose()
             rpt.SetParameterValue("imgFirma", imagenFirmaGuardar)
         Else
             rpt.SetParameterValue("imgFirma", "")
