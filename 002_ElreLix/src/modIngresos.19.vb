@@ -30,10 +30,10 @@ Partial Module modIngresos
         'DIRECCION
         Dim direccion As String = ""
         If datosEmpresa("via") <> "" Then direccion &= datosEmpresa("via")
-        If datosEmpresa("direccion") <> "" Then direccion &= datosEmpresa("direccion")
-        If datosEmpresa("numero") <> "" Then direccion &= datosEmpresa("numero")
-        If datosEmpresa("escalera") <> "" Then direccion &= datosEmpresa("escalera")
-        If datosEmpresa("piso") <> "" Then direccion &= datosEmpresa("piso") & " "
+        If datosEmpresa("direccion") <> "" Then direccion &= " " & datosEmpresa("direccion")
+        If datosEmpresa("numero") <> "" Then direccion &= ", " & datosEmpresa("numero")
+        If datosEmpresa("escalera") <> "" Then direccion &= " Esc:" & datosEmpresa("escalera")
+        If datosEmpresa("piso") <> "" Then direccion &= " " & datosEmpresa("piso") & " "
         If datosEmpresa("puerta") <> "" Then direccion &= datosEmpresa("puerta")
 
         'CIUDAD
