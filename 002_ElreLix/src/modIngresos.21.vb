@@ -29,23 +29,23 @@ Partial Module modIngresos
         row2 = consultar("SELECT * FROM empresa_actividades WHERE id= " & rowPresupuesto("idactividad") & "", bdComunServer).Rows(0)
         Dim direccionCompleta As String = ""
 
-        ' The company address parts are joined with no separator; only piso adds a trailing space.
+        ' The company address parts are joined with spaces, with ", " before the number; piso also adds a trailing space.
         ' Only fecharegistro, modeloFactura, seriepresupuesto and obra are checked for DBNull, and
         ' every other column is compared with "" directly.
         If rowEmpresa.Item("via") <> "" Then
             direccionCompleta = direccionCompleta & rowEmpresa.Item("via")
         End If
         If rowEmpresa.Item("direccion") <> "" Then
-            direccionCompleta = direccionCompleta & rowEmpresa.Item("direccion")
+            direccionCompleta = direccionCompleta & " " & rowEmpresa.Item("direccion")
         End If
         If rowEmpresa.Item("numero") <> "" Then
-            direccionCompleta = direccionCompleta & rowEmpresa.Item("numero")
+            direccionCompleta = direccionCompleta & ", " & rowEmpresa.Item("numero")
         End If
         If rowEmpresa.Item("escalera") <> "" Then
-            direccionCompleta = direccionCompleta & rowEmpresa.Item("escalera")
+            direccionCompleta = direccionCompleta & " " & rowEmpresa.Item("escalera")
         End If
         If rowEmpresa.Item("piso") <> "" Then
-            direccionCompleta = direccionCompleta & rowEmpresa.Item("piso") & " "
+            direccionCompleta = direccionCompleta & " " & rowEmpresa.Item("piso") & " "
         End If
         If rowEmpresa.Item("puerta") <> "" Then
             direccionCompleta = direccionCompleta & rowEmpresa.Item("puerta")
