@@ -461,7 +461,7 @@ Partial Module modIngresos
         Try
             doc.SetParameterValue("prmTotalFactura", FormatNumber(drFactura.Item("total")))
         Catch ex As Exception
-            doc.SetParameterValue("prmTotalProforma", 0)
+            doc.SetParameterValue("prmTotalFactura", 0)
         End Try
 
 
@@ -510,17 +510,19 @@ Partial Module modIngresos
 
             ' The company account goes into the first slot after the last installment, for example
             ' prmPago3 after two payments.
-            If drFactura.Item("imprimircuentaempresa") = True Then
+            If drFactura.Item("imprimircuentaempresa") = True AndAlso numPagos < 4 Then
                 numPagos = numPagos + 1
 
+                Dim dtCuenta As DataTable = Nothing
                 Try
                     ' Only the company's default account is used. With none, Rows(0) throws and
                     ' the user gets a notice while the slot keeps its earlier value.
-                    Dim drcuenta As DataRow = consultar("SELECT * FROM cuentasbancarias WHERE idempresa=" & drEmpresaActiva.Item("id") & " AND pordefecto=true", bdComunServer).Rows(0)
+                    dtCuenta = consultar("SELECT * FROM cuentasbancarias WHERE idempresa=" & drEmpresaActiva.Item("id") & " AND pordefecto=true", bdComunServer)
+                    Dim drcuenta As DataRow = dtCuenta.Rows(0)
                     ' Prints the first 24 characters in six groups of four. Mid past the end of a
                     ' shorter string yields empty groups rather than an error.
                     doc.SetParameterValue("prmPago" & numPagos, Mid(drcuenta.Item("cuentabanco"), 1, 4) & " " & Mid(drcuenta.Item("cuentabanco"), 5, 4) & " " & Mid(drcuenta.Item("cuentabanco"), 9, 4) & " " & Mid(drcuenta.Item("cuentabanco"), 13, 4) & " " & Mid(drcuenta.Item("cuentabanco"), 17, 4) & " " & Mid(drcuenta.Item("cuentabanco"), 21, 4))
-                Catch ex As Exception
+                Catch ex As Exception When dtCuenta IsNot Nothing AndAlso dtCuenta.Rows.Count = 0
                     MsgBox("No existe ningun codigo IBAN de empresa", MsgBoxStyle.Information, "Aviso")
                 End Try
             End If
