@@ -12,9 +12,11 @@ Partial Module modIngresos
         ' impresorapredeterminada must be assigned before this is called.
         documento.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
 
-        documento.PrintToPrinter(copias, False, 0, 0)
-
-        documento.Close()
+        Try
+            documento.PrintToPrinter(copias, False, 0, 0)
+        Finally
+            documento.Close()
+        End Try
     End Sub
 
     'PDF:Hace un pdf del pedido pasado como parámetro.
@@ -24,6 +26,7 @@ Partial Module modIngresos
 
         Dim documento = documentoPedido(idpedido)
 
+        Try
         ' Any other accion value, matched case-sensitively, exports nothing.
         Select Case accion
             Case "Guardar"
@@ -60,7 +63,6 @@ Partial Module modIngresos
                     ' A failed export, usually because the viewer still holds the same file, shows
                     ' this notice, closes the report and opens nothing.
                     MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation + vbOKOnly, "Aviso")
-                    documento.Close()
                     Exit Sub
                 End Try
 
@@ -73,7 +75,9 @@ Partial Module modIngresos
                 proceso.Start()
         End Select
 
-        documento.Close()
+        Finally
+            documento.Close()
+        End Try
     End Sub
 
 End Module
