@@ -26,7 +26,7 @@ Partial Module modIngresos
         If elem("via") <> "" Then
             viaEmisor = viaEmisor & elem("via")
         End If
-        Dim direccionEmisor As String = ""
+        Dim direccionEmisor As String = viaEmisor
         If elem("direccion") <> "" Then
             ' Trim removes the leading space left by appending onto an empty string.
             direccionEmisor = (direccionEmisor & " " & elem("direccion")).ToString().Trim()

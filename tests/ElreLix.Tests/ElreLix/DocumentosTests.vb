@@ -93,6 +93,18 @@ Public Class DocumentosTests
         Directory.Delete(c, True)
     End Sub
 
+    ' Un pedido guardado en PDF lleva la dirección de la empresa con su tipo de vía.
+    <Fact>
+    Public Sub PedidoLlevaLaDireccionDeLaEmpresaConSuTipoDeVia()
+        EmpresaDelPrograma()
+        PruebasBd.Sql("INSERT INTO ing_pedidos (id, fecha, numero, idcliente, idactividad, recargo, total) VALUES (31, '2026-03-15', '5', 101, " & ID & ", 0, 121)")
+        PruebasBd.Sql("INSERT INTO ing_pedidospartidas (idpedido, orden, concepto, cantidad, precio, subtotal, total, iva, cuotaiva) VALUES (31, 1, 'Extintor de polvo', 1, 100, 100, 100, 21, 21)")
+        Dim ruta = Path.Combine(Carpeta(), "pedido.pdf")
+        Llamar("modIngresos", "pdfPedido", 31, ruta, "Guardar")
+        Assert.Contains("prmDireccionEmpresa = CL Mayor, 1 - 28001 Madrid (Madrid) ESPAÑA - Tefl.: 910000000", ProgramaTests.TextoPdf(ruta))
+        Directory.Delete(Path.GetDirectoryName(ruta), True)
+    End Sub
+
     ' El botón Word de frmEditarContratoMantenimiento escribe el contrato, que Word guarda como PDF
     ' (modComunes.convertirWordPdf).
     <Fact>
