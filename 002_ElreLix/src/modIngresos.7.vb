@@ -644,7 +644,7 @@ Partial Module modIngresos
             ' it lands in prmPago3. The account text is split into groups of four characters. If
             ' no default account exists, Rows(0) throws and the user only gets a notice, so the
             ' invoice is still returned without the account.
-            If rwFactura.Item("imprimircuentaempresa") = True Then
+            If rwFactura.Item("imprimircuentaempresa") = True AndAlso numpagos < 4 Then
                 numpagos += 1
                 Try
                     Dim rw As DataRow = consultar("SELECT * FROM cuentasbancarias WHERE idempresa=" & rwEmpresa.Item("id") & " AND pordefecto=true", bdComunServer).Rows(0)
