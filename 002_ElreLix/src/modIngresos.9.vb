@@ -103,8 +103,8 @@ Partial Module modIngresos
         'Selecionamos el report según modelo de factura de la empresa
         Dim modelofra As String = ""
         If Not IsDBNull(drwDatosEmpresa("modelofactura")) Then modelofra = drwDatosEmpresa("modelofactura")
-        ' An empty or null modelofactura uses the default layout. A non-empty value must match one
-        ' of these Case labels for docExt to be created before the parameters below are set.
+        ' An empty or null modelofactura uses the default layout. A non-empty value that matches
+        ' none of these Case labels also uses the default layout.
         If modelofra <> "" Then
 
             Select Case modelofra
@@ -170,6 +170,15 @@ Partial Module modIngresos
                     docExt.SetParameterValue("prmDireccionEmpresa", direccionEmpresa)
                     docExt.SetParameterValue("prmPoblacionEmpresa", direccionPoblacionEmpresa)
                     docExt.SetParameterValue("prmComunicacionEmpresa", contactoEmpresa)
+                    docExt.SetParameterValue("prmRegistro", registroMercantilEmpresa)
+
+                Case Else
+                    docExt = New rptProformaExt 'Instanciamos el objeto reports
+                    docExt.SetDataSource(dtsDocumento) 'Cargamos los datos en el dataset
+                    docExt.SetParameterValue("img", obtenerLogo(drwEmpresaActividades("id")))
+                    docExt.SetParameterValue("prmNombreEmpresa", drwDatosEmpresa("nombre") & " " & drwDatosEmpresa("apellido1") & " " & drwDatosEmpresa("apellido2"))
+                    docExt.SetParameterValue("prmCifEmpresa", cifEmpresa)
+                    docExt.SetParameterValue("prmDireccionEmpresa", direccionEmpresa & " - " & direccionPoblacionEmpresa & " - " & contactoEmpresa)
                     docExt.SetParameterValue("prmRegistro", registroMercantilEmpresa)
 
             End Select

@@ -93,6 +93,28 @@ Public Class DocumentosTests
         Directory.Delete(c, True)
     End Sub
 
+    ' Una proforma (ext) de una empresa cuyo modelo de factura no es ninguno de los cinco sale con el
+    ' modelo por defecto.
+    <Fact>
+    Public Sub ProformaConModeloDeFacturaDesconocidoSaleConElModeloPorDefecto()
+        EmpresaDelPrograma()
+        PruebasBd.Sql("INSERT INTO ing_proformas (id, fecha, numero, serie, idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idExencionIva, idactividad, papelera) " &
+                      "VALUES (21, '2026-03-15', '7', '', 101, '12345678Z', 'Ana Núñez Gil', '', 'CONTADO', 0, '', '', '', '', '', 0, 0, " & ID & ", 0)")
+        PruebasBd.Sql("INSERT INTO ing_proformapartidas (idproforma, orden, concepto, cantidad, precio, subtotal, total, iva, cuotaiva) VALUES (21, 1, 'Revisión de extintores', 1, 100, 100, 100, 21, 21)")
+        Dim comun = Usuario & "_god_comun", ruta = Path.Combine(Carpeta(), "proforma.pdf")
+        PruebasBd.Sql("UPDATE " & comun & ".empresas SET modeloFactura='Modelo antiguo' WHERE id=" & ID)
+        Try
+            Llamar("modIngresos", "pdfProformaExt", 21, ruta, "Guardar")
+        Finally
+            PruebasBd.Sql("UPDATE " & comun & ".empresas SET modeloFactura='' WHERE id=" & ID)
+        End Try
+        Dim texto = ProgramaTests.TextoPdf(ruta)
+        Assert.Contains("rptProformaExt.rpt", texto)
+        Assert.Contains("prmNombreCliente = Ana Núñez Gil", texto)
+        Assert.Contains("Revisión de extintores", texto)
+        Directory.Delete(Path.GetDirectoryName(ruta), True)
+    End Sub
+
     ' Un pedido guardado en PDF lleva la dirección de la empresa con su tipo de vía.
     <Fact>
     Public Sub PedidoLlevaLaDireccionDeLaEmpresaConSuTipoDeVia()
