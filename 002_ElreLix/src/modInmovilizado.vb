@@ -24,6 +24,7 @@ Module modInmovilizado : Dim impresorapredeterminada As New PrinterSettings
         ' Crystal Reports arguments: one copy, not collated, start and end page 0, which prints
         ' every page.
         informe.PrintToPrinter(1, False, 0, 0)
+        informe.Close()
     End Sub
     Friend Sub listadoInmovilizadoPdf(tabla As DataTable, ruta As String)
         ' The brackets are needed because Of is a reserved word in Visual Basic.
@@ -65,6 +66,7 @@ Module modInmovilizado : Dim impresorapredeterminada As New PrinterSettings
         informe.PrintOptions.PrinterName = impresorapredeterminada.PrinterName ' le digo que impresora uso
         ' Same call as the listing: one copy, not collated, pages 0 to 0 meaning the whole report.
         informe.PrintToPrinter(1, False, 0, 0)
+        informe.Close()
     End Sub
     Friend Sub pdfInmobilizado(Subcuenta As String, descripcion As String, naturaleza As String, fechaInicio As Date, valorAmortizable As Double, porcentaje As Double, tabla As DataTable, ruta As String)
         Dim [Of] As New DiskFileDestinationOptions
