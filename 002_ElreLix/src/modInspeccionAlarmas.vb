@@ -39,7 +39,7 @@ Module modInspeccionAlarmas
                                                         "ON extintor_inspeccionalarmaspartidas.idinformeinspeccionpartidas=extintor_conf_informeinspeccionpartidas.id WHERE extintor_inspeccionalarmaspartidas.idinspeccionalarmas=" & idInforme & "", bdEmpresaServer)
 
         'Comenzamos a crear el informe con todos los datos.
-        Dim rpt As New rptInspeccionSeñalizacion()
+        Dim rpt As New rptInspeccionAlarmas()
 
         rpt.SetDataSource(dtPartidas)
         ' CInt throws if idactividad is null.
@@ -177,9 +177,12 @@ Module modInspeccionAlarmas
             .ExportFormatType = InformesCrystal.ExportFormatType.PortableDocFormat
             .ExportDestinationType = InformesCrystal.ExportDestinationType.DiskFile
         End With
-        rpt.Export()
-        ' Close releases the report once the file has been written.
-        rpt.Close()
+        Try
+            rpt.Export()
+        Finally
+            ' Close releases the report once the export has finished or failed.
+            rpt.Close()
+        End Try
 
     End Sub
 

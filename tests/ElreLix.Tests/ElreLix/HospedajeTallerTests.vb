@@ -344,6 +344,26 @@ Public Class HospedajeTallerTests
         Next
     End Sub
 
+    ' El PDF de una inspección de alarmas sale, como su impresión, con la plantilla de alarmas.
+    <Fact>
+    Public Sub InspeccionDeAlarmasEnPdfConSuPlantilla()
+        empresa("ext_alarmas_pdf")
+        ClienteYTecnico()
+        If Tabla("SELECT id FROM extintor_conf_informeinspeccion").Rows.Count = 0 Then Llamar("modBaseServerEmpresa", "cargarTablas", "extintor_conf_informeinspeccion")
+        Dim ruta = Path.Combine(Path.GetTempPath(), "ElreLix.Tests." & Guid.NewGuid().ToString("N") & ".pdf")
+        EnSta(Sub() Nuevo("clicbtnInspeccionAlarmas", "frmListadoInspeccionAlarmas|frmEditarInspeccionAlarmas",
+                          Sub(f)
+                              C(Of TextBox)(f, "txtCif").Text = "B07070707"
+                              Llamar(f, "cargarCliente")
+                              Llamar(f, "gravar")
+                              Llamar("modInspeccionAlarmas", "imprimirInformePdf", C(Of Label)(f, "lbid").Text, ruta)
+                              f.Close()
+                          End Sub))
+        Dim texto = ProgramaTests.TextoPdf(ruta)
+        File.Delete(ruta)
+        Assert.Contains("rptInspeccionAlarmas.rpt", texto)
+    End Sub
+
     ' Una orden de trabajo nueva desde su listado, para el segundo vehículo del cliente, con mano
     ' de obra y una pieza con su IVA; el albarán que se genera de ella y la factura de este llevan
     ' ese vehículo, aunque el CIF del albarán pierda el foco.
