@@ -154,11 +154,13 @@ Module modInspeccionBies
             direccion = direccion & "- Email: " & dtEmpresa("email") & " "
         End If
         reporte.SetParameterValue("prmDireccionEmpresa", direccion)
-        reporte.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
-        ' One copy, not collated.
-        reporte.PrintToPrinter(1, False, 0, 0)
-
-        reporte.Close()
+        Try
+            reporte.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
+            ' One copy, not collated.
+            reporte.PrintToPrinter(1, False, 0, 0)
+        Finally
+            reporte.Close()
+        End Try
     End Sub
 
     ''' <summary>
@@ -299,17 +301,20 @@ Module modInspeccionBies
         End If
         reporte.SetParameterValue("prmDireccionEmpresa", direccion)
 
-        ' ruta is the full target file name.
-        opcionFichero.DiskFileName = ruta
-        With reporte.ExportOptions
-            .DestinationOptions = opcionFichero
-            .ExportFormatType = ElreLix.InformesCrystal.ExportFormatType.PortableDocFormat
-            .ExportDestinationType = ElreLix.InformesCrystal.ExportDestinationType.DiskFile
+        Try
+            ' ruta is the full target file name.
+            opcionFichero.DiskFileName = ruta
+            With reporte.ExportOptions
+                .DestinationOptions = opcionFichero
+                .ExportFormatType = ElreLix.InformesCrystal.ExportFormatType.PortableDocFormat
+                .ExportDestinationType = ElreLix.InformesCrystal.ExportDestinationType.DiskFile
 
-            ' Export must run after the destination, format and destination type are set.
-            reporte.Export()
-        End With
-        reporte.Close()
+                ' Export must run after the destination, format and destination type are set.
+                reporte.Export()
+            End With
+        Finally
+            reporte.Close()
+        End Try
     End Sub
 
 End Module
