@@ -27,6 +27,7 @@ Module modInspeccionExtintores
         Dim dtDatos As DataTable = consultar("SELECT extintor_conf_informeinspeccionpartidas.periodicidad, extintor_conf_informeinspeccionpartidas.concepto, extintor_inspeccionextintorespartidas.si, extintor_inspeccionextintorespartidas.na, extintor_inspeccionextintorespartidas.no FROM extintor_inspeccionextintorespartidas JOIN extintor_conf_informeinspeccionpartidas ON extintor_inspeccionextintorespartidas.idinformeinspeccionpartidas=extintor_conf_informeinspeccionpartidas.id WHERE extintor_inspeccionextintorespartidas.idinspeccionextintores=" & id & "", bdEmpresaServer)
 
         Dim report As New rptInspeccionExtintores
+        Try
 
         report.SetDataSource(dtDatos)
 
@@ -168,9 +169,11 @@ Module modInspeccionExtintores
         report.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         report.PrintToPrinter(1, False, 0, 0)
 
+        Finally
         ' Close is called only after printing, because the report must stay open until
         ' PrintToPrinter has used it.
         report.Close()
+        End Try
 
     End Sub
 
@@ -190,6 +193,7 @@ Module modInspeccionExtintores
         Dim dtDatos As DataTable = consultar("SELECT extintor_conf_informeinspeccionpartidas.periodicidad, extintor_conf_informeinspeccionpartidas.concepto, extintor_inspeccionextintorespartidas.si, extintor_inspeccionextintorespartidas.na, extintor_inspeccionextintorespartidas.no FROM extintor_inspeccionextintorespartidas JOIN extintor_conf_informeinspeccionpartidas ON extintor_inspeccionextintorespartidas.idinformeinspeccionpartidas=extintor_conf_informeinspeccionpartidas.id WHERE extintor_inspeccionextintorespartidas.idinspeccionextintores=" & CInt(id) & "", bdEmpresaServer)
 
         Dim report As New rptInspeccionExtintores
+        Try
 
         report.SetDataSource(dtDatos)
 
@@ -325,7 +329,9 @@ Module modInspeccionExtintores
 
         ' Export must run before Close, because the export needs the report's data and parameters.
         report.Export()
+        Finally
         report.Close()
+        End Try
 
     End Sub
 
