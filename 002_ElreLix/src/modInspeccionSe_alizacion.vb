@@ -27,6 +27,7 @@ Module modInspeccionSeñalizacion
         dtPartidas = consultar("SELECT extintor_conf_informeinspeccionpartidas.periodicidad, extintor_conf_informeinspeccionpartidas.concepto, extintor_inspeccionsenalizacionpartidas.si, extintor_inspeccionsenalizacionpartidas.na, extintor_inspeccionsenalizacionpartidas.no FROM extintor_inspeccionsenalizacionpartidas JOIN extintor_conf_informeinspeccionpartidas ON extintor_inspeccionsenalizacionpartidas.idinformeinspeccionpartidas=extintor_conf_informeinspeccionpartidas.id WHERE extintor_inspeccionsenalizacionpartidas.idinspeccionsenalizacion=" & id & "", bdEmpresaServer)
 
         Dim informeInspeccionSeñalizacion As New rptInspeccionSeñalizacion
+        Try
 
         informeInspeccionSeñalizacion.SetDataSource(dtPartidas)
 
@@ -116,7 +117,9 @@ Module modInspeccionSeñalizacion
         ' releases the report.
         informeInspeccionSeñalizacion.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         informeInspeccionSeñalizacion.PrintToPrinter(1, False, 0, 0)
+        Finally
         informeInspeccionSeñalizacion.Close()
+        End Try
 
     End Sub
 
@@ -139,6 +142,7 @@ Module modInspeccionSeñalizacion
         dtPartidas = consultar("SELECT extintor_conf_informeinspeccionpartidas.periodicidad, extintor_conf_informeinspeccionpartidas.concepto, extintor_inspeccionsenalizacionpartidas.si, extintor_inspeccionsenalizacionpartidas.na, extintor_inspeccionsenalizacionpartidas.no FROM extintor_inspeccionsenalizacionpartidas JOIN extintor_conf_informeinspeccionpartidas ON extintor_inspeccionsenalizacionpartidas.idinformeinspeccionpartidas=extintor_conf_informeinspeccionpartidas.id WHERE extintor_inspeccionsenalizacionpartidas.idinspeccionsenalizacion=" & idInspeccion & "", bdEmpresaServer)
 
         Dim informeInspeccionSeñalizacion As New rptInspeccionSeñalizacion
+        Try
 
         informeInspeccionSeñalizacion.SetDataSource(dtPartidas)
 
@@ -226,7 +230,9 @@ Module modInspeccionSeñalizacion
             .ExportDestinationType = ElreLix.InformesCrystal.ExportDestinationType.DiskFile
         End With
         informeInspeccionSeñalizacion.Export()
+        Finally
         informeInspeccionSeñalizacion.Close()
+        End Try
 
     End Sub
 
