@@ -176,13 +176,14 @@ Module modInterpreteNeo
         ' Controls stay disabled while recognition runs, so no second interpretation can start on
         ' the same image.
         frmInterpreteAsientoNeo.pnControlesInterprete.Enabled = False
+        Try
+            ' False keeps the document id and the loaded image, which recognition needs.
+            limpiar(False)
 
-        ' False keeps the document id and the loaded image, which recognition needs.
-        limpiar(False)
-
-        interpretarDocumento(tbSujetos, PBORIGEN_H, PBORIGEN_W, fila)
-
-        frmInterpreteAsientoNeo.pnControlesInterprete.Enabled = True
+            interpretarDocumento(tbSujetos, PBORIGEN_H, PBORIGEN_W, fila)
+        Finally
+            frmInterpreteAsientoNeo.pnControlesInterprete.Enabled = True
+        End Try
     End Sub
     Private Sub limpiar(id As Boolean)
         With frmInterpreteAsientoNeo
