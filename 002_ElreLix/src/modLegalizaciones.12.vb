@@ -43,7 +43,7 @@ Partial Module modLegalizaciones
         End With
         ' Totals are grouped by the first three digits of the account. Only 'Apertura' entries
         ' dated within the calendar year of ejercicio are counted.
-        Dim dtBalanceApertura As System.Data.DataTable = consultar("SELECT SUBSTRING(cont_cuentas.cuenta,1,3) cuenta, cont_cuentas.descripcion, SUM(cont_apuntes.importe) sumaImporte FROM cont_apuntes JOIN cont_asientos ON cont_apuntes.idasiento=cont_asientos.id JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id JOIN cont_cuentas ON SUBSTRING(cont_subcuentas.subcuenta,1,3)=cont_cuentas.cuenta WHERE cont_asientos.origen='Apertura' AND cont_asientos.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' GROUP BY SUBSTRING(cont_cuentas.cuenta,1,3) ORDER BY SUBSTRING(cont_cuentas.cuenta,1,3)", bdEmpresaServer)
+        Dim dtBalanceApertura As System.Data.DataTable = consultar("SELECT SUBSTRING(cont_cuentas.cuenta,1,3) cuenta, MAX(cont_cuentas.descripcion) descripcion, SUM(cont_apuntes.importe) sumaImporte FROM cont_apuntes JOIN cont_asientos ON cont_apuntes.idasiento=cont_asientos.id JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id JOIN cont_cuentas ON SUBSTRING(cont_subcuentas.subcuenta,1,3)=cont_cuentas.cuenta WHERE cont_asientos.origen='Apertura' AND cont_asientos.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' GROUP BY SUBSTRING(cont_cuentas.cuenta,1,3) ORDER BY SUBSTRING(cont_cuentas.cuenta,1,3)", bdEmpresaServer)
         fila += 1
         For i As Integer = 0 To dtBalanceApertura.Rows.Count - 1
             With exHoja
