@@ -452,7 +452,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("1030,1040", ejercicio - 2, "")
+            dtValores = sqlEcpn("1030,1040", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -462,7 +462,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("110", ejercicio - 2, "")
+            dtValores = sqlEcpn("110", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -472,7 +472,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("112,113,114,115,119", ejercicio - 2, "")
+            dtValores = sqlEcpn("112,113,114,115,119", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -482,7 +482,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("108,109", ejercicio - 2, "")
+            dtValores = sqlEcpn("108,109", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -492,7 +492,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("108,109", ejercicio - 2, "")
+            dtValores = sqlEcpn("108,109", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -502,7 +502,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("120,121", ejercicio - 2, "")
+            dtValores = sqlEcpn("120,121", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -512,7 +512,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("118", ejercicio - 2, "")
+            dtValores = sqlEcpn("118", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -522,7 +522,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("129", ejercicio - 2, "")
+            dtValores = sqlEcpn("129", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -532,7 +532,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("557", ejercicio - 2, "")
+            dtValores = sqlEcpn("557", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -542,7 +542,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("133,1340,137", ejercicio - 2, "")
+            dtValores = sqlEcpn("133,1340,137", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -552,7 +552,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("130,131,132", ejercicio - 2, "")
+            dtValores = sqlEcpn("130,131,132", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -579,7 +579,7 @@ Partial Module modLegalizaciones
                 .Font.Bold = True
             End With
 
-            Dim dtValores As DataTable = sqlEcpn("100,101,102", ejercicio, "")
+            Dim dtValores As DataTable = sqlEcpn("100,101,102", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -589,7 +589,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("1030,1040", ejercicio - 2, "")
+            dtValores = sqlEcpn("1030,1040", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -599,7 +599,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("110", ejercicio - 2, "")
+            dtValores = sqlEcpn("110", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -609,7 +609,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("112,113,114,115,119", ejercicio - 2, "")
+            dtValores = sqlEcpn("112,113,114,115,119", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -619,7 +619,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("108,109", ejercicio - 2, "")
+            dtValores = sqlEcpn("108,109", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -629,7 +629,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("108,109", ejercicio - 2, "")
+            dtValores = sqlEcpn("108,109", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -639,7 +639,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("120,121", ejercicio - 2, "")
+            dtValores = sqlEcpn("120,121", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -649,7 +649,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("118", ejercicio - 2, "")
+            dtValores = sqlEcpn("118", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -659,7 +659,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("129", ejercicio - 2, "")
+            dtValores = sqlEcpn("129", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -669,7 +669,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("557", ejercicio - 2, "")
+            dtValores = sqlEcpn("557", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -679,7 +679,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("133,1340,137", ejercicio - 2, "")
+            dtValores = sqlEcpn("133,1340,137", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then
@@ -689,7 +689,7 @@ Partial Module modLegalizaciones
                 End If
             End If
 
-            dtValores = sqlEcpn("130,131,132", ejercicio - 2, "")
+            dtValores = sqlEcpn("130,131,132", ejercicio - 1, "")
             If dtValores.Rows.Count > 0 Then
                 If IsDBNull(dtValores.Rows(0)("total")) = False Then
                     If dtValores.Rows(0)("total") <> 0 Then

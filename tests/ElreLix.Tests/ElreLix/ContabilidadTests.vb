@@ -453,6 +453,23 @@ Public Class ContabilidadTests
         Assert.Contains("Pérdidas y ganancias", inventario)
     End Sub
 
+    ' Inventario de 2026, cambios en el patrimonio neto: el capital (100) y la reserva legal (112)
+    ' de 2025 son el saldo final de 2025 (C) y el saldo ajustado al inicio de 2026 (D).
+    <Fact>
+    Public Sub PatrimonioNetoDelInventarioLlevaElSaldoDelEjercicioAnterior()
+        Preparar("ecpn", 1811, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco'), (2, '10000000', 'Capital'), (3, '11200000', 'Reserva legal')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2025-01-01', 'Apertura', 1)",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Apertura', 3500, 1), (1, 1, 'Apertura', -3000, 2), (1, 2, 'Apertura', -500, 3)")
+        Dim empresa As New DataTable
+        For Each c In {"cif", "nombre", "apellido1", "apellido2"}
+            empresa.Columns.Add(c)
+        Next
+        Dim hoja As Object = Activator.CreateInstance(Programa.GetType("Microsoft.Office.Interop.Excel.Application")).Workbooks.Add().Worksheets(1)
+        Llamar("modLegalizaciones", "ecpn_b", hoja, empresa.Rows.Add("B12345678", "Taller", "", ""), 2026)
+        Dim fila = Function(texto As String) Enumerable.Range(1, 60).First(Function(r) Convert.ToString(hoja.Range("A" & r).Value).StartsWith(texto))
+        Assert.Equal({3000.0, 500.0, 3000.0, 500.0}, {CDbl(hoja.Range("B" & fila("C. SALDO")).Value), CDbl(hoja.Range("E" & fila("C. SALDO")).Value), CDbl(hoja.Range("B" & fila("D. SALDO")).Value), CDbl(hoja.Range("E" & fila("D. SALDO")).Value)})
+    End Sub
+
     ' Depósito de cuentas (D2): una participación a largo plazo en una empresa del grupo (2403)
     ' entra en su línea del activo.
     <Fact>
