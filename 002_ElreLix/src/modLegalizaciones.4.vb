@@ -107,9 +107,9 @@ Partial Module modLegalizaciones
                 ' The range is header+1 to i. With the header on row 4 and three accounts shown,
                 ' this gives "=SUM(H5:H7)". Because these are live formulas, changing a detail
                 ' cell in Excel updates the subtotal.
-                .Range("H" & intImporteNetoCN).Value = "=SUM(H" & intImporteNetoCN + 1 & ":H" & i & ")"
+                .Range("H" & intImporteNetoCN).Value = If(i = intImporteNetoCN, "=0", "=SUM(H" & intImporteNetoCN + 1 & ":H" & i & ")")
                 .Range("H" & intImporteNetoCN).Font.Bold = True
-                .Range("I" & intImporteNetoCN).Value = "=SUM(I" & intImporteNetoCN + 1 & ":I" & i & ")"
+                .Range("I" & intImporteNetoCN).Value = If(i = intImporteNetoCN, "=0", "=SUM(I" & intImporteNetoCN + 1 & ":I" & i & ")")
                 .Range("I" & intImporteNetoCN).Font.Bold = True
             End With
         End If
@@ -144,9 +144,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intAcumulacionExistencias).Value = "=SUM(H" & intAcumulacionExistencias + 1 & ":H" & i & ")"
+                .Range("H" & intAcumulacionExistencias).Value = If(i = intAcumulacionExistencias, "=0", "=SUM(H" & intAcumulacionExistencias + 1 & ":H" & i & ")")
                 .Range("H" & intAcumulacionExistencias).Font.Bold = True
-                .Range("I" & intAcumulacionExistencias).Value = "=SUM(I" & intAcumulacionExistencias + 1 & ":I" & i & ")"
+                .Range("I" & intAcumulacionExistencias).Value = If(i = intAcumulacionExistencias, "=0", "=SUM(I" & intAcumulacionExistencias + 1 & ":I" & i & ")")
                 .Range("I" & intAcumulacionExistencias).Font.Bold = True
             End With
         End If
@@ -180,9 +180,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intTrabajoRealizadoEmpresa).Value = "=SUM(H" & intTrabajoRealizadoEmpresa + 1 & ":H" & i & ")"
+                .Range("H" & intTrabajoRealizadoEmpresa).Value = If(i = intTrabajoRealizadoEmpresa, "=0", "=SUM(H" & intTrabajoRealizadoEmpresa + 1 & ":H" & i & ")")
                 .Range("H" & intTrabajoRealizadoEmpresa).Font.Bold = True
-                .Range("I" & intTrabajoRealizadoEmpresa).Value = "=SUM(I" & intTrabajoRealizadoEmpresa + 1 & ":I" & i & ")"
+                .Range("I" & intTrabajoRealizadoEmpresa).Value = If(i = intTrabajoRealizadoEmpresa, "=0", "=SUM(I" & intTrabajoRealizadoEmpresa + 1 & ":I" & i & ")")
                 .Range("I" & intTrabajoRealizadoEmpresa).Font.Bold = True
             End With
         End If
@@ -216,9 +216,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intAprovisionamientos).Value = "=SUM(H" & intAprovisionamientos + 1 & ":H" & i & ")"
+                .Range("H" & intAprovisionamientos).Value = If(i = intAprovisionamientos, "=0", "=SUM(H" & intAprovisionamientos + 1 & ":H" & i & ")")
                 .Range("H" & intAprovisionamientos).Font.Bold = True
-                .Range("I" & intAprovisionamientos).Value = "=SUM(I" & intAprovisionamientos + 1 & ":I" & i & ")"
+                .Range("I" & intAprovisionamientos).Value = If(i = intAprovisionamientos, "=0", "=SUM(I" & intAprovisionamientos + 1 & ":I" & i & ")")
                 .Range("I" & intAprovisionamientos).Font.Bold = True
             End With
         End If
@@ -252,9 +252,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intOtrosIngresosExplotacion).Value = "=SUM(H" & intOtrosIngresosExplotacion + 1 & ":H" & i & ")"
+                .Range("H" & intOtrosIngresosExplotacion).Value = If(i = intOtrosIngresosExplotacion, "=0", "=SUM(H" & intOtrosIngresosExplotacion + 1 & ":H" & i & ")")
                 .Range("H" & intOtrosIngresosExplotacion).Font.Bold = True
-                .Range("I" & intOtrosIngresosExplotacion).Value = "=SUM(I" & intOtrosIngresosExplotacion + 1 & ":I" & i & ")"
+                .Range("I" & intOtrosIngresosExplotacion).Value = If(i = intOtrosIngresosExplotacion, "=0", "=SUM(I" & intOtrosIngresosExplotacion + 1 & ":I" & i & ")")
                 .Range("I" & intOtrosIngresosExplotacion).Font.Bold = True
             End With
         End If
@@ -288,9 +288,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intGastosPersonal).Value = "=SUM(H" & intGastosPersonal + 1 & ":H" & i & ")"
+                .Range("H" & intGastosPersonal).Value = If(i = intGastosPersonal, "=0", "=SUM(H" & intGastosPersonal + 1 & ":H" & i & ")")
                 .Range("H" & intGastosPersonal).Font.Bold = True
-                .Range("I" & intGastosPersonal).Value = "=SUM(I" & intGastosPersonal + 1 & ":I" & i & ")"
+                .Range("I" & intGastosPersonal).Value = If(i = intGastosPersonal, "=0", "=SUM(I" & intGastosPersonal + 1 & ":I" & i & ")")
                 .Range("I" & intGastosPersonal).Font.Bold = True
             End With
         End If
@@ -324,9 +324,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intOtrosGastosExplotacion).Value = "=SUM(H" & intOtrosGastosExplotacion + 1 & ":H" & i & ")"
+                .Range("H" & intOtrosGastosExplotacion).Value = If(i = intOtrosGastosExplotacion, "=0", "=SUM(H" & intOtrosGastosExplotacion + 1 & ":H" & i & ")")
                 .Range("H" & intOtrosGastosExplotacion).Font.Bold = True
-                .Range("I" & intOtrosGastosExplotacion).Value = "=SUM(I" & intOtrosGastosExplotacion + 1 & ":I" & i & ")"
+                .Range("I" & intOtrosGastosExplotacion).Value = If(i = intOtrosGastosExplotacion, "=0", "=SUM(I" & intOtrosGastosExplotacion + 1 & ":I" & i & ")")
                 .Range("I" & intOtrosGastosExplotacion).Font.Bold = True
             End With
         End If
@@ -360,9 +360,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intAmortizacionInmovilizado).Value = "=SUM(H" & intAmortizacionInmovilizado + 1 & ":H" & i & ")"
+                .Range("H" & intAmortizacionInmovilizado).Value = If(i = intAmortizacionInmovilizado, "=0", "=SUM(H" & intAmortizacionInmovilizado + 1 & ":H" & i & ")")
                 .Range("H" & intAmortizacionInmovilizado).Font.Bold = True
-                .Range("I" & intAmortizacionInmovilizado).Value = "=SUM(I" & intAmortizacionInmovilizado + 1 & ":I" & i & ")"
+                .Range("I" & intAmortizacionInmovilizado).Value = If(i = intAmortizacionInmovilizado, "=0", "=SUM(I" & intAmortizacionInmovilizado + 1 & ":I" & i & ")")
                 .Range("I" & intAmortizacionInmovilizado).Font.Bold = True
             End With
         End If
@@ -396,9 +396,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intImputacionSubvenciones).Value = "=SUM(H" & intImputacionSubvenciones + 1 & ":H" & i & ")"
+                .Range("H" & intImputacionSubvenciones).Value = If(i = intImputacionSubvenciones, "=0", "=SUM(H" & intImputacionSubvenciones + 1 & ":H" & i & ")")
                 .Range("H" & intImputacionSubvenciones).Font.Bold = True
-                .Range("I" & intImputacionSubvenciones).Value = "=SUM(I" & intImputacionSubvenciones + 1 & ":I" & i & ")"
+                .Range("I" & intImputacionSubvenciones).Value = If(i = intImputacionSubvenciones, "=0", "=SUM(I" & intImputacionSubvenciones + 1 & ":I" & i & ")")
                 .Range("I" & intImputacionSubvenciones).Font.Bold = True
             End With
         End If
@@ -432,9 +432,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intExcesosProvisiones).Value = "=SUM(H" & intExcesosProvisiones + 1 & ":H" & i & ")"
+                .Range("H" & intExcesosProvisiones).Value = If(i = intExcesosProvisiones, "=0", "=SUM(H" & intExcesosProvisiones + 1 & ":H" & i & ")")
                 .Range("H" & intExcesosProvisiones).Font.Bold = True
-                .Range("I" & intExcesosProvisiones).Value = "=SUM(I" & intExcesosProvisiones + 1 & ":I" & i & ")"
+                .Range("I" & intExcesosProvisiones).Value = If(i = intExcesosProvisiones, "=0", "=SUM(I" & intExcesosProvisiones + 1 & ":I" & i & ")")
                 .Range("I" & intExcesosProvisiones).Font.Bold = True
             End With
         End If
@@ -468,9 +468,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intDeterioroResultadoInmovilizado).Value = "=SUM(H" & intDeterioroResultadoInmovilizado + 1 & ":H" & i & ")"
+                .Range("H" & intDeterioroResultadoInmovilizado).Value = If(i = intDeterioroResultadoInmovilizado, "=0", "=SUM(H" & intDeterioroResultadoInmovilizado + 1 & ":H" & i & ")")
                 .Range("H" & intDeterioroResultadoInmovilizado).Font.Bold = True
-                .Range("I" & intDeterioroResultadoInmovilizado).Value = "=SUM(I" & intDeterioroResultadoInmovilizado + 1 & ":I" & i & ")"
+                .Range("I" & intDeterioroResultadoInmovilizado).Value = If(i = intDeterioroResultadoInmovilizado, "=0", "=SUM(I" & intDeterioroResultadoInmovilizado + 1 & ":I" & i & ")")
                 .Range("I" & intDeterioroResultadoInmovilizado).Font.Bold = True
             End With
         End If
@@ -504,9 +504,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intOtrosResultados).Value = "=SUM(H" & intOtrosResultados + 1 & ":H" & i & ")"
+                .Range("H" & intOtrosResultados).Value = If(i = intOtrosResultados, "=0", "=SUM(H" & intOtrosResultados + 1 & ":H" & i & ")")
                 .Range("H" & intOtrosResultados).Font.Bold = True
-                .Range("I" & intOtrosResultados).Value = "=SUM(I" & intOtrosResultados + 1 & ":I" & i & ")"
+                .Range("I" & intOtrosResultados).Value = If(i = intOtrosResultados, "=0", "=SUM(I" & intOtrosResultados + 1 & ":I" & i & ")")
                 .Range("I" & intOtrosResultados).Font.Bold = True
             End With
         End If
@@ -602,11 +602,11 @@ Partial Module modLegalizaciones
             End With
             intPnG1 = i
             With .Range("H" & i)
-                .Value = strPositivo
+                .Value = If(strPositivo = "=", "=0", strPositivo)
                 .Font.Bold = True
             End With
             With .Range("I" & i)
-                .Value = strNegativo
+                .Value = If(strNegativo = "=", "=0", strNegativo)
                 .Font.Bold = True
             End With
         End With
@@ -642,9 +642,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intIngresosFinancieros).Value = "=SUM(H" & intIngresosFinancieros + 1 & ":H" & i & ")"
+                .Range("H" & intIngresosFinancieros).Value = If(i = intIngresosFinancieros, "=0", "=SUM(H" & intIngresosFinancieros + 1 & ":H" & i & ")")
                 .Range("H" & intIngresosFinancieros).Font.Bold = True
-                .Range("I" & intIngresosFinancieros).Value = "=SUM(I" & intIngresosFinancieros + 1 & ":I" & i & ")"
+                .Range("I" & intIngresosFinancieros).Value = If(i = intIngresosFinancieros, "=0", "=SUM(I" & intIngresosFinancieros + 1 & ":I" & i & ")")
                 .Range("I" & intIngresosFinancieros).Font.Bold = True
             End With
         End If
@@ -677,9 +677,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intGastosFinancieros).Value = "=SUM(H" & intGastosFinancieros + 1 & ":H" & i & ")"
+                .Range("H" & intGastosFinancieros).Value = If(i = intGastosFinancieros, "=0", "=SUM(H" & intGastosFinancieros + 1 & ":H" & i & ")")
                 .Range("H" & intGastosFinancieros).Font.Bold = True
-                .Range("I" & intGastosFinancieros).Value = "=SUM(I" & intGastosFinancieros + 1 & ":I" & i & ")"
+                .Range("I" & intGastosFinancieros).Value = If(i = intGastosFinancieros, "=0", "=SUM(I" & intGastosFinancieros + 1 & ":I" & i & ")")
                 .Range("I" & intGastosFinancieros).Font.Bold = True
             End With
         End If
@@ -713,9 +713,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intVariacionValorRazonableInstrumentos).Value = "=SUM(H" & intVariacionValorRazonableInstrumentos + 1 & ":H" & i & ")"
+                .Range("H" & intVariacionValorRazonableInstrumentos).Value = If(i = intVariacionValorRazonableInstrumentos, "=0", "=SUM(H" & intVariacionValorRazonableInstrumentos + 1 & ":H" & i & ")")
                 .Range("H" & intVariacionValorRazonableInstrumentos).Font.Bold = True
-                .Range("I" & intVariacionValorRazonableInstrumentos).Value = "=SUM(I" & intVariacionValorRazonableInstrumentos + 1 & ":I" & i & ")"
+                .Range("I" & intVariacionValorRazonableInstrumentos).Value = If(i = intVariacionValorRazonableInstrumentos, "=0", "=SUM(I" & intVariacionValorRazonableInstrumentos + 1 & ":I" & i & ")")
                 .Range("I" & intVariacionValorRazonableInstrumentos).Font.Bold = True
             End With
         End If
@@ -748,9 +748,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intDiferenciasCambio).Value = "=SUM(H" & intDiferenciasCambio + 1 & ":H" & i & ")"
+                .Range("H" & intDiferenciasCambio).Value = If(i = intDiferenciasCambio, "=0", "=SUM(H" & intDiferenciasCambio + 1 & ":H" & i & ")")
                 .Range("H" & intDiferenciasCambio).Font.Bold = True
-                .Range("I" & intDiferenciasCambio).Value = "=SUM(I" & intDiferenciasCambio + 1 & ":I" & i & ")"
+                .Range("I" & intDiferenciasCambio).Value = If(i = intDiferenciasCambio, "=0", "=SUM(I" & intDiferenciasCambio + 1 & ":I" & i & ")")
                 .Range("I" & intDiferenciasCambio).Font.Bold = True
             End With
         End If
@@ -784,9 +784,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intDeterioroResultadoInstrumentos).Value = "=SUM(H" & intDeterioroResultadoInstrumentos + 1 & ":H" & i & ")"
+                .Range("H" & intDeterioroResultadoInstrumentos).Value = If(i = intDeterioroResultadoInstrumentos, "=0", "=SUM(H" & intDeterioroResultadoInstrumentos + 1 & ":H" & i & ")")
                 .Range("H" & intDeterioroResultadoInstrumentos).Font.Bold = True
-                .Range("I" & intDeterioroResultadoInstrumentos).Value = "=SUM(I" & intDeterioroResultadoInstrumentos + 1 & ":I" & i & ")"
+                .Range("I" & intDeterioroResultadoInstrumentos).Value = If(i = intDeterioroResultadoInstrumentos, "=0", "=SUM(I" & intDeterioroResultadoInstrumentos + 1 & ":I" & i & ")")
                 .Range("I" & intDeterioroResultadoInstrumentos).Font.Bold = True
             End With
         End If
@@ -835,11 +835,11 @@ Partial Module modLegalizaciones
             End With
             intPnG2 = i
             With .Range("H" & i)
-                .Value = strPositivo
+                .Value = If(strPositivo = "=", "=0", strPositivo)
                 .Font.Bold = True
             End With
             With .Range("I" & i)
-                .Value = strNegativo
+                .Value = If(strNegativo = "=", "=0", strNegativo)
                 .Font.Bold = True
             End With
         End With
@@ -909,9 +909,9 @@ Partial Module modLegalizaciones
                         End If
                     End If
                 Next
-                .Range("H" & intImpuestos).Value = "=SUM(H" & intImpuestos + 1 & ":H" & i & ")"
+                .Range("H" & intImpuestos).Value = If(i = intImpuestos, "=0", "=SUM(H" & intImpuestos + 1 & ":H" & i & ")")
                 .Range("H" & intImpuestos).Font.Bold = True
-                .Range("I" & intImpuestos).Value = "=SUM(I" & intImpuestos + 1 & ":I" & i & ")"
+                .Range("I" & intImpuestos).Value = If(i = intImpuestos, "=0", "=SUM(I" & intImpuestos + 1 & ":I" & i & ")")
                 .Range("I" & intImpuestos).Font.Bold = True
             End With
         End If

@@ -470,6 +470,23 @@ Public Class ContabilidadTests
         Assert.Equal({3000.0, 500.0, 3000.0, 500.0}, {CDbl(hoja.Range("B" & fila("C. SALDO")).Value), CDbl(hoja.Range("E" & fila("C. SALDO")).Value), CDbl(hoja.Range("B" & fila("D. SALDO")).Value), CDbl(hoja.Range("E" & fila("D. SALDO")).Value)})
     End Sub
 
+    ' Pérdidas y ganancias del inventario: una venta (700) anulada en el mismo año deja su apartado
+    ' sin líneas, a cero, y el resultado de explotación es el gasto de 40 (629).
+    <Fact>
+    Public Sub PerdidasYGananciasDelInventarioConUnApartadoSinLineas()
+        Preparar("pyginv", 1812, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco'), (2, '70000000', 'Ventas'), (3, '62900000', 'Otros servicios')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1), (2, '2026-03-05', 'Apunte', 2)",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Venta', 100, 1), (1, 1, 'Venta', -100, 2), (2, 0, 'Anulación', -100, 1), (2, 1, 'Anulación', 100, 2), (2, 2, 'Gasto', 40, 3), (2, 3, 'Gasto', -40, 1)")
+        Dim empresa As New DataTable
+        For Each c In {"cif", "nombre", "apellido1", "apellido2"}
+            empresa.Columns.Add(c)
+        Next
+        Dim hoja As Object = Activator.CreateInstance(Programa.GetType("Microsoft.Office.Interop.Excel.Application")).Workbooks.Add().Worksheets(1)
+        Llamar("modLegalizaciones", "cuentaPyG", hoja, empresa.Rows.Add("B12345678", "Taller", "", ""), 2026)
+        Dim fila = Function(texto As String) Enumerable.Range(1, 60).First(Function(r) Convert.ToString(hoja.Range("A" & r).Value).StartsWith(texto))
+        Assert.Equal({0.0, -40.0}, {CDbl(hoja.Range("H" & fila("1. Importe neto")).Value), CDbl(hoja.Range("H" & fila("A) RESULTADO")).Value)})
+    End Sub
+
     ' Depósito de cuentas (D2): una participación a largo plazo en una empresa del grupo (2403)
     ' entra en su línea del activo.
     <Fact>
