@@ -307,10 +307,10 @@ Partial Module modLegalizaciones
 
             ' The completed formula goes into the "I. Capital" row recorded before the groups were
             ' written.
-            If Not IsNothing(sHFormulaH) Then
+            If sHFormulaH <> "=" Then
                 .Range("H" & CStr(ipDesc3)).Value = sHFormulaH
             End If
-            If Not IsNothing(sHFormulaI) Then
+            If sHFormulaI <> "=" Then
                 .Range("I" & CStr(ipDesc3)).Value = sHFormulaI
             End If
         End With
@@ -1360,10 +1360,10 @@ Partial Module modLegalizaciones
                 sHFormulaI &= "I" & CStr(iCuenta1172)
             End If
 
-            If Not IsNothing(sHFormulaH) Then
+            If sHFormulaH <> "=" Then
                 .Range("H" & CStr(ipDesc5)).Value = sHFormulaH
             End If
-            If Not IsNothing(sHFormulaI) Then
+            If sHFormulaI <> "=" Then
                 .Range("I" & CStr(ipDesc5)).Value = sHFormulaI
             End If
         End With
@@ -1964,10 +1964,10 @@ Partial Module modLegalizaciones
                 sHFormulaI &= "I" & CStr(iCuenta1034)
             End If
 
-            If Not IsNothing(sHFormulaH) Then
+            If sHFormulaH <> "=" Then
                 .Range("H" & CStr(ipDesc7)).Value = sHFormulaH
             End If
-            If Not IsNothing(sHFormulaI) Then
+            If sHFormulaI <> "=" Then
                 .Range("I" & CStr(ipDesc7)).Value = sHFormulaI
             End If
         End With
@@ -2195,10 +2195,10 @@ Partial Module modLegalizaciones
                 sHFormulaI &= "I" & CStr(iCuenta485)
             End If
 
-            If Not IsNothing(sHFormulaH) Then
+            If sHFormulaH <> "=" Then
                 .Range("H" & CStr(ipDesc8)).Value = sHFormulaH
             End If
-            If Not IsNothing(sHFormulaI) Then
+            If sHFormulaI <> "=" Then
                 .Range("I" & CStr(ipDesc8)).Value = sHFormulaI
             End If
         End With
