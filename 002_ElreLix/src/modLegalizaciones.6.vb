@@ -402,8 +402,8 @@ Partial Module modLegalizaciones
                 sqlTot1 = sqlTot1 & "I" & CStr(filaVI)
             End If
             ' The A total goes onto the reserved A header row, above the sections it adds up.
-            If Not IsNothing(sqlTot0) Then .Range("H" & CStr(filaA)).Value = sqlTot0
-            If Not IsNothing(sqlTot1) Then .Range("I" & CStr(filaA)).Value = sqlTot1
+            If sqlTot0 <> "=" Then .Range("H" & CStr(filaA)).Value = sqlTot0
+            If sqlTot1 <> "=" Then .Range("I" & CStr(filaA)).Value = sqlTot1
         End With
 
         ' B follows straight after the last row written for A, whether that is an account row or a
@@ -677,8 +677,8 @@ Partial Module modLegalizaciones
             End If
             ' The III cell gets the group sum, and the B total then picks up this cell through
             ' filaIII2.
-            If Not IsNothing(sqlTot0) Then .Range("H" & CStr(filaIII2)).Value = sqlTot0
-            If Not IsNothing(sqlTot1) Then .Range("I" & CStr(filaIII2)).Value = sqlTot1
+            If sqlTot0 <> "=" Then .Range("H" & CStr(filaIII2)).Value = sqlTot0
+            If sqlTot1 <> "=" Then .Range("I" & CStr(filaIII2)).Value = sqlTot1
         End With
 
         dtCuentas = sqlSituacion("5303,5304,5313,5314,5323,5324,5333,5334,5343,5344,5353,5354,5393,5394,5523,5524,593,5943,5944,5953,5954", ejercicio)
