@@ -17,8 +17,10 @@ Partial Module modLegalizaciones
         Dim app = New Excel.Application With {
                 .DisplayAlerts = False
             }
-        Dim wb As Excel.Workbook = app.Workbooks.Add
-        Dim ws As Excel.Worksheet
+        Dim wb As Excel.Workbook = Nothing
+        Dim ws As Excel.Worksheet = Nothing
+        Try
+        wb = app.Workbooks.Add
 
         ' Needs the active company's row to exist, otherwise Rows(0) throws before any sheet is
         ' built.
@@ -183,11 +185,16 @@ Partial Module modLegalizaciones
         ' With DisplayAlerts off, an existing file at this path is overwritten without a prompt.
         wb.SaveAs(ruta & "/" & "DIARIO_" & ejercicio)
 
+        Finally
         ' Quit closes the Excel process started at the top of this method.
         app.Quit()
+        If ws IsNot Nothing Then Marshal.ReleaseComObject(ws)
+        If wb IsNot Nothing Then Marshal.ReleaseComObject(wb)
+        Marshal.ReleaseComObject(app)
         ws = Nothing
         wb = Nothing
         app = Nothing
+        End Try
     End Sub
 
 #End Region
