@@ -17,6 +17,7 @@ Partial Module modLibros
 
         Dim wb As Microsoft.Office.Interop.Excel.Workbook = app.Workbooks.Add
         Dim hoja As Microsoft.Office.Interop.Excel.Worksheet = wb.Worksheets(1)
+        Try
 
         ' Crear el nuevo DataTable
         Dim registrosAgregados As New DataTable("RegistrosAgrupados")
@@ -125,6 +126,7 @@ Partial Module modLibros
         Next
 
         wb.SaveAs(directorio & "\PRO")
+        Finally
         wb.Close(False)
 
         app.Quit()
@@ -144,6 +146,7 @@ Partial Module modLibros
         ' Forzar la recolección de basura
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        End Try
     End Sub
 
 
