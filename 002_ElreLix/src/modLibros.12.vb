@@ -47,9 +47,12 @@ Partial Module modLibros
 
         Dim excel As Microsoft.Office.Interop.Excel.Application
         excel = CrearExcel()
-        Dim libro As Microsoft.Office.Interop.Excel.Workbook = excel.Workbooks.Add()
+        Dim libro As Microsoft.Office.Interop.Excel.Workbook = Nothing
+        Dim hoja As Excel.Worksheet = Nothing
+        Try
+        libro = excel.Workbooks.Add()
 
-        Dim hoja As Excel.Worksheet = libro.Worksheets(1)
+        hoja = libro.Worksheets(1)
         Dim fila As Integer = 1
 
         With hoja
@@ -126,7 +129,7 @@ Partial Module modLibros
             With hoja
                 ' Rows of one invoice must be adjacent in tabla. Each following row with the same
                 ' number is read as another VAT rate on the same spreadsheet row.
-                If facturaactual <> tabla.Rows(x).Item("numero") Then
+                If facturaactual <> Regex.Replace(tabla.Rows(x).Item("numero"), "[^\w]", "") Then
                     fila += 1
                     cuotatotal = 0
                     contiva = 1
@@ -209,20 +212,22 @@ Partial Module modLibros
 
         ' No extension is given, so Excel adds the one that matches the legacy workbook format.
         libro.SaveAs(saveFolder & "\" & fecha & "_recibidas", Microsoft.Office.Interop.Excel.XlFileFormat.xlWorkbookNormal)
-        libro.Close(False)
-        excel.Quit()
+        Finally
+            If libro IsNot Nothing Then libro.Close(False)
+            excel.Quit()
 
-        'liberar objetos del proceso
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(hoja)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(libro)
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(excel)
-        hoja = Nothing
-        libro = Nothing
-        excel = Nothing
-        ' Collecting here lets the remaining wrappers, such as those from each Range call, be
-        ' finalized so the Excel process can exit.
-        GC.Collect()
-        GC.WaitForPendingFinalizers()
+            'liberar objetos del proceso
+            If hoja IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(hoja)
+            If libro IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(libro)
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(excel)
+            hoja = Nothing
+            libro = Nothing
+            excel = Nothing
+            ' Collecting here lets the remaining wrappers, such as those from each Range call, be
+            ' finalized so the Excel process can exit.
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+        End Try
 
         Process.Start("explorer.exe", saveFolder)
 

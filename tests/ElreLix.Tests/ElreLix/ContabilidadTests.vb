@@ -174,6 +174,32 @@ Public Class ContabilidadTests
         End Using
     End Sub
 
+    ' Excel CAI de facturas recibidas: una factura numerada con barra, con una base al 21 % y otra
+    ' al 10 %, ocupa una sola fila con sus dos tipos y el total de la factura.
+    <Fact>
+    Public Sub ExcelCaiDeFacturasRecibidasUneLosTiposDeUnaFactura()
+        Preparar("cai55", 1855, "UPDATE cont_cuentas SET codigo='0'", "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '60000000', 'Compras')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, idsujeto, idactividad, documento) VALUES (1, '2026-02-01', 'Fact. Recibida', 1, 1855, 'R/1')",
+                 "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, re, ret, basecalculo, modelos, idtipooperacion) VALUES (1, 1, 1000, 21, 0, 0, 1, '303', 10), (1, 1, 500, 10, 0, 0, 1, '303', 10)")
+        Dim carpeta = Path.Combine(Path.GetTempPath(), "ElreLix.cai55")
+        If Directory.Exists(carpeta) Then Directory.Delete(carpeta, True)
+        DirectCast(Miembro("modComunes", "RWCONTROL"), DataRow)("almacenamiento_archivos") = carpeta
+        Libros(1855, Sub(f)
+                         Pulsar(f, "btnFacturasRecibidas")
+                         Try
+                             DirectCast(Miembro(f, "btnExportarExcelCai"), ToolStripMenuItem).PerformClick()
+                         Catch ex As System.ComponentModel.Win32Exception
+                             ' Al final abre la carpeta con explorer.exe, que aquí no existe.
+                         End Try
+                     End Sub)
+        Using libro As New ExcelPackage(New FileInfo(Directory.GetFiles(Path.Combine(carpeta, "archivo", "emp_1855", "2026", "cai")).Single()))
+            Dim hoja = libro.Workbook.Worksheets(1)
+            Dim fila = Function(r As Integer) String.Join("|", From c In {"B", "J", "K", "L", "M", "R", "S", "V"} Select Convert.ToString(hoja.Cells(c & r).Value, Globalization.CultureInfo.InvariantCulture))
+            Assert.Equal("R1|1000|21|500|10|210|50|1760", fila(2))
+            Assert.Null(hoja.Cells("A3").Value)
+        End Using
+    End Sub
+
     ' Soporte de ingresos: tras listar una factura emitida de 121, un periodo sin facturas deja el
     ' total a cero.
     <Fact>
