@@ -240,7 +240,7 @@ Partial Module modLibros
                     ' A zero surcharge rate leaves I:J blank on this summary line.
                     If tablaIvas.Rows(i).Item("re") <> 0 Then
                         .Range("I" & linea).Value = tablaIvas.Rows(i).Item("re")
-                        .Range("J" & linea).NumberFormat = "###0.00"
+                        .Range("I" & linea).NumberFormat = "###0.00"
                         .Range("J" & linea).Value = "=SUMIF(I7:I" & linea_comun & ",I" & linea & ",J7:J" & linea_comun & ")"
                         .Range("J" & linea).NumberFormat = "###0.00"
                     End If
@@ -261,11 +261,12 @@ Partial Module modLibros
                     .Range("L" & lineaRetenciones + i).NumberFormat = "###0.00"
                 End With
             Next
+            linea = Math.Max(linea, lineaRetenciones + tablaRetenciones.Rows.Count)
 
         End If
 
 
-        ' linea is now the row after the last VAT summary line. The TOTAL row goes there.
+        ' linea is now the row after the last VAT or retention summary line. The TOTAL row goes there.
         With hoja.Range("F" & linea & ":" & "L" & linea).Borders(Microsoft.Office.Interop.Excel.XlBordersIndex.xlEdgeTop)
             .LineStyle = Microsoft.Office.Interop.Excel.XlLineStyle.xlContinuous
             .Weight = Microsoft.Office.Interop.Excel.XlBorderWeight.xlThick
