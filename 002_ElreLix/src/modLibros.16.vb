@@ -272,7 +272,7 @@ Partial Module modLibros
                         ' SUMIF matches on column I, the surcharge rate, not on the VAT rate.
                         If tIva.Rows(indice).Item("re") <> 0 Then
                             .Range("I" & numFila).Value = tIva.Rows(indice).Item("re")
-                            .Range("J" & numFila).NumberFormat = "###0.00"
+                            .Range("I" & numFila).NumberFormat = "###0.00"
 
                             .Range("J" & numFila).Value = "=SUMIF(I7:I" & lineaTemp & ",I" & numFila & ",J7:J" & lineaTemp & ")"
                             .Range("J" & numFila).NumberFormat = "###0.00"
@@ -303,6 +303,9 @@ Partial Module modLibros
                     End With
 
                 Next
+                If lineaTempRet + tablaRet.Rows.Count > numFila Then
+                    numFila = lineaTempRet + tablaRet.Rows.Count
+                End If
 
             End With
 
@@ -323,8 +326,8 @@ Partial Module modLibros
                 .Font.Bold = True
                 .HorizontalAlignment = Microsoft.Office.Interop.Excel.Constants.xlRight
             End With
-            ' This must match the offset used for the subtotal lines, so the SUM covers exactly
-            ' the VAT subtotal rows above the total row.
+            ' This must match the offset used for the subtotal lines, so the SUM covers all
+            ' the subtotal rows above the total row.
             Dim lineaTempRet As Integer = lineaTemp + 3
             With .Range("F" & numFila)
                 .Value = "=SUM(F" & lineaTempRet & ":F" & numFila - 1 & ")"
