@@ -32,10 +32,14 @@ Partial Module modLibros
         rpt.SetParameterValue("prmToralRet", FormatNumber(totalRet))
         rpt.SetParameterValue("prmToralTotal", FormatNumber(totalTotal))
 
-        'nOMBRE IMPRESORA
-        rpt.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
-        ' Prints one uncollated copy. Start and end page 0 print every page.
-        rpt.PrintToPrinter(1, False, 0, 0)
+        Try
+            'nOMBRE IMPRESORA
+            rpt.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
+            ' Prints one uncollated copy. Start and end page 0 print every page.
+            rpt.PrintToPrinter(1, False, 0, 0)
+        Finally
+            rpt.Close()
+        End Try
 
     End Sub
 
@@ -67,15 +71,18 @@ Partial Module modLibros
         ' together.
         MyDiskFileDestinationOptions.DiskFileName = ruta
 
-        With rpt.ExportOptions
-            .DestinationOptions = MyDiskFileDestinationOptions
-            .ExportFormatType = ExportFormatType.PortableDocFormat
-            .ExportDestinationType = ExportDestinationType.DiskFile
-            rpt.Export()
-        End With
-
-        ' The PDF routines close the report after exporting. The print routines never close it.
-        rpt.Close()
+        Try
+            With rpt.ExportOptions
+                .DestinationOptions = MyDiskFileDestinationOptions
+                .ExportFormatType = ExportFormatType.PortableDocFormat
+                .ExportDestinationType = ExportDestinationType.DiskFile
+                rpt.Export()
+            End With
+        Finally
+            ' The PDF routines close the report after exporting. Of the print routines, only
+            ' ImprimirFacturasRecibidas closes it.
+            rpt.Close()
+        End Try
 
     End Sub
 
@@ -116,14 +123,16 @@ Partial Module modLibros
 
         MyDiskFileDestinationOptions.DiskFileName = ruta
 
-        With rpt.ExportOptions
-            .DestinationOptions = MyDiskFileDestinationOptions
-            .ExportFormatType = ExportFormatType.PortableDocFormat
-            .ExportDestinationType = ExportDestinationType.DiskFile
-            rpt.Export()
-        End With
-
-        rpt.Close()
+        Try
+            With rpt.ExportOptions
+                .DestinationOptions = MyDiskFileDestinationOptions
+                .ExportFormatType = ExportFormatType.PortableDocFormat
+                .ExportDestinationType = ExportDestinationType.DiskFile
+                rpt.Export()
+            End With
+        Finally
+            rpt.Close()
+        End Try
 
     End Sub
 
@@ -174,14 +183,16 @@ Partial Module modLibros
 
         MyDiskFileDestinationOptions.DiskFileName = ruta
 
-        With rpt.ExportOptions
-            .DestinationOptions = MyDiskFileDestinationOptions
-            .ExportFormatType = ExportFormatType.PortableDocFormat
-            .ExportDestinationType = ExportDestinationType.DiskFile
-            rpt.Export()
-        End With
-
-        rpt.Close()
+        Try
+            With rpt.ExportOptions
+                .DestinationOptions = MyDiskFileDestinationOptions
+                .ExportFormatType = ExportFormatType.PortableDocFormat
+                .ExportDestinationType = ExportDestinationType.DiskFile
+                rpt.Export()
+            End With
+        Finally
+            rpt.Close()
+        End Try
 
     End Sub
 
@@ -252,14 +263,16 @@ Partial Module modLibros
 
         MyDiskFileDestinationOptions.DiskFileName = ruta
 
-        With rpt.ExportOptions
-            .DestinationOptions = MyDiskFileDestinationOptions
-            .ExportFormatType = ExportFormatType.PortableDocFormat
-            .ExportDestinationType = ExportDestinationType.DiskFile
-            rpt.Export()
-        End With
-
-        rpt.Close()
+        Try
+            With rpt.ExportOptions
+                .DestinationOptions = MyDiskFileDestinationOptions
+                .ExportFormatType = ExportFormatType.PortableDocFormat
+                .ExportDestinationType = ExportDestinationType.DiskFile
+                rpt.Export()
+            End With
+        Finally
+            rpt.Close()
+        End Try
 
     End Sub
 
@@ -285,14 +298,16 @@ Partial Module modLibros
 
         MyDiskFileDestinationOptions.DiskFileName = ruta
 
-        With rpt.ExportOptions
-            .DestinationOptions = MyDiskFileDestinationOptions
-            .ExportFormatType = ExportFormatType.PortableDocFormat
-            .ExportDestinationType = ExportDestinationType.DiskFile
-            rpt.Export()
-        End With
-
-        rpt.Close()
+        Try
+            With rpt.ExportOptions
+                .DestinationOptions = MyDiskFileDestinationOptions
+                .ExportFormatType = ExportFormatType.PortableDocFormat
+                .ExportDestinationType = ExportDestinationType.DiskFile
+                rpt.Export()
+            End With
+        Finally
+            rpt.Close()
+        End Try
 
     End Sub
 
