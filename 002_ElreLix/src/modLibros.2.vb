@@ -290,6 +290,7 @@ Partial Module modLibros
                     .Range("M" & filaInicioRetencion + i).NumberFormat = "###0.00"
                 End With
             Next
+            fila = Math.Max(fila, filaInicioRetencion + tablaRetenciones.Rows.Count)
         End If
         With oHoja.Range("G" & fila & ":" & "M" & fila).Borders(XlBordersIndex.xlEdgeTop)
             .LineStyle = XlLineStyle.xlContinuous

@@ -174,6 +174,26 @@ Public Class ContabilidadTests
         End Using
     End Sub
 
+    ' Facturas emitidas de un profesional al 21 %, con el 15 % y el 7 % de retención: en el Excel,
+    ' las dos filas de retención quedan encima del TOTAL, que las suma.
+    <Fact>
+    Public Sub ExcelDeFacturasEmitidasSumaTodasLasRetenciones()
+        Preparar("emitidas55", 1855, "UPDATE cont_cuentas SET codigo='0'", "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '70500000', 'Servicios')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, idsujeto, idactividad, documento) VALUES (1, '2026-02-01', 'Fact. Expedida', 2, 1855, 'F-1'), (2, '2026-03-01', 'Fact. Expedida', 2, 1855, 'F-2')",
+                 "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, re, ret, basecalculo, modelos, idtipooperacion) VALUES (1, 1, -1000, 21, 0, 15, 1, '303', 1), (2, 1, -500, 21, 0, 7, 1, '303', 1)")
+        Dim archivo = Path.Combine(Path.GetTempPath(), "Libro1.xlsx")
+        File.Delete(archivo)
+        Libros(1855, Sub(f)
+                         Pulsar(f, "btnFacturasEmitidas")
+                         DirectCast(Miembro(f, "btnExportarExcel"), ToolStripButton).PerformClick()
+                     End Sub)
+        Using libro As New ExcelPackage(New FileInfo(archivo))
+            Dim hoja = libro.Workbook.Worksheets(1)
+            Dim total = Enumerable.Range(1, hoja.Dimension.End.Row).First(Function(r) "TOTAL".Equals(hoja.Cells("F" & r).Value))
+            Assert.Equal({1500.0, 315.0, -185.0, 1630.0}, {"G", "I", "M", "N"}.Select(Function(c) Math.Round(CDbl(hoja.Cells(c & total).Value), 2)))
+        End Using
+    End Sub
+
     ' Excel CAI de facturas recibidas: una factura numerada con barra, con una base al 21 % y otra
     ' al 10 %, ocupa una sola fila con sus dos tipos y el total de la factura.
     <Fact>
