@@ -45,12 +45,13 @@ Partial Module modLibros
         Dim OBJEXCEL As Microsoft.Office.Interop.Excel.Application
         OBJEXCEL = CrearExcel()
 
-        Dim LIBROEXCEL As Microsoft.Office.Interop.Excel.Workbook
+        Dim LIBROEXCEL As Microsoft.Office.Interop.Excel.Workbook = Nothing
+        Dim oSheet As Microsoft.Office.Interop.Excel.Worksheet = Nothing
+        Try
 
         'Creamos el libro de trabajo
         LIBROEXCEL = OBJEXCEL.Workbooks.Add()
 
-        Dim oSheet As Microsoft.Office.Interop.Excel.Worksheet
         oSheet = LIBROEXCEL.Worksheets(1)
 
 
@@ -346,13 +347,14 @@ Partial Module modLibros
 
         ' Guardamos el libro de Excel con el nombre deseado
         LIBROEXCEL.SaveAs(ruta & "\" & fechaactualNombre & "_rebicidas", XlFileFormat.xlWorkbookNormal)
-        ' The workbook has just been saved, so it is closed without prompting to save again.
-        LIBROEXCEL.Close(False)
+        Finally
+        ' The workbook is closed without prompting to save; on success it has just been saved.
+        If LIBROEXCEL IsNot Nothing Then LIBROEXCEL.Close(False)
 
         OBJEXCEL.Quit()
         ' The COM references are released and collected so the Excel process can exit after Quit.
-        Marshal.ReleaseComObject(oSheet)
-        Marshal.ReleaseComObject(LIBROEXCEL)
+        If oSheet IsNot Nothing Then Marshal.ReleaseComObject(oSheet)
+        If LIBROEXCEL IsNot Nothing Then Marshal.ReleaseComObject(LIBROEXCEL)
         Marshal.ReleaseComObject(OBJEXCEL)
         oSheet = Nothing
         LIBROEXCEL = Nothing
@@ -360,6 +362,7 @@ Partial Module modLibros
 
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        End Try
 
         ' Opens the archive folder that holds the new file.
         System.Diagnostics.Process.Start("explorer.exe", ruta)
