@@ -21,6 +21,7 @@ Partial Module modLibros
         Dim aplicacion As Microsoft.Office.Interop.Excel.Application = CrearExcel()
         Dim libro As Microsoft.Office.Interop.Excel.Workbook = aplicacion.Workbooks.Add()
         Dim hoja As Microsoft.Office.Interop.Excel.Worksheet = libro.Worksheets(1)
+        Try
 
         Dim numFila As Integer = 1
         With hoja
@@ -219,6 +220,7 @@ Partial Module modLibros
         Next
 
         libro.SaveAs(rutaArchivos + "\" + fecha + "_emitidas", FileFormat:=Microsoft.Office.Interop.Excel.XlFileFormat.xlWorkbookNormal)
+        Finally
         ' Closing without saving changes avoids a prompt, and quitting before the objects are
         ' released lets the Excel process exit.
         libro.Close(False)
@@ -233,6 +235,7 @@ Partial Module modLibros
         ' were never released explicitly.
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        End Try
         Process.Start("explorer.exe", rutaArchivos)
     End Sub
 
