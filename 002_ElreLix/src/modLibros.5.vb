@@ -47,6 +47,7 @@ Partial Module modLibros
         Dim xlapp As Microsoft.Office.Interop.Excel.Application = CrearExcel()
         Dim libroTrabajo As Microsoft.Office.Interop.Excel.Workbook = xlapp.Workbooks.Add()
         Dim hojaTrabajo As Microsoft.Office.Interop.Excel.Worksheet = libroTrabajo.Worksheets(1)
+        Try
 
         Dim filaExcel As Integer = 1
         With hojaTrabajo
@@ -115,7 +116,7 @@ Partial Module modLibros
             If cif <> "" Then
                 ' Two leading letters are taken as the country code: "FR123" gives FR in E and 123
                 ' in F. Otherwise the country stays ES and the whole number goes in F.
-                If Char.IsLetter(cif(0)) = True AndAlso Char.IsLetter(cif(1)) = True Then
+                If cif.Length > 1 AndAlso Char.IsLetter(cif(0)) = True AndAlso Char.IsLetter(cif(1)) = True Then
                     serie = cif.Substring(0, 2)
                     cif = cif.Substring(2)
                 End If
@@ -193,7 +194,8 @@ Partial Module modLibros
         ' No extension is given, so Excel appends the one for the chosen FileFormat.
         libroTrabajo.SaveAs(Filename:=rutaAccesoArchivo & "\" & nombre & "_emitidas", FileFormat:=Microsoft.Office.Interop.Excel.XlFileFormat.xlWorkbookNormal)
 
-        ' False closes without a second save prompt, because the workbook has just been saved.
+        Finally
+        ' False closes without a save prompt; the workbook is saved above when the export completes.
         libroTrabajo.Close(False)
         xlapp.Quit()
         'limpiamos
@@ -205,6 +207,7 @@ Partial Module modLibros
         xlapp = Nothing
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        End Try
         ' Opens the folder, not the file itself.
         Process.Start("explorer.exe", rutaAccesoArchivo)
 

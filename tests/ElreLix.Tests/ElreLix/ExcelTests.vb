@@ -87,6 +87,42 @@ Public Class ExcelTests
         End Using
     End Sub
 
+    ' Libro de facturas emitidas para Cai (modLibros): un cliente con un NIF de una sola letra
+    ' sale entero en F, con el país ES.
+    <Fact>
+    Public Sub FacturasEmitidasCaiConUnNifDeUnaLetra()
+        Dim t As New DataTable
+        For Each c In {"numero", "fecha", "cliente", "cif", "tipo", "cp"}
+            t.Columns.Add(c)
+        Next
+        For Each c In {"base", "tipoiva", "cuotaiva", "tipore", "cuotare", "tiporet", "coutaret", "total"}
+            t.Columns.Add(c, GetType(Decimal))
+        Next
+        t.Rows.Add("F-001", "10/02/2025", "Ana Gil", "X", "", "46001", 100D, 21D, 21D, 0D, 0D, 0D, 0D, 121D)
+        Dim ruta = Path.Combine(Path.GetTempPath(), "cai_excel_" & Usuario)
+        If Directory.Exists(ruta) Then Directory.Delete(ruta, True)
+        Dim control As New DataTable
+        control.Columns.Add("almacenamiento_archivos")
+        control.Rows.Add(ruta)
+        Dim campo = Programa.GetType("ElreLix.modComunes").GetField("RWCONTROL")
+        Dim antes = campo.GetValue(Nothing)
+        campo.SetValue(Nothing, control.Rows(0))
+        Programa.GetType("ElreLix.modComunes").GetField("IDEMPRESAACTIVA").SetValue(Nothing, 9101)
+        Try
+            Llamar("modLibros", "ExportarFacturasEmitidasExcelCai", t, "01/01/2025", "31/12/2025", "", 100.0, 21.0, 0.0, 0.0, 121.0, Activator.CreateInstance(Programa.GetType("ElreLix.frmProgreso")))
+        Catch ex As TargetInvocationException When TypeOf ex.InnerException Is ComponentModel.Win32Exception
+            ' Al final abre la carpeta con explorer.exe, que aquí no existe.
+        Finally
+            campo.SetValue(Nothing, antes)
+        End Try
+
+        Dim archivo = Directory.GetFiles(Path.Combine(ruta, "archivo", "emp_9101", "2025", "cai"), "*_emitidas.xlsx").Single()
+        Using libro As New ExcelPackage(New FileInfo(archivo))
+            Dim hoja = libro.Workbook.Worksheets(1)
+            Assert.Equal("F-001|ES|X|Ana Gil", String.Join("|", From c In {"B", "E", "F", "G"} Select hoja.Cells(c & "2").Value))
+        End Using
+    End Sub
+
     ' Legalización de libros en Excel (frmLegalicacion): el diario, una hoja por mes con sus
     ' apuntes al debe o al haber; la hoja inicial del libro se quita.
     <Fact>
