@@ -49,6 +49,7 @@ Partial Module modLibros
         Dim totalRegistros As Integer = tabla.Rows.Count
         Dim numeroActual As String = ""
         Dim contadorLinea As Integer = 1
+        Try
         For i As Integer = 0 To totalRegistros - 1
             Dim tipo As Integer = 0
             ' Any other tipo leaves the code at 0.
@@ -365,6 +366,7 @@ Partial Module modLibros
         ' The workbook must be saved and closed before the companion files are built in the same
         ' folder.
         libro.SaveAs(rutaLocal & "\FAC")
+        Finally
         libro.Close(False)
         app.Quit()
 
@@ -379,6 +381,7 @@ Partial Module modLibros
         app = Nothing
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        End Try
 
         ' contador is the number of invoice rows written, one per distinct consecutive invoice
         ' number.
