@@ -61,6 +61,7 @@ Partial Module modLibros
         Dim libro As Microsoft.Office.Interop.Excel.Workbook = excel.Workbooks.Add
         Dim hoja As Microsoft.Office.Interop.Excel.Worksheet = libro.Worksheets(1)
 
+        Try
         ' Crear un DataTable agrupado
         Dim tablaAgrupada As DataTable = New DataTable("RegistrosAgrupados")
 
@@ -162,6 +163,7 @@ Partial Module modLibros
 
         ' directorio must already exist, since SaveAs does not create folders.
         libro.SaveAs(directorio & "\CLI")
+        Finally
         libro.Close(False)
         excel.Quit()
 
@@ -175,6 +177,7 @@ Partial Module modLibros
 
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        End Try
 
     End Sub
 
