@@ -16,6 +16,7 @@ Partial Module modLibros
 
         Dim libro As excel.Workbook = appExcel.Workbooks.Add
         Dim hoja As excel.Worksheet = libro.Worksheets(1)
+        Try
 
 
         ' No header row: row i is document i. With filas of zero or less the loop is skipped and
@@ -75,7 +76,8 @@ Partial Module modLibros
 
 
         libro.SaveAs(directorio & "\LFA")
-        ' The workbook was just saved, so closing without saving avoids a second save.
+        Finally
+        ' The workbook was already saved or could not be saved, so it is closed without saving.
         libro.Close(SaveChanges:=False)
         appExcel.Quit()
 
@@ -95,6 +97,7 @@ Partial Module modLibros
         ' process can end.
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        End Try
     End Sub
 
 End Module
