@@ -48,6 +48,7 @@ Partial Module modLibros
         ' Rows must be ordered so that all lines of one invoice are adjacent. A new invoice starts
         ' whenever "numero" differs from the previous row, so the same number appearing apart
         ' produces two invoice rows.
+        Try
         For item = 0 To tabla.Rows.Count - 1
 
 
@@ -429,7 +430,7 @@ Partial Module modLibros
 
                     'VARIOSTO
                     .Range("CL" & unaFactura).Value = 0
-                    .Range("CG" & unaFactura).NumberFormat = ("###0.00")
+                    .Range("CL" & unaFactura).NumberFormat = ("###0.00")
 
                     'la tipoLinea sirve para saber si es una factura o un abono 
                     tipoLinea = 1
@@ -500,7 +501,8 @@ Partial Module modLibros
         ' No format is passed, so Excel's default workbook format and extension apply. A file with
         ' the same name cannot already exist because the folder is new for this run.
         libro.SaveAs(directorioDestino & "\FRE")
-        ' False closes without a save prompt; the workbook was saved on the line above.
+        Finally
+        ' False closes without a save prompt; on success the workbook was saved above.
         libro.Close(False)
         excel.Quit()
         'para que se cierre el proceso de excel
@@ -516,6 +518,7 @@ Partial Module modLibros
         ' waiting for finalizers frees those wrappers so the Excel process can end.
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        End Try
 
         ' GUARDAMOS EL FICHERO DEL MISMO AÑO
         lineasProveedoresExcelGestorsol(directorioDestino, tabla)
