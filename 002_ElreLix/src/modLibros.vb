@@ -32,6 +32,7 @@ Partial Module modLibros
         ' This prints one copy, uncollated. A start page and end page of 0 mean every page of the
         ' report.
         informe.PrintToPrinter(1, False, 0, 0)
+        informe.Close()
     End Sub
     ''' <summary>
     ''' Saves the journal to the PDF at ruta with the same parameters as the printed version, so
@@ -78,6 +79,7 @@ Partial Module modLibros
 
         informe.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         informe.PrintToPrinter(1, False, 0, 0)
+        informe.Close()
     End Sub
     Friend Sub ImprimirPyGPdf(tabla As DataTable, actividad As String, fechaDesde As String, fechaHasta As String, ruta As String)
         Dim destino As New DiskFileDestinationOptions
@@ -116,6 +118,7 @@ Partial Module modLibros
 
         informe.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         informe.PrintToPrinter(1, False, 0, 0)
+        informe.Close()
     End Sub
     Friend Sub ImprimirBSPdf(tabla As DataTable, fechaDesde As String, fechaHasta As String, ruta As String)
         Dim destino As New DiskFileDestinationOptions
@@ -161,6 +164,7 @@ Partial Module modLibros
 
         informe.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         informe.PrintToPrinter(1, False, 0, 0)
+        informe.Close()
     End Sub
     ''' <summary>
     ''' Same report and parameters as ImprimirSumasySaldos, exported to the PDF at ruta instead of
@@ -214,6 +218,7 @@ Partial Module modLibros
 
         informe.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         informe.PrintToPrinter(1, False, 0, 0)
+        informe.Close()
     End Sub
     ''' <summary>
     ''' Same report and parameters as ImprimirFacturasEmitidas, exported to the PDF at ruta instead
