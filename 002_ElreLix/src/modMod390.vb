@@ -837,7 +837,7 @@ Module modMod390
         Dim drImportacionesIva21() As DataRow = tbImportaciones.Select("iva = 21")
         If drImportacionesIva21.Length > 0 Then
 
-            Dim bienesCorrientesBaseImponible As Decimal = GetDecimal(drImportacionesIva21(0), "base")
+            Dim bienesCorrientesBaseImponible As Decimal = -GetDecimal(drImportacionesIva21(0), "base")
             Dim bienesCorrientesIva As Decimal = GetDecimal(drImportacionesIva21(0), "iva")
             Dim bienesCorrientesCuotas As Decimal = Round2((bienesCorrientesBaseImponible * bienesCorrientesIva) / 100D)
             ImportaciBaseImponibleCompras += bienesCorrientesBaseImponible
@@ -1149,7 +1149,7 @@ Module modMod390
         Dim drIntraBienesInversionIva21() As DataRow = tbIntraComunitaribeninrent.Select("iva = 21")
         If drIntraBienesInversionIva21.Length > 0 Then
 
-            Dim cInversionBaseImponible As Decimal = GetDecimal(drIntraBienesInversionIva21(0), "base")
+            Dim cInversionBaseImponible As Decimal = -GetDecimal(drIntraBienesInversionIva21(0), "base")
             Dim cInversionIva As Decimal = GetDecimal(drIntraBienesInversionIva21(0), "iva")
             Dim cInversionCuotas As Decimal = Round2((cInversionBaseImponible * cInversionIva) / 100D)
             BaseImponibleOperacionesDevengado += cInversionBaseImponible
