@@ -374,7 +374,7 @@ Module modModelosAeat
                 Dim tipo As Decimal = If(IsDBNull(fila("tipo")), 0D, Math.Round(CDec(fila("tipo")), 2))
                 Dim base As Decimal = If(IsDBNull(fila("base")), 0D, CDec(fila("base")))
                 If base <> 0 AndAlso Not t.Value.Contains(tipo) Then
-                    d.Avisos.Add("Hay " & FormatNumber(Math.Abs(base)) & " € de base al " & tipo.ToString("0.##") & " % que no tienen casilla en el modelo (operaciones " & t.Key.Split("|"c)(0) & "). Revise la contabilidad o añádala a mano.")
+                    d.Avisos.Add("Hay " & FormatNumber(Math.Abs(base)) & " € de base al " & tipo.ToString("0.##") & " % que no tienen casilla en el modelo (operaciones " & t.Key.Split("|"c)(1) & "). Revise la contabilidad o añádala a mano.")
                 End If
             Next
         Next
