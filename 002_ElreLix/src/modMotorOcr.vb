@@ -450,6 +450,7 @@ Partial Module modMotorOcr
         If imagen Is Nothing Then Return Nothing
         If Not ReferenceEquals(imagen, _imagenAnalizada) OrElse _tareaAnalisis Is Nothing Then
             AnalizarEnSegundoPlano(imagen)
+            If Not ReferenceEquals(imagen, _imagenAnalizada) Then Return Nothing
         End If
         ' The task is read once into a local because another call may replace _tareaAnalisis while
         ' this one waits.
