@@ -198,7 +198,7 @@ Module modNominaInterprete
             ' anywhere in the read text wins, so table order settles ties. Empty values are
             ' skipped because IndexOf of an empty string returns 0 and would match every row.
             For f As Integer = 0 To tbSujetos.Rows.Count - 1 Step 1
-                Dim val = Regex.Replace(tbSujetos.Rows.Item(f).Item("sujeto").Trim, "[^0-9a-zA-Z]", "", RegexOptions.None).ToUpper
+                Dim val = Regex.Replace(tbSujetos.Rows.Item(f).Item("sujeto").ToString.Trim, "[^0-9a-zA-Z]", "", RegexOptions.None).ToUpper
                 If val <> "" Then
                     If cifInterpretado.IndexOf(val) > -1 Then
                         rwSujeto = tbSujetos.Rows.Item(f)
@@ -206,7 +206,7 @@ Module modNominaInterprete
                         Exit For
                     End If
                 End If
-                val = Regex.Replace(tbSujetos.Rows.Item(f).Item("cif").Trim, "[^0-9a-zA-Z]", "", RegexOptions.None).ToUpper
+                val = Regex.Replace(tbSujetos.Rows.Item(f).Item("cif").ToString.Trim, "[^0-9a-zA-Z]", "", RegexOptions.None).ToUpper
                 If val <> "" Then
                     If cifInterpretado.IndexOf(val) > -1 Then
                         rwSujeto = tbSujetos.Rows.Item(f)
@@ -214,7 +214,7 @@ Module modNominaInterprete
                         Exit For
                     End If
                 End If
-                val = Regex.Replace(tbSujetos.Rows.Item(f).Item("NSS").Trim, "[^0-9a-zA-Z]", "", RegexOptions.None).ToUpper
+                val = Regex.Replace(tbSujetos.Rows.Item(f).Item("NSS").ToString.Trim, "[^0-9a-zA-Z]", "", RegexOptions.None).ToUpper
                 If val <> "" Then
                     If cifInterpretado.IndexOf(val) > -1 Then
                         rwSujeto = tbSujetos.Rows.Item(f)
