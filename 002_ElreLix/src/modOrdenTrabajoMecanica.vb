@@ -10,9 +10,12 @@ Module modOrdenTrabajoMecanica
     Friend Sub imprimirOrdenTrabajo(ByVal idOrdenTrabajo As Integer)
         Dim documento = documentoOrdenTrabajo(idOrdenTrabajo)
         ' The document is built fresh on every call and closed right after printing.
-        documento.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
-        documento.PrintToPrinter(1, False, 0, 0)
-        documento.Close()
+        Try
+            documento.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
+            documento.PrintToPrinter(1, False, 0, 0)
+        Finally
+            documento.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Writes the order as a PDF file at ruta, then closes the document.
@@ -27,8 +30,11 @@ Module modOrdenTrabajoMecanica
             .ExportFormatType = ExportFormatType.PortableDocFormat
             .ExportDestinationType = ExportDestinationType.DiskFile
         End With
-        documento.Export()
-        documento.Close()
+        Try
+            documento.Export()
+        Finally
+            documento.Close()
+        End Try
     End Sub
 
     Private Function documentoOrdenTrabajo(ByVal idOrdenTrabajo As Integer)
@@ -81,7 +87,7 @@ Module modOrdenTrabajoMecanica
         End If
         ' Spanish addresses leave out the country. Any other country is appended after the
         ' province, e.g. "28001 Madrid (Madrid) FRANCIA".
-        If Not IsDBNull(rwCliente("pais")) AndAlso rwCliente("pais") <> "" And rwCliente("pais") <> "ESPAÑA" Then
+        If Not IsDBNull(rwCliente("pais")) AndAlso rwCliente("pais") <> "" AndAlso rwCliente("pais") <> "ESPAÑA" Then
             poblacionCliente = poblacionCliente & " " & rwCliente("pais")
         End If
 

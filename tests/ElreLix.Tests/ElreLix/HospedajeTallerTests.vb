@@ -409,6 +409,19 @@ Public Class HospedajeTallerTests
         Assert.Equal({"2", "2"}, Filas("SELECT idVehiculo FROM ing_albaranes UNION ALL SELECT idVehiculo FROM ing_facturas"))
     End Sub
 
+    ' La orden de trabajo de un cliente sin país guardado se imprime con su población.
+    <Fact>
+    Public Sub OrdenDeTrabajoDeClienteSinPaisImpresa()
+        empresa("mec_sinpais")
+        ClienteYTecnico()
+        PruebasBd.Sql("UPDATE " & PruebasBd.Usuario & "_god_comun.empresas SET provinciaregistro='' WHERE id=19")
+        Fijar("modComunes", "RWEMPRESA", Tabla("SELECT * FROM " & PruebasBd.Usuario & "_god_comun.empresas WHERE id=19").Rows(0))
+        PruebasBd.Sql("UPDATE ing_clientes SET pais=NULL WHERE id=7")
+        PruebasBd.Sql("INSERT INTO ing_ordenestrabajo (id, fecha, numero, idcliente, idactividad) VALUES (1, CURDATE(), '1', 7, 19)")
+        EnSta(Sub() Llamar("modOrdenTrabajoMecanica", "imprimirOrdenTrabajo", 1))
+        Assert.Contains("28001 Madrid (Madrid)", Impreso("rptOrdenTrabajoMecanica"))
+    End Sub
+
     ' El albarán generado de una orden y cerrado sin guardarse (sin líneas) no completa la orden;
     ' generado otra vez y guardado, sí.
     <Fact>
