@@ -33,6 +33,7 @@ Friend Sub informeOrdenanzaPdf(tbOrdenanza As DataTable, fecha As String, ruta A
     End With
 
     Documento.Export()
+    Documento.Close()
 
 End Sub
 
