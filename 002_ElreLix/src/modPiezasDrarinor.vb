@@ -11,6 +11,7 @@ Module modPiezasDrarinor
         Dim patronCabecera As New Regex("ALBARAN Nº (\d+) FECHA (\d{2}/\d{2}/\d{4})")
         Dim fecha As String = ""
         Dim wsAlbaran As Excel.Worksheet
+        Try
         For Each wsAlbaran In excelWb.Worksheets
             For i As Integer = 4 To wsAlbaran.UsedRange.Rows.Count
                 With wsAlbaran
@@ -59,6 +60,7 @@ Module modPiezasDrarinor
                 End With
             Next
         Next
+        Finally
         ' False closes the workbook without saving or prompting.
         excelWb.Close(False)
         appExcel.Quit()
@@ -68,6 +70,7 @@ Module modPiezasDrarinor
         ' Collecting after releasing the COM references lets the Excel process exit.
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        End Try
         Console.WriteLine("finalizado")
     End Sub
 
