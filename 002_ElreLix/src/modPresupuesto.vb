@@ -22,7 +22,7 @@ Module modPresupuesto
         ' Rows(0) requires the quote to exist and its idactividad to match an activity row,
         ' because that join is inner. The customer joins are LEFT JOINs, so their columns come
         ' back DBNull when no customer is linked.
-        Dim pres As DataRow = consultar("SELECT ing_presupuestos.*, ing_clientes_locales.idcliente, ing_clientes_locales.nombrecomercial, ing_clientes.cif, " & USUARIOSERVIDOR & "_god_comun.empresa_actividades.seriealbaran " &
+        Dim pres As DataRow = consultar("SELECT ing_presupuestos.*, ing_clientes_locales.idcliente idClienteCliente, ing_clientes_locales.nombrecomercial, ing_clientes.cif, " & USUARIOSERVIDOR & "_god_comun.empresa_actividades.seriealbaran " &
                                         "FROM ing_presupuestos JOIN " & USUARIOSERVIDOR & "_god_comun.empresa_actividades ON ing_presupuestos.idactividad= " & USUARIOSERVIDOR & "_god_comun.empresa_actividades.id " &
                                         "LEFT JOIN ing_clientes_locales ON ing_presupuestos.idclientelocal=ing_clientes_locales.id " &
                                         "LEFT JOIN ing_clientes ON ing_clientes_locales.idcliente=ing_clientes.id " &
@@ -46,7 +46,7 @@ Module modPresupuesto
                 End If
             End With
         Else
-            Dim idCliente As Integer = pres("idcliente")
+            Dim idCliente As Integer = pres("idClienteCliente")
             ' ToShortDateString follows the current culture, so formatoFechaDb receives the date
             ' in that culture's short format.
             Dim fecha As String = formatoFechaDb(Date.Now.ToShortDateString)
@@ -85,11 +85,8 @@ Module modPresupuesto
             ' observaciones, estado and situacion are concatenated without escaparSql. They hold
             ' fixed literals here and must stay that way.
             Dim sql As String = "INSERT INTO ing_albaranes (fecha, numero, serie, idcliente, idclientelocal, cif, cliente, obra, base, iva, recargo, retencion, total, observaciones, estado, situacion, idactividad, sincronizado) VALUES ( '" & fecha & "', " & numero & ", '" & escaparSql(serie) & "', " & idCliente & ", " & idclientelocal & ", '" & escaparSql(cif) & "', '" & escaparSql(cliente) & "', '" & escaparSql(obra) & "', '" & base & "', '" & iva & "', '" & recargo & "', '" & retencion & "', '" & total & "', '" & observaciones & "', '" & estado & "', '" & situacion & "', " & idActividad & ", '" & sincronizado & "')"
-            execSql(sql, bdEmpresaServer)
-            ' The new delivery note's id is taken as the highest id in the whole table, with no
-            ' filter. This must stay directly after the insert above with no other insert in
-            ' between, or the lines below attach to a different note.
-            Dim idalbaran As Integer = consultar("SELECT Max(ing_albaranes.id) AS Maxid FROM ing_albaranes", bdEmpresaServer).Rows(0)("Maxid")
+            ' The new delivery note's id is the one this same connection has just inserted.
+            Dim idalbaran As Integer = consultar(sql & "; SELECT LAST_INSERT_ID() AS Maxid", bdEmpresaServer).Rows(0)("Maxid")
             Dim partidas As DataTable = consultar("SELECT * FROM ing_presupuestospartidas WHERE idpresupuesto=" & idPresupuesto & "", bdEmpresaServer)
             ' A quote with no lines still produces a header-only document, and that document is
             ' still opened.
@@ -128,9 +125,9 @@ Module modPresupuesto
     Private Sub abrirAlbaran(ByVal idactividad As Integer, ByVal idAlbaran As Integer)
 
         Dim empresa As DataRow = consultar("SELECT * FROM empresas WHERE id=" & IDEMPRESAACTIVA & "", bdComunServer).Rows(0)
-        ' Left/right placement is decided from the activity's seriepresupuesto setting. The serie
+        ' Left/right placement is decided from the activity's seriealbaran setting. The serie
         ' read below is not used later in this routine.
-        Dim numeroIzquierda As Boolean = serieIquierda(idactividad, "seriepresupuesto")
+        Dim numeroIzquierda As Boolean = serieIquierda(idactividad, "seriealbaran")
 
         Dim datosActividad As DataTable = consultar("SELECT * FROM empresa_actividades WHERE id=" & idactividad & "", bdComunServer)
         Dim serie As String = ""
