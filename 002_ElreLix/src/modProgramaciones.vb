@@ -75,8 +75,9 @@ Module modProgramaciones
 
     Private Sub actualizarCodigosMunicipios()
         Dim xlsMun As Excel.Application = CrearExcel()
-        Dim xlsWorkMun As Excel.Workbook
+        Dim xlsWorkMun As Excel.Workbook = Nothing
         Dim xlsSheetMun As Excel.Worksheet
+        Try
         xlsWorkMun = xlsMun.Workbooks.Open("C:\Users\Valdenor\Downloads\11codmun.xls")
         xlsSheetMun = xlsWorkMun.Worksheets(1)
         Dim fila As Integer = 3
@@ -87,7 +88,7 @@ Module modProgramaciones
                 ' first two characters must match the start of the postal code.
                 Dim codigoMunicipio As String = (.Range("A" & fila).Value & .Range("B" & fila).Value).ToString
                 Dim codigoPostal As String = .Range("D" & fila).Value.ToString.ToUpper
-                codigoPostal = codigoPostal.Replace("'", "")
+                codigoPostal = codigoPostal.Replace("'", "''")
                 Dim codigoPostalMun As String = codigoMunicipio.Substring(0, 2)
 				execSql("UPDATE codigospostales SET codMunicipio='" & codigoMunicipio & "' WHERE poblacion='" & codigoPostal & "' AND codigo LIKE '" & codigoPostalMun & "%'", bdComunServer)
                 Console.WriteLine(codigoPostalMun & " - " & codigoPostal)
@@ -95,9 +96,11 @@ Module modProgramaciones
             Loop
 
         End With
-        xlsWorkMun.Close()
+        Finally
+        If xlsWorkMun IsNot Nothing Then xlsWorkMun.Close()
         xlsMun.UserControl = True
         xlsMun.Quit()
+        End Try
     End Sub
 
     ''' <summary>
