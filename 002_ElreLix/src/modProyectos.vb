@@ -46,8 +46,7 @@ Module modProyectos
 
         ' Only name and activity are carried over from the source project. The dates go through
         ' ToShortDateString, which drops the time of day.
-        modConexionServer.execSql("INSERT INTO pyt_proyectos (fecha, numero, inicio, fin, nombre,  idactividad, sincronizado) VALUES ('" & modFunciones_comunes.formatoFechaDb(fechaActual.ToShortDateString()) & "', " & numero & ", '" & modFunciones_comunes.formatoFechaDb(fechaInicio.ToShortDateString()) & "', '" & modFunciones_comunes.formatoFechaDb(fechaFin.ToShortDateString()) & "', '" & nombre.Replace("'", "''") & "', " & idActividad & ",  '" & sincronizado & "')", modConexionServer.bdEmpresaServer)
-        idProyectoDuplicado = modConexionServer.consultar("SELECT MAX(id) FROM pyt_proyectos", modConexionServer.bdEmpresaServer).Rows(0).Item(0)
+        idProyectoDuplicado = modConexionServer.consultar("INSERT INTO pyt_proyectos (fecha, numero, inicio, fin, nombre,  idactividad, sincronizado) VALUES ('" & modFunciones_comunes.formatoFechaDb(fechaActual.ToShortDateString()) & "', " & numero & ", '" & modFunciones_comunes.formatoFechaDb(fechaInicio.ToShortDateString()) & "', '" & modFunciones_comunes.formatoFechaDb(fechaFin.ToShortDateString()) & "', '" & nombre.Replace("'", "''") & "', " & idActividad & ",  '" & sincronizado & "'); SELECT LAST_INSERT_ID()", modConexionServer.bdEmpresaServer).Rows(0).Item(0)
         bgwDuplicarTarea.ReportProgress(2)
 
         ' Tasks are ordered by inicio, so row 0 is the earliest. Every task is shifted by the same
@@ -78,10 +77,8 @@ Module modProyectos
             ' InvalidCastException.
             Dim notas As String = tbTareas.Rows(i)("notas")
 
-            modConexionServer.execSql("INSERT INTO pyt_proyectos_tareas (idProyecto, nombre, inicio, fin, duracion, costeManoObra, costeExternos, costeMateriales, costeTotal, notas) VALUES (" & idProyectoDuplicado & ", '" & nombreTarea.Replace("'", "''") & "', '" & modFunciones_comunes.formatoFechaDb(inicio.ToShortDateString()) & "', '" & modFunciones_comunes.formatoFechaDb(fin.ToShortDateString()) & "', " & duraciontarea & ", '" & costeManoObra & "', '" & costeExternos & "', '" & costeMateriales & "', '" & costeTotal & "', '" & notas.Replace("'", "''") & "')", modConexionServer.bdEmpresaServer)
-            ' This id must be read before the next task is inserted, because the child rows below
-            ' attach to it.
-            Dim idTareaDuplicada As Integer = modConexionServer.consultar("SELECT MAX(id) FROM pyt_proyectos_tareas", modConexionServer.bdEmpresaServer).Rows(0).Item(0)
+            ' The child rows below attach to the id this same insert returns.
+            Dim idTareaDuplicada As Integer = modConexionServer.consultar("INSERT INTO pyt_proyectos_tareas (idProyecto, nombre, inicio, fin, duracion, costeManoObra, costeExternos, costeMateriales, costeTotal, notas) VALUES (" & idProyectoDuplicado & ", '" & nombreTarea.Replace("'", "''") & "', '" & modFunciones_comunes.formatoFechaDb(inicio.ToShortDateString()) & "', '" & modFunciones_comunes.formatoFechaDb(fin.ToShortDateString()) & "', " & duraciontarea & ", '" & costeManoObra & "', '" & costeExternos & "', '" & costeMateriales & "', '" & costeTotal & "', '" & notas.Replace("'", "''") & "'); SELECT LAST_INSERT_ID()", modConexionServer.bdEmpresaServer).Rows(0).Item(0)
             'gravar relacion de mano de obra, materiales y externos con sus tareas
             gravarTareasManoObra(idTarea, idTareaDuplicada)
             gravarTareasExternos(idTarea, idTareaDuplicada)
