@@ -25,6 +25,8 @@ Partial Module modRegistroLibros
         Dim hoja As Microsoft.Office.Interop.Excel.Worksheet
         Dim i, j, nFila As Integer
 
+        Try
+
         For i = 1 To 12 Step 1
             'creamos hoja del mes
             hoja = libro.Worksheets.Add(After:=libro.Worksheets(libro.Worksheets.Count))
@@ -141,8 +143,10 @@ Partial Module modRegistroLibros
         'guardamos el libro
         libro.SaveAs(ruta & "/DIARIO_" & ejercicio)
 
+        Finally
         'cerramos la aplicación
         excel.Quit()
+        End Try
 
         'liberamos variables
         hoja = Nothing
@@ -219,6 +223,7 @@ Partial Module modRegistroLibros
         vbCrLf & "WHERE cont_asientos.fecha BETWEEN '" & ejercicio - 1 & "-01-01' AND '" & ejercicio & "-12-31'" &
         vbCrLf & "  AND cont_asientos.origen <> 'Cierre'" &
         vbCrLf & "  " & cadCuentas & " " &
+        vbCrLf & "GROUP BY cont_cuentas.cuenta, cont_cuentas.descripcion" &
         vbCrLf & "ORDER BY cont_cuentas.cuenta"
 
         ' ejer_0 is the previous year and ejer_1 the requested year; closing entries are excluded

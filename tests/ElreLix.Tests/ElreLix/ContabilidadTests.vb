@@ -590,6 +590,23 @@ Public Class ContabilidadTests
         Assert.Equal({-200.0, 800.0}, {CDbl(hoja.Range("H" & fila("(593)")).Value), CDbl(hoja.Range("H" & fila("TOTAL ACTIVO")).Value)})
     End Sub
 
+    ' Balance de situación del inventario: la caja (570) y el banco (572) van a la misma línea
+    ' del activo, cada cuenta en su fila con su saldo.
+    <Fact>
+    Public Sub BalanceDeSituacionDaUnaFilaPorCuenta()
+        Preparar("balance_cuentas", 1811, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57000000', 'Caja'), (2, '57200000', 'Banco'), (3, '70000000', 'Ventas')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1)",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Caja', 300, 1), (1, 1, 'Banco', 700, 2), (1, 2, 'Ventas', -1000, 3)")
+        Dim empresa As New DataTable
+        For Each c In {"cif", "nombre", "apellido1", "apellido2"}
+            empresa.Columns.Add(c)
+        Next
+        Dim hoja As Object = Activator.CreateInstance(Programa.GetType("Microsoft.Office.Interop.Excel.Application")).Workbooks.Add().Worksheets(1)
+        Llamar("modRegistroLibros", "balanceSituacionActivo", hoja, empresa.Rows.Add("B12345678", "Taller", "", ""), 2026, New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True})
+        Dim fila = Function(texto As String) Enumerable.Range(1, 200).First(Function(r) Convert.ToString(hoja.Range("A" & r).Value).Contains(texto))
+        Assert.Equal({300.0, 700.0, 1000.0}, {CDbl(hoja.Range("H" & fila("(570)")).Value), CDbl(hoja.Range("H" & fila("(572)")).Value), CDbl(hoja.Range("H" & fila("TOTAL ACTIVO")).Value)})
+    End Sub
+
     ' Depósito de cuentas: las claves que escribe una parte, dentro de un Claves.
     Private Shared Function Deposito(parte As String, ParamArray args() As Object) As Xml.XmlDocument
         Dim texto As New StringWriter
