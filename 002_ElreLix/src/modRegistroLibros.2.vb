@@ -590,6 +590,13 @@ Partial Module modRegistroLibros
             ' Applied after all values are in, to the figures and the M totals alike: two decimals
             ' and no thousands separator.
             .Range("B5:M34").NumberFormat = "###0.00"
+            ' The result row for ejercicio - 1 goes in under B, once every figure is in place. The
+            ' rows from 9 down move one row lower, and Excel updates their M totals. The new row
+            ' copies the format of row 8, so A9 is set back to normal weight.
+            .Range("A9").EntireRow.Insert()
+            .Range("A9").Value = "  I. Resultado de la cuenta de pérdidas y ganancias"
+            .Range("A9").Font.Bold = False
+            .Range("M9").Value = "=SUM(B9:L9)"
         End With
 
     End Sub

@@ -383,6 +383,17 @@ Namespace Global.Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        Public ReadOnly Property EntireRow As Range
+            Get
+                Return New Range(h, r1, 1, r2, ExcelPackage.MaxColumns, FILAS)
+            End Get
+        End Property
+
+        ''' <summary>Inserts as many whole rows as this range has above its first row: the rows below move down, formulas follow them, and the new rows take the format of the row above.</summary>
+        Public Sub Insert(Optional Shift As Object = Nothing, Optional CopyOrigin As Object = Nothing)
+            h.hoja.InsertRow(r1, r2 - r1 + 1, If(r1 > 1, r1 - 1, 0))
+        End Sub
+
         Public ReadOnly Property Count As Integer
             Get
                 Return If(modo = FILAS, r2 - r1 + 1, If(modo = COLUMNAS, c2 - c1 + 1, (r2 - r1 + 1) * (c2 - c1 + 1)))

@@ -607,6 +607,25 @@ Public Class ContabilidadTests
         Assert.Equal({300.0, 700.0, 1000.0}, {CDbl(hoja.Range("H" & fila("(570)")).Value), CDbl(hoja.Range("H" & fila("(572)")).Value), CDbl(hoja.Range("H" & fila("TOTAL ACTIVO")).Value)})
     End Sub
 
+    ' Estado total de cambios en el patrimonio neto del inventario: el año anterior lleva su línea
+    ' I del resultado tras el saldo ajustado B, y el capital escriturado (100) de 3000 de 2026 sigue
+    ' en su aumento y en el saldo final E, con su total.
+    <Fact>
+    Public Sub CambiosEnElPatrimonioNetoLlevanElResultadoDelAnoAnterior()
+        Preparar("ecpn", 1812, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '10000000', 'Capital'), (2, '57200000', 'Banco')",
+                 "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1)",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Capital', -3000, 1), (1, 1, 'Banco', 3000, 2)")
+        Dim empresa As New DataTable
+        For Each c In {"cif", "nombre", "apellido1", "apellido2"}
+            empresa.Columns.Add(c)
+        Next
+        Dim hoja As Object = Activator.CreateInstance(Programa.GetType("Microsoft.Office.Interop.Excel.Application")).Workbooks.Add().Worksheets(1)
+        Llamar("modRegistroLibros", "ecpn_b", hoja, empresa.Rows.Add("B12345678", "Taller", "", ""), 2026, New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True})
+        Assert.Equal({"B. SALDO AJUSTADO, INICIO DEL EJERCICIO 2025", "  I. Resultado de la cuenta de pérdidas y ganancias", "  II. Ingresos y gastos reconocidos en patrimonio neto"}, {8, 9, 10}.Select(Function(r) CStr(hoja.Range("A" & r).Value)))
+        Assert.Equal({"    1. Aumentos de capital", "E. SALDO, FINAL DEL EJERCICIO 2026"}, {29, 35}.Select(Function(r) CStr(hoja.Range("A" & r).Value)))
+        Assert.Equal({3000.0, 3000.0, 3000.0}, {CDbl(hoja.Range("B29").Value), CDbl(hoja.Range("B35").Value), CDbl(hoja.Range("M35").Value)})
+    End Sub
+
     ' Depósito de cuentas: las claves que escribe una parte, dentro de un Claves.
     Private Shared Function Deposito(parte As String, ParamArray args() As Object) As Xml.XmlDocument
         Dim texto As New StringWriter
