@@ -115,9 +115,9 @@ Partial Module modRegistroLibros
                 ' Those rows are contiguous because fila only advanced inside this loop. For
                 ' example, a heading on row 4 with details on rows 5 to 7 gives "=SUM(H5:H7)". The
                 ' formula must be written after the loop, once the last row is known.
-                .Range("H" & fs1).Value = "=SUM(H" & fs1 + 1 & ":H" & fila & ")"
+                .Range("H" & fs1).Value = IIf(fila > fs1, "=SUM(H" & fs1 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs1).Font.Bold = True
-                .Range("I" & fs1).Value = "=SUM(I" & fs1 + 1 & ":I" & fila & ")"
+                .Range("I" & fs1).Value = IIf(fila > fs1, "=SUM(I" & fs1 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs1).Font.Bold = True
             End With
         End If
@@ -150,9 +150,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs2).Value = "=SUM(H" & fs2 + 1 & ":H" & fila & ")"
+                .Range("H" & fs2).Value = IIf(fila > fs2, "=SUM(H" & fs2 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs2).Font.Bold = True
-                .Range("I" & fs2).Value = "=SUM(I" & fs2 + 1 & ":I" & fila & ")"
+                .Range("I" & fs2).Value = IIf(fila > fs2, "=SUM(I" & fs2 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs2).Font.Bold = True
             End With
         End If
@@ -180,9 +180,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs3).Value = "=SUM(H" & fs3 + 1 & ":H" & fila & ")"
+                .Range("H" & fs3).Value = IIf(fila > fs3, "=SUM(H" & fs3 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs3).Font.Bold = True
-                .Range("I" & fs3).Value = "=SUM(I" & fs3 + 1 & ":I" & fila & ")"
+                .Range("I" & fs3).Value = IIf(fila > fs3, "=SUM(I" & fs3 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs3).Font.Bold = True
             End With
         End If
@@ -210,9 +210,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs4).Value = "=SUM(H" & fs4 + 1 & ":H" & fila & ")"
+                .Range("H" & fs4).Value = IIf(fila > fs4, "=SUM(H" & fs4 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs4).Font.Bold = True
-                .Range("I" & fs4).Value = "=SUM(I" & fs4 + 1 & ":I" & fila & ")"
+                .Range("I" & fs4).Value = IIf(fila > fs4, "=SUM(I" & fs4 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs4).Font.Bold = True
             End With
         End If
@@ -240,9 +240,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs5).Value = "=SUM(H" & fs5 + 1 & ":H" & fila & ")"
+                .Range("H" & fs5).Value = IIf(fila > fs5, "=SUM(H" & fs5 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs5).Font.Bold = True
-                .Range("I" & fs5).Value = "=SUM(I" & fs5 + 1 & ":I" & fila & ")"
+                .Range("I" & fs5).Value = IIf(fila > fs5, "=SUM(I" & fs5 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs5).Font.Bold = True
             End With
         End If
@@ -270,9 +270,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs6).Value = "=SUM(H" & fs6 + 1 & ":H" & fila & ")"
+                .Range("H" & fs6).Value = IIf(fila > fs6, "=SUM(H" & fs6 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs6).Font.Bold = True
-                .Range("I" & fs6).Value = "=SUM(I" & fs6 + 1 & ":I" & fila & ")"
+                .Range("I" & fs6).Value = IIf(fila > fs6, "=SUM(I" & fs6 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs6).Font.Bold = True
             End With
         End If
@@ -300,9 +300,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs7).Value = "=SUM(H" & fs7 + 1 & ":H" & fila & ")"
+                .Range("H" & fs7).Value = IIf(fila > fs7, "=SUM(H" & fs7 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs7).Font.Bold = True
-                .Range("I" & fs7).Value = "=SUM(I" & fs7 + 1 & ":I" & fila & ")"
+                .Range("I" & fs7).Value = IIf(fila > fs7, "=SUM(I" & fs7 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs7).Font.Bold = True
             End With
         End If
@@ -330,9 +330,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs8).Value = "=SUM(H" & fs8 + 1 & ":H" & fila & ")"
+                .Range("H" & fs8).Value = IIf(fila > fs8, "=SUM(H" & fs8 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs8).Font.Bold = True
-                .Range("I" & fs8).Value = "=SUM(I" & fs8 + 1 & ":I" & fila & ")"
+                .Range("I" & fs8).Value = IIf(fila > fs8, "=SUM(I" & fs8 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs8).Font.Bold = True
             End With
         End If
@@ -360,9 +360,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs9).Value = "=SUM(H" & fs9 + 1 & ":H" & fila & ")"
+                .Range("H" & fs9).Value = IIf(fila > fs9, "=SUM(H" & fs9 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs9).Font.Bold = True
-                .Range("I" & fs9).Value = "=SUM(I" & fs9 + 1 & ":I" & fila & ")"
+                .Range("I" & fs9).Value = IIf(fila > fs9, "=SUM(I" & fs9 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs9).Font.Bold = True
             End With
         End If
@@ -390,9 +390,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs10).Value = "=SUM(H" & fs10 + 1 & ":H" & fila & ")"
+                .Range("H" & fs10).Value = IIf(fila > fs10, "=SUM(H" & fs10 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs10).Font.Bold = True
-                .Range("I" & fs10).Value = "=SUM(I" & fs10 + 1 & ":I" & fila & ")"
+                .Range("I" & fs10).Value = IIf(fila > fs10, "=SUM(I" & fs10 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs10).Font.Bold = True
             End With
         End If
@@ -420,9 +420,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs11).Value = "=SUM(H" & fs11 + 1 & ":H" & fila & ")"
+                .Range("H" & fs11).Value = IIf(fila > fs11, "=SUM(H" & fs11 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs11).Font.Bold = True
-                .Range("I" & fs11).Value = "=SUM(I" & fs11 + 1 & ":I" & fila & ")"
+                .Range("I" & fs11).Value = IIf(fila > fs11, "=SUM(I" & fs11 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs11).Font.Bold = True
             End With
         End If
@@ -450,9 +450,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs12).Value = "=SUM(H" & fs12 + 1 & ":H" & fila & ")"
+                .Range("H" & fs12).Value = IIf(fila > fs12, "=SUM(H" & fs12 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs12).Font.Bold = True
-                .Range("I" & fs12).Value = "=SUM(I" & fs12 + 1 & ":I" & fila & ")"
+                .Range("I" & fs12).Value = IIf(fila > fs12, "=SUM(I" & fs12 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs12).Font.Bold = True
             End With
         End If
@@ -585,9 +585,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs12).Value = "=SUM(H" & fs12 + 1 & ":H" & fila & ")"
+                .Range("H" & fs12).Value = IIf(fila > fs12, "=SUM(H" & fs12 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs12).Font.Bold = True
-                .Range("I" & fs12).Value = "=SUM(I" & fs12 + 1 & ":I" & fila & ")"
+                .Range("I" & fs12).Value = IIf(fila > fs12, "=SUM(I" & fs12 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs12).Font.Bold = True
             End With
         End If
@@ -615,9 +615,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs13).Value = "=SUM(H" & fs13 + 1 & ":H" & fila & ")"
+                .Range("H" & fs13).Value = IIf(fila > fs13, "=SUM(H" & fs13 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs13).Font.Bold = True
-                .Range("I" & fs13).Value = "=SUM(I" & fs13 + 1 & ":I" & fila & ")"
+                .Range("I" & fs13).Value = IIf(fila > fs13, "=SUM(I" & fs13 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs13).Font.Bold = True
             End With
         End If
@@ -645,9 +645,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs14).Value = "=SUM(H" & fs14 + 1 & ":H" & fila & ")"
+                .Range("H" & fs14).Value = IIf(fila > fs14, "=SUM(H" & fs14 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs14).Font.Bold = True
-                .Range("I" & fs14).Value = "=SUM(I" & fs14 + 1 & ":I" & fila & ")"
+                .Range("I" & fs14).Value = IIf(fila > fs14, "=SUM(I" & fs14 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs14).Font.Bold = True
             End With
         End If
@@ -675,9 +675,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs15).Value = "=SUM(H" & fs15 + 1 & ":H" & fila & ")"
+                .Range("H" & fs15).Value = IIf(fila > fs15, "=SUM(H" & fs15 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs15).Font.Bold = True
-                .Range("I" & fs15).Value = "=SUM(I" & fs15 + 1 & ":I" & fila & ")"
+                .Range("I" & fs15).Value = IIf(fila > fs15, "=SUM(I" & fs15 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs15).Font.Bold = True
             End With
         End If
@@ -705,9 +705,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs16).Value = "=SUM(H" & fs16 + 1 & ":H" & fila & ")"
+                .Range("H" & fs16).Value = IIf(fila > fs16, "=SUM(H" & fs16 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs16).Font.Bold = True
-                .Range("I" & fs16).Value = "=SUM(I" & fs16 + 1 & ":I" & fila & ")"
+                .Range("I" & fs16).Value = IIf(fila > fs16, "=SUM(I" & fs16 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs16).Font.Bold = True
             End With
         End If
@@ -823,9 +823,9 @@ Partial Module modRegistroLibros
                         If tbDatos.Rows(i)("ejer_0") <> 0 Then .Range("I" & fila).Value = -tbDatos.Rows(i)("ejer_0") : .Range("I" & fila).NumberFormat = "###0.00"
                     End If
                 Next
-                .Range("H" & fs17).Value = "=SUM(H" & fs17 + 1 & ":H" & fila & ")"
+                .Range("H" & fs17).Value = IIf(fila > fs17, "=SUM(H" & fs17 + 1 & ":H" & fila & ")", 0)
                 .Range("H" & fs17).Font.Bold = True
-                .Range("I" & fs17).Value = "=SUM(I" & fs17 + 1 & ":I" & fila & ")"
+                .Range("I" & fs17).Value = IIf(fila > fs17, "=SUM(I" & fs17 + 1 & ":I" & fila & ")", 0)
                 .Range("I" & fs17).Font.Bold = True
             End If
             bgwLegalizacion.ReportProgress(94)
