@@ -102,13 +102,13 @@ Partial Module modRegistroLibros
                             ' A zero amount leaves the cell blank instead of writing 0. The
                             ' account row and its label are still written, and SUM ignores the
                             ' blank cell.
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 ' "###0.00" shows two decimals with no thousands separator, so
                                 ' 1234.5 appears as 1234.50 and 0.5 as 0.50.
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -155,11 +155,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "                (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -197,8 +197,8 @@ Partial Module modRegistroLibros
                 H &= "H" & fleA_1I_2
                 I &= "I" & fleA_1I_2
             End If
-            If Not IsNothing(H) Then .Range("H" & fleAI).Value = H
-            If Not IsNothing(I) Then .Range("I" & fleAI).Value = I
+            If H <> "=" Then .Range("H" & fleAI).Value = H
+            If I <> "=" Then .Range("I" & fleAI).Value = I
         End With
         ' Section II of A-1. fleII joins the A-1 formula only if this query returns rows.
         dtbPasivo = sqlSituacion("110", ejercicio)
@@ -218,11 +218,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -257,11 +257,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -294,11 +294,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -331,11 +331,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -368,11 +368,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -406,11 +406,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -443,11 +443,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -480,11 +480,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -580,11 +580,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -618,11 +618,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -689,11 +689,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -735,11 +735,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -772,11 +772,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -809,11 +809,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -851,8 +851,8 @@ Partial Module modRegistroLibros
                 H &= "H" & fleB_II_3
                 I &= "I" & fleB_II_3
             End If
-            If Not IsNothing(H) Then .Range("H" & fleB_II).Value = H
-            If Not IsNothing(I) Then .Range("I" & fleB_II).Value = I
+            If H <> "=" Then .Range("H" & fleB_II).Value = H
+            If I <> "=" Then .Range("I" & fleB_II).Value = I
         End With
         bgwLegalizacion.ReportProgress(56)
         ' Section III feeds the B formula directly, like I, IV and V.
@@ -873,11 +873,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -910,11 +910,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -947,11 +947,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -1028,11 +1028,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -1065,11 +1065,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -1110,11 +1110,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -1147,11 +1147,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -1187,11 +1187,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "             (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -1228,8 +1228,8 @@ Partial Module modRegistroLibros
                 H &= "H" & fleC_III_3
                 I &= "I" & fleC_III_3
             End If
-            If Not IsNothing(H) Then .Range("H" & fleC_III).Value = H
-            If Not IsNothing(I) Then .Range("I" & fleC_III).Value = I
+            If H <> "=" Then .Range("H" & fleC_III).Value = H
+            If I <> "=" Then .Range("I" & fleC_III).Value = I
         End With
         bgwLegalizacion.ReportProgress(66)
         ' Section IV feeds the C formula directly. Its amounts follow the below-zero rule in the
@@ -1254,11 +1254,11 @@ Partial Module modRegistroLibros
                             ' This block writes only amounts below zero. A stored -200 shows as
                             ' 200. A stored 200 or 0 leaves the cell blank, so it adds nothing to
                             ' the heading's sum, although the account label is still listed.
-                            If dtbPasivo.Rows(fila).Item("ejer_1") < 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") < 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") < 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") < 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -1299,11 +1299,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "                (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -1337,11 +1337,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "                (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
@@ -1378,8 +1378,8 @@ Partial Module modRegistroLibros
                 H &= "H" & fleC_V_3
                 I &= "I" & fleC_V_3
             End If
-            If Not IsNothing(H) Then .Range("H" & fleC_V).Value = H
-            If Not IsNothing(I) Then .Range("I" & fleC_V).Value = I
+            If H <> "=" Then .Range("H" & fleC_V).Value = H
+            If I <> "=" Then .Range("I" & fleC_V).Value = I
         End With
         bgwLegalizacion.ReportProgress(70)
         ' Section VI of C. It is written after the C V formula has been set, so it feeds only the
@@ -1401,11 +1401,11 @@ Partial Module modRegistroLibros
                             rango = .Range("A" & filaExcel & ":G" & filaExcel)
                             rango.Merge(True)
                             rango.Value = "      (" & dtbPasivo.Rows(fila).Item("cuenta") & ") " & dtbPasivo.Rows(fila).Item("descripcion")
-                            If dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_1")) AndAlso dtbPasivo.Rows(fila).Item("ejer_1") <> 0 Then
                                 .Range("H" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_1")
                                 .Range("H" & filaExcel).NumberFormat = "###0.00"
                             End If
-                            If dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtbPasivo.Rows(fila).Item("ejer_0")) AndAlso dtbPasivo.Rows(fila).Item("ejer_0") <> 0 Then
                                 .Range("I" & filaExcel).Value = -dtbPasivo.Rows(fila).Item("ejer_0")
                                 .Range("I" & filaExcel).NumberFormat = "###0.00"
                             End If
