@@ -106,7 +106,7 @@ Partial Module modIngresos
 
         rpt.SetParameterValue("prmPoblacionCliente", poblacion)
         rpt.SetParameterValue("prmCifCliente", "CIF: " & dtCliente("cif"))
-        If dtCliente("telefono") <> "" Then
+        If Not IsDBNull(dtCliente("telefono")) AndAlso dtCliente("telefono") <> "" Then
             rpt.SetParameterValue("prmTelefonoCliente", "Telf.: " & dtCliente("telefono"))
         Else
             rpt.SetParameterValue("prmTelefonoCliente", "")
@@ -137,7 +137,7 @@ Partial Module modIngresos
         Dim registro As String = ""
         Dim leyenda As String = ""
 
-        leyenda = dtEmpresa("escificacionalbaran")
+        If Not IsDBNull(dtEmpresa("escificacionalbaran")) Then leyenda = dtEmpresa("escificacionalbaran")
 
         rpt.SetParameterValue("prmRegistro", registro)
         rpt.SetParameterValue("prmLeyenda", leyenda)
