@@ -403,7 +403,7 @@ Partial Module modIngresos
         subTotal = datosPresupuesto("total")
 
         Dim leyenda As String
-        leyenda = datosEmpresa("escificacionpresupuesto")
+        leyenda = datosEmpresa("escificacionpresupuesto").ToString()
         rptCrystal.SetParameterValue("prmLeyenda", leyenda)
         Return rptCrystal
     End Function

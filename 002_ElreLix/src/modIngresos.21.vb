@@ -456,8 +456,8 @@ Partial Module modIngresos
 
         Dim TotalFacturaRe As Double = rowPresupuesto("total")
 
-        ' The legend text is taken as stored in escificacionpresupuesto.
-        Dim precifamosFactura As String = rowEmpresa("escificacionpresupuesto")
+        ' The legend text is taken as stored in escificacionpresupuesto; a null one gives an empty legend.
+        Dim precifamosFactura As String = rowEmpresa("escificacionpresupuesto").ToString()
         rptPresupuesto.SetParameterValue("prmLeyenda", precifamosFactura)
 
         Return rptPresupuesto

@@ -236,6 +236,28 @@ Public Class VentasTests
         Assert.Equal("Portes|1", Dato("SELECT CONCAT(p.concepto, '|', o.numero) FROM ing_pedidospartidas p JOIN ing_pedidos o ON o.id=p.idpedido"))
     End Sub
 
+    ' A budget opened from its listing and printed, for a company with an address and, as
+    ' frmEditarEmpresa leaves it, no budget legend: the address prints with its parts apart.
+    <Fact>
+    Public Sub PresupuestoImpresoConLaDireccionDeLaEmpresa()
+        Dim carpeta = Path.Combine(Path.GetTempPath(), "ElreLix.Informes"), desde = Date.Now
+        Dim vistos = Usar({"UPDATE " & Usuario & "_god_comun.empresas SET via='CL', direccion='Mayor', numero='5', escalera='', piso='', puerta='', codigopostal='28001', poblacion='Madrid', provincia='Madrid', pais='', " &
+                           "telefono='', telefono2='', fax='', email='', provinciaregistro='', reg_industrial='', escificacionpresupuesto=NULL WHERE id=38",
+                           "INSERT INTO ing_presupuestos (fecha, numero, serie, idcliente, idclientelocal, cliente, total, idactividad, papelera) SELECT CURDATE(), '1', '', 2, 0, 'Alfa', 0, id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"},
+                          "frmPrincipal", Boton(1), "frmListadoPresupuestos", Sub(f)
+                                                                                CType(Ctl(f, "lvListado"), ListView).Items(0).Selected = True
+                                                                                Clic(f, "btnModificar")
+                                                                            End Sub,
+                          "frmEditarPresupuesto", Sub(f)
+                                                      Clic(f, "btmImprimir")
+                                                      f.Close()
+                                                  End Sub,
+                          "frmListadoPresupuestos", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Dim impresos = New DirectoryInfo(carpeta).GetFiles("rptPresupuesto.*.impresion.txt").Where(Function(a) a.LastWriteTime >= desde).Select(Function(a) File.ReadAllText(a.FullName))
+        Assert.Contains("prmDireccionEmpresa = CL Mayor, 5 - 28001 Madrid (Madrid) - ", String.Join(vbLf, impresos))
+    End Sub
+
     ' A pro forma reopened from its listing: one line opened and its editing cancelled, then a
     ' text-only line (no quantity, no price) opened and accepted keeps no quantity and no price.
     <Fact>
