@@ -17,11 +17,14 @@ Partial Module modIngresos
 
         rDoc.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         ' False leaves the copies uncollated, and 0, 0 as start and end page prints every page.
-        rDoc.PrintToPrinter(copias, False, 0, 0)
-        rDoc.Close()
+        Try
+            rDoc.PrintToPrinter(copias, False, 0, 0)
+        Finally
+            rDoc.Close()
 
-        Dim ruta = carpetaDatos() & "\firmaCliente"
-        If File.Exists(ruta) Then File.Delete(ruta)
+            Dim ruta = carpetaDatos() & "\firmaCliente"
+            If File.Exists(ruta) Then File.Delete(ruta)
+        End Try
 
     End Sub
     Friend Sub albaranExPdf(idAlbaran As Integer, ruta As String, accion As String)
@@ -31,23 +34,9 @@ Partial Module modIngresos
 
         ' Any other action exports nothing, but the report is still closed and the signature file
         ' removed.
-        Select Case accion
-            Case "Guardar"
-                opd.DiskFileName = ruta
-                With rDoc.ExportOptions
-                    .DestinationOptions = opd
-                    .ExportFormatType = ExportFormatType.PortableDocFormat
-                    .ExportDestinationType = ExportDestinationType.DiskFile
-                End With
-                rDoc.Export()
-            Case "Abrir"
-                If ruta = "" Then
-                    ruta = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "informe.pdf"
-                Else
-                    ' Only the file name is kept, so "C:\x\a.pdf" is written to Temp\a.pdf.
-                    ruta = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & Path.GetFileName(ruta)
-                End If
-                Try
+        Try
+            Select Case accion
+                Case "Guardar"
                     opd.DiskFileName = ruta
                     With rDoc.ExportOptions
                         .DestinationOptions = opd
@@ -55,24 +44,39 @@ Partial Module modIngresos
                         .ExportDestinationType = ExportDestinationType.DiskFile
                     End With
                     rDoc.Export()
-                Catch ex As Exception
-                    MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation, "Aviso")
-                    rDoc.Close()
-                    If File.Exists(carpetaDatos() & "\firmaCliente") Then File.Delete(carpetaDatos() & "\firmaCliente")
-                    Exit Sub
-                End Try
-                Dim targetTabla As New ProcessStartInfo(ruta)
-                ' Shell execute opens the PDF in the program associated with the file type.
-                targetTabla.UseShellExecute = True
-                targetTabla.CreateNoWindow = False
-                Dim p As New Process
-                p.StartInfo = targetTabla
-                p.Start()
-        End Select
-        rDoc.Close()
+                Case "Abrir"
+                    If ruta = "" Then
+                        ruta = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & "informe.pdf"
+                    Else
+                        ' Only the file name is kept, so "C:\x\a.pdf" is written to Temp\a.pdf.
+                        ruta = My.Computer.FileSystem.SpecialDirectories.Temp & "\" & Path.GetFileName(ruta)
+                    End If
+                    Try
+                        opd.DiskFileName = ruta
+                        With rDoc.ExportOptions
+                            .DestinationOptions = opd
+                            .ExportFormatType = ExportFormatType.PortableDocFormat
+                            .ExportDestinationType = ExportDestinationType.DiskFile
+                        End With
+                        rDoc.Export()
+                    Catch ex As Exception
+                        MsgBox("Cierre el documento anteriormente abierto, para poder abrir este", vbInformation, "Aviso")
+                        Exit Sub
+                    End Try
+                    Dim targetTabla As New ProcessStartInfo(ruta)
+                    ' Shell execute opens the PDF in the program associated with the file type.
+                    targetTabla.UseShellExecute = True
+                    targetTabla.CreateNoWindow = False
+                    Dim p As New Process
+                    p.StartInfo = targetTabla
+                    p.Start()
+            End Select
+        Finally
+            rDoc.Close()
 
-        Dim rutah = carpetaDatos() & "\firmaCliente"
-        If File.Exists(rutah) Then File.Delete(rutah)
+            Dim rutah = carpetaDatos() & "\firmaCliente"
+            If File.Exists(rutah) Then File.Delete(rutah)
+        End Try
 
     End Sub
 
