@@ -179,7 +179,7 @@ Partial Module modIngresos
         End With
         cont += 1
         Dim numfilas As Integer
-        ' First data row (row 4); the total formula starts here.
+        ' First data row (row 4).
         numfilas = cont
         'ponemos los valores
         For contador As Integer = 0 To dtCaja.Rows.Count - 1 Step 1
@@ -210,9 +210,9 @@ Partial Module modIngresos
         End With
         cont += 1
         ' The total goes one row below the data; with 5 rows the data fill E4:E8 and E9 holds
-        ' =SUM(E4:E8). With no rows the formula covers only the header and E4, so it gives 0.
+        ' =SUM(E3:E8), whose header text SUM ignores. With no rows it covers only the header, so it gives 0.
         With hoja.Range("E" & cont)
-            .Value = "=SUM(E" & numfilas & ":E" & (cont - 1) & ")"
+            .Value = "=SUM(E" & inicio & ":E" & (cont - 1) & ")"
             .NumberFormat = "###0.00"
         End With
         ' The workbook is left open and unsaved for the user rather than being written to disk.
