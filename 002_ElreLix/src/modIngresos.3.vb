@@ -76,8 +76,8 @@ Partial Module modIngresos
 
         Dim modeloFactura As String = ""
         If IsDBNull(drEmpresaActiva.Item("modeloFactura")) = False Then modeloFactura = drEmpresaActiva.Item("modeloFactura")
-        ' An empty or null model falls back to the default layout. A non-empty value outside the
-        ' four names matches no Case, so it must be one of them for doc to exist.
+        ' An empty or null model falls back to the default layout, and so does a non-empty value
+        ' that matches none of these Case labels.
         If modeloFactura <> "" Then
             Select Case modeloFactura
                 Case "Por defecto"
@@ -155,6 +155,16 @@ Partial Module modIngresos
                     doc.SetParameterValue("prmDireccionEmpresa", direccion)
                     doc.SetParameterValue("prmPoblacionEmpresa", poblacion)
                     doc.SetParameterValue("prmComunicacionEmpresa", telefono)
+                    doc.SetParameterValue("prmRegistro", registro)
+
+                Case Else
+                    doc = New rptProforma()
+                    doc.SetDataSource(dtPartidas)
+
+                    doc.SetParameterValue("img", obtenerLogo(drActividad.Item("id")))
+                    doc.SetParameterValue("prmNombreEmpresa", drEmpresaActiva.Item("nombre") & " " & drEmpresaActiva.Item("apellido1") & " " & drEmpresaActiva.Item("apellido2"))
+                    doc.SetParameterValue("prmCifEmpresa", cifEmpresa)
+                    doc.SetParameterValue("prmDireccionEmpresa", direccion & " - " & poblacion & " - " & telefono)
                     doc.SetParameterValue("prmRegistro", registro)
 
             End Select
