@@ -1023,7 +1023,7 @@ Module modDrarinor
                 End If
             Next
 
-            If drFactura("imprimircuentaempresa") = True Then
+            If drFactura("imprimircuentaempresa") = True AndAlso numeroPagos < 4 Then
                 numeroPagos += 1
                 Try
                     Dim cuentaEmpresa As Data.DataRow = consultar("SELECT * FROM cuentasbancarias WHERE idempresa=" & drEmpresa("id") & " AND pordefecto=true", bdComunServer).Rows(0)
