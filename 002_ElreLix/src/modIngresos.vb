@@ -71,6 +71,7 @@ Partial Module modIngresos
                     .StartInfo.UseShellExecute = True
                     .Start()
                 End With
+                visor.Dispose()
         End Select
         informe.Close()
     End Sub
@@ -243,6 +244,7 @@ Partial Module modIngresos
                     .StartInfo.UseShellExecute = True
                     .Start()
                 End With
+                visor.Dispose()
         End Select
         informe.Close()
     End Sub
