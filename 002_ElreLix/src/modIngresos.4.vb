@@ -73,6 +73,7 @@ Partial Module modIngresos
                 ' Shell execute is required so a .pdf path opens in its associated viewer.
                 proceso.StartInfo.UseShellExecute = True
                 proceso.Start()
+                proceso.Dispose()
         End Select
 
         Finally

@@ -62,6 +62,7 @@ Partial Module modIngresos
                 ' Shell execute opens the PDF in its associated program.
                 pr.StartInfo.UseShellExecute = True
                 pr.Start()
+                pr.Dispose()
         End Select
         report.Close()
     End Sub

@@ -72,6 +72,7 @@ Partial Module modIngresos
                 End With
 
                 proceso.Start() 'Inicia el proceso
+                proceso.Dispose()
         End Select
         documento.Close()
     End Sub
