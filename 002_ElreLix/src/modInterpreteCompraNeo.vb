@@ -59,10 +59,13 @@ Module modInterpreteCompraNeo
         ' The interpreter controls stay disabled while OCR runs, so it is not started again on the
         ' same form.
         frmEditarCompraProductos.pnControlesInterprete.Enabled = False
-        ' False keeps the record id and the loaded image.
-        limpiar(False)
-        interpretardocumento(tbSujetos, pBORIGEN_H, pBORIGEN_W, fila)
-        frmEditarCompraProductos.pnControlesInterprete.Enabled = True
+        Try
+            ' False keeps the record id and the loaded image.
+            limpiar(False)
+            interpretardocumento(tbSujetos, pBORIGEN_H, pBORIGEN_W, fila)
+        Finally
+            frmEditarCompraProductos.pnControlesInterprete.Enabled = True
+        End Try
     End Sub
 
     Private Sub interpretardocumento(tbSujetos As DataTable, PBORIGEN_H As Double, PBORIGEN_W As Double, fila As Integer)
@@ -256,7 +259,12 @@ Module modInterpreteCompraNeo
         Dim resultadoOCR As String = ""
         ' With no image or a zero-sized region, "" is returned without calling the OCR.
         If pbPdf.Image IsNot Nothing AndAlso region.Width > 0 AndAlso region.Height > 0 Then
-            resultadoOCR = ocrNeo(recortarImagen(pbPdf.Image, pbPdf.Width, pbPdf.Height, region.X, region.Y, region.Width, region.Height), False, "FACTURA")
+            Dim recorte As Bitmap
+            ' The regions are read in parallel and the image cannot be used by two threads at once.
+            SyncLock pbPdf
+                recorte = recortarImagen(pbPdf.Image, pbPdf.Width, pbPdf.Height, region.X, region.Y, region.Width, region.Height)
+            End SyncLock
+            resultadoOCR = ocrNeo(recorte, False, "FACTURA")
             ' Other characters become spaces rather than being removed, so word breaks survive.
             resultadoOCR = Regex.Replace(resultadoOCR, "[^0-9A-Za-z,.#@/-]", " ")
         End If
