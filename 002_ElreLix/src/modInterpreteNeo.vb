@@ -381,9 +381,13 @@ Module modInterpreteNeo
         ' Verificar si pbPdf.Image no es Nothing
         If pbPdf.Image IsNot Nothing AndAlso region.Width > 0 AndAlso region.Height > 0 Then
             ' Extraer texto del fragmento
-            texto = ocrNeo(modComunes.recortarImagen(pbPdf.Image, pbPdf.Width, pbPdf.Height,
-                                                     region.X, region.Y, region.Width, region.Height), False,
-                           "FACTURA")
+            Dim recorte As Bitmap
+            ' Las áreas se leen en paralelo y la imagen no admite dos hilos a la vez.
+            SyncLock pbPdf
+                recorte = modComunes.recortarImagen(pbPdf.Image, pbPdf.Width, pbPdf.Height,
+                                                    region.X, region.Y, region.Width, region.Height)
+            End SyncLock
+            texto = ocrNeo(recorte, False, "FACTURA")
 
             ' Procesar texto para considerar caracteres válidos
             texto = Regex.Replace(texto, "[^0-9A-Za-z,.#@/-]", " ", RegexOptions.None)
