@@ -57,7 +57,7 @@ Partial Module modRegistroLibros
 
         ' Opening entries dated within the fiscal year are summed per three-digit group, e.g.
         ' subaccount 5720001 counts under 572.
-        Dim dtSubcuentas As DataTable = consultar("SELECT SUBSTRING(cont_cuentas.cuenta,1,3) cuenta, cont_cuentas.descripcion, SUM(cont_apuntes.importe) sumaImporte FROM cont_apuntes JOIN cont_asientos ON cont_apuntes.idasiento=cont_asientos.id JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id JOIN cont_cuentas ON SUBSTRING(cont_subcuentas.subcuenta,1,3)=cont_cuentas.cuenta WHERE cont_asientos.origen='Apertura' AND cont_asientos.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' GROUP BY SUBSTRING(cont_cuentas.cuenta,1,3) ORDER BY SUBSTRING(cont_cuentas.cuenta,1,3)", bdEmpresaServer)
+        Dim dtSubcuentas As DataTable = consultar("SELECT SUBSTRING(cont_cuentas.cuenta,1,3) cuenta, MAX(cont_cuentas.descripcion) descripcion, SUM(cont_apuntes.importe) sumaImporte FROM cont_apuntes JOIN cont_asientos ON cont_apuntes.idasiento=cont_asientos.id JOIN cont_subcuentas ON cont_apuntes.idsubcuenta=cont_subcuentas.id JOIN cont_cuentas ON SUBSTRING(cont_subcuentas.subcuenta,1,3)=cont_cuentas.cuenta WHERE cont_asientos.origen='Apertura' AND cont_asientos.fecha BETWEEN '" & ejercicio & "-01-01' AND '" & ejercicio & "-12-31' GROUP BY SUBSTRING(cont_cuentas.cuenta,1,3) ORDER BY SUBSTRING(cont_cuentas.cuenta,1,3)", bdEmpresaServer)
 
         fila += 1
         For i As Integer = 0 To dtSubcuentas.Rows.Count - 1
