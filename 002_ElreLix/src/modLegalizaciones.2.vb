@@ -17,6 +17,7 @@ Partial Module modLegalizaciones
         ' existing file on SaveAs, which would otherwise block this unattended run.
         excel.DisplayAlerts = False
         Dim libro As Excel.Workbook = excel.Workbooks.Add
+        Try
         ' Rows(0) throws if the active company has no row.
         Dim empresa As DataRow = consultar("SELECT * FROM empresas WHERE id=" & IDEMPRESAACTIVA & "", bdComunServer).Rows(0)
 
@@ -79,7 +80,9 @@ Partial Module modLegalizaciones
         ' No extension is given, so Excel chooses the default format. For example, year 2024 saves
         ' as ruta & "/INVENT_CUENTAS_2024".
         libro.SaveAs(ruta & "/INVENT_CUENTAS_" & ejercicio)
+        Finally
         excel.Quit()
+        End Try
         libro = Nothing
     End Sub
 
