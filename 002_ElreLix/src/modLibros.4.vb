@@ -122,7 +122,7 @@ Partial Module modLibros
                     If cif <> "" Then
                         ' Two leading letters are read as a country prefix: "FR123" gives country
                         ' "FR" and NIF "123". Any other NIF keeps country "ES".
-                        If Char.IsLetter(cif(0)) AndAlso Char.IsLetter(cif(1)) Then
+                        If cif.Length > 1 AndAlso Char.IsLetter(cif(0)) AndAlso Char.IsLetter(cif(1)) Then
                             paisCliente = cif.Substring(0, 2)
                             cif = cif.Substring(2)
                         End If
