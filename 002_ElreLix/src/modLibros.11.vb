@@ -14,6 +14,7 @@ Partial Module modLibros
 
         ' asigno la primera hoja a la variable
         oSheet = oBook.Worksheets(1)
+        Try
 
         ' With filas zero or less the loop never runs and an empty sheet is saved. Column B gets
         ' the row number, so row 3 holds 3.
@@ -38,7 +39,8 @@ Partial Module modLibros
 
         oBook.SaveAs(directorio & "\" & "LFR")
 
-        ' Already saved, so False closes without a save prompt.
+        Finally
+        ' Already saved, or the save failed, so False closes without a save prompt.
         oBook.Close(False)
         oApp.Quit()
 
@@ -53,6 +55,7 @@ Partial Module modLibros
         ' the hidden Excel process can exit.
         GC.Collect()
         GC.WaitForPendingFinalizers()
+        End Try
 
     End Sub
 
