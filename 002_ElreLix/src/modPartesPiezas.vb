@@ -19,6 +19,7 @@ Module modPartesPiezas
 
         Informe.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         Informe.PrintToPrinter(1, False, 0, 0)
+        Informe.Close()
     End Sub
 
     Friend Sub listadopartestrabajoPdf(tabla As DataTable, fechaDesde As String, fechaHasta As String, ruta As String, accion As String)
