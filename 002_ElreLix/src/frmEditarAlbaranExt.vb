@@ -712,11 +712,10 @@ Public Class frmEditarAlbaranExt
             If txtTotal.Text <> "" Then total = CDbl(txtTotal.Text)
 
 
-            ' A new note gets its id from MAX(id) after the insert. That id is needed before the
-            ' lines can be written.
+            ' A new note gets the id its own insert returns. That id is needed before the lines
+            ' can be written.
             If lbId.Text = "" Then
-                execSql("INSERT INTO ing_albaranes (fecha, numero, serie, idcliente, idclientelocal, cif, cliente, obra, base, iva, recargo, retencion, total, observaciones, estado, idactividad,  sincronizado) VALUES ('" & fecha & "', '" & textoSql(numero) & "', '" & textoSql(serie) & "', " & idcliente & "," & idclienteLocal & ", '" & textoSql(cif) & "', '" & textoSql(cliente) & "', '" & textoSql(obra) & "', '" & formatoDecimalDb(base) & "', '" & formatoDecimalDb(iva) & "', '" & formatoDecimalDb(recargo) & "', '" & formatoDecimalDb(retencion) & "', '" & formatoDecimalDb(total) & "', '', 'PTE DE FACTURAR', " & idActividad & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
-                Dim tblId = consultar("SELECT Max(ing_albaranes.id) AS Maxid FROM ing_albaranes", bdEmpresaServer).Rows(0)
+                Dim tblId = consultar("INSERT INTO ing_albaranes (fecha, numero, serie, idcliente, idclientelocal, cif, cliente, obra, base, iva, recargo, retencion, total, observaciones, estado, idactividad,  sincronizado) VALUES ('" & fecha & "', '" & textoSql(numero) & "', '" & textoSql(serie) & "', " & idcliente & "," & idclienteLocal & ", '" & textoSql(cif) & "', '" & textoSql(cliente) & "', '" & textoSql(obra) & "', '" & formatoDecimalDb(base) & "', '" & formatoDecimalDb(iva) & "', '" & formatoDecimalDb(recargo) & "', '" & formatoDecimalDb(retencion) & "', '" & formatoDecimalDb(total) & "', '', 'PTE DE FACTURAR', " & idActividad & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS Maxid", bdEmpresaServer).Rows(0)
                 lbId.Text = tblId("Maxid")
             Else
                 execSql("UPDATE ing_albaranes SET fecha='" & fecha & "', numero='" & textoSql(numero) & "', serie='" & textoSql(serie) & "', idcliente=" & idcliente & ", idclienteLocal=" & idclienteLocal & ", cif='" & textoSql(cif) & "', Cliente='" & textoSql(cliente) & "', obra='" & textoSql(obra) & "', base='" & formatoDecimalDb(base) & "', iva='" & formatoDecimalDb(iva) & "', recargo='" & formatoDecimalDb(recargo) & "', retencion='" & formatoDecimalDb(retencion) & "', total='" & formatoDecimalDb(total) & "', observaciones='', estado='" & If(chFacturado.Checked, "FACTURADO", "PTE DE FACTURAR") & "', idActividad=" & idActividad & ",  sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbId.Text & "", bdEmpresaServer)
