@@ -245,8 +245,7 @@ Public Class frmProyectoEditarTarea
         Dim notas As String = textoSql(txtNotas.Text)
         If lbid.Text = "" Then
 
-            execSql("INSERT INTO pyt_proyectos_tareas (idProyecto, nombre, descripcion, inicio, fin, duracion, costeManoObra, costeExternos, costeMateriales, costeTotal, notas) VALUES (" & idProyecto & ", '" & nombre & "',  '" & descripcion & "', '" & inicio & "', '" & fin & "', " & duracion & ", '" & costeManoObra & "', '" & costeExternos & "', '" & costeMateriales & "', '" & costeTotal & "', '" & notas & "')", bdEmpresaServer)
-            lbid.Text = consultar("SELECT MAX(id) FROM pyt_proyectos_tareas", bdEmpresaServer).Rows(0)(0)
+            lbid.Text = consultar("INSERT INTO pyt_proyectos_tareas (idProyecto, nombre, descripcion, inicio, fin, duracion, costeManoObra, costeExternos, costeMateriales, costeTotal, notas) VALUES (" & idProyecto & ", '" & nombre & "',  '" & descripcion & "', '" & inicio & "', '" & fin & "', " & duracion & ", '" & costeManoObra & "', '" & costeExternos & "', '" & costeMateriales & "', '" & costeTotal & "', '" & notas & "'); SELECT LAST_INSERT_ID()", bdEmpresaServer).Rows(0)(0)
             gravarTareasManoObra()
             gravarTareasExternos()
             gravarTareasMateriales()
