@@ -166,14 +166,14 @@ Partial Module modRegistroLibros
 
                             ' A zero amount leaves the cell blank rather than showing 0.00. SUM
                             ' treats a blank cell as zero, so the subtotal does not change.
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 ' Two decimals and no thousands separator. A negative amount is
                                 ' shown with a leading minus.
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
 
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
@@ -276,13 +276,13 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
 
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
 
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
@@ -351,13 +351,13 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
 
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
 
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
@@ -441,12 +441,12 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
                             End If
@@ -530,12 +530,12 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
                             End If
@@ -602,12 +602,12 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
                             End If
@@ -760,12 +760,12 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
                             End If
@@ -839,13 +839,13 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
 
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
 
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
@@ -939,13 +939,13 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
 
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
 
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
@@ -1010,12 +1010,12 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
                             End If
@@ -1089,12 +1089,12 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
                             End If
@@ -1223,12 +1223,12 @@ Partial Module modRegistroLibros
 
                             ' As in every other subsection, zero amounts leave the cell blank,
                             ' but the row still falls inside the SUM range and so adds nothing.
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
                             End If
@@ -1319,12 +1319,12 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
                             End If
@@ -1392,12 +1392,12 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
                             End If
@@ -1463,12 +1463,12 @@ Partial Module modRegistroLibros
                             .Merge(True)
                             .Value = "         (" & dtDatos.Rows(fila).Item("cuenta") & ") " & dtDatos.Rows(fila).Item("descripcion")
 
-                            If dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_1")) AndAlso dtDatos.Rows(fila).Item("ejer_1") <> 0 Then
                                 exHoja.Range("H" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_1")
                                 exHoja.Range("H" & numFilas).NumberFormat = "###0.00"
                             End If
 
-                            If dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
+                            If Not IsDBNull(dtDatos.Rows(fila).Item("ejer_0")) AndAlso dtDatos.Rows(fila).Item("ejer_0") <> 0 Then
                                 exHoja.Range("I" & numFilas).Value = dtDatos.Rows(fila).Item("ejer_0")
                                 exHoja.Range("I" & numFilas).NumberFormat = "###0.00"
                             End If
