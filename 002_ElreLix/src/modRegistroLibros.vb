@@ -19,6 +19,8 @@ Partial Module modRegistroLibros
 
         Dim wbBook As Excel.Workbook = Excel.Workbooks.Add()
 
+        Try
+
         ' Pestaña Balance de apertura
         Dim wsAperturaDetallada As Excel.Worksheet = wbBook.Worksheets.Add(, wbBook.Worksheets(wbBook.Worksheets.Count))
         ' Each tab is added after the current last sheet, so tabs appear in the order they are
@@ -85,8 +87,10 @@ Partial Module modRegistroLibros
 
         wbBook.SaveAs(ruta & "/INVENT_CUENTAS_" & ejercicio)
 
+        Finally
         ' Closes the Excel instance this method started.
         Excel.Quit()
+        End Try
         wbBook = Nothing
 
     End Sub
