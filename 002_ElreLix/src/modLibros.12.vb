@@ -138,8 +138,8 @@ Partial Module modLibros
                     Dim cif As String = tabla.Rows(x).Item("cif")
                     ' Two leading letters are read as a country prefix and cut off. For example,
                     ' "PT123456789" gives country PT and tax ID 123456789; otherwise the country
-                    ' stays ES. The tax ID must have at least two characters.
-                    If Char.IsLetter(cif(0)) AndAlso Char.IsLetter(cif(1)) Then
+                    ' stays ES.
+                    If cif.Length > 1 AndAlso Char.IsLetter(cif(0)) AndAlso Char.IsLetter(cif(1)) Then
                         pais = cif.Substring(0, 2)
                         cif = cif.Substring(2)
                     End If

@@ -242,11 +242,9 @@ Partial Module modLibros
                     proveedorguardar = CStr(tabla.Rows(i)("cif"))
                     Dim cifprove As String = proveedorguardar
                     If cifprove <> "" Then
-                        ' A non-empty cif needs at least two characters, because cifprove(1)
-                        ' throws on a one-character value. When both leading characters are
-                        ' letters they become the country, so "PT123456789" gives E = "PT" and F =
-                        ' "123456789". Otherwise E stays "ES".
-                        If Char.IsLetter(cifprove(0)) AndAlso Char.IsLetter(cifprove(1)) Then
+                        ' When both leading characters are letters they become the country, so
+                        ' "PT123456789" gives E = "PT" and F = "123456789". Otherwise E stays "ES".
+                        If cifprove.Length > 1 AndAlso Char.IsLetter(cifprove(0)) AndAlso Char.IsLetter(cifprove(1)) Then
                             ' Si es una letra
                             pais = cifprove.Substring(0, 2)
 
