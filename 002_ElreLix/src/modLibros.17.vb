@@ -123,16 +123,14 @@ Partial Module modLibros
 
         MyDiskFileDestinationOptions.DiskFileName = ruta
 
-        Try
-            With rpt.ExportOptions
-                .DestinationOptions = MyDiskFileDestinationOptions
-                .ExportFormatType = ExportFormatType.PortableDocFormat
-                .ExportDestinationType = ExportDestinationType.DiskFile
-                rpt.Export()
-            End With
-        Finally
-            rpt.Close()
-        End Try
+        With rpt.ExportOptions
+            .DestinationOptions = MyDiskFileDestinationOptions
+            .ExportFormatType = ExportFormatType.PortableDocFormat
+            .ExportDestinationType = ExportDestinationType.DiskFile
+            rpt.Export()
+        End With
+
+        rpt.Close()
 
     End Sub
 
@@ -183,16 +181,14 @@ Partial Module modLibros
 
         MyDiskFileDestinationOptions.DiskFileName = ruta
 
-        Try
-            With rpt.ExportOptions
-                .DestinationOptions = MyDiskFileDestinationOptions
-                .ExportFormatType = ExportFormatType.PortableDocFormat
-                .ExportDestinationType = ExportDestinationType.DiskFile
-                rpt.Export()
-            End With
-        Finally
-            rpt.Close()
-        End Try
+        With rpt.ExportOptions
+            .DestinationOptions = MyDiskFileDestinationOptions
+            .ExportFormatType = ExportFormatType.PortableDocFormat
+            .ExportDestinationType = ExportDestinationType.DiskFile
+            rpt.Export()
+        End With
+
+        rpt.Close()
 
     End Sub
 
@@ -263,16 +259,14 @@ Partial Module modLibros
 
         MyDiskFileDestinationOptions.DiskFileName = ruta
 
-        Try
-            With rpt.ExportOptions
-                .DestinationOptions = MyDiskFileDestinationOptions
-                .ExportFormatType = ExportFormatType.PortableDocFormat
-                .ExportDestinationType = ExportDestinationType.DiskFile
-                rpt.Export()
-            End With
-        Finally
-            rpt.Close()
-        End Try
+        With rpt.ExportOptions
+            .DestinationOptions = MyDiskFileDestinationOptions
+            .ExportFormatType = ExportFormatType.PortableDocFormat
+            .ExportDestinationType = ExportDestinationType.DiskFile
+            rpt.Export()
+        End With
+
+        rpt.Close()
 
     End Sub
 
@@ -298,16 +292,14 @@ Partial Module modLibros
 
         MyDiskFileDestinationOptions.DiskFileName = ruta
 
-        Try
-            With rpt.ExportOptions
-                .DestinationOptions = MyDiskFileDestinationOptions
-                .ExportFormatType = ExportFormatType.PortableDocFormat
-                .ExportDestinationType = ExportDestinationType.DiskFile
-                rpt.Export()
-            End With
-        Finally
-            rpt.Close()
-        End Try
+        With rpt.ExportOptions
+            .DestinationOptions = MyDiskFileDestinationOptions
+            .ExportFormatType = ExportFormatType.PortableDocFormat
+            .ExportDestinationType = ExportDestinationType.DiskFile
+            rpt.Export()
+        End With
+
+        rpt.Close()
 
     End Sub
 
