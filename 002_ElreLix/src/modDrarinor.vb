@@ -642,16 +642,9 @@ Module modDrarinor
                     doc.SetParameterValue("prmPoblacionEmpresa", localidadEmpresa)
                     doc.SetParameterValue("prmComunicacionEmpresa", contactoEmpresa)
                     doc.SetParameterValue("prmRegistro", registroEmpresa)
-                Case Else
-                    doc = New rptFactura()
-                    doc.SetDataSource(dtFacturasPartidas)
-                    doc.SetParameterValue("img", obtenerLogo(drEmpresaActividades("id")))
-                    doc.SetParameterValue("prmNombreEmpresa", drEmpresa("nombre") & " " & drEmpresa("apellido1") & " " & drEmpresa("apellido2"))
-                    doc.SetParameterValue("prmCifEmpresa", cifEmpresa)
-                    doc.SetParameterValue("prmDireccionEmpresa", viaEmpresa & " - " & localidadEmpresa & " - " & contactoEmpresa)
-                    doc.SetParameterValue("prmRegistro", registroEmpresa)
             End Select
-        Else
+        End If
+        If doc Is Nothing Then
             doc = New rptFactura()
             doc.SetDataSource(dtFacturasPartidas)
             doc.SetParameterValue("img", obtenerLogo(drEmpresaActividades("id")))

@@ -157,18 +157,9 @@ Partial Module modIngresos
                     doc.SetParameterValue("prmComunicacionEmpresa", telefono)
                     doc.SetParameterValue("prmRegistro", registro)
 
-                Case Else
-                    doc = New rptProforma()
-                    doc.SetDataSource(dtPartidas)
-
-                    doc.SetParameterValue("img", obtenerLogo(drActividad.Item("id")))
-                    doc.SetParameterValue("prmNombreEmpresa", drEmpresaActiva.Item("nombre") & " " & drEmpresaActiva.Item("apellido1") & " " & drEmpresaActiva.Item("apellido2"))
-                    doc.SetParameterValue("prmCifEmpresa", cifEmpresa)
-                    doc.SetParameterValue("prmDireccionEmpresa", direccion & " - " & poblacion & " - " & telefono)
-                    doc.SetParameterValue("prmRegistro", registro)
-
             End Select
-        Else
+        End If
+        If doc Is Nothing Then
             doc = New rptProforma()
             doc.SetDataSource(dtPartidas)
 

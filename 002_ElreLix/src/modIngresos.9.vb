@@ -172,18 +172,10 @@ Partial Module modIngresos
                     docExt.SetParameterValue("prmComunicacionEmpresa", contactoEmpresa)
                     docExt.SetParameterValue("prmRegistro", registroMercantilEmpresa)
 
-                Case Else
-                    docExt = New rptProformaExt 'Instanciamos el objeto reports
-                    docExt.SetDataSource(dtsDocumento) 'Cargamos los datos en el dataset
-                    docExt.SetParameterValue("img", obtenerLogo(drwEmpresaActividades("id")))
-                    docExt.SetParameterValue("prmNombreEmpresa", drwDatosEmpresa("nombre") & " " & drwDatosEmpresa("apellido1") & " " & drwDatosEmpresa("apellido2"))
-                    docExt.SetParameterValue("prmCifEmpresa", cifEmpresa)
-                    docExt.SetParameterValue("prmDireccionEmpresa", direccionEmpresa & " - " & direccionPoblacionEmpresa & " - " & contactoEmpresa)
-                    docExt.SetParameterValue("prmRegistro", registroMercantilEmpresa)
-
             End Select
 
-        Else
+        End If
+        If docExt Is Nothing Then
             docExt = New rptProformaExt 'Instanciamos el objeto reports
             docExt.SetDataSource(dtsDocumento) 'Cargamos los datos en el dataset
             docExt.SetParameterValue("img", obtenerLogo(drwEmpresaActividades("id")))
