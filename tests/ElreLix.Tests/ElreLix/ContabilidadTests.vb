@@ -506,12 +506,7 @@ Public Class ContabilidadTests
         Preparar("ecpn", 1811, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco'), (2, '10000000', 'Capital'), (3, '11200000', 'Reserva legal')",
                  "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2025-01-01', 'Apertura', 1)",
                  "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Apertura', 3500, 1), (1, 1, 'Apertura', -3000, 2), (1, 2, 'Apertura', -500, 3)")
-        Dim empresa As New DataTable
-        For Each c In {"cif", "nombre", "apellido1", "apellido2"}
-            empresa.Columns.Add(c)
-        Next
-        Dim hoja As Object = Activator.CreateInstance(Programa.GetType("Microsoft.Office.Interop.Excel.Application")).Workbooks.Add().Worksheets(1)
-        Llamar("modLegalizaciones", "ecpn_b", hoja, empresa.Rows.Add("B12345678", "Taller", "", ""), 2026)
+        Dim hoja = HojaDelInventario("modLegalizaciones", "ecpn_b")
         Dim fila = Function(texto As String) Enumerable.Range(1, 60).First(Function(r) Convert.ToString(hoja.Range("A" & r).Value).StartsWith(texto))
         Assert.Equal({3000.0, 500.0, 3000.0, 500.0}, {CDbl(hoja.Range("B" & fila("C. SALDO")).Value), CDbl(hoja.Range("E" & fila("C. SALDO")).Value), CDbl(hoja.Range("B" & fila("D. SALDO")).Value), CDbl(hoja.Range("E" & fila("D. SALDO")).Value)})
     End Sub
@@ -523,12 +518,7 @@ Public Class ContabilidadTests
         Preparar("pyginv", 1812, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco'), (2, '70000000', 'Ventas'), (3, '62900000', 'Otros servicios')",
                  "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1), (2, '2026-03-05', 'Apunte', 2)",
                  "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Venta', 100, 1), (1, 1, 'Venta', -100, 2), (2, 0, 'Anulación', -100, 1), (2, 1, 'Anulación', 100, 2), (2, 2, 'Gasto', 40, 3), (2, 3, 'Gasto', -40, 1)")
-        Dim empresa As New DataTable
-        For Each c In {"cif", "nombre", "apellido1", "apellido2"}
-            empresa.Columns.Add(c)
-        Next
-        Dim hoja As Object = Activator.CreateInstance(Programa.GetType("Microsoft.Office.Interop.Excel.Application")).Workbooks.Add().Worksheets(1)
-        Llamar("modLegalizaciones", "cuentaPyG", hoja, empresa.Rows.Add("B12345678", "Taller", "", ""), 2026)
+        Dim hoja = HojaDelInventario("modLegalizaciones", "cuentaPyG")
         Dim fila = Function(texto As String) Enumerable.Range(1, 60).First(Function(r) Convert.ToString(hoja.Range("A" & r).Value).StartsWith(texto))
         Assert.Equal({0.0, -40.0}, {CDbl(hoja.Range("H" & fila("1. Importe neto")).Value), CDbl(hoja.Range("H" & fila("A) RESULTADO")).Value)})
     End Sub
@@ -580,12 +570,7 @@ Public Class ContabilidadTests
         Preparar("balance", 1807, "INSERT INTO cont_cuentas (cuenta, grupo, subgrupo, descripcion) VALUES ('593', '5', '59', 'Deterioro de participaciones a corto plazo')", "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco'), (2, '59300000', 'Deterioro'), (3, '70000000', 'Ventas')",
                  "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1)",
                  "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Cobro', 1000, 1), (1, 1, 'Deterioro', -200, 2), (1, 2, 'Ventas', -800, 3)")
-        Dim empresa As New DataTable
-        For Each c In {"cif", "nombre", "apellido1", "apellido2"}
-            empresa.Columns.Add(c)
-        Next
-        Dim hoja As Object = Activator.CreateInstance(Programa.GetType("Microsoft.Office.Interop.Excel.Application")).Workbooks.Add().Worksheets(1)
-        Llamar("modRegistroLibros", "balanceSituacionActivo", hoja, empresa.Rows.Add("B12345678", "Taller", "", ""), 2026, New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True})
+        Dim hoja = HojaDelInventario("modRegistroLibros", "balanceSituacionActivo", New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True})
         Dim fila = Function(texto As String) Enumerable.Range(1, 200).First(Function(r) Convert.ToString(hoja.Range("A" & r).Value).Contains(texto))
         Assert.Equal({-200.0, 800.0}, {CDbl(hoja.Range("H" & fila("(593)")).Value), CDbl(hoja.Range("H" & fila("TOTAL ACTIVO")).Value)})
     End Sub
@@ -597,12 +582,7 @@ Public Class ContabilidadTests
         Preparar("balance_cuentas", 1811, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57000000', 'Caja'), (2, '57200000', 'Banco'), (3, '70000000', 'Ventas')",
                  "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1)",
                  "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Caja', 300, 1), (1, 1, 'Banco', 700, 2), (1, 2, 'Ventas', -1000, 3)")
-        Dim empresa As New DataTable
-        For Each c In {"cif", "nombre", "apellido1", "apellido2"}
-            empresa.Columns.Add(c)
-        Next
-        Dim hoja As Object = Activator.CreateInstance(Programa.GetType("Microsoft.Office.Interop.Excel.Application")).Workbooks.Add().Worksheets(1)
-        Llamar("modRegistroLibros", "balanceSituacionActivo", hoja, empresa.Rows.Add("B12345678", "Taller", "", ""), 2026, New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True})
+        Dim hoja = HojaDelInventario("modRegistroLibros", "balanceSituacionActivo", New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True})
         Dim fila = Function(texto As String) Enumerable.Range(1, 200).First(Function(r) Convert.ToString(hoja.Range("A" & r).Value).Contains(texto))
         Assert.Equal({300.0, 700.0, 1000.0}, {CDbl(hoja.Range("H" & fila("(570)")).Value), CDbl(hoja.Range("H" & fila("(572)")).Value), CDbl(hoja.Range("H" & fila("TOTAL ACTIVO")).Value)})
     End Sub
@@ -615,16 +595,23 @@ Public Class ContabilidadTests
         Preparar("ecpn", 1812, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '10000000', 'Capital'), (2, '57200000', 'Banco')",
                  "INSERT INTO cont_asientos (id, fecha, origen, orden) VALUES (1, '2026-03-04', 'Apunte', 1)",
                  "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Capital', -3000, 1), (1, 1, 'Banco', 3000, 2)")
+        Dim hoja = HojaDelInventario("modRegistroLibros", "ecpn_b", New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True})
+        Assert.Equal({"B. SALDO AJUSTADO, INICIO DEL EJERCICIO 2025", "  I. Resultado de la cuenta de pérdidas y ganancias", "  II. Ingresos y gastos reconocidos en patrimonio neto"}, {8, 9, 10}.Select(Function(r) CStr(hoja.Range("A" & r).Value)))
+        Assert.Equal({"    1. Aumentos de capital", "E. SALDO, FINAL DEL EJERCICIO 2026"}, {29, 35}.Select(Function(r) CStr(hoja.Range("A" & r).Value)))
+        Assert.Equal({3000.0, 3000.0, 3000.0}, {CDbl(hoja.Range("B29").Value), CDbl(hoja.Range("B35").Value), CDbl(hoja.Range("M35").Value)})
+    End Sub
+
+    ' Una hoja nueva del Excel del programa, escrita por la parte del inventario «funcion» para la
+    ' empresa B12345678 y el ejercicio 2026; «mas» son los argumentos que siguen.
+    Private Shared Function HojaDelInventario(modulo As String, funcion As String, ParamArray mas() As Object) As Object
         Dim empresa As New DataTable
         For Each c In {"cif", "nombre", "apellido1", "apellido2"}
             empresa.Columns.Add(c)
         Next
         Dim hoja As Object = Activator.CreateInstance(Programa.GetType("Microsoft.Office.Interop.Excel.Application")).Workbooks.Add().Worksheets(1)
-        Llamar("modRegistroLibros", "ecpn_b", hoja, empresa.Rows.Add("B12345678", "Taller", "", ""), 2026, New System.ComponentModel.BackgroundWorker With {.WorkerReportsProgress = True})
-        Assert.Equal({"B. SALDO AJUSTADO, INICIO DEL EJERCICIO 2025", "  I. Resultado de la cuenta de pérdidas y ganancias", "  II. Ingresos y gastos reconocidos en patrimonio neto"}, {8, 9, 10}.Select(Function(r) CStr(hoja.Range("A" & r).Value)))
-        Assert.Equal({"    1. Aumentos de capital", "E. SALDO, FINAL DEL EJERCICIO 2026"}, {29, 35}.Select(Function(r) CStr(hoja.Range("A" & r).Value)))
-        Assert.Equal({3000.0, 3000.0, 3000.0}, {CDbl(hoja.Range("B29").Value), CDbl(hoja.Range("B35").Value), CDbl(hoja.Range("M35").Value)})
-    End Sub
+        Llamar(modulo, funcion, New Object() {hoja, empresa.Rows.Add("B12345678", "Taller", "", ""), 2026}.Concat(mas).ToArray())
+        Return hoja
+    End Function
 
     ' Depósito de cuentas: las claves que escribe una parte, dentro de un Claves.
     Private Shared Function Deposito(parte As String, ParamArray args() As Object) As Xml.XmlDocument
