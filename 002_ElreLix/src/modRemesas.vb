@@ -28,6 +28,7 @@ Module modRemesas
         crReport.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         ' Prints one copy, uncollated; a start and end page of 0 print every page.
         crReport.PrintToPrinter(1, False, 0, 0)
+        crReport.Close()
     End Sub
 
     Friend Sub imprimirPdf(ByVal idRemesa As Integer, ByVal ruta As String)
