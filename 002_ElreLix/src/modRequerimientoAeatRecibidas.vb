@@ -59,10 +59,10 @@ Module modRequerimientoAeatRecibidas
             Dim importeRe As Double = totImporte * (pctRe / 100)
             Dim pctRetencion As Double = tbRecibidas.Rows(i).Item("ret")
             Dim importeRetencion As Double = totImporte * (pctRetencion / 100)
-            ' Every amount is derived from the base in "importe" and the three percentages, and
-            ' each is summed as positive. Example: base 100, IVA 21, RE 5.2, ret 15 gives 21 + 5.2
-            ' + 15, for a total of 141.2.
-            Dim importeTotal As Double = totImporte + importeIva + importeRe + importeRetencion
+            ' Every amount is derived from the base in "importe" and the three percentages. IVA
+            ' and RE are added and the retention is subtracted. Example: base 100, IVA 21, RE 5.2,
+            ' ret 15 gives 21 + 5.2 - 15, for a total of 111.2.
+            Dim importeTotal As Double = totImporte + importeIva + importeRe - importeRetencion
             With exHoja.Range("A" & fila)
                 .Value = ejercicio
                 .HorizontalAlignment = Constants.xlCenter
@@ -120,7 +120,7 @@ Module modRequerimientoAeatRecibidas
                 .HorizontalAlignment = Constants.xlCenter
             End With
             'NºFactura
-            With exHoja.Range("L" & fila)
+            With exHoja.Range("K" & fila)
                 .NumberFormat = "@"
                 .Value = tbRecibidas.Rows(i).Item("documento")
             End With

@@ -87,6 +87,33 @@ Public Class ExcelTests
         End Using
     End Sub
 
+    ' El libro de facturas recibidas del requerimiento: el número va en K (Serie-Número) y el total
+    ' resta la retención (100 + 21 de IVA - 15 de IRPF).
+    <Fact>
+    Public Sub RequerimientoAeatEscribeLasFacturasRecibidas()
+        Empresa("ALTER TABLE cont_asientos ADD COLUMN revisar TINYINT(1) DEFAULT 0", "ALTER TABLE cont_apuntes ADD COLUMN idcontejo INT", "ALTER TABLE cont_subcuentas ADD COLUMN idcuenta INT",
+                "CREATE TABLE cont_cuentas (id INT PRIMARY KEY, codigo VARCHAR(10))",
+                "CREATE TABLE gast_proveedores (id INT PRIMARY KEY, cif VARCHAR(9), nombre VARCHAR(50), apellido1 VARCHAR(50), apellido2 VARCHAR(50), codigopostal VARCHAR(5), via VARCHAR(10), direccion VARCHAR(80), numero VARCHAR(5), escalera VARCHAR(5), piso VARCHAR(5), puerta VARCHAR(5), poblacion VARCHAR(50), provincia VARCHAR(50), telefono VARCHAR(15))",
+                "INSERT INTO gast_proveedores (id, cif, nombre, apellido1, apellido2) VALUES (1, '12345678Z', 'Ana', 'Gil', 'Sanz')",
+                "INSERT INTO cont_cuentas VALUES (1, '623')", "INSERT INTO cont_subcuentas VALUES (1, '6230001', 'Asesoría', 1)",
+                "INSERT INTO cont_asientos (id, fecha, orden, documento, idsujeto, idactividad, origen, pdf, idorigen) VALUES (1, '2025-03-04', 1, 'R-7', 1, 9101, 'Fact. Recibida', '', 0)",
+                "INSERT INTO cont_apuntes (idasiento, importe, iva, re, ret, modelos, idsubcuenta, basecalculo) VALUES (1, 100, 21, 0, 15, '303', 1, 1)")
+        Programa.GetType("ElreLix.modComunes").GetField("RWEMPRESA").SetValue(Nothing, DirectCast(Llamar("modConexionServer", "consultar", "SELECT * FROM empresas WHERE id=9101", Usuario & "_god_comun"), DataTable).Rows(0))
+        Dim ruta = Path.Combine(Path.GetTempPath(), "requerimiento_recibidas")
+        If Directory.Exists(ruta) Then Directory.Delete(ruta, True)
+        Directory.CreateDirectory(ruta)
+        Dim frm = Formulario("frmRequerimientoAeat", "chLibroEmitidas", False, "chLibroBienesInversion", False, "chSoporteRecibidas", False, "udEjercicio", 2025D)
+        Try
+            frm.GetType().InvokeMember("bgwRequerimiento_DoWork", BindingFlags.InvokeMethod Or Todo, Nothing, frm, {Nothing, New ComponentModel.DoWorkEventArgs(ruta)})
+        Catch ex As TargetInvocationException When TypeOf ex.InnerException Is ComponentModel.Win32Exception
+        End Try
+
+        Using libro As New ExcelPackage(New FileInfo(Path.Combine(ruta, Date.Now.ToString("yyyy.MM.dd") & " - Requerimiento AEAT", "recibidas.xlsx")))
+            Dim hoja = libro.Workbook.Worksheets("RECIBIDAS_GASTOS")
+            Assert.Equal("G623|R-7||12345678Z|Ana Gil Sanz|106|100|15", String.Join("|", From c In {"G", "K", "L", "R", "S", "Z", "AA", "AL"} Select Convert.ToString(hoja.Cells(c & 9).Value, Globalization.CultureInfo.InvariantCulture)))
+        End Using
+    End Sub
+
     ' Libro de facturas emitidas para Cai (modLibros): un cliente con un NIF de una sola letra
     ' sale entero en F, con el país ES.
     <Fact>
