@@ -56,6 +56,8 @@ Module modReservasPlaning
             .ExportDestinationType = ExportDestinationType.DiskFile
         End With
         rptReporte.Export()
+
+        rptReporte.Close()
     End Sub
 
 End Module
