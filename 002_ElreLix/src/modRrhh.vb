@@ -39,6 +39,7 @@ Module modRrhh
 
         docu.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         docu.PrintToPrinter(1, False, 0, 0)
+        docu.Close()
     End Sub
 
     Friend Sub listadoObrerosPdf(ByVal tabla As DataTable, ByVal ruta As String)
@@ -109,6 +110,7 @@ Module modRrhh
 
         docu.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         docu.PrintToPrinter(1, False, 0, 0)
+        docu.Close()
     End Sub
 
     Friend Sub listadoNominasPdf(ByVal tabla As DataTable, ByVal fechaDesde As String, ByVal fechaHasta As String, ByVal ruta As String)
@@ -183,6 +185,7 @@ Module modRrhh
 
         docu.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         docu.PrintToPrinter(1, False, 0, 0)
+        docu.Close()
     End Sub
 
     Friend Sub listadoRecibosPdf(ByVal tabla As DataTable, ByVal fechaDesde As String, ByVal fechaHasta As String, ByVal ruta As String)
