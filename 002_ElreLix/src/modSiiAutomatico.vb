@@ -23,8 +23,8 @@ Module modSiiAutomatico
     Friend Sub Encolar(ByVal idAsiento As Integer)
         ' Ids of zero or less are ignored.
         If idAsiento <= 0 Then Exit Sub
-        Dim rwEmpresa As DataRow = rwEmpresa
-        If Not EmpresaConSii(rwEmpresa) Then Exit Sub
+        Dim rwEmpresaActual As DataRow = rwEmpresa
+        If Not EmpresaConSii(rwEmpresaActual) Then Exit Sub
         ' The database name is read now, before the task starts, so the send goes to the database
         ' that was current when the entry was saved.
         Dim bd As String = bdEmpresaServer
@@ -32,7 +32,7 @@ Module modSiiAutomatico
         Task.Run(Sub()
                      _cola.Wait()
                      Try
-                         EnviarAsiento(idAsiento, rwEmpresa, bd)
+                         EnviarAsiento(idAsiento, rwEmpresaActual, bd)
                      Catch ex As Exception
                          ' An error while sending ends up stored on the entry instead of escaping
                          ' the task, because GuardarError swallows its own failures.

@@ -296,6 +296,28 @@ Public Class ModelosTests
         Assert.Equal("</T30301000>", p1.Substring(997))
     End Sub
 
+    ' Una empresa con el SII: el asiento de una factura recibida del 303 va solo a su envío al
+    ' guardarse; sin proveedor vinculado a la subcuenta queda anotado por qué no se envió.
+    <Fact>
+    Public Sub AsientoDeFacturaRecibidaVaSoloAlSii()
+        empresaDelPrograma("sii", 304)
+        For Each orden In {"UPDATE " & PruebasBd.Usuario & "_god_comun.empresa_obligaciones SET sii=1 WHERE idempresa=304",
+                           "INSERT INTO cont_subcuentas (id, subcuenta) VALUES (1, '60000000')",
+                           "INSERT INTO cont_asientos (id, fecha, origen) VALUES (1, '2026-03-05', 'Fact. Recibida')",
+                           "INSERT INTO cont_apuntes (idasiento, idsubcuenta, importe, iva, basecalculo, modelos) VALUES (1, 1, 400, 21, 1, '303')"}
+            PruebasBd.Sql(orden)
+        Next
+        Fijar("modComunes", "RWEMPRESA", DirectCast(Llamar("modConexionServer", "consultar", "SELECT empresas.*, empresa_obligaciones.sii FROM empresas LEFT JOIN empresa_obligaciones ON empresas.id=empresa_obligaciones.idempresa WHERE empresas.id=304", PruebasBd.Usuario & "_god_comun"), DataTable).Rows(0))
+        Llamar("modSiiAutomatico", "Encolar", 1)
+        Dim motivo = ""
+        For i = 1 To 50
+            Threading.Thread.Sleep(100)
+            motivo = DirectCast(Llamar("modConexionServer", "consultar", "SELECT error_sii FROM cont_asientos WHERE id=1", Miembro("modConexionServer", "bdEmpresaServer")), DataTable).Rows(0)(0).ToString
+            If motivo <> "" Then Exit For
+        Next
+        Assert.StartsWith("No enviada: el proveedor no tiene NIF", motivo)
+    End Sub
+
     <Fact>
     Public Sub Modelo111DesdeSuFormulario()
         contabilidad()
