@@ -16,7 +16,7 @@ Module modSubcuentasPersonalizado
                 Dim nombre As String = textoSql(.Range("B" & a).value())
                 Dim cif As String = textoSql(.Range("C" & a).value())
 
-                Dim nombreComercial As String = textoSql(.Range("B" & a).value())
+                Dim nombreComercial As String = textoSql(.Range("B" & a).value()) & ""
                 nombreComercial = nombreComercial.Replace("  ", " ")
                 Dim nombre1 As String = ""
                 Dim nombre2 As String = ""
@@ -37,10 +37,10 @@ Module modSubcuentasPersonalizado
                             nombreComercial = separador(0)
                         End If
                         If separador.Length > 1 Then
-                            nombreComercial = separador(1)
+                            nombre1 = separador(1)
                         End If
                         If separador.Length > 2 Then
-                            nombreComercial = separador(2)
+                            nombre2 = separador(2)
                         End If
                     End If
                 End If
@@ -67,7 +67,7 @@ Module modSubcuentasPersonalizado
                 Dim iban As String = ""
 
                 Dim tipoCuenta As String = cuenta.Substring(0, 3)
-                Dim subCuentaTipo As String = cuenta.Replace(tipoCuenta, "").TrimStart("0")
+                Dim subCuentaTipo As String = cuenta.Substring(3).TrimStart("0")
                 Dim subCuentaGrupoAux As String = textoSql(formatoCuentaContable(tipoCuenta & "." & subCuentaTipo))
                 If cuenta.Substring(0, 3) = "400" Or cuenta.Substring(0, 3) = "410" Then 'Primero proveedores
                     'Comprobamos si existe proveedor
@@ -79,8 +79,8 @@ Module modSubcuentasPersonalizado
                         idProveedorCliente = dtProveedor.Rows(0).Item("id")
                     End If
                     'Comprobamos si la cuenta
-                    Dim dtCuenta As DataTable = consultar("SELECT * FROM cont_subcuentas JOIN gast_proveedores ON cont_subcuentas.idorigen=gast_proveedores.id WHERE gast_proveedores.cif='" & cif & "' AND cont_subcuentas.origen='proveedor'", bdEmpresaServer)
-                    If dtCuenta.Rows.Count - 1 <> 0 Then
+                    Dim dtCuenta As DataTable = consultar("SELECT * FROM cont_subcuentas JOIN gast_proveedores ON cont_subcuentas.idorigen=gast_proveedores.id WHERE gast_proveedores.cif='" & cif & "' AND cont_subcuentas.origen='proveedor' AND cont_subcuentas.subcuenta LIKE @p0", bdEmpresaServer, tipoCuenta & "%")
+                    If dtCuenta.Rows.Count = 0 Then
                         'Insertar 
                         Dim idCuenta As Integer = consultar("SELECT * FROM cont_cuentas WHERE cuenta LIKE '" & textoSql(cuenta.Substring(0, 3)) & "%'", bdEmpresaServer).Rows(0).Item("id")
                         Dim cuentaContrapartida As String = formatoCuentaContable("600")
@@ -101,8 +101,8 @@ Module modSubcuentasPersonalizado
                         idProveedorCliente = dtCliente.Rows(0).Item("id")
                     End If
                     'Comprobamos si la cuenta
-                    Dim dtCuenta As DataTable = consultar("SELECT * FROM cont_subcuentas JOIN ing_clientes ON cont_subcuentas.idorigen=ing_clientes.id WHERE ing_clientes.cif='" & cif & "' AND cont_subcuentas.origen='cliente';", bdEmpresaServer)
-                    If dtCuenta.Rows.Count - 1 <> 0 Then
+                    Dim dtCuenta As DataTable = consultar("SELECT * FROM cont_subcuentas JOIN ing_clientes ON cont_subcuentas.idorigen=ing_clientes.id WHERE ing_clientes.cif='" & cif & "' AND cont_subcuentas.origen='cliente' AND cont_subcuentas.subcuenta LIKE @p0;", bdEmpresaServer, tipoCuenta & "%")
+                    If dtCuenta.Rows.Count = 0 Then
                         'Insertar 
                         Dim idCuenta As Integer = consultar("SELECT * FROM cont_cuentas WHERE cuenta LIKE '" & textoSql(cuenta.Substring(0, 3)) & "%'", bdEmpresaServer).Rows(0).Item("id")
                         Dim cuentaContrapartida As String = formatoCuentaContable("700")
