@@ -633,8 +633,8 @@ Module modTema
             For Each c In acoplados
                 ' Lo que estaba bajo el título antiguo baja solo lo que falta
                 ' hasta el alto de la cabecera; el resto, el alto completo.
-                Dim baja = If(tituloAntiguo IsNot Nothing AndAlso tituloAntiguo.Dock <> DockStyle.Top AndAlso
-                   c.Top >= anclajeCabecera, ALTO_CABECERA - totalCabecera, ALTO_CABECERA)
+                Dim baja = If(tituloAntiguo IsNot Nothing AndAlso (tituloAntiguo.Dock = DockStyle.Top OrElse
+                   c.Top >= anclajeCabecera), ALTO_CABECERA - totalCabecera, ALTO_CABECERA)
                 Dim ancla = bajosReales(c)
                 ' A maximized window does not grow. Controls anchored both Top and Bottom move
                 ' down and shrink by the same amount, never below 20 px, so their bottom edge
