@@ -26,7 +26,7 @@ Module modTpv
     Friend Sub cargarGrupos(ByVal pnProductos As Panel, ByVal lbAlmacen As Label)
         lbTituloAlmacen = lbAlmacen
         lbTituloAlmacen.Text = "Almacen"
-        pnProductos.Controls.Clear()
+        vaciarPanel(pnProductos)
 
         Dim separacionUnion As Integer = 3
         Dim ancho As Integer = anchoBotones
@@ -50,7 +50,7 @@ Module modTpv
         If RWEMPRESA("modalmacen") Then
             ' Returns one row per group with its total stock. escaso is true when at least one
             ' inventory row of the group is below that product's avisoEscaso threshold.
-            tbGrupos = consultar("SELECT alm_productos.grupo, SUM(alm_inventario.compras - alm_inventario.ventas) AS stock, CASE WHEN SUM(CASE WHEN (alm_inventario.compras - alm_inventario.ventas) < alm_productos.avisoEscaso THEN 1 ELSE 0 END) > 0 THEN TRUE ELSE FALSE END AS escaso FROM alm_inventario JOIN alm_productos ON alm_inventario.idproducto = alm_productos.id GROUP BY alm_productos.grupo", bdEmpresaServer)
+            tbGrupos = consultar("SELECT alm_productos.grupo, SUM(alm_inventario.compras - alm_inventario.ventas) AS stock, CASE WHEN SUM(CASE WHEN (alm_inventario.compras - alm_inventario.ventas) < alm_productos.avisoEscaso THEN 1 ELSE 0 END) > 0 THEN TRUE ELSE FALSE END AS escaso FROM alm_inventario JOIN alm_productos ON alm_inventario.idproducto = alm_productos.id WHERE alm_productos.papelera=0 GROUP BY alm_productos.grupo", bdEmpresaServer)
         Else
             tbGrupos = consultar("SELECT alm_productos.grupo FROM alm_productos WHERE alm_productos.papelera=0 GROUP BY alm_productos.grupo", bdEmpresaServer)
         End If
@@ -70,6 +70,18 @@ Module modTpv
                 x += ancho + separacionUnion
             End If
 
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Removes every control from the panel and disposes it.
+    ''' </summary>
+    Private Sub vaciarPanel(ByVal pn As Panel)
+        Dim anteriores(pn.Controls.Count - 1) As Control
+        pn.Controls.CopyTo(anteriores, 0)
+        pn.Controls.Clear()
+        For Each c As Control In anteriores
+            c.Dispose()
         Next
     End Sub
 
@@ -171,7 +183,7 @@ Module modTpv
         ' lbTituloAlmacen is set only by cargarGrupos, so the group screen must have been built at
         ' least once before a group is clicked.
         lbTituloAlmacen.Text = nombre
-        pnProductos.Controls.Clear()
+        vaciarPanel(pnProductos)
         btnVolverGrupos(pnProductos)
         Dim separacionUnion As Integer = 3
         Dim ancho As Integer = anchoBotones
