@@ -61,7 +61,12 @@ ORDER BY ing_facturas.fecha, ing_facturas.numero", bdEmpresaServer).Rows(0)
         xmlDocument.WriteEndElement()
         ' Writes RegistroFactura inside the open RegFactuSistemaFacturacion and returns the
         ' fingerprint to store.
-        huella = regitroFactura(xmlDocument, version, idEmisorFactura, rwFactura, nombreRazonEmisor, nombreRazonSistemasInformatico, nifSistemasInformatico, nombreSistemaInformatico, idSistemaInformatico, versionSistemaInformativo, numeroInstalacion)
+        Try
+            huella = regitroFactura(xmlDocument, version, idEmisorFactura, rwFactura, nombreRazonEmisor, nombreRazonSistemasInformatico, nifSistemasInformatico, nombreSistemaInformatico, idSistemaInformatico, versionSistemaInformativo, numeroInstalacion)
+        Catch
+            xmlDocument.Close()
+            Throw
+        End Try
         With xmlDocument
             ' Closes RegFactuSistemaFacturacion and Body. WriteEndDocument then closes the
             ' Envelope, and Close releases the file before it is sent.
@@ -85,7 +90,8 @@ ORDER BY ing_facturas.fecha, ing_facturas.numero", bdEmpresaServer).Rows(0)
                 Case Linea.StartsWith("Estado:") : estado = Linea.Split(":")(1).Trim()
                 ' Expects the form "Error (code): text". The code is the text between the
                 ' parentheses, and the message keeps only the part up to the next colon.
-                Case Linea.StartsWith("Error") : codRespuesta = Linea.Split(":")(0).Trim().Split("("c)(1).Split(")"c)(0) : mensaje = Linea.Split(":")(1).Trim()
+                Case Linea.StartsWith("Error (") : codRespuesta = Linea.Split(":")(0).Trim().Split("("c)(1).Split(")"c)(0) : mensaje = Linea.Split(":")(1).Trim()
+                Case Linea.StartsWith("Error") : mensaje = Linea.Trim()
             End Select
         Next
         ' Code 3000 replaces whatever state was read. Any other code keeps the reported state
@@ -202,7 +208,7 @@ ORDER BY ing_facturas.fecha, ing_facturas.numero", bdEmpresaServer).Rows(0)
         Dim hayRegistroAnterior As Boolean = False
 
         ' Buscar el registro anterior en base al id
-        Dim dtPrevia As DataTable = modConexionServer.consultar("SELECT * FROM ing_facturas WHERE id <> " & idFactura & " AND huellaVerifactu IS NOT NULL AND huellaVerifactu <> '' AND fechaHoraGenRegistro IS NOT NULL ORDER BY fechaHoraGenRegistro DESC LIMIT 1", bdEmpresaServer)
+        Dim dtPrevia As DataTable = modConexionServer.consultar("SELECT ing_facturas.*, " & USUARIOSERVIDOR & "_god_comun.empresa_actividades.digitosNumFactura, " & USUARIOSERVIDOR & "_god_comun.empresa_actividades.seriefactura seriePredefinida FROM ing_facturas LEFT JOIN " & USUARIOSERVIDOR & "_god_comun.empresa_actividades ON ing_facturas.idactividad=" & USUARIOSERVIDOR & "_god_comun.empresa_actividades.id WHERE ing_facturas.id <> " & idFactura & " AND ing_facturas.huellaVerifactu IS NOT NULL AND ing_facturas.huellaVerifactu <> '' AND ing_facturas.fechaHoraGenRegistro IS NOT NULL ORDER BY ing_facturas.fechaHoraGenRegistro DESC LIMIT 1", bdEmpresaServer)
         If dtPrevia.Rows.Count > 0 Then
             Dim rwPrevia As DataRow = dtPrevia.Rows(0)
             ' The previous issuer is taken from the current issuer, not read from the previous
@@ -439,6 +445,8 @@ ORDER BY ing_facturas.fecha, ing_facturas.numero", bdEmpresaServer).Rows(0)
     End Function
 End Module
 Public Class VerifactuModule
+    Private certificadoEnvio As X509Certificate2
+
     ' Modelo para generar XML de factura
     Friend Function GenerarXmlFactura(idFActura) As Object
 
@@ -452,6 +460,7 @@ Public Class VerifactuModule
 
         ' Firmar el XML de la factura con el certificado digital
         Dim xmlFirmado As String = FirmarXML(xmlFacturaConHash, certificado)
+        certificadoEnvio = certificado
         ' Enviar el XML a la AEAT
         Dim respuesta As String = EnviarXMLaAEAT(xmlFirmado)
 
@@ -512,13 +521,17 @@ Public Class VerifactuModule
 
     ' Obtener el certificado digital desde el almacén de Windows
     Private Function GetCertificado() As X509Certificate2
+        If certificadoEnvio IsNot Nothing Then Return certificadoEnvio
         Dim store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
         ' The store is opened read-only and closed before the certificate is returned.
         store.Open(OpenFlags.ReadOnly)
-        Dim certs As X509Certificate2Collection = store.Certificates
-        Dim certificado As X509Certificate2 = certs(0) ' Obtener el primer certificado
-        store.Close()
-        Return certificado
+        Try
+            Dim certs As X509Certificate2Collection = store.Certificates
+            Dim certificado As X509Certificate2 = certs(0) ' Obtener el primer certificado
+            Return certificado
+        Finally
+            store.Close()
+        End Try
     End Function
 
 End Class
