@@ -107,7 +107,7 @@ WHERE total > 0"
             queryNotificaciones &= unionAll & "SELECT CONCAT('ComprasRevision_', YEAR(gast_compras.fecha)) origen, CURDATE() fecha, CONCAT(COUNT(gast_compras.id),' facturas de compras para revisar en el ejercicio ', YEAR(gast_compras.fecha)) notificacion, 0 id FROM gast_compras WHERE revisar = true GROUP BY YEAR(gast_compras.fecha) HAVING COUNT(id) > 0"
             ' Stock is purchases minus sales. A product is listed when that falls below its
             ' avisoEscaso threshold.
-            queryNotificaciones &= unionAll & "SELECT 'escasoAlmacen' origen, CURDATE() fecha, CONCAT('Existen ', COUNT(alm_productos.id), ' productos con stock escaso en el almacen') notificacion, 0 id FROM alm_inventario JOIN alm_productos ON alm_inventario.idproducto = alm_productos.id WHERE (alm_inventario.compras - alm_inventario.ventas) < alm_productos.avisoEscaso HAVING COUNT(alm_productos.id) <> 0"
+            queryNotificaciones &= unionAll & "SELECT 'escasoAlmacen' origen, CURDATE() fecha, CONCAT('Existen ', COUNT(alm_productos.id), ' productos con stock escaso en el almacen') notificacion, 0 id FROM alm_inventario JOIN alm_productos ON alm_inventario.idproducto = alm_productos.id WHERE (alm_inventario.compras - alm_inventario.ventas) < alm_productos.avisoEscaso AND alm_productos.papelera=0 HAVING COUNT(alm_productos.id) <> 0"
         End If
         ' This ORDER BY only sorts the UNION result. Rows appended afterwards need the sort
         ' further down.
