@@ -600,6 +600,24 @@ Public Class VentasTests
         Assert.Equal("Tornillos|3.03", Dato("SELECT CONCAT_WS('|', p.concepto, f.total) FROM ing_facturas f JOIN ing_facturaspartidas p ON p.idfactura=f.id"))
     End Sub
 
+    ' At the point of sale with stock on, a product in the recycle bin makes no group; a group
+    ' opened frees the group buttons that it replaces.
+    <Fact>
+    Public Sub TpvSinGrupoDePapeleraYBotonesLiberados()
+        Dim grupos As String = Nothing, liberado As Boolean
+        Dim vistos = Usar({"INSERT INTO alm_productos (id, referencia, concepto, grupo, tipo, avisoEscaso, precio, dto, tipoiva, tiporetencion, peso, papelera) VALUES (1, 'TORN', 'Tornillos', 'Ferreteria', 'Material', 0, 2.5, 0, 'GENERAL', '', 0, 0), (2, 'CLAV', 'Clavos', 'Viejos', 'Material', 5, 1, 0, 'GENERAL', '', 0, 1)",
+                           "INSERT INTO alm_inventario (idproducto, compras, ventas) VALUES (1, 10, 0), (2, 0, 0)"},
+                          "frmPrincipal", Boton(4), "frmEditarTpv", Sub(f)
+                                                                    Dim pn = CType(Ctl(f, "pnProductos"), Panel), boton = pn.Controls(0)
+                                                                    grupos = String.Join(",", pn.Controls.Cast(Of Control)().Select(Function(c) c.Controls.OfType(Of Label)().First().Text))
+                                                                    GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(boton.Controls.OfType(Of Label)().First(), {EventArgs.Empty})
+                                                                    liberado = boton.IsDisposed
+                                                                End Sub)
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("Ferreteria", grupos)
+        Assert.True(liberado)
+    End Sub
+
     ' Automatic invoicing (frmAutoFacturacion) of client 2 with one kind of charge ticked, after the
     ' given rows; returns the errors and messages seen, and the total that the list showed.
     Private Shared Function AutoFacturar(casilla As String, ByRef previo As String, ParamArray filas() As String) As List(Of String)
