@@ -214,7 +214,7 @@ Module modTareaMaterial
             .ShowDialog()
         End With
 
-        frmEjecucionProyectoEditarTarea.txtUdsMaterial.Select()
+        frmProyectoEditarTarea.txtUdsMaterial.Select()
     End Sub
 
     Private Sub calcularTotalesMateriales()
