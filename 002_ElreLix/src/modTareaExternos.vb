@@ -215,9 +215,8 @@ Module modTareaExternos
         With frmProyectoEditarTarea
             Dim fechaInicio As Date = .txtFechaIncio.Text
             Dim fechaFin As Date = .txtFechaFin.Text
-            ' Adding a day makes the count inclusive. For example, a start on the 1st and an end
-            ' on the 3rd give 3 days.
-            fechaFin = fechaFin.AddDays(1)
+            ' Days from start to end, the count calcularFechaFin adds back. For example, a start on
+            ' the 1st and an end on the 3rd give 2 days.
             Dim dias As Integer = DateDiff(DateInterval.Day, fechaInicio, fechaFin)
             .udDuracion.Value = dias
         End With
