@@ -730,4 +730,22 @@ Public Class HospedajeTallerTests
               End Sub)
         Assert.Equal(FormatNumber(1.5) & " " & FormatNumber(10) & " " & FormatNumber(15), linea)
     End Sub
+
+    ' En una tarea de un estudio, del 1 al 3 de marzo escrito a mano, pasar luego por la fecha de
+    ' inicio deja el fin en el 3 y los 2 días que lo dan.
+    <Fact>
+    Public Sub TareaConFinEscritoLoConservaAlPasarPorElInicio()
+        Dim fechas = ""
+        EnSta(Sub()
+                  Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+                  Dim t = CType(formularios.GetType().GetProperty("frmProyectoEditarTarea").GetValue(formularios), Form)
+                  C(Of TextBox)(t, "txtFechaIncio").Text = New Date(Date.Today.Year, 3, 1).ToShortDateString()
+                  C(Of TextBox)(t, "txtFechaFin").Text = New Date(Date.Today.Year, 3, 3).ToShortDateString()
+                  Llamar("modTareaExternos", "txtFechaFin_LostFocus")
+                  Llamar("modTareaExternos", "txtFechaIncio_LostFocus")
+                  fechas = C(Of TextBox)(t, "txtFechaFin").Text & " " & C(Of NumericUpDown)(t, "udDuracion").Value
+                  t.Dispose()
+              End Sub)
+        Assert.Equal(New Date(Date.Today.Year, 3, 3).ToShortDateString() & " 2", fechas)
+    End Sub
 End Class
