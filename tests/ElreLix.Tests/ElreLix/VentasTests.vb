@@ -468,6 +468,42 @@ Public Class VentasTests
         Assert.Equal("2.5000|30.00|FACTURADO", Dato("SELECT CONCAT_WS('|', p.cantidad, p.total, a.estado) FROM ing_facturaspartidas p JOIN ing_facturas f ON f.id=p.idfactura, ing_albaranes a WHERE f.idcliente=2 AND p.concepto='Arena'"))
     End Sub
 
+    ' Veri*factu pressed on an invoice with no lines, then again once it has one: the second send
+    ' writes its file (here no certificate is found) and chains the previous record, of another
+    ' activity (series "B_" in front, 4 digits), with the number as that activity sent it.
+    <Fact>
+    Public Sub VerifactuTrasFacturaSinBasesEncadenaLaDeOtraActividad()
+        Dim errores As New List(Of String)
+        Dim remitir = Sub(f As Object)
+                          Try
+                              Clic(f, "btnVerifactu")
+                          Catch ex As Exception
+                              errores.Add(ex.GetBaseException().Message)
+                          End Try
+                      End Sub
+        Dim vistos = Usar({"INSERT INTO " & Usuario & "_god_comun.empresa_actividades (idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (38, '2', 'Taller', 'B_', 4, 0)",
+                           "INSERT INTO ing_facturas (id, fecha, numero, serie, idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idExencionIva, idactividad, papelera, huellaVerifactu, fechaHoraGenRegistro) " &
+                           "SELECT 2 - principal, CURDATE(), 7 + principal, IF(principal, '', 'B'), 2, 'B11111111', 'Alfa', '', 'CONTADO', 0, '', '', '', '', '', 0, 0, id, 0, IF(principal, '', REPEAT('A', 64)), IF(principal, NULL, NOW()) FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"},
+                          "frmPrincipal", Boton(7), "frmListadoFacturas", Sub(f)
+                                                                              Dim lv = CType(Ctl(f, "lvListado"), ListView)
+                                                                              lv.Items(lv.Items.Count - 1).Selected = True
+                                                                              Clic(f, "btnModificar")
+                                                                          End Sub,
+                          "frmEditarFactura", Sub(f)
+                                                  CType(Ctl(f, "chBloqueo"), CheckBox).Checked = False
+                                                  remitir(f)
+                                                  Linea(f, "Arena", "1", "100", "", "")
+                                                  remitir(f)
+                                                  f.Close()
+                                              End Sub,
+                          "frmListadoFacturas", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal(2, errores.Count)
+        Assert.StartsWith("La factura no contiene bases imponibles", errores(0))
+        Assert.StartsWith("No se ha encontrado en este equipo un certificado", errores(1))
+        Assert.Contains("<sum1:NumSerieFactura>B0007</sum1:NumSerieFactura>", File.ReadAllText(Llamar("modProcesos", "CarpetaDatos") & "\verifactu.xml"))
+    End Sub
+
     ' Two delivery notes of 100 at 21 % of a client with surcharge, invoiced from their listing
     ' one invoice per note: each invoice carries only its own surcharge, 5,20, and totals 126,20.
     <Fact>
