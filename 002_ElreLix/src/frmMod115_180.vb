@@ -43,12 +43,7 @@ Public Class frmMod115_180
         Dim frmModelo As Form
         ' Clearing first keeps the loaded model as pnModelo.Controls(0), which the toolbar and
         ' checkbox handlers read.
-        Dim anteriores(pnModelo.Controls.Count - 1) As Control
-        pnModelo.Controls.CopyTo(anteriores, 0)
-        pnModelo.Controls.Clear()
-        For Each anterior As Control In anteriores
-            anterior.Dispose()
-        Next
+        vaciarPanel(pnModelo)
         If periodo = "180" Then
             frmModelo = New frmMod180
             Dim frmMod As frmMod180 = CType(frmModelo, frmMod180)

@@ -953,4 +953,16 @@ Module modComunes
         End Try
     End Function
 
+    ''' <summary>
+    ''' Removes every control from the panel and disposes it.
+    ''' </summary>
+    Friend Sub vaciarPanel(ByVal pn As Panel)
+        Dim anteriores(pn.Controls.Count - 1) As Control
+        pn.Controls.CopyTo(anteriores, 0)
+        pn.Controls.Clear()
+        For Each c As Control In anteriores
+            c.Dispose()
+        Next
+    End Sub
+
 End Module

@@ -74,18 +74,6 @@ Module modTpv
     End Sub
 
     ''' <summary>
-    ''' Removes every control from the panel and disposes it.
-    ''' </summary>
-    Private Sub vaciarPanel(ByVal pn As Panel)
-        Dim anteriores(pn.Controls.Count - 1) As Control
-        pn.Controls.CopyTo(anteriores, 0)
-        pn.Controls.Clear()
-        For Each c As Control In anteriores
-            c.Dispose()
-        Next
-    End Sub
-
-    ''' <summary>
     ''' Adds the full-width bar at the top of a product list. Clicking its icon or its title
     ''' rebuilds the group view.
     ''' </summary>
