@@ -51,6 +51,21 @@ Public Class ExcelTests
         Return frm
     End Function
 
+    ' El requerimiento de la AEAT del ejercicio 2025, hecho por el trabajo del formulario con las
+    ' casillas dadas en una carpeta nueva; devuelve la ruta del libro pedido.
+    Private Shared Function Requerimiento(carpeta As String, libro As String, ParamArray casillas() As Object) As String
+        Dim ruta = Path.Combine(Path.GetTempPath(), carpeta)
+        If Directory.Exists(ruta) Then Directory.Delete(ruta, True)
+        Directory.CreateDirectory(ruta)
+        Dim frm = Formulario("frmRequerimientoAeat", casillas.Concat({"udEjercicio", 2025D}).ToArray())
+        Try
+            frm.GetType().InvokeMember("bgwRequerimiento_DoWork", BindingFlags.InvokeMethod Or Todo, Nothing, frm, {Nothing, New ComponentModel.DoWorkEventArgs(ruta)})
+        Catch ex As TargetInvocationException When TypeOf ex.InnerException Is ComponentModel.Win32Exception
+            ' Al final abre la carpeta con explorer.exe, que aquí no existe.
+        End Try
+        Return Path.Combine(ruta, Date.Now.ToString("yyyy.MM.dd") & " - Requerimiento AEAT", libro)
+    End Function
+
     ' Requerimiento de la AEAT (frmRequerimientoAeat): el libro de facturas emitidas del ejercicio,
     ' una fila por factura con los importes en positivo y sus cuotas.
     <Fact>
@@ -64,18 +79,7 @@ Public Class ExcelTests
             t.Columns.Add(c)
         Next
         Programa.GetType("ElreLix.modComunes").GetField("RWEMPRESA").SetValue(Nothing, t.Rows.Add("B12345678", "Talleres Ñandú SL", "", ""))
-        Dim ruta = Path.Combine(Path.GetTempPath(), "requerimiento_excel")
-        If Directory.Exists(ruta) Then Directory.Delete(ruta, True)
-        Directory.CreateDirectory(ruta)
-        Dim frm = Formulario("frmRequerimientoAeat", "chLibroRecibidas", False, "chLibroBienesInversion", False, "chSoporteEmitidas", False, "udEjercicio", 2025D)
-        Try
-            frm.GetType().InvokeMember("bgwRequerimiento_DoWork", BindingFlags.InvokeMethod Or Todo, Nothing, frm, {Nothing, New ComponentModel.DoWorkEventArgs(ruta)})
-        Catch ex As TargetInvocationException When TypeOf ex.InnerException Is ComponentModel.Win32Exception
-            ' Al final abre la carpeta con explorer.exe, que aquí no existe.
-        End Try
-
-        Dim archivo = Path.Combine(ruta, Date.Now.ToString("yyyy.MM.dd") & " - Requerimiento AEAT", "emitidas.xlsx")
-        Using libro As New ExcelPackage(New FileInfo(archivo))
+        Using libro As New ExcelPackage(New FileInfo(Requerimiento("requerimiento_excel", "emitidas.xlsx", "chLibroRecibidas", False, "chLibroBienesInversion", False, "chSoporteEmitidas", False)))
             Dim hoja = libro.Workbook.Worksheets("EXPEDIDAS_INGRESOS")
             Dim fila = Function(r As Integer) String.Join("|", From c In {"A", "I", "L", "P", "Q", "R", "U", "V", "W", "X", "AE", "AF"} Select Convert.ToString(hoja.Cells(c & r).Value, Globalization.CultureInfo.InvariantCulture))
             Assert.Equal("LIBRO REGISTRO FACTURAS EXPEDIDAS Y LIBRO REGISTRO DE VENTAS E INGRESOS", hoja.Cells("J1").Value)
@@ -99,16 +103,7 @@ Public Class ExcelTests
                 "INSERT INTO cont_asientos (id, fecha, orden, documento, idsujeto, idactividad, origen, pdf, idorigen) VALUES (1, '2025-03-04', 1, 'R-7', 1, 9101, 'Fact. Recibida', '', 0)",
                 "INSERT INTO cont_apuntes (idasiento, importe, iva, re, ret, modelos, idsubcuenta, basecalculo) VALUES (1, 100, 21, 0, 15, '303', 1, 1)")
         Programa.GetType("ElreLix.modComunes").GetField("RWEMPRESA").SetValue(Nothing, DirectCast(Llamar("modConexionServer", "consultar", "SELECT * FROM empresas WHERE id=9101", Usuario & "_god_comun"), DataTable).Rows(0))
-        Dim ruta = Path.Combine(Path.GetTempPath(), "requerimiento_recibidas")
-        If Directory.Exists(ruta) Then Directory.Delete(ruta, True)
-        Directory.CreateDirectory(ruta)
-        Dim frm = Formulario("frmRequerimientoAeat", "chLibroEmitidas", False, "chLibroBienesInversion", False, "chSoporteRecibidas", False, "udEjercicio", 2025D)
-        Try
-            frm.GetType().InvokeMember("bgwRequerimiento_DoWork", BindingFlags.InvokeMethod Or Todo, Nothing, frm, {Nothing, New ComponentModel.DoWorkEventArgs(ruta)})
-        Catch ex As TargetInvocationException When TypeOf ex.InnerException Is ComponentModel.Win32Exception
-        End Try
-
-        Using libro As New ExcelPackage(New FileInfo(Path.Combine(ruta, Date.Now.ToString("yyyy.MM.dd") & " - Requerimiento AEAT", "recibidas.xlsx")))
+        Using libro As New ExcelPackage(New FileInfo(Requerimiento("requerimiento_recibidas", "recibidas.xlsx", "chLibroEmitidas", False, "chLibroBienesInversion", False, "chSoporteRecibidas", False)))
             Dim hoja = libro.Workbook.Worksheets("RECIBIDAS_GASTOS")
             Assert.Equal("G623|R-7||12345678Z|Ana Gil Sanz|106|100|15", String.Join("|", From c In {"G", "K", "L", "R", "S", "Z", "AA", "AL"} Select Convert.ToString(hoja.Cells(c & 9).Value, Globalization.CultureInfo.InvariantCulture)))
         End Using
