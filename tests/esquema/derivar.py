@@ -19,7 +19,7 @@ columns that it adds itself (ALTER TABLE ... ADD COLUMN).
 
   derivar.py            prints "tabla<TAB>columna<TAB>tipo" lines
   derivar.py --comun    the same for the common database (bdComunServer, and tables qualified _god_comun)
-  derivar.py --vb       writes 002_ElreLix/src/modBaseServerEmpresa.3.vb from both lists
+  derivar.py --vb       writes 002_ElreLix/src/modBaseServerEmpresa.Esquema.vb from both lists
   derivar.py [--comun] --comprobar USER PASS DB
                         checks that each of those columns exists in database DB on 127.0.0.1
 """
@@ -27,7 +27,7 @@ import glob, os, re, subprocess, sys
 from collections import defaultdict
 
 RAIZ = os.path.join(os.path.dirname(os.path.abspath(__file__)), "..", "..", "002_ElreLix", "src")
-GENERADO = "modBaseServerEmpresa.3.vb"
+GENERADO = "modBaseServerEmpresa.Esquema.vb"
 PALABRAS = set("""select from where and or not null is in like between join left right inner outer on as
  order by group having limit desc asc distinct count sum max min avg concat if ifnull coalesce case when then
  else end true false date year month day now curdate insert into values update set delete union all
