@@ -17,7 +17,6 @@ Module modDescargaFacturasLibros
 
     '#####################################################################################################################################
     ' Descarga las facturas (documentos PDF) correspondientes a un libro (libro de ingresos o libro de gastos).
-    ' BD000112 - INICIO
     '#####################################################################################################################################
     Friend Sub descargarFacturasLibro(tabla As DataTable, emitidas As Boolean, fechaDesde As String, fechaHasta As String)
 
@@ -187,7 +186,6 @@ Module modDescargaFacturasLibros
 
     '#####################################################################################################################################
     ' Obtiene las facturas distintas (una por asiento) del listado de apuntes del libro.
-    ' BD000112 - FIN
     '#####################################################################################################################################
     Private Function facturasDistintas(tabla As DataTable) As List(Of FacturaLibro)
 
@@ -225,7 +223,6 @@ Module modDescargaFacturasLibros
 
     '#####################################################################################################################################
     ' Descarga el documento PDF de una factura o asiento. Devuelve "" si se ha descargado bien o el motivo por el que no.
-    ' BD000112 - FIN
     '#####################################################################################################################################
     Private Function descargarDocumento(ByVal f As FacturaLibro, carpetaTipo As String, destino As String) As String
 
@@ -298,7 +295,6 @@ Module modDescargaFacturasLibros
 
     '#####################################################################################################################################
     ' Une varios ficheros PDF en uno nuevo, siguiendo el orden de la lista (páginas de hoja normal).
-    ' BD000112 - FIN
     '#####################################################################################################################################
     Private Function unirPdfs(archivos As List(Of String), resultado As String) As Boolean
 
