@@ -207,14 +207,14 @@ salir:
                         ' not copied.
                         If lvListado.Items(i).SubItems.Count > 11 Then
 
-                            Dim vimporte As String = lvListado.Items(i).SubItems(1).Text
-                            Dim vcantidad As String = lvListado.Items(i).SubItems(2).Text
-                            Dim vimpcantidad As String = lvListado.Items(i).SubItems(3).Text
-                            Dim vdescripcioncorta As String = lvListado.Items(i).SubItems(4).Text
-                            Dim vdescripcion As String = lvListado.Items(i).SubItems(5).Text
-                            Dim vrubrica As String = lvListado.Items(i).SubItems(6).Text
-                            Dim vsubrubrica As String = lvListado.Items(i).SubItems(7).Text
-                            Dim vutaxiva As String = lvListado.Items(i).SubItems(8).Text
+                            Dim vreferencia As String = lvListado.Items(i).SubItems(1).Text
+                            Dim vconcepto As String = lvListado.Items(i).SubItems(2).Text
+                            Dim vcantidad As String = lvListado.Items(i).SubItems(3).Text
+                            Dim vprecio As String = lvListado.Items(i).SubItems(4).Text
+                            Dim vsubtotal As String = lvListado.Items(i).SubItems(5).Text
+                            Dim vdto As String = lvListado.Items(i).SubItems(6).Text
+                            Dim vtotal As String = lvListado.Items(i).SubItems(7).Text
+                            Dim viva As String = lvListado.Items(i).SubItems(8).Text
                             Dim vtipo As String = lvListado.Items(i).SubItems(10).Text
                             ' Subitem 11 must hold a number, because the implicit conversion to
                             ' Integer fails otherwise.
@@ -224,39 +224,39 @@ salir:
                             ' column. Services and any other type go to lvOrdenes.
                             If vtipo = "Servicio" Then
                                 With frmEditarOrdenTrabajoMecanica.lvOrdenes.Items.Add("0")
-                                    .SubItems.Add(vimporte)
+                                    .SubItems.Add(vreferencia)
+                                    .SubItems.Add(vconcepto)
                                     .SubItems.Add(vcantidad)
-                                    .SubItems.Add(vimpcantidad)
-                                    .SubItems.Add(vdescripcioncorta)
-                                    .SubItems.Add(vdescripcion)
-                                    .SubItems.Add(vrubrica)
-                                    .SubItems.Add(vsubrubrica)
-                                    .SubItems.Add(vutaxiva)
+                                    .SubItems.Add(vprecio)
+                                    .SubItems.Add(vsubtotal)
+                                    .SubItems.Add(vdto)
+                                    .SubItems.Add(vtotal)
+                                    .SubItems.Add(viva)
                                     .SubItems.Add("")
                                 End With
                             ElseIf vtipo = "Material" Then
                                 With frmEditarOrdenTrabajoMecanica.lvMateriales.Items.Add("0")
-                                    .SubItems.Add(vimporte)
+                                    .SubItems.Add(vreferencia)
+                                    .SubItems.Add(vconcepto)
                                     .SubItems.Add(vcantidad)
-                                    .SubItems.Add(vimpcantidad)
-                                    .SubItems.Add(vdescripcioncorta)
-                                    .SubItems.Add(vdescripcion)
-                                    .SubItems.Add(vrubrica)
-                                    .SubItems.Add(vsubrubrica)
-                                    .SubItems.Add(vutaxiva)
+                                    .SubItems.Add(vprecio)
+                                    .SubItems.Add(vsubtotal)
+                                    .SubItems.Add(vdto)
+                                    .SubItems.Add(vtotal)
+                                    .SubItems.Add(viva)
                                     .SubItems.Add("")
                                     .SubItems.Add(vidStock.ToString)
                                 End With
                             Else
                                 With frmEditarOrdenTrabajoMecanica.lvOrdenes.Items.Add("0")
-                                    .SubItems.Add(vimporte)
+                                    .SubItems.Add(vreferencia)
+                                    .SubItems.Add(vconcepto)
                                     .SubItems.Add(vcantidad)
-                                    .SubItems.Add(vimpcantidad)
-                                    .SubItems.Add(vdescripcioncorta)
-                                    .SubItems.Add(vdescripcion)
-                                    .SubItems.Add(vrubrica)
-                                    .SubItems.Add(vsubrubrica)
-                                    .SubItems.Add(vutaxiva)
+                                    .SubItems.Add(vprecio)
+                                    .SubItems.Add(vsubtotal)
+                                    .SubItems.Add(vdto)
+                                    .SubItems.Add(vtotal)
+                                    .SubItems.Add(viva)
                                     .SubItems.Add("")
                                 End With
                             End If
