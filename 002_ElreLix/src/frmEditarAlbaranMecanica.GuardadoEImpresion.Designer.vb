@@ -1,4 +1,0 @@
-Partial Class frmEditarAlbaranMecanica
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class frmEditarFacturaExt
-    Inherits System.Windows.Forms.Form
-
-End Class

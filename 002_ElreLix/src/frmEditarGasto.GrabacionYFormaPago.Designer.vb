@@ -1,4 +1,0 @@
-Partial Class frmEditarGasto
-    Inherits System.Windows.Forms.Form
-
-End Class

@@ -1,4 +1,0 @@
-Partial Class frmEditarPartidasPresupuestoEx
-    Inherits System.Windows.Forms.Form
-
-End Class

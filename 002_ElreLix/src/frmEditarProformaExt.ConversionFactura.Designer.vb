@@ -1,4 +1,0 @@
-Partial Class frmEditarProformaExt
-    Inherits System.Windows.Forms.Form
-
-End Class
