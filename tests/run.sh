@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# Builds both parts (001 the report program, 002 the program) and runs the tests under Mono.
+# Builds both parts (the report program, then the program) and runs the tests under Mono.
 # Needs MariaDB on 127.0.0.1:3306 (ELRELIX_DB_USER / ELRELIX_DB_PASS, default elrelix/elrelix)
 # and a display for the forms (xvfb-run is used when DISPLAY is unset).
 set -u
@@ -7,8 +7,8 @@ cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 fallos=0
 registro=$(mktemp)
-dotnet build 001_ElreLixInformes/src/ElreLixInformes.vbproj -v q -nologo -clp:ErrorsOnly || fallos=1
-dotnet build 002_ElreLix/src/ElreLix.vbproj -v q -nologo -clp:ErrorsOnly || fallos=1
+dotnet build ElreLix.Informes/src/ElreLixInformes.vbproj -v q -nologo -clp:ErrorsOnly || fallos=1
+dotnet build ElreLix/src/ElreLix.vbproj -v q -nologo -clp:ErrorsOnly || fallos=1
 dotnet build tests/ElreLix.Tests/ElreLix.Tests.vbproj -v q -nologo -clp:ErrorsOnly -o tests/ElreLix.Tests/out || fallos=1
 # The runner sits beside the program and runs the tests in its own AppDomain (-noappdomain), so
 # that My.Application.Info.DirectoryPath is the program's folder, with its data, as when it starts.

@@ -1,7 +1,7 @@
 #!/usr/bin/env python3
 """Derives the company database's tables and columns from the program's own SQL.
 
-Reads every .vb file of 002_ElreLix/src statement by statement (continued lines, multi-line and
+Reads every .vb file of ElreLix/src statement by statement (continued lines, multi-line and
 $"..." literals joined; a gap between literals becomes {expr}) and collects the tables and columns
 that SQL sent to the company database (bdEmpresaServer) names: INSERT column lists, INSERT/UPDATE
 ... SET assignments, qualified table.column references, the bare columns of single-table
@@ -19,14 +19,14 @@ columns that it adds itself (ALTER TABLE ... ADD COLUMN).
 
   derivar.py            prints "tabla<TAB>columna<TAB>tipo" lines
   derivar.py --comun    the same for the common database (bdComunServer, and tables qualified _god_comun)
-  derivar.py --vb       writes 002_ElreLix/src/modBaseServerEmpresa.Esquema.vb from both lists
+  derivar.py --vb       writes ElreLix/src/modBaseServerEmpresa.Esquema.vb from both lists
   derivar.py [--comun] --comprobar USER PASS DB
                         checks that each of those columns exists in database DB on 127.0.0.1
 """
 import glob, os, re, subprocess, sys
 from collections import defaultdict
 
-RAIZ = os.path.join(os.path.dirname(os.path.abspath(__file__)), "..", "..", "002_ElreLix", "src")
+RAIZ = os.path.join(os.path.dirname(os.path.abspath(__file__)), "..", "..", "ElreLix", "src")
 GENERADO = "modBaseServerEmpresa.Esquema.vb"
 PALABRAS = set("""select from where and or not null is in like between join left right inner outer on as
  order by group having limit desc asc distinct count sum max min avg concat if ifnull coalesce case when then
