@@ -649,7 +649,7 @@ Public Class frmExtintoresEditarCertificadoOperaciones
     End Sub
 
     Private Sub tmBusqueda_Tick(sender As Object, e As EventArgs) Handles tmBusqueda.Tick
-        lbTiempoBusquedaProducto.Text = CStr(CStr(lbTiempoBusquedaProducto.Text) + 1)
+        lbTiempoBusquedaProducto.Text = CStr(lbTiempoBusquedaProducto.Text + 1)
     End Sub
 
     Private Sub lbTiempoBusquedaProducto_TextChanged(sender As Object, e As EventArgs) Handles lbTiempoBusquedaProducto.TextChanged
