@@ -11,10 +11,10 @@ Partial Public Class frmEditarPartidasPresupuestoEx
     ''' the withholding combo not.
     ''' </summary>
     Friend Sub cargarIvasRetenciones()
-        ' MODIFICACION CONTROL DE GASTOS: Cargar los ivas
+        ' Cargar los ivas
         modFunciones_comunes.CargarComboIvas(txtIva, lbFecha.Text, "")
 
-        ' MODIFICACION CONTROL DE GASTOS: Cargar las retenciones
+        ' Cargar las retenciones
         modFunciones_comunes.CargarComboRetenciones(txtRet, CDate(lbFecha.Text))
     End Sub
 
