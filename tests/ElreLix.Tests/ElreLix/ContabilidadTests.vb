@@ -99,7 +99,7 @@ Public Class ContabilidadTests
 
     ' Facturas recibidas de un profesional (1000 al 15 % y 500 al 7 % de retención) y una compra de
     ' 5000, todas al 21 %; una venta de 2000 y otra del ejercicio anterior. El libro lee
-    ' cont_cuentas.codigo como número (lo arregla el issue del esquema de empresa).
+    ' cont_cuentas.codigo como número.
     Private Sub Facturas()
         Preparar("libros", 1801, "UPDATE cont_cuentas SET codigo='0'", "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '60000000', 'Compras'), (2, '62300000', 'Servicios profesionales'), (3, '70000000', 'Ventas')",
                  "INSERT INTO cont_asientos (id, fecha, origen, idsujeto, idactividad, documento) VALUES (1, '2026-02-01', 'Fact. Recibida', 1, 1801, 'R-1'), (2, '2026-03-01', 'Fact. Recibida', 1, 1801, 'R-2'), " &
