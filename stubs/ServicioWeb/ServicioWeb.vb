@@ -95,9 +95,9 @@ Public Class Servicio
                             ' Los tipos que cuenta la ventana principal, por el prefijo que ponen
                             ' al nombre frmSubirDocumento y frmEditarCompraProductos.
                             Dim carpeta = Local(campos("directorio"))
-                            Dim ficheros = If(Directory.Exists(carpeta), Directory.GetFiles(carpeta).Select(Function(f) Path.GetFileName(f).Split("_"c)(0).ToLower()).ToList(), New List(Of String))
-                            texto = String.Join("/", {"gastos", "ingresos", "compras", "nominas", "extratobanco"}.Where(Function(t) ficheros.Contains(t)).Select(
-                                Function(t) If(t = "extratobanco", "extratobancos", t) & "_" & ficheros.Where(Function(f) f = t).Count()))
+                            Dim prefijos = If(Directory.Exists(carpeta), Directory.GetFiles(carpeta).Select(Function(f) Path.GetFileName(f).Split("_"c)(0).ToLower()).ToList(), New List(Of String))
+                            texto = String.Join("/", {"gastos", "ingresos", "compras", "nominas", "extratobanco"}.Where(Function(t) prefijos.Contains(t)).Select(
+                                Function(t) If(t = "extratobanco", "extratobancos", t) & "_" & prefijos.Where(Function(f) f = t).Count()))
                         Case "cambio_directorio"
                             Dim destino = Local(campos("destino"))
                             Directory.CreateDirectory(destino)
