@@ -72,7 +72,7 @@ Public Class ServicioWebTests
     <Fact>
     Public Sub LaVentanaPrincipalCuentaLaFacturaSubidaAlBuzon()
         Dim factura = Copia("factura_ocr.png")
-        Dim avisos = EnSta(Sub(fallos)
+        Dim avisos = EnSta(Sub(notas)
                                Despues(Sub()
                                            Dim subir = Application.OpenForms.OfType(Of ElreLix.frmSubirDocumento).Single()
                                            CType(Miembro(subir, "pnTipoDocumentacion"), Panel).Controls.OfType(Of Button).Single(Function(b) b.Text = "Gastos").PerformClick()
@@ -87,7 +87,7 @@ Public Class ServicioWebTests
                                    Application.DoEvents()
                                End While
                                Dim lista = CType(Miembro(principal, "lvNotificaciones"), ListView)
-                               fallos.AddRange(lista.Items.Cast(Of ListViewItem).Where(Function(i) i.Text = "buzonGastos").Select(Function(i) i.SubItems(2).Text))
+                               notas.AddRange(lista.Items.Cast(Of ListViewItem).Where(Function(i) i.Text = "buzonGastos").Select(Function(i) i.SubItems(2).Text))
                            End Sub)
         Assert.Equal({"1 facturas de gastos recibidas"}, avisos)
         Assert.Matches("^Gastos_\w*PC\d+facturaocr_\d+\.pdf$", Path.GetFileName(Directory.GetFiles(Path.Combine(archivo, "emp_" & EMPRESA, "buzon")).Single()))
