@@ -435,12 +435,12 @@ Public Class VentasTests
     ' Then a new invoice takes a delivery note of 2,5 × 12 through "importar partidas".
     <Fact>
     Public Sub FacturaDivididaYAlbaranImportado()
-        Dim comun = Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"
+        Dim actividades = Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"
         Dim vistos = Usar({"INSERT INTO ing_facturas (id, fecha, numero, serie, idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idExencionIva, idactividad, base, iva, retencion, total, papelera) " &
-                           "SELECT 1, CURDATE(), '5', '', 3, 'B22222222', 'Beta', '', 'CONTADO', 0, '', '', '', '', '', 0, 0, id, 650, 136.5, -15, 771.5, 0 FROM " & comun,
+                           "SELECT 1, CURDATE(), '5', '', 3, 'B22222222', 'Beta', '', 'CONTADO', 0, '', '', '', '', '', 0, 0, id, 650, 136.5, -15, 771.5, 0 FROM " & actividades,
                            "INSERT INTO ing_facturaspartidas (idfactura, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES " &
                            "(1, 'A', 1, 100, 100, 0, 100, 21, 21, 15, -15), (1, 'B', 1, 50, 50, 0, 50, 21, 10.5, 0, 0), (1, 'C', 1, 500, 500, 0, 500, 21, 105, 0, 0)",
-                           "INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT 1, CURDATE(), '7', '', 'B11111111', 'Alfa', 2, 2, '', '', id, 0 FROM " & comun,
+                           "INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT 1, CURDATE(), '7', '', 'B11111111', 'Alfa', 2, 2, '', '', id, 0 FROM " & actividades,
                            "INSERT INTO ing_albaranespartidas (idalbaran, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, '', 'Arena', 2.5, 12, 30, 0, 30, 21, 6.3, 0, 0)"},
                           "frmPrincipal", Boton(7), "frmListadoFacturas", Sub(f)
                                                                               CType(Ctl(f, "lvListado"), ListView).Items(0).Selected = True
