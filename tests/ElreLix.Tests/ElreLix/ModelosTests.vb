@@ -345,8 +345,8 @@ Public Class ModelosTests
     <Fact>
     Public Sub Modelo349DelTrimestreYSuFichero()
         PruebasBd.Empresa("m349")
-        Dim comun = PruebasBd.Usuario & "_god_comun.operaciones_fiscales"
-        Dim op = Function(d As String, o As String) "(SELECT id FROM " & comun & " WHERE descripcion='" & d & "' AND origen='" & o & "' LIMIT 1)"
+        Dim operaciones = PruebasBd.Usuario & "_god_comun.operaciones_fiscales"
+        Dim op = Function(d As String, o As String) "(SELECT id FROM " & operaciones & " WHERE descripcion='" & d & "' AND origen='" & o & "' LIMIT 1)"
         cargarOperacionesFiscales()
         For Each orden In {"CREATE TABLE ing_clientes (id INT PRIMARY KEY, cif VARCHAR(20), nombre VARCHAR(50), apellido1 VARCHAR(50), apellido2 VARCHAR(50))",
                          "CREATE TABLE gast_proveedores LIKE ing_clientes",
