@@ -261,12 +261,12 @@ Public Class VentanaPrincipalTests
         Dim modificada As Object = Nothing, restantes As Object = Nothing
         EnVentana(Sub(principal)
                       ' La base de la empresa activa, tal como la ha abierto la ventana.
-                      Dim bd = Miembro("modConexionServer", "bdEmpresaServer") & ".tareas"
-                      Ejecutar("DELETE FROM " & bd)
-                      Ejecutar("INSERT INTO " & bd & " (fecha, descripcion, notas, origen, idorigen, realizada) VALUES (CURDATE(), 'Cita H20', '', 'tarea', 0, 0)")
+                      Dim tareas = Miembro("modConexionServer", "bdEmpresaServer") & ".tareas"
+                      Ejecutar("DELETE FROM " & tareas)
+                      Ejecutar("INSERT INTO " & tareas & " (fecha, descripcion, notas, origen, idorigen, realizada) VALUES (CURDATE(), 'Cita H20', '', 'tarea', 0, 0)")
                       Dim lv = CType(principal.Controls.Find("lvNotificaciones", True)(0), ListView)
                       ' La cita recién puesta, por su id, no la que pudiera quedar listada de antes.
-                      Dim id = Ejecutar("SELECT MAX(id) FROM " & bd).ToString()
+                      Dim id = Ejecutar("SELECT MAX(id) FROM " & tareas).ToString()
                       Dim cita = Function() lv.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(x) x.SubItems(3).Text = id)
                       ' Las notificaciones se cargan en segundo plano: se piden hasta que la cita sale.
                       Esperar(Function()
@@ -279,13 +279,13 @@ Public Class VentanaPrincipalTests
                                                    Pulsar(f, "btnAceptar")
                                                End Sub))
                       Pulsar(principal, "btnModificarCita")
-                      modificada = Ejecutar("SELECT descripcion FROM " & bd & " WHERE realizada=0")
-                      id = Ejecutar("SELECT MAX(id) FROM " & bd).ToString()
+                      modificada = Ejecutar("SELECT descripcion FROM " & tareas & " WHERE realizada=0")
+                      id = Ejecutar("SELECT MAX(id) FROM " & tareas).ToString()
                       Esperar(Function() cita() IsNot Nothing AndAlso cita().SubItems(2).Text = "Cita H20 cambiada")
                       cita().Selected = True
                       Pasos(("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes))
                       Pulsar(principal, "btnEliminarCita")
-                      restantes = Ejecutar("SELECT COUNT(*) FROM " & bd)
+                      restantes = Ejecutar("SELECT COUNT(*) FROM " & tareas)
                   End Sub, contabilidad:=False)
         Assert.Equal("Cita H20 cambiada", modificada)
         Assert.Equal(0L, restantes)
@@ -296,11 +296,11 @@ Public Class VentanaPrincipalTests
     Public Sub CitaDeAnteayerDiceHace2Dias()
         Dim dias As String = Nothing
         EnVentana(Sub(principal)
-                      Dim bd = Miembro("modConexionServer", "bdEmpresaServer") & ".tareas"
-                      Ejecutar("DELETE FROM " & bd)
-                      Ejecutar("INSERT INTO " & bd & " (fecha, descripcion, notas, origen, idorigen, realizada) VALUES (CURDATE() - INTERVAL 2 DAY, 'Cita H55', '', 'tarea', 0, 0)")
+                      Dim tareas = Miembro("modConexionServer", "bdEmpresaServer") & ".tareas"
+                      Ejecutar("DELETE FROM " & tareas)
+                      Ejecutar("INSERT INTO " & tareas & " (fecha, descripcion, notas, origen, idorigen, realizada) VALUES (CURDATE() - INTERVAL 2 DAY, 'Cita H55', '', 'tarea', 0, 0)")
                       Dim lv = CType(principal.Controls.Find("lvNotificaciones", True)(0), ListView)
-                      Dim id = Ejecutar("SELECT MAX(id) FROM " & bd).ToString()
+                      Dim id = Ejecutar("SELECT MAX(id) FROM " & tareas).ToString()
                       Dim cita = Function() lv.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(x) x.SubItems(3).Text = id)
                       Esperar(Function()
                                   Llamar(principal, "cargarNotificaciones")
