@@ -12,7 +12,7 @@ Imports MySql.Data.MySqlClient
 ''' </summary>
 Public Class PrincipalTests
     Implements IDisposable
-    Private Const EMPRESA As Integer = 38, USUARIO As String = "pruebaH", CLAVE As String = "claveH", SERVIDOR As String = "drarinor"
+    Private Const EMPRESA As Integer = 38, USUARIO As String = "pruebaH", CLAVE As String = "claveH", USUARIO_SERVIDOR As String = "drarinor"
     Private Shared ReadOnly BD_USUARIO As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_USER"), "elrelix")
     Private Shared ReadOnly BD_CLAVE As String = If(Environment.GetEnvironmentVariable("ELRELIX_DB_PASS"), "elrelix")
 
@@ -207,7 +207,7 @@ Public Class PrincipalTests
         Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & BD_USUARIO & ";Pwd=" & BD_CLAVE)
             cn.Open()
             For Each orden In {"CREATE USER IF NOT EXISTS '{0}'@'%' IDENTIFIED BY '{0}'", "CREATE USER IF NOT EXISTS '{0}'@'localhost' IDENTIFIED BY '{0}'", "GRANT ALL ON *.* TO '{0}'@'%'", "GRANT ALL ON *.* TO '{0}'@'localhost'"}
-                Using cmd As New MySqlCommand(String.Format(orden, SERVIDOR), cn)
+                Using cmd As New MySqlCommand(String.Format(orden, USUARIO_SERVIDOR), cn)
                     cmd.ExecuteNonQuery()
                 End Using
             Next
@@ -217,12 +217,12 @@ Public Class PrincipalTests
         globales.Poner("modLicencia", "PERMISO_CONEXION_DEMOSTRACION", True)
         globales.Poner("modLicencia", "fechaLicencia", Date.Today.ToShortDateString())
         Llamar("modConexionApp", "conexionBdApp")
-        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor=?, contrasenaservidor=?, puertoservidor=3306, idempresa=?, version=?", New Object() {SERVIDOR, SERVIDOR, EMPRESA, version})
+        Llamar("modConexionApp", "execSql", "UPDATE control SET servidor='127.0.0.1', usuarioservidor=?, contrasenaservidor=?, puertoservidor=3306, idempresa=?, version=?", New Object() {USUARIO_SERVIDOR, USUARIO_SERVIDOR, EMPRESA, version})
         Llamar("modConexionServer", "reiniciarConfiguracion")
         Llamar("modConexionServer", "conectar")
         Llamar("modBaseServerComun", "actualizaBaseComunServer", 0.0)
 
-        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & BD_USUARIO & ";Pwd=" & BD_CLAVE & ";Database=" & SERVIDOR & "_god_comun;Charset=utf8mb4")
+        Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & BD_USUARIO & ";Pwd=" & BD_CLAVE & ";Database=" & USUARIO_SERVIDOR & "_god_comun;Charset=utf8mb4")
             cn.Open()
             Dim ejecutar = Function(sql As String) As Object
                                Using cmd As New MySqlCommand(sql, cn)
@@ -245,7 +245,7 @@ Public Class PrincipalTests
             ejecutar("DELETE FROM rrhh_solicitudes_contrato WHERE idempresa=@e")
             ejecutar("INSERT INTO rrhh_solicitudes_contrato (idempresa, fechaSolicitud, trabajador, estado) VALUES (@e, NOW(), @u, 0)")
             For Each nombreTabla In {"usuarios", "empresas"}
-                ejecutar("UPDATE " & nombreTabla & " SET " & TodoPermitido(SERVIDOR & "_god_comun", nombreTabla) & " WHERE " & If(nombreTabla = "usuarios", "nombre=@u", "id=@e"))
+                ejecutar("UPDATE " & nombreTabla & " SET " & TodoPermitido(USUARIO_SERVIDOR & "_god_comun", nombreTabla) & " WHERE " & If(nombreTabla = "usuarios", "nombre=@u", "id=@e"))
             Next
             Llamar("modConexionApp", "execSql", "UPDATE control SET idusuario=?", New Object() {CInt(idUsuario)})
             ' The company's own database, as the program leaves it once the company exists.
@@ -255,10 +255,10 @@ Public Class PrincipalTests
                 da.Fill(empresas)
             End Using
             Llamar("modConexionServer", "conectar")
-            globales.Poner("modConexionServer", "bdEmpresaServer", SERVIDOR & "_god_emp" & EMPRESA)
-            Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", SERVIDOR & "_god_emp" & EMPRESA, Double.Parse(version, Globalization.CultureInfo.InvariantCulture), empresas.Rows(0), False)
+            globales.Poner("modConexionServer", "bdEmpresaServer", USUARIO_SERVIDOR & "_god_emp" & EMPRESA)
+            Llamar("modBaseServerEmpresa", "actualizaBaseEmpresaServer", USUARIO_SERVIDOR & "_god_emp" & EMPRESA, Double.Parse(version, Globalization.CultureInfo.InvariantCulture), empresas.Rows(0), False)
             ' An activity, a room blocked for tonight and an invoice of today, for the listings' joins.
-            Dim bd = SERVIDOR & "_god_emp" & EMPRESA & "."
+            Dim bd = USUARIO_SERVIDOR & "_god_emp" & EMPRESA & "."
             ejecutar("DELETE FROM empresa_actividades WHERE idempresa=@e")
             ejecutar("INSERT INTO empresa_actividades (idempresa, epigrafe, descripcion, seriefactura, digitosNumFactura, principal) VALUES (@e, '1', 'Prueba', '', 1, 1)")
             For Each t In {"hpd_tipos", "hpd_habitaciones", "hpd_reservas", "ing_facturas"}
