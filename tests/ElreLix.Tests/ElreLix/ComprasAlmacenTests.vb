@@ -350,7 +350,7 @@ Public Class ComprasAlmacenTests
     ' materiales se guarda al cerrarla y sube el almacén.
     <Fact>
     Public Sub CompraDelBuzonHallaAlProveedorYSubeElAlmacen()
-        Dim carpeta = Path.Combine(Path.GetTempPath(), "h16_" & Guid.NewGuid().ToString("N"))
+        Dim carpeta = Path.Combine(Path.GetTempPath(), "ElreLix.ComprasAlmacenTests." & Guid.NewGuid().ToString("N"))
         Using servicio As New ServicioWeb.Servicio(carpeta)
             EnSta(Sub()
                       Dim fila = CType(Llamar("modConexionApp", "consultar", "SELECT * FROM control"), DataTable).Rows(0)
