@@ -219,7 +219,7 @@ Public Class VentanaPrincipalTests
     <Fact>
     Public Sub CertificadosIgualesAlReabrir()
         Dim ruta = IO.Path.GetTempFileName()
-        Process.Start(New ProcessStartInfo("openssl", "req -x509 -newkey rsa:2048 -nodes -keyout /dev/null -subj /C=ES/CN=PRUEBAH20 -outform DER -out " & ruta) With {.UseShellExecute = False, .RedirectStandardError = True}).WaitForExit()
+        Process.Start(New ProcessStartInfo("openssl", "req -x509 -newkey rsa:2048 -nodes -keyout /dev/null -subj /C=ES/CN=PRUEBA -outform DER -out " & ruta) With {.UseShellExecute = False, .RedirectStandardError = True}).WaitForExit()
         Dim certificado As New Security.Cryptography.X509Certificates.X509Certificate2(ruta)
         Dim almacen As New Security.Cryptography.X509Certificates.X509Store(Security.Cryptography.X509Certificates.StoreName.My, Security.Cryptography.X509Certificates.StoreLocation.CurrentUser)
         almacen.Open(Security.Cryptography.X509Certificates.OpenFlags.ReadWrite)
@@ -263,7 +263,7 @@ Public Class VentanaPrincipalTests
                       ' La base de la empresa activa, tal como la ha abierto la ventana.
                       Dim tareas = Miembro("modConexionServer", "bdEmpresaServer") & ".tareas"
                       Ejecutar("DELETE FROM " & tareas)
-                      Ejecutar("INSERT INTO " & tareas & " (fecha, descripcion, notas, origen, idorigen, realizada) VALUES (CURDATE(), 'Cita H20', '', 'tarea', 0, 0)")
+                      Ejecutar("INSERT INTO " & tareas & " (fecha, descripcion, notas, origen, idorigen, realizada) VALUES (CURDATE(), 'Cita de hoy', '', 'tarea', 0, 0)")
                       Dim lv = CType(principal.Controls.Find("lvNotificaciones", True)(0), ListView)
                       ' La cita recién puesta, por su id, no la que pudiera quedar listada de antes.
                       Dim id = Ejecutar("SELECT MAX(id) FROM " & tareas).ToString()
@@ -275,19 +275,19 @@ Public Class VentanaPrincipalTests
                               End Function)
                       cita().Selected = True
                       Pasos(("frmEditarTarea", Sub(f)
-                                                   f.Controls.Find("txtDescripcion", True)(0).Text = "Cita H20 cambiada"
+                                                   f.Controls.Find("txtDescripcion", True)(0).Text = "Cita de hoy cambiada"
                                                    Pulsar(f, "btnAceptar")
                                                End Sub))
                       Pulsar(principal, "btnModificarCita")
                       modificada = Ejecutar("SELECT descripcion FROM " & tareas & " WHERE realizada=0")
                       id = Ejecutar("SELECT MAX(id) FROM " & tareas).ToString()
-                      Esperar(Function() cita() IsNot Nothing AndAlso cita().SubItems(2).Text = "Cita H20 cambiada")
+                      Esperar(Function() cita() IsNot Nothing AndAlso cita().SubItems(2).Text = "Cita de hoy cambiada")
                       cita().Selected = True
                       Pasos(("MessageBoxForm", Sub(f) f.DialogResult = DialogResult.Yes))
                       Pulsar(principal, "btnEliminarCita")
                       restantes = Ejecutar("SELECT COUNT(*) FROM " & tareas)
                   End Sub, contabilidad:=False)
-        Assert.Equal("Cita H20 cambiada", modificada)
+        Assert.Equal("Cita de hoy cambiada", modificada)
         Assert.Equal(0L, restantes)
     End Sub
 
@@ -298,7 +298,7 @@ Public Class VentanaPrincipalTests
         EnVentana(Sub(principal)
                       Dim tareas = Miembro("modConexionServer", "bdEmpresaServer") & ".tareas"
                       Ejecutar("DELETE FROM " & tareas)
-                      Ejecutar("INSERT INTO " & tareas & " (fecha, descripcion, notas, origen, idorigen, realizada) VALUES (CURDATE() - INTERVAL 2 DAY, 'Cita H55', '', 'tarea', 0, 0)")
+                      Ejecutar("INSERT INTO " & tareas & " (fecha, descripcion, notas, origen, idorigen, realizada) VALUES (CURDATE() - INTERVAL 2 DAY, 'Cita de anteayer', '', 'tarea', 0, 0)")
                       Dim lv = CType(principal.Controls.Find("lvNotificaciones", True)(0), ListView)
                       Dim id = Ejecutar("SELECT MAX(id) FROM " & tareas).ToString()
                       Dim cita = Function() lv.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(x) x.SubItems(3).Text = id)
