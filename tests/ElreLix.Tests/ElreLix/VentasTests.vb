@@ -313,7 +313,8 @@ Public Class VentasTests
     ' The invoice: 10 × 2,50 at 21 % and 3 × 40 less 10 % at 21 % with 15 % withholding: base
     ' 25 + 108 = 133, VAT 27,93, withholding 15 % of 108 = -16,20, total 144,73. Sent by e-mail to
     ' a local SMTP sink (port 587, as modEmail sends), its PDF attached; the receipt, once paid,
-    ' stays paid when the invoice is opened again from the listing.
+    ' stays paid when the invoice is opened again from the listing. The work, the specifications
+    ' and the client's town have an apostrophe.
     <Fact>
     Public Sub FacturaConRetencionEnviadaYReciboCobradoQueSigueCobrado()
         Dim buzon As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 587), correo As New Text.StringBuilder
@@ -339,19 +340,22 @@ Public Class VentasTests
                                    End Sub) With {.IsBackground = True}
         sumidero.Start()
         Dim totales As String = Nothing
-        Dim vistos = Usar({"UPDATE ing_clientes SET email='alfa@cliente.test' WHERE id=2",
+        Dim vistos = Usar({"UPDATE ing_clientes SET email='alfa@cliente.test', poblacion='L''Hospitalet' WHERE id=2",
                            "UPDATE " & Usuario & "_god_comun.empresas SET email='ventas@empresa.test', emailservidor='127.0.0.1', emailservidorImap='', emailclave='x', emailSsl=0 WHERE id=38"},
                           "frmPrincipal", Boton(7), "frmListadoFacturas", Sub(f) Clic(f, "btnAñadir"),
                           "frmEditarFactura", Sub(f)
                                                   CType(Ctl(f, "txtCif"), Control).Text = "B11111111"
                                                   Llamar(f, "cargarCliente", False)
+                                                  Escribir(f, "txtObra", "Nave d'Ana")
+                                                  Clic(f, "btnModificarEspecificaciones")
+                                                  Escribir(f, "txtEspecificaciones", "Portes a cargo de l'empresa")
                                                   Linea(f, "Tornillos", "10", "2,50", "", "")
                                                   Linea(f, "Montaje", "3", "40", "10", "15")
                                                   Clic(f, "btnEnviarEmail")
                                                   f.Close()
                                               End Sub,
                           "frmListadoFacturas", Sub(f)
-                                                    totales = Dato("SELECT CONCAT_WS('|', numero, base, iva, retencion, total, enviado) FROM ing_facturas")
+                                                    totales = Dato("SELECT CONCAT_WS('|', numero, base, iva, retencion, total, enviado, obra) FROM ing_facturas")
                                                     ' The receipt is paid.
                                                     Llamar("modConexionServer", "execSql", "UPDATE ing_recibos SET situacion='Cobrado'", BD)
                                                     Llamar(f, "cargarListado")
@@ -360,8 +364,9 @@ Public Class VentasTests
                                                 End Sub,
                           "frmEditarFactura", Sub(f) f.Close())
         Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
-        Assert.Equal("1|133.00|27.93|-16.20|144.73|1", totales)
-        Assert.Equal("Cobrado", Dato("SELECT GROUP_CONCAT(situacion) FROM ing_recibos"))
+        Assert.Equal("1|133.00|27.93|-16.20|144.73|1|Nave d'Ana", totales)
+        Assert.Equal("Cobrado|L'Hospitalet|2", Dato("SELECT GROUP_CONCAT(CONCAT_WS('|', situacion, localidad, idcliente)) FROM ing_recibos"))
+        Assert.Equal("Portes a cargo de l'empresa", Dato("SELECT escificacionfactura FROM " & Usuario & "_god_comun.empresas WHERE id=38"))
         Assert.Contains("RCPT TO:<alfa@cliente.test>", correo.ToString())
         Assert.Contains("Fact. 1.pdf", correo.ToString())
         buzon.Stop()
