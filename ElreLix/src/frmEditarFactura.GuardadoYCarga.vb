@@ -18,7 +18,7 @@ Partial Public Class frmEditarFactura
     Sub generarRecibos()
         execSql("DELETE FROM ing_recibos WHERE idfactura=" & lbidfactura.Text & "", bdEmpresaServer)
         If Not lbidfactura.Text = "" And Not txtTotalFactura.Text = 0 Then
-            Dim RWCLIENTES As DataRow = consultar("SELECT * FROM ing_clientes WHERE cif='" & txtCif.Text & "'", bdEmpresaServer).Rows(0)
+            Dim RWCLIENTES As DataRow = consultar("SELECT * FROM ing_clientes WHERE id=" & lbidcliente.Text & "", bdEmpresaServer).Rows(0)
 
             Dim serie As String = txtSerie.Text
             Dim fecha As String = formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text))

@@ -314,7 +314,8 @@ Public Class VentasTests
     ' 25 + 108 = 133, VAT 27,93, withholding 15 % of 108 = -16,20, total 144,73. Sent by e-mail to
     ' a local SMTP sink (port 587, as modEmail sends), its PDF attached; the receipt, once paid,
     ' stays paid when the invoice is opened again from the listing. The work, the specifications
-    ' and the client's town have an apostrophe.
+    ' and the client's town have an apostrophe; before closing, a tax id that no client has is
+    ' typed and its creation declined: the receipt keeps the invoice's client.
     <Fact>
     Public Sub FacturaConRetencionEnviadaYReciboCobradoQueSigueCobrado()
         Dim buzon As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 587), correo As New Text.StringBuilder
@@ -352,6 +353,8 @@ Public Class VentasTests
                                                   Linea(f, "Tornillos", "10", "2,50", "", "")
                                                   Linea(f, "Montaje", "3", "40", "10", "15")
                                                   Clic(f, "btnEnviarEmail")
+                                                  Escribir(f, "txtCif", "B99999999")
+                                                  Llamar(f, "cargarCliente", False)
                                                   f.Close()
                                               End Sub,
                           "frmListadoFacturas", Sub(f)
@@ -363,7 +366,7 @@ Public Class VentasTests
                                                     Clic(f, "btnModificar")
                                                 End Sub,
                           "frmEditarFactura", Sub(f) f.Close())
-        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.True(vistos.Count = 1 AndAlso vistos(0).Contains("Cliente no encontrado"), String.Join(vbLf, vistos))
         Assert.Equal("1|133.00|27.93|-16.20|144.73|1|Nave d'Ana", totales)
         Assert.Equal("Cobrado|L'Hospitalet|2", Dato("SELECT GROUP_CONCAT(CONCAT_WS('|', situacion, localidad, idcliente)) FROM ing_recibos"))
         Assert.Equal("Portes a cargo de l'empresa", Dato("SELECT escificacionfactura FROM " & Usuario & "_god_comun.empresas WHERE id=38"))
