@@ -57,10 +57,10 @@ Partial Public Class frmEditarFacturaExt
 
             If lbId.Text = "" Then
 
-                execSql("INSERT INTO ing_facturas(fecha, numero, serie, idcliente, cif, cliente,  obra, base, iva, recargo, retencion, total, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, contabilizado, idExencionIva, exencionIva, idactividad, ejec, igic, sincronizado)VALUES ('" & fecha & "', '" & numero & "', '" & serie & "', '" & idcliente & "', '" & cif & "', '" & cliente & "', '" & obra & "','" & formatoDecimalDb(base) & "', '" & formatoDecimalDb(iva) & "', '" & formatoDecimalDb(recargo) & "', '" & formatoDecimalDb(rentencion) & "', '" & formatoDecimalDb(total) & "', '" & formapago & "', " & numpagos & ", '" & pago1 & "', '" & pago2 & "', '" & pago3 & "', '" & pago4 & "', '" & Iban & "', " & imprIban & ", 0, " & lbIdMencion.Text & ", '" & lbMencion.Text & "', " & actividad & ", 1, " & exentoIva & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
+                execSql("INSERT INTO ing_facturas(fecha, numero, serie, idcliente, cif, cliente,  obra, base, iva, recargo, retencion, total, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, contabilizado, idExencionIva, exencionIva, idactividad, ejec, igic, sincronizado)VALUES ('" & fecha & "', @p0, @p1, '" & idcliente & "', @p2, @p3, @p4,'" & formatoDecimalDb(base) & "', '" & formatoDecimalDb(iva) & "', '" & formatoDecimalDb(recargo) & "', '" & formatoDecimalDb(rentencion) & "', '" & formatoDecimalDb(total) & "', @p5, " & numpagos & ", @p6, @p7, @p8, @p9, @p10, " & imprIban & ", 0, " & lbIdMencion.Text & ", @p11, " & actividad & ", 1, " & exentoIva & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer, numero, serie, cif, cliente, obra, formapago, pago1, pago2, pago3, pago4, Iban, lbMencion.Text)
                 lbId.Text = consultar("Select Max(id) As Maxid FROM ing_facturas", bdEmpresaServer).Rows(0).Item("Maxid")
             Else
-                execSql("UPDATE ing_facturas Set fecha='" & fecha & "', numero= '" & numero & "', serie= '" & serie & "', idcliente='" & idcliente & "', cif= '" & cif & "', cliente= '" & cliente & "',  obra='" & obra & "', base='" & formatoDecimalDb(base) & "', iva ='" & formatoDecimalDb(iva) & "', recargo ='" & formatoDecimalDb(recargo) & "', retencion ='" & formatoDecimalDb(rentencion) & "', total ='" & formatoDecimalDb(total) & "', formapago='" & formapago & "', numpagos=" & numpagos & ", pago1= '" & pago1 & "', pago2= '" & pago2 & "', pago3= '" & pago3 & "', pago4= '" & pago4 & "', iban= '" & Iban & "',  imprimircuentaempresa=" & imprIban & ", contabilizado=0, idExencionIva=" & lbIdMencion.Text & ", exencionIva='" & lbMencion.Text & "', idactividad=" & actividad & ", igic=" & exentoIva & ",  sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbId.Text & "", bdEmpresaServer)
+                execSql("UPDATE ing_facturas Set fecha='" & fecha & "', numero= @p0, serie= @p1, idcliente='" & idcliente & "', cif= @p2, cliente= @p3,  obra=@p4, base='" & formatoDecimalDb(base) & "', iva ='" & formatoDecimalDb(iva) & "', recargo ='" & formatoDecimalDb(recargo) & "', retencion ='" & formatoDecimalDb(rentencion) & "', total ='" & formatoDecimalDb(total) & "', formapago=@p5, numpagos=" & numpagos & ", pago1= @p6, pago2= @p7, pago3= @p8, pago4= @p9, iban= @p10,  imprimircuentaempresa=" & imprIban & ", contabilizado=0, idExencionIva=" & lbIdMencion.Text & ", exencionIva=@p11, idactividad=" & actividad & ", igic=" & exentoIva & ",  sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbId.Text & "", bdEmpresaServer, numero, serie, cif, cliente, obra, formapago, pago1, pago2, pago3, pago4, Iban, lbMencion.Text)
             End If
 
             execSql("DELETE FROM ing_facturaspartidas WHERE idfactura=" & lbId.Text & " ", bdEmpresaServer)
@@ -117,7 +117,7 @@ Partial Public Class frmEditarFacturaExt
 
                 Dim cuotaretencion As Double = -(neto * rentenciop) / 100
 
-                execSql("INSERT INTO ing_facturaspartidas (orden, idfactura, referencia, concepto, detalle, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (" & i & ", " & lbId.Text & ", '" & referencia & "', '" & concepto & "', '" & detalle & "', '" & formatoDecimalDb(cantidad) & "', '" & formatoDecimalDb(precio) & "', '" & formatoDecimalDb(subtotal) & "', '" & formatoDecimalDb(dto) & "', '" & formatoDecimalDb(neto) & "', '" & formatoDecimalDb(ivap) & "', '" & formatoDecimalDb(cuotaiva) & "', '" & formatoDecimalDb(rentenciop) & "', '" & formatoDecimalDb(cuotaretencion) & "')", bdEmpresaServer)
+                execSql("INSERT INTO ing_facturaspartidas (orden, idfactura, referencia, concepto, detalle, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (" & i & ", " & lbId.Text & ", @p0, @p1, @p2, '" & formatoDecimalDb(cantidad) & "', '" & formatoDecimalDb(precio) & "', '" & formatoDecimalDb(subtotal) & "', '" & formatoDecimalDb(dto) & "', '" & formatoDecimalDb(neto) & "', '" & formatoDecimalDb(ivap) & "', '" & formatoDecimalDb(cuotaiva) & "', '" & formatoDecimalDb(rentenciop) & "', '" & formatoDecimalDb(cuotaretencion) & "')", bdEmpresaServer, referencia, concepto, detalle)
 
                 modAlmacen.guardarProducto(referencia, concepto, detalle, formatoDecimalDb(precio), ivap, rentenciop, CDate(txtFecha.Text & lbejercicio.Text), "Servicio", "Uds.")
 
@@ -132,7 +132,7 @@ Partial Public Class frmEditarFacturaExt
                 End If
             End If
 
-            execSql("UPDATE empresas SET escificacionfactura='" & txtEspecificaciones.Text & "' WHERE  id=" & IDEMPRESAACTIVA & "", bdComunServer)
+            execSql("UPDATE empresas SET escificacionfactura=@p0 WHERE  id=" & IDEMPRESAACTIVA & "", bdComunServer, txtEspecificaciones.Text)
 
             notificarDespacho("Facturas emitidas")
 
@@ -164,7 +164,7 @@ Partial Public Class frmEditarFacturaExt
                         concepto = i & "º pago de " & txtPlazos.Value & " correspondiente a la factura " & txtNumero.Text & sufijo & " del " & Format(CDate(fecha), "dddd, d 'de' MMMM 'de' yyyy")
                     End If
 
-                    execSql("INSERT INTO ing_recibos (idfactura, numero, localidad, importe, fecha, vencimiento, " & " concepto, " & " formapago, iban, idcliente, plazo, situacion, idactividad)VALUES(" & lbId.Text & ", '" & numeroRecibo() & "', '" & RWCLIENTE.Item("poblacion") & "', '" & formatoDecimalDb(lvVencimientos.Items(i - 1).SubItems(2).Text) & "', '" & fecha & "', '" & formatoFechaDb(CDate(lvVencimientos.Items(i - 1).SubItems(1).Text)) & "', '" & concepto & "', '" & formapago & "', '" & iban & "', " & lbidcliente.Text & ", '" & i & "', 'Pte de cobro', " & txtActividad.SelectedValue & ")", bdEmpresaServer)
+                    execSql("INSERT INTO ing_recibos (idfactura, numero, localidad, importe, fecha, vencimiento, " & " concepto, " & " formapago, iban, idcliente, plazo, situacion, idactividad)VALUES(" & lbId.Text & ", '" & numeroRecibo() & "', @p0, '" & formatoDecimalDb(lvVencimientos.Items(i - 1).SubItems(2).Text) & "', '" & fecha & "', '" & formatoFechaDb(CDate(lvVencimientos.Items(i - 1).SubItems(1).Text)) & "', @p1, @p2, @p3, " & lbidcliente.Text & ", '" & i & "', 'Pte de cobro', " & txtActividad.SelectedValue & ")", bdEmpresaServer, RWCLIENTE.Item("poblacion").ToString, concepto, formapago, iban)
 
                 Next
 
@@ -172,7 +172,7 @@ Partial Public Class frmEditarFacturaExt
 
                 concepto = "Pago correspondiente a la factura " & txtNumero.Text & sufijo & " del " & Format(CDate(fecha), "dddd, d 'de' MMMM 'de' yyyy")
 
-                execSql("INSERT INTO ing_recibos (idfactura, numero, localidad, importe, fecha, vencimiento, concepto, " & " formapago, iban, idcliente, situacion, idactividad)VALUES(" & lbId.Text & ", '" & numeroRecibo() & "', '" & RWCLIENTE.Item("poblacion") & "', '" & formatoDecimalDb(txtTotal.Text) & "', '" & fecha & "', '" & formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', '" & concepto & "', '" & formapago & "', '" & iban & "', " & lbidcliente.Text & ", 'Pte de cobro', " & txtActividad.SelectedValue & ")", bdEmpresaServer)
+                execSql("INSERT INTO ing_recibos (idfactura, numero, localidad, importe, fecha, vencimiento, concepto, " & " formapago, iban, idcliente, situacion, idactividad)VALUES(" & lbId.Text & ", '" & numeroRecibo() & "', @p0, '" & formatoDecimalDb(txtTotal.Text) & "', '" & fecha & "', '" & formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', @p1, @p2, @p3, " & lbidcliente.Text & ", 'Pte de cobro', " & txtActividad.SelectedValue & ")", bdEmpresaServer, RWCLIENTE.Item("poblacion").ToString, concepto, formapago, iban)
             End If
 
         End If

@@ -621,6 +621,44 @@ Public Class VentasTests
         Assert.Equal({"8", "8"}, numeros.ToArray())
     End Sub
 
+    ' A new invoice in the extended editor, opened as the pro forma conversion opens it, for a
+    ' client in L'Hospitalet, with a work, a line and specifications typed with an apostrophe:
+    ' printed (saved), then closed (saved again), it keeps the texts, its line and its receipt.
+    <Fact>
+    Public Sub FacturaExtConApostrofosGuardadaDosVeces()
+        Dim vistos = Usar({"UPDATE ing_clientes SET poblacion='L''Hospitalet' WHERE id=2"},
+                          "frmPrincipal", Sub(p)
+                                              Dim fe = CType(Instancia("frmEditarFacturaExt"), Form)
+                                              CType(Ctl(fe, "lbejercicio"), Control).Text = "/" & Date.Today.Year
+                                              CType(Ctl(fe, "txtFecha"), Control).Text = Format(Date.Today, "dd/MM")
+                                              Llamar(fe, "cargarActividades", CInt(Dato("SELECT id FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38")))
+                                              Llamar(fe, "cargarSeries")
+                                              Llamar(fe, "numeroFactura")
+                                              fe.ShowDialog()
+                                          End Sub,
+                          "frmEditarFacturaExt", Sub(f)
+                                                     Escribir(f, "txtCif", "B11111111")
+                                                     Llamar(f, "cargarCliente")
+                                                     Escribir(f, "txtObra", "Obra de O'Brien")
+                                                     Escribir(f, "txtEspecificaciones", "Portes d'envío incluidos")
+                                                     Clic(f, "btnAñadirPartida")
+                                                 End Sub,
+                          "frmEditarPartidasFacturaExt", Sub(f)
+                                                             Escribir(f, "txtConcepto", "Tornillos d'acero")
+                                                             Escribir(f, "txtCantidad", "1")
+                                                             Escribir(f, "txtPrecio", "100")
+                                                             Clic(f, "btnAceptar")
+                                                             f.Close()
+                                                         End Sub,
+                          "frmEditarFacturaExt", Sub(f)
+                                                     Clic(f, "btmImprimir")
+                                                     f.Close()
+                                                 End Sub)
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("Obra de O'Brien|Tornillos d'acero|L'Hospitalet", Dato("SELECT GROUP_CONCAT(CONCAT_WS('|', f.obra, p.concepto, r.localidad)) FROM ing_facturas f JOIN ing_facturaspartidas p ON p.idfactura=f.id JOIN ing_recibos r ON r.idfactura=f.id"))
+        Assert.Equal("Portes d'envío incluidos", Dato("SELECT escificacionfactura FROM " & Usuario & "_god_comun.empresas WHERE id=38"))
+    End Sub
+
     ' At the point of sale, an invoice made ("Facturar y cobrar") for a client with two surnames
     ' carries the client's full name.
     <Fact>
