@@ -146,7 +146,7 @@ Partial Public Class frmEditarFacturaExt
 
         If lbId.Text <> "" And CDbl(txtTotal.Text) <> 0 Then
 
-            Dim RWCLIENTE As DataRow = consultar("SELECT * FROM ing_clientes WHERE cif='" & txtCif.Text & "'", bdEmpresaServer).Rows(0)
+            Dim RWCLIENTE As DataRow = consultar("SELECT * FROM ing_clientes WHERE id=" & lbidcliente.Text & "", bdEmpresaServer).Rows(0)
 
             Dim sufijo As String = txtSerie.Text
             Dim fecha As String = formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text))
