@@ -333,17 +333,17 @@ Partial Public Class frmEditarFacturaPiezas
 
         If lbidfactura.Text = "" Then
 
-            execSql("INSERT INTO ing_facturasPiezas(fecha, numero, serie, idcliente, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, contabilizado, idExencionIva, exencionIva, idactividad, idusuario, sincronizado)" & "VALUES ('" & formatoFechaDb(txtFecha.Text & lbejercicio.Text) & "', " & "'" & txtNumero.Text & "', " & "'" & txtSerie.Text & "', " & "'" & lbidcliente.Text & "', " & "'" & txtFormaPago.Text & "', " & txtPlazos.Value & ", " & "'" & txtPlazo1.Text & "', " & "'" & txtPlazo2.Text & "', " & "'" & txtPlazo3.Text & "', " & "'" & txtPlazo4.Text & "', " & "'" & txtCcc1.Text & txtCcc2.Text & txtCcc3.Text & txtCcc4.Text & txtCcc5.Text & txtCcc6.Text & "', " & chImprIbam.Checked & ", " & "0, " & lbIdMencion.Text & ", " & "'" & lbMencion.Text & "', " & txtActividad.SelectedValue & ", " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
+            execSql("INSERT INTO ing_facturasPiezas(fecha, numero, serie, idcliente, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, contabilizado, idExencionIva, exencionIva, idactividad, idusuario, sincronizado)" & "VALUES ('" & formatoFechaDb(txtFecha.Text & lbejercicio.Text) & "', " & "@p0, " & "@p1, " & "'" & lbidcliente.Text & "', " & "@p2, " & txtPlazos.Value & ", " & "@p3, " & "@p4, " & "@p5, " & "@p6, " & "@p7, " & chImprIbam.Checked & ", " & "0, " & lbIdMencion.Text & ", " & "@p8, " & txtActividad.SelectedValue & ", " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer, txtNumero.Text, txtSerie.Text, txtFormaPago.Text, txtPlazo1.Text, txtPlazo2.Text, txtPlazo3.Text, txtPlazo4.Text, txtCcc1.Text & txtCcc2.Text & txtCcc3.Text & txtCcc4.Text & txtCcc5.Text & txtCcc6.Text, lbMencion.Text)
 
             lbidfactura.Text = consultar("SELECT Max(ing_facturasPiezas.id) AS MaxDeid FROM ing_facturasPiezas WHERE idusuario=" & RWUSUARIOACTIVO("id") & "", bdEmpresaServer).Rows(0).Item("MaxDeid")
 
         Else
 
-            execSql("UPDATE ing_facturasPiezas SET fecha='" & formatoFechaDb(txtFecha.Text & lbejercicio.Text) & "', numero= '" & txtNumero.Text & "', serie= '" & txtSerie.Text & "', idcliente='" & lbidcliente.Text & "', formapago='" & txtFormaPago.Text & "', numpagos=" & txtPlazos.Value & ", pago1= '" & txtPlazo1.Text & "', pago2= '" & txtPlazo2.Text & "', pago3= '" & txtPlazo3.Text & "', pago4= '" & txtPlazo4.Text & "', iban= '" & txtCcc1.Text & txtCcc2.Text & txtCcc3.Text & txtCcc4.Text & txtCcc5.Text & txtCcc6.Text & "',  imprimircuentaempresa=" & chImprIbam.Checked & ", contabilizado=0, idExencionIva=" & lbIdMencion.Text & ", exencionIva='" & lbMencion.Text & "', idactividad=" & txtActividad.SelectedValue & ",  sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbidfactura.Text & "", bdEmpresaServer)
+            execSql("UPDATE ing_facturasPiezas SET fecha='" & formatoFechaDb(txtFecha.Text & lbejercicio.Text) & "', numero= @p0, serie= @p1, idcliente='" & lbidcliente.Text & "', formapago=@p2, numpagos=" & txtPlazos.Value & ", pago1= @p3, pago2= @p4, pago3= @p5, pago4= @p6, iban= @p7,  imprimircuentaempresa=" & chImprIbam.Checked & ", contabilizado=0, idExencionIva=" & lbIdMencion.Text & ", exencionIva=@p8, idactividad=" & txtActividad.SelectedValue & ",  sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbidfactura.Text & "", bdEmpresaServer, txtNumero.Text, txtSerie.Text, txtFormaPago.Text, txtPlazo1.Text, txtPlazo2.Text, txtPlazo3.Text, txtPlazo4.Text, txtCcc1.Text & txtCcc2.Text & txtCcc3.Text & txtCcc4.Text & txtCcc5.Text & txtCcc6.Text, lbMencion.Text)
 
         End If
 
-        execSql("UPDATE empresas SET escificacionfactura='" & txtEspecificaciones.Text & "' WHERE id=" & frmPrincipal.lbId.Text & "", bdComunServer)
+        execSql("UPDATE empresas SET escificacionfactura=@p0 WHERE id=" & frmPrincipal.lbId.Text & "", bdComunServer, txtEspecificaciones.Text)
 
         notificarDespacho("Facturas emitidas")
 

@@ -581,6 +581,37 @@ Public Class HospedajeTallerTests
         Assert.Equal({"7|1|A|12.10", "8|2|A|24.20"}, Filas("SELECT idcliente, numero, serie, CAST(total AS CHAR) FROM ing_facturasPiezas ORDER BY idcliente"))
     End Sub
 
+    ' Una factura de piezas nueva, preparada como la abre su listado, con la serie «O'Brien», una
+    ' línea y unas especificaciones con apóstrofo: se guardan tal como se escriben.
+    <Fact>
+    Public Sub FacturaDePiezasConApostrofoSeGuarda()
+        empresa("ing_facturapiezas")
+        ClienteYTecnico()
+        CType(Miembro("modLicencia", "RWUSUARIOACTIVO"), DataRow).Table.Columns.Add("id", GetType(Integer), "1")
+        EnSta(Sub()
+                  Dim f As New ElreLix.frmEditarFacturaPiezas
+                  C(Of Label)(f, "lbejercicio").Text = "/" & Date.Today.Year
+                  C(Of TextBox)(f, "txtFecha").Text = Format(Date.Today, "dd/MM")
+                  Llamar(f, "cargarActividades", 19)
+                  Llamar(f, "cargarSeries")
+                  Llamar(f, "numeroFactura")
+                  f.Show()
+                  C(Of Label)(f, "lbidcliente").Text = "7"
+                  Llamar(f, "cargarCliente", True)
+                  C(Of ComboBox)(f, "txtSerie").Text = "O'Brien"
+                  C(Of TextBox)(f, "txtEspecificaciones").Text = "Garantía de las piezas de O'Brien"
+                  Pulsar(f, "btnAñadirPartida")
+                  C(Of TextBox)(f, "txtConceptoPartida").Text = "Filtro de aceite"
+                  C(Of TextBox)(f, "txtCantidadPartida").Text = FormatNumber(2)
+                  C(Of TextBox)(f, "txtPrecioPartida").Text = FormatNumber(10)
+                  C(Of ComboBox)(f, "txtIvaPartida").Text = FormatNumber(21)
+                  Pulsar(f, "btnAceptarPartida")
+                  f.Dispose()
+              End Sub)
+        Assert.Equal({"1|O'Brien|7|24.20"}, Filas("SELECT numero, serie, idcliente, CAST(total AS CHAR) FROM ing_facturasPiezas"))
+        Assert.Equal({"Garantía de las piezas de O'Brien"}, Filas("SELECT escificacionfactura FROM " & PruebasBd.Usuario & "_god_comun.empresas WHERE id=19"))
+    End Sub
+
     ' Un albarán de piezas con una línea de 2 unidades de la pieza de un parte, guardado dos veces
     ' (al cerrarlo otra vez tras editarlo), deja 2 unidades servidas en el parte, no 4.
     <Fact>
