@@ -15,8 +15,8 @@ Partial Public Class frmEditarFacturaPiezas
             Dim cliente = consultar("SELECT * FROM ing_clientes WHERE cif='" & txtCif.Text.Replace("'", "''") & "'", bdEmpresaServer).Rows(0)
             Dim serieFactura = txtSerie.Text
             Dim fechaFactura = formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text))
-            Dim formaPago = txtFormaPago.Text.Replace("'", "''")
-            Dim ccc = (txtCcc1.Text & txtCcc2.Text & txtCcc3.Text & txtCcc4.Text & txtCcc5.Text & txtCcc6.Text).Replace("'", "''")
+            Dim formaPago = txtFormaPago.Text
+            Dim ccc = (txtCcc1.Text & txtCcc2.Text & txtCcc3.Text & txtCcc4.Text & txtCcc5.Text & txtCcc6.Text)
 
             Dim concepto = "Pago correspondiente a la factura " & txtNumero.Text & serieFactura & " del " & Format(CDate(fechaFactura), "dddd, d 'de' MMMM 'de' yyyy")
             If txtPlazos.Value > 0 Then
@@ -28,13 +28,13 @@ Partial Public Class frmEditarFacturaPiezas
                     execSql("INSERT INTO ing_recibos (idfactura, numero, localidad, importe, fecha, serie, vencimiento, " &
                                                     " concepto, " &
                                                     " formapago, iban, idcliente, plazo, situacion, idactividad, sincronizado)" &
-                                    "VALUES(" & lbidfactura.Text & ", '" & numeroRecibo() & "', '" & cliente("poblacion").ToString().Replace("'", "''") & "', '" & formatoDecimalDb(lvVencimientos.Items(i - 1).SubItems(2).Text) & "', '" & fechaFactura & "', '" & txtSerie.Text & "', '" & formatoFechaDb(CDate(lvVencimientos.Items(i - 1).SubItems(1).Text)) & "', '" & concepto & "', '" & formaPago & "', '" & ccc & "', " & lbidcliente.Text & ", '" & i & "', 'Pte de cobro', " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
+                                    "VALUES(" & lbidfactura.Text & ", '" & numeroRecibo() & "', @p0, '" & formatoDecimalDb(lvVencimientos.Items(i - 1).SubItems(2).Text) & "', '" & fechaFactura & "', @p1, '" & formatoFechaDb(CDate(lvVencimientos.Items(i - 1).SubItems(1).Text)) & "', @p2, @p3, @p4, " & lbidcliente.Text & ", '" & i & "', 'Pte de cobro', " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer, cliente("poblacion").ToString(), txtSerie.Text, concepto, formaPago, ccc)
                 Next
             Else
                 concepto = "Pago correspondiente a la factura " & txtNumero.Text & serieFactura & " del " & Format(CDate(fechaFactura), "dddd, d 'de' MMMM 'de' yyyy")
                 execSql("INSERT INTO ing_recibos (idfactura, numero, localidad, importe, fecha, serie, vencimiento, concepto, " &
                                                   " formapago, iban, idcliente, situacion, idactividad, sincronizado)" &
-                                  "VALUES(" & lbidfactura.Text & ", '" & numeroRecibo() & "', '" & cliente("poblacion").ToString().Replace("'", "''") & "', '" & formatoDecimalDb(txtTotalFactura.Text) & "', '" & fechaFactura & "', '" & txtSerie.Text & "', '" & formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', '" & concepto & "', '" & formaPago & "', '" & ccc & "', " & lbidcliente.Text & ", 'Pte de cobro', " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
+                                  "VALUES(" & lbidfactura.Text & ", '" & numeroRecibo() & "', @p0, '" & formatoDecimalDb(txtTotalFactura.Text) & "', '" & fechaFactura & "', @p1, '" & formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', @p2, @p3, @p4, " & lbidcliente.Text & ", 'Pte de cobro', " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer, cliente("poblacion").ToString(), txtSerie.Text, concepto, formaPago, ccc)
             End If
 
         End If
