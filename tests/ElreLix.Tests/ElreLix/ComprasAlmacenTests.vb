@@ -398,4 +398,33 @@ Public Class ComprasAlmacenTests
               End Sub)
         Assert.Equal({"A " & FormatNumber(2), "B " & FormatNumber(4)}, lineas)
     End Sub
+    ' Un cliente nuevo desde el listado de clientes (frmEditarCliente), con apóstrofos en el nombre y
+    ' la dirección, se guarda con su primer local; al modificarlo desde el listado se guarda también.
+    <Fact>
+    Public Sub ClienteConApostrofoSeGuardaYSeModifica()
+        EnSta(Sub()
+                  Dim listado As New ElreLix.frmListadoClientes
+                  Control(Of Label)(listado, "lbDestino").Text = "principal"
+                  listado.Show()
+                  EnDialogo(Of ElreLix.frmEditarCliente)(Sub() Llamar(listado, "btnAñadir_Click", listado, EventArgs.Empty),
+                      Sub(f)
+                          Control(Of Control)(f, "txtCif").Text = "B44444444"
+                          Control(Of Control)(f, "txtNombre").Text = "Sean"
+                          Control(Of Control)(f, "txtApellido1").Text = "O'Brien"
+                          Control(Of Control)(f, "txtNombreComercial").Text = "Casa O'Brien"
+                          Control(Of Control)(f, "txtDireccion").Text = "Camí de l'Horta"
+                          Control(Of Button)(f, "btnAceptar").PerformClick()
+                      End Sub)
+                  Dim fila = Control(Of ListView)(listado, "lvListado").Items.Cast(Of ListViewItem)().First(Function(i) i.SubItems(4).Text = "B44444444")
+                  fila.Selected = True
+                  Control(Of Label)(listado, "lbid").Text = fila.Text
+                  EnDialogo(Of ElreLix.frmEditarCliente)(Sub() Llamar(listado, "modificar"),
+                      Sub(f)
+                          Control(Of Control)(f, "txtApellido2").Text = "D'Ors"
+                          Control(Of Button)(f, "btnAceptar").PerformClick()
+                      End Sub)
+                  listado.Dispose()
+              End Sub)
+        Assert.Equal("Casa O'Brien|O'Brien|D'Ors|Camí de l'Horta|Casa O'Brien|Camí de l'Horta", Tabla("SELECT CONCAT_WS('|', c.nombrecomercial, c.apellido1, c.apellido2, c.direccion, l.nombrecomercial, l.direccion) FROM ing_clientes c JOIN ing_clientes_locales l ON l.idcliente=c.id WHERE c.cif='B44444444'").Rows(0)(0))
+    End Sub
 End Class
