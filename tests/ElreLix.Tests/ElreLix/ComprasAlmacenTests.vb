@@ -398,6 +398,32 @@ Public Class ComprasAlmacenTests
               End Sub)
         Assert.Equal({"A " & FormatNumber(2), "B " & FormatNumber(4)}, lineas)
     End Sub
+    ' Un material nuevo y otro modificado desde la lista de productos (frmEditarMaterial), con una
+    ' barra invertida en el concepto, se guardan con ese concepto entero.
+    <Fact>
+    Public Sub MaterialConBarraInvertidaEnElConceptoSeGuarda()
+        EnSta(Sub()
+                  Dim lista As New ElreLix.frmListaProductos
+                  Llamar(lista, "tabActivos", "tpMateriales")
+                  EnDialogo(Of ElreLix.frmEditarMaterial)(Sub() Llamar(lista, "btnAñadir_Click", lista, EventArgs.Empty),
+                      Sub(f)
+                          Control(Of Control)(f, "txtReferencia").Text = "B1"
+                          Control(Of Control)(f, "txtConcepto").Text = "Bisagra izq.\dcha."
+                          Control(Of Control)(f, "txtPrecio").Text = "2"
+                          Control(Of Button)(f, "btnAceptar").PerformClick()
+                          f.Close()
+                      End Sub)
+                  Control(Of Label)(lista, "lbid").Text = "1"
+                  EnDialogo(Of ElreLix.frmEditarMaterial)(Sub() Llamar(lista, "modificar"),
+                      Sub(f)
+                          Control(Of Control)(f, "txtConcepto").Text = "Tornillo M6\M8"
+                          Control(Of Button)(f, "btnAceptar").PerformClick()
+                      End Sub)
+                  lista.Dispose()
+              End Sub)
+        Assert.Equal("Tornillo M6\M8,Bisagra izq.\dcha.", Tabla("SELECT GROUP_CONCAT(concepto ORDER BY id) FROM alm_productos WHERE referencia IN ('T1', 'B1')").Rows(0)(0))
+    End Sub
+
     ' Un cliente nuevo desde el listado de clientes (frmEditarCliente), con apóstrofos en el nombre y
     ' la dirección, se guarda con su primer local; al modificarlo desde el listado se guarda también.
     <Fact>
