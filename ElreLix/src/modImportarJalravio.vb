@@ -43,7 +43,7 @@ Module modImportarJalravio
             Dim numero As Integer = i + 1
             Dim entrada As String = formatoFechaDb(tbReservas.Rows(i).Item("entrada"))
             Dim salida As String = formatoFechaDb(tbReservas.Rows(i).Item("salida"))
-            Dim idHabitacion As String = tbHabitaciones.Select("nombre='" & tbReservas.Rows(i).Item("habitacion") & "'")(0).Item("id")
+            Dim idHabitacion As String = tbHabitaciones.Select("nombre='" & tbReservas.Rows(i).Item("habitacion").ToString.Replace("'", "''") & "'")(0).Item("id")
             Dim regimen As String = tbReservas.Rows(i).Item("regimen")
             Dim cliente As String = tbReservas.Rows(i).Item("cliente")
             Dim nombreCliente As String = tbReservas.Rows(i).Item("cliente")
@@ -67,12 +67,12 @@ Module modImportarJalravio
             Dim loteComunicacionParteViajeros As String = ""
             Dim loteParteViajerosAnulado As String = CStr(False)
 
-            execSql("INSERT INTO hpd_reservas (fecha, numero, entrada, salida, idhabitacion, regimen, idcliente, cliente, nombreCliente, apellido1Cliente, apellido2Cliente, telefono, email, formapago, adultos, ninos, bebes, otras, checkin, checkout, deposito, idfactura, idmediador, idusuario, loteComunicacionReserva, loteReservaAnulado, loteComunicacionParteViajeros, loteParteViajerosAnulado, sincronizado)" & vbCrLf & "VALUES ('" & fecha & "', '" & numero & "', '" & entrada & "', '" & salida & "', '" & idHabitacion & "', '" & regimen & "', '" & idCliente & "', '" & cliente & "', '" & nombreCliente & "', '" & apellido1Cliente & "', '" & apellido2Cliente & "', '" & telefono & "', '" & email & "', '" & formaPago & "', '" & adultos & "', '" & ninos & "', '" & bebes & "', '" & otras & "', '" & checkin & "', '" & checkout & "', '" & deposito & "', '" & idFactura & "', '" & idMediador & "', '" & idUsuario & "', '" & loteComunicacionReserva & "', '" & loteReservaAnulado & "', '" & loteComunicacionParteViajeros & "', '" & loteParteViajerosAnulado & "', '" & fechaActualizacion & "')", bdEmpresaServer)
+            execSql("INSERT INTO hpd_reservas (fecha, numero, entrada, salida, idhabitacion, regimen, idcliente, cliente, nombreCliente, apellido1Cliente, apellido2Cliente, telefono, email, formapago, adultos, ninos, bebes, otras, checkin, checkout, deposito, idfactura, idmediador, idusuario, loteComunicacionReserva, loteReservaAnulado, loteComunicacionParteViajeros, loteParteViajerosAnulado, sincronizado)" & vbCrLf & "VALUES ('" & fecha & "', '" & numero & "', '" & entrada & "', '" & salida & "', '" & idHabitacion & "', @p0, '" & idCliente & "', @p1, @p2, '" & apellido1Cliente & "', '" & apellido2Cliente & "', '" & telefono & "', '" & email & "', '" & formaPago & "', @p3, '" & ninos & "', '" & bebes & "', @p4, '" & checkin & "', '" & checkout & "', '" & deposito & "', '" & idFactura & "', '" & idMediador & "', '" & idUsuario & "', '" & loteComunicacionReserva & "', '" & loteReservaAnulado & "', '" & loteComunicacionParteViajeros & "', '" & loteParteViajerosAnulado & "', '" & fechaActualizacion & "')", bdEmpresaServer, regimen, cliente, nombreCliente, adultos, otras)
 
             frmProgreso.progreso(i)
 
             Dim idReserva As Integer = consultar("SELECT id FROM hpd_reservas WHERE numero=" & numero & "", bdEmpresaServer).Rows(0).Item(0)
-            execSql("INSERT INTO hpd_huespedes ( idreserva, idcliente, cif, nombre, apellido1, apellido2, titularContrato, telefono, telefono2, email, parentesco)" & vbCrLf & "VALUES (" & idReserva & ", 0, '', '" & cliente & "', '', '', 0, '', '', '', '')", bdEmpresaServer)
+            execSql("INSERT INTO hpd_huespedes ( idreserva, idcliente, cif, nombre, apellido1, apellido2, titularContrato, telefono, telefono2, email, parentesco)" & vbCrLf & "VALUES (" & idReserva & ", 0, '', @p0, '', '', 0, '', '', '', '')", bdEmpresaServer, cliente)
         Next
     End Sub
 
@@ -86,8 +86,8 @@ Module modImportarJalravio
                 ninos = tbHabitaciones.Rows(i).Item("niños")
             End If
             Dim nombreTipo As String = tbHabitaciones.Rows(i).Item("tipo")
-            Dim idTipo As Integer = tbTipos.Select("tipo='" & nombreTipo & "'")(0).Item("id")
-            execSql("INSERT INTO hpd_habitaciones (nombre, adultos, ninos, idtipo) VALUES ('" & numero & "'," & adultos & ", " & ninos & ", " & idTipo & ")", bdEmpresaServer)
+            Dim idTipo As Integer = tbTipos.Select("tipo='" & nombreTipo.Replace("'", "''") & "'")(0).Item("id")
+            execSql("INSERT INTO hpd_habitaciones (nombre, adultos, ninos, idtipo) VALUES (@p0," & adultos & ", " & ninos & ", " & idTipo & ")", bdEmpresaServer, numero)
 
             frmProgreso.progreso(i)
         Next
@@ -97,7 +97,7 @@ Module modImportarJalravio
         For i = 0 To tbCategorias.Rows.Count - 1
             Dim idOld As Integer = tbCategorias.Rows(i).Item("id")
             Dim tipo As String = tbCategorias.Rows(i).Item("tipo")
-            execSql("INSERT INTO hpd_tipos (tipo) VALUES ('" & tipo & "')", bdEmpresaServer)
+            execSql("INSERT INTO hpd_tipos (tipo) VALUES (@p0)", bdEmpresaServer, tipo)
             Dim idNew As Integer = consultar("SELECT MAX(id) FROM hpd_tipos", bdEmpresaServer).Rows(0).Item(0)
             importarTemporadas(consultarJalravio("SELECT * FROM temporadas WHERE idtipo=" & idOld & ""), idNew)
             frmProgreso.progreso(i)
@@ -115,7 +115,7 @@ Module modImportarJalravio
             Dim incrementoPensionCompleta As String = formatoDecimalDb(tbTemporadas.Rows(i).Item("incrementopensioncompleta"))
             Dim tipoIva As String = tbTemporadas.Rows(i).Item("tipoiva")
 
-            execSql("INSERT INTO hpd_temporadas (idtipo, temporada, inicio, fin, precio, incrementodesayuno, incrementomediapension, incrementopensioncompleta, tipoiva) VALUES (" & idTipo & ", '" & temporada & "', '" & inicio & "', '" & fin & "', '" & precio & "', '" & incrementoDesayuno & "', '" & incrementoMediaPension & "', '" & incrementoPensionCompleta & "', '" & tipoIva & "')", bdEmpresaServer)
+            execSql("INSERT INTO hpd_temporadas (idtipo, temporada, inicio, fin, precio, incrementodesayuno, incrementomediapension, incrementopensioncompleta, tipoiva) VALUES (" & idTipo & ", @p0, '" & inicio & "', '" & fin & "', '" & precio & "', '" & incrementoDesayuno & "', '" & incrementoMediaPension & "', '" & incrementoPensionCompleta & "', @p1)", bdEmpresaServer, temporada, tipoIva)
         Next
     End Sub
 
@@ -156,11 +156,11 @@ Module modImportarJalravio
                     Dim fax As String = If(Not IsDBNull(tbPersonal.Rows(i).Item("fax")), tbPersonal.Rows(i).Item("fax").ToString, "")
                     Dim email As String = If(Not IsDBNull(tbPersonal.Rows(i).Item("email")), tbPersonal.Rows(i).Item("email").ToString, "")
 
-                    execSql("INSERT INTO ing_clientes (nombrecomercial, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, codigoMunicipio, poblacion, provincia, pais, tipodocumento, cif, soporteDocumento, NSS, expedicioncif, fechanacimiento, sexo, telefono, telefono2, fax, email, recargo, formapago, pago1, pago2, pago3, pago4, imprimircuentaempresa, numpagos, iban) VALUES ('" & nombreComercial & "', '" & nombre & "', '" & apellido1 & "', '" & apellido2 & "', '" & via & "', '" & direccion & "', '" & numero & "', '" & escalera & "', '" & piso & "', '" & puerta & "', '" & codigoPostal & "', '" & codMunicipio & "', '" & ciudad & "', '" & provincia & "', '" & pais & "', '" & tipoDocumento & "', '" & cif & "', '" & soporteDocumento & "', '" & nss & "', " & expedicionCif & ", " & fechaNacimiento & ", '" & sexo & "', '" & telefono & "', '" & telefono2 & "', '" & fax & "', '" & email & "', 0, '', '', '', '', '', 0, 0, '')", bdEmpresaServer)
+                    execSql("INSERT INTO ing_clientes (nombrecomercial, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, codigoMunicipio, poblacion, provincia, pais, tipodocumento, cif, soporteDocumento, NSS, expedicioncif, fechanacimiento, sexo, telefono, telefono2, fax, email, recargo, formapago, pago1, pago2, pago3, pago4, imprimircuentaempresa, numpagos, iban) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13, @p14, @p15, @p16, '" & soporteDocumento & "', '" & nss & "', " & expedicionCif & ", " & fechaNacimiento & ", @p17, @p18, @p19, @p20, @p21, 0, '', '', '', '', '', 0, 0, '')", bdEmpresaServer, nombreComercial, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigoPostal, codMunicipio, ciudad, provincia, pais, tipoDocumento, cif, sexo, telefono, telefono2, fax, email)
 
-                    Dim idInsertado As Integer = consultar("SELECT MAX(id) FROM ing_clientes WHERE cif='" & cif & "'", bdEmpresaServer).Rows(0).Item(0)
+                    Dim idInsertado As Integer = consultar("SELECT MAX(id) FROM ing_clientes WHERE cif=@p0", bdEmpresaServer, cif).Rows(0).Item(0)
 
-                    execSql("INSERT INTO ing_clientes_locales (idcliente, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, provincia, pais, telefono, telefono2, fax, email, nombrecomercial) VALUES ('" & idInsertado & "', '" & via & "', '" & direccion & "', '" & numero & "', '" & escalera & "', '" & piso & "', '" & puerta & "', '" & codigoPostal & "', '" & ciudad & "', '" & provincia & "', '" & pais & "', '" & telefono & "', '" & telefono2 & "', '" & fax & "', '" & email & "', '" & nombreComercial & "')", bdEmpresaServer)
+                    execSql("INSERT INTO ing_clientes_locales (idcliente, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, provincia, pais, telefono, telefono2, fax, email, nombrecomercial) VALUES ('" & idInsertado & "', @p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8, @p9, @p10, @p11, @p12, @p13, @p14)", bdEmpresaServer, via, direccion, numero, escalera, piso, puerta, codigoPostal, ciudad, provincia, pais, telefono, telefono2, fax, email, nombreComercial)
 
                     frmProgreso.progreso(i)
                 End If
@@ -173,7 +173,7 @@ Module modImportarJalravio
             Return ""
         Else
             Dim codMunicipio As String = ""
-            Dim tbMunicipio As DataTable = consultar("Select * FROM codigospostales WHERE codigo='" & codigopostal & "'", bdComunServer)
+            Dim tbMunicipio As DataTable = consultar("Select * FROM codigospostales WHERE codigo=@p0", bdComunServer, codigopostal)
             If tbMunicipio.Rows.Count > 0 Then
                 If Not IsDBNull(tbMunicipio.Rows(0).Item("codMunicipio")) Then
                     codMunicipio = tbMunicipio.Rows(0).Item("codMunicipio")

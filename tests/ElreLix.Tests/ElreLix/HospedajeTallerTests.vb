@@ -174,6 +174,30 @@ Public Class HospedajeTallerTests
         Assert.Equal({"Ana O'Neil|2"}, Filas("SELECT cliente, DATEDIFF(entrada, CURDATE()) FROM hpd_reservas"))
     End Sub
 
+    ' Lo que se importa de Jalravio (las tablas que leería de su base): una habitación, un
+    ' huésped sin CIF y su reserva, con apóstrofos en sus textos; el local va con su cliente.
+    <Fact>
+    Public Sub ImportacionDeJalravioConApostrofos()
+        empresa("hpd_jalravio")
+        PruebasBd.Sql("INSERT INTO hpd_tipos (id, tipo) VALUES (1, 'Doble')")
+        Dim habitaciones As New DataTable, personal As New DataTable, reservas As New DataTable
+        For Each columna In {"nombre", "adultos", "niños", "tipo"} : habitaciones.Columns.Add(columna, GetType(Object)) : Next
+        habitaciones.Rows.Add("Suite d'Or", 2, DBNull.Value, "Doble")
+        For Each columna In {"id", "nombre", "apellido1", "apellido2", "via", "direccion", "numero", "escalera", "piso", "puerta", "codigopostal", "poblacion", "Provincia", "Pais", "tipoDocumento", "cif", "expedicioncif", "fechanacimiento", "sexo", "telefono", "telefono2", "fax", "email"}
+            personal.Columns.Add(columna, GetType(Object))
+        Next
+        personal.Rows.Add(2, "Seán", "O'Brien", DBNull.Value, "PL", "Plaza d'Or")
+        For Each columna In {"entrada", "salida", "habitacion", "regimen", "cliente", "adultos", "otras", "checkin", "checkout"} : reservas.Columns.Add(columna, GetType(Object)) : Next
+        reservas.Rows.Add(#2024-05-01#, #2024-05-03#, "Suite d'Or", "Desayuno", "Seán O'Brien", "2", "Cuna", #2024-05-01#, #2024-05-03#)
+        EnSta(Sub()
+                  Llamar("modImportarJalravio", "importarHabitaciones", habitaciones)
+                  Llamar("modImportarJalravio", "importarClientes", personal)
+                  Llamar("modImportarJalravio", "importarReservas", reservas)
+              End Sub)
+        Assert.Equal({"Seán O'Brien|Plaza d'Or|Plaza d'Or"}, Filas("SELECT c.nombrecomercial, c.direccion, l.direccion FROM ing_clientes c JOIN ing_clientes_locales l ON l.idcliente=c.id WHERE c.nombre<>'CLIENTES'"))
+        Assert.Equal({"Suite d'Or|Seán O'Brien|Seán O'Brien"}, Filas("SELECT h.nombre, r.cliente, g.nombre FROM hpd_reservas r JOIN hpd_habitaciones h ON h.id=r.idhabitacion JOIN hpd_huespedes g ON g.idreserva=r.id"))
+    End Sub
+
     ' En la ordenanza del día, el doble clic en la entrada de una reserva abre su habitación.
     <Fact>
     Public Sub OrdenanzaAbreLaHabitacionDeLaReserva()
