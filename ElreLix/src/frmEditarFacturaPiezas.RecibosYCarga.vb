@@ -12,7 +12,7 @@ Partial Public Class frmEditarFacturaPiezas
         execSql("DELETE FROM ing_recibos WHERE idfactura=" & lbidfactura.Text & "", bdEmpresaServer)
 
         If lbidfactura.Text <> "" And txtTotalFactura.Text <> 0 Then
-            Dim cliente = consultar("SELECT * FROM ing_clientes WHERE cif='" & txtCif.Text.Replace("'", "''") & "'", bdEmpresaServer).Rows(0)
+            Dim cliente = consultar("SELECT * FROM ing_clientes WHERE id=" & lbidcliente.Text & "", bdEmpresaServer).Rows(0)
             Dim serieFactura = txtSerie.Text
             Dim fechaFactura = formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text))
             Dim formaPago = txtFormaPago.Text
