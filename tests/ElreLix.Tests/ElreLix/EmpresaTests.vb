@@ -75,6 +75,7 @@ Public Class EmpresaTests
                   ficha.Show()
                   CType(Miembro(ficha, "txtCif"), TextBox).Text = "B00000038"
                   CType(Miembro(ficha, "txtNombre"), TextBox).Text = "Talleres Ñandú SL"
+                  CType(Miembro(ficha, "txtDireccion"), TextBox).Text = "Camí de l'Horta"
                   ' The rows that frmEditarActividadEmpresa and frmEditarLocal add.
                   CType(Miembro(ficha, "lvActividades"), ListView).Items.Add(New ListViewItem({"", "1", "1", "Reparación", "F", "21", "True", "01/01/2024", "", "", "General", "700", "600", "4520", "A", "P", "B", "4", "4", "4", "4", "PF", "4", "A01"}))
                   CType(Miembro(ficha, "lvLocal"), ListView).Items.Add(New ListViewItem(Enumerable.Range(0, 25).Select(Function(i) If(i = 1, "Taller", If(i = 19, "Almacén", If(i = 20, "0", "")))).ToArray()))
@@ -86,6 +87,7 @@ Public Class EmpresaTests
                   id = Consultar("SELECT MAX(id) FROM empresas", "esquema_god_comun").Rows(0)(0).ToString()
               End Sub)
         Assert.Equal("esquema_god_emp" & id, Miembro("modConexionServer", "bdEmpresaServer"))
+        Assert.Equal("Camí de l'Horta", Consultar("SELECT direccion FROM empresas WHERE id=" & id, "esquema_god_comun").Rows(0)(0))
         Return id
     End Function
 
@@ -93,6 +95,27 @@ Public Class EmpresaTests
     Public Sub UnaEmpresaNuevaGuardaYLeeUnaFacturaConSusLineasYCargaSusListados()
         Dim id = CrearEmpresa()
         Dim bd As String = Miembro("modConexionServer", "bdEmpresaServer")
+        ' The card loaded with the company, as frmPrincipal's btnEmpresas loads it (its certificate
+        ' check asks the web service's stand-in; the save then finds no service, as the creation
+        ' does), shows the saved address and saves a new one from its Aceptar button.
+        Dim control = DirectCast(Miembro("modComunes", "RWCONTROL"), DataRow), webservice = control("webservice")
+        Dim carpeta = Path.Combine(Path.GetTempPath(), "EmpresaTests." & Guid.NewGuid().ToString("N"))
+        Using servicio = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("mono", """" & GetType(ServicioWeb.Servicio).Assembly.Location & """ """ & carpeta & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            control("webservice") = servicio.StandardOutput.ReadLine()
+            EnSta(Sub()
+                      Dim ficha As New ElreLix.frmEditarEmpresa
+                      CType(Miembro(ficha, "lbid"), Label).Text = id
+                      Llamar(ficha, "cargardatos")
+                      control("webservice") = webservice
+                      Dim direccion = CType(Miembro(ficha, "txtDireccion"), TextBox)
+                      Assert.Equal("Camí de l'Horta", direccion.Text)
+                      direccion.Text = "Carrer d'Avall"
+                      Llamar(ficha, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                  End Sub)
+            servicio.Kill()
+        End Using
+        Directory.Delete(carpeta, True)
+        Assert.Equal("Carrer d'Avall", Consultar("SELECT direccion FROM empresas WHERE id=" & id, "esquema_god_comun").Rows(0)(0))
         ' The chart of accounts comes from the common pgc2008.
         Assert.Equal("Clientes", Consultar("SELECT descripcion FROM cont_cuentas WHERE cuenta='430'", bd).Rows(0)(0))
         Fijar("modComunes", "RWEMPRESA", Consultar("SELECT * FROM empresas WHERE id=" & id, "esquema_god_comun").Rows(0))
