@@ -78,7 +78,7 @@ Public Class EmpresaTests
                   CType(Miembro(ficha, "txtDireccion"), TextBox).Text = "Camí de l'Horta"
                   ' The rows that frmEditarActividadEmpresa and frmEditarLocal add.
                   CType(Miembro(ficha, "lvActividades"), ListView).Items.Add(New ListViewItem({"", "1", "1", "Reparación", "F", "21", "True", "01/01/2024", "", "", "General", "700", "600", "4520", "A", "P", "B", "4", "4", "4", "4", "PF", "4", "A01"}))
-                  CType(Miembro(ficha, "lvLocal"), ListView).Items.Add(New ListViewItem(Enumerable.Range(0, 25).Select(Function(i) If(i = 1, "Taller", If(i = 19, "Almacén", If(i = 20, "0", "")))).ToArray()))
+                  CType(Miembro(ficha, "lvLocal"), ListView).Items.Add(New ListViewItem(Enumerable.Range(0, 25).Select(Function(i) If(i = 1, "Taller", If(i = 16, "taller@ejemplo.es", If(i = 19, "Almacén", If(i = 20, "0", ""))))).ToArray()))
                   ' Ticking a module is what asks for the company database.
                   Dim ingresos = CType(Miembro(ficha, "cbIngresos"), CheckBox)
                   ingresos.Checked = True
@@ -88,6 +88,7 @@ Public Class EmpresaTests
               End Sub)
         Assert.Equal("esquema_god_emp" & id, Miembro("modConexionServer", "bdEmpresaServer"))
         Assert.Equal("Camí de l'Horta", Consultar("SELECT direccion FROM empresas WHERE id=" & id, "esquema_god_comun").Rows(0)(0))
+        Assert.Equal("taller@ejemplo.es|", String.Join("|", Consultar("SELECT email, referenciaCatastral FROM empresa_locales WHERE idempresa=" & id, "esquema_god_comun").Rows(0).ItemArray))
         Return id
     End Function
 
