@@ -23,6 +23,9 @@ Public Class ExcelTests
     ' común con sus actividades y operaciones fiscales.
     Private Shared Sub Empresa(ParamArray filas() As String)
         PruebasBd.Empresa("excel")
+        ' La base común como la crea el programa: si esta clase corre la primera, las tablas mínimas
+        ' de abajo no ocupan el sitio de las suyas en las pruebas que siguen.
+        Llamar("modBaseServerComun", "actualizaBaseComunServer", 1.0)
         Dim comun = Usuario & "_god_comun"
         For Each s In {"CREATE TABLE IF NOT EXISTS " & comun & ".empresa_actividades (id INT PRIMARY KEY)",
                        "ALTER TABLE " & comun & ".empresa_actividades ADD COLUMN IF NOT EXISTS epigrafe VARCHAR(6)",
