@@ -73,28 +73,34 @@ Module modConexionServer
             End SyncLock
         End If
 
-        Try
-            If conexionServidor.State = ConnectionState.Open Then conexionServidor.Close()
-            conexionServidor.ConnectionString = _cadenaBase
-            conexionServidor.Open()
-            intentosConexion = 0
-        Catch ex As Exception
-            MsgBox("2-" & ex.Message)
-            frmEditarConexion.ShowDialog()
-            reiniciarConfiguracion()
-            intentosConexion += 1
-            If intentosConexion < 3 Then
-                conectar()
-            Else
-                End
-            End If
-        End Try
+        ' Background workers also come here once the configuration is reset: one thread at a time
+        ' opens the shared connection.
+        SyncLock conexionServidor
+            Try
+                If conexionServidor.State = ConnectionState.Open Then conexionServidor.Close()
+                conexionServidor.ConnectionString = _cadenaBase
+                conexionServidor.Open()
+                intentosConexion = 0
+            Catch ex As Exception
+                MsgBox("2-" & ex.Message)
+                frmEditarConexion.ShowDialog()
+                reiniciarConfiguracion()
+                intentosConexion += 1
+                If intentosConexion < 3 Then
+                    conectar()
+                Else
+                    End
+                End If
+            End Try
+        End SyncLock
     End Sub
 
     Private Function abrirConexion(ByVal baseDatos As String) As MySqlConnection
         If Not _configuracionCargada Then
-            conectar()
-            If conexionServidor.State = ConnectionState.Open Then conexionServidor.Close()
+            SyncLock conexionServidor
+                conectar()
+                If conexionServidor.State = ConnectionState.Open Then conexionServidor.Close()
+            End SyncLock
         End If
 
         Dim conexionLocal As New MySqlConnection(cadenaConexion(baseDatos))
@@ -104,9 +110,10 @@ Module modConexionServer
         Catch ex As MySqlException
             conexionLocal.Dispose()
             reiniciarConfiguracion()
-            conectar()
-
-            If conexionServidor.State = ConnectionState.Open Then conexionServidor.Close()
+            SyncLock conexionServidor
+                conectar()
+                If conexionServidor.State = ConnectionState.Open Then conexionServidor.Close()
+            End SyncLock
 
             Dim conexionReintento As New MySqlConnection(cadenaConexion(baseDatos))
             conexionReintento.Open()
