@@ -106,10 +106,10 @@ Public Class frmEditarFacturaComercial
                     txtCcc5.Text = Mid(dt.Rows(0)("iban"), 17, 4)
                     txtCcc6.Text = Mid(dt.Rows(0)("iban"), 21, 4)
                 End If
-                ' The serie must be set before numeroFactura, because the number depends on it. A
-                ' number is assigned only when no saved invoice is loaded.
-                txtSerie.Text = dt.Rows(0)("serie")
+                ' The serie must be set before numeroFactura, because the number depends on it. The
+                ' agent's serie and a number are assigned only when no saved invoice is loaded.
                 If lbidfactura.Text = "" Then
+                    txtSerie.Text = dt.Rows(0)("serie")
                     numeroFactura()
                 End If
             Else

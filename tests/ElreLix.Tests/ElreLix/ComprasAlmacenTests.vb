@@ -345,6 +345,28 @@ Public Class ComprasAlmacenTests
         Llamar("modComerciales", "generarAutofactura", 2, 5)
         Assert.Equal("C1 C2", Tabla("SELECT GROUP_CONCAT(CONCAT(serie, numero) ORDER BY id SEPARATOR ' ') FROM rrhh_Comercialesfacturas").Rows(0)(0))
     End Sub
+    ' Una factura guardada de un comercial en la serie B, que no es la suya por defecto (C), abierta
+    ' desde el listado de facturas de comerciales, desbloqueada y cerrada, se guarda con su serie.
+    <Fact>
+    Public Sub FacturaDeComercialEnOtraSerieLaConservaAlGuardarse()
+        PruebasBd.Sql("INSERT INTO rrhh_comerciales (id, cif, nombre, serie) VALUES (5, '44444444A', 'Eva', 'C')")
+        PruebasBd.Sql("INSERT INTO rrhh_Comercialesfacturas (id, fecha, numero, serie, idComercial, base, total) VALUES (1, CURDATE(), 1, 'B', 5, 20, 20)")
+        PruebasBd.Sql("INSERT INTO rrhh_Comercialesfacturaspartidas (idfactura, concepto, cantidad, precio, subtotal, total) VALUES (1, 'Comisión', 1, 20, 20, 20)")
+        EnSta(Sub()
+                  Dim listado As New ElreLix.frmListadoFacturaComerciales
+                  Control(Of NumericUpDown)(listado, "udEjercicio").Value = Now.Year
+                  listado.Show()
+                  Llamar(listado, "cargarListado")
+                  Control(Of ListView)(listado, "lvListado").Items(0).Selected = True
+                  EnDialogo(Of ElreLix.frmEditarFacturaComercial)(Sub() Llamar(listado, "modificar"),
+                      Sub(f)
+                          Control(Of CheckBox)(f, "chBloqueo").Checked = False
+                          f.Close()
+                      End Sub)
+                  listado.Dispose()
+              End Sub)
+        Assert.Equal("B1", Tabla("SELECT CONCAT(serie, numero) FROM rrhh_Comercialesfacturas").Rows(0)(0))
+    End Sub
     ' Una compra nueva desde las compras de la pestaña Gastos (frmEditarCompraProductos) con una factura
     ' escaneada en el buzón del servicio web: el OCR halla al proveedor por su CIF, y la compra de dos
     ' materiales se guarda al cerrarla y sube el almacén.
