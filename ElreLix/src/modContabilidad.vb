@@ -102,7 +102,7 @@ Module modContabilidad
 
             End If
             If nuevaLinea Then
-                execSql("INSERT INTO cont_subcuentas_conceptos (idsubcuenta, concepto, prioridad) VALUES (" & idSubCuenta & ", '" & concepto & "', 1) ", bdEmpresaServer)
+                execSql("INSERT INTO cont_subcuentas_conceptos (idsubcuenta, concepto, prioridad) VALUES (" & idSubCuenta & ", @p0, 1) ", bdEmpresaServer, concepto)
             End If
         End If
     End Sub
@@ -251,9 +251,7 @@ Module modContabilidad
             nombreCuenta = tblcuentas.Rows(0).Item("grupo")
         End If
 
-        execSql("INSERT INTO cont_cuentas (descripcion, subgrupo, cuenta, grupo) VALUES ('" & concepto & "', '" & nombreGrupo & "', '" & subCuenta.Substring(0, 3) & "', '" & nombreCuenta & "')", bdEmpresaServer)
-
-        Dim cuenta As Integer = consultar("SELECT Max(Id) AS MaxDeId FROM cont_cuentas", bdEmpresaServer).Rows(0).Item("MaxDeId")
+        Dim cuenta As Integer = consultar("INSERT INTO cont_cuentas (descripcion, subgrupo, cuenta, grupo) VALUES (@p0, '" & nombreGrupo & "', '" & subCuenta.Substring(0, 3) & "', '" & nombreCuenta & "'); SELECT LAST_INSERT_ID() AS MaxDeId", bdEmpresaServer, concepto).Rows(0).Item("MaxDeId")
         Return cuenta
 
 
@@ -353,10 +351,9 @@ Module modContabilidad
             Dim concepto As String = ""
             '===========================Cabecera==================================
             If idasiento = 0 Then
-                execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, idsujeto, documento, idactividad) VALUES ('" & fecha & "', 'Fact. Expedida', " & idFactura & ", " & rstFactura.Rows(0).Item("idcliente") & ", '" & rstFactura.Rows(0).Item("numero") & rstFactura.Rows(0).Item("serie") & "', " & rstFactura.Rows(0).Item("idactividad") & ") ", bdEmpresaServer)
-                idasiento = consultar("SELECT Max(Id) AS MaxDeId FROM cont_asientos", bdEmpresaServer).Rows(0).Item("MaxDeId")
+                idasiento = consultar("INSERT INTO cont_asientos (fecha, origen, idorigen, idsujeto, documento, idactividad) VALUES ('" & fecha & "', 'Fact. Expedida', " & idFactura & ", " & rstFactura.Rows(0).Item("idcliente") & ", @p0, " & rstFactura.Rows(0).Item("idactividad") & "); SELECT LAST_INSERT_ID() AS MaxDeId", bdEmpresaServer, rstFactura.Rows(0).Item("numero") & rstFactura.Rows(0).Item("serie")).Rows(0).Item("MaxDeId")
             Else
-                execSql("UPDATE cont_asientos SET fecha='" & formatoFechaDb(rstFactura.Rows(0).Item("fecha")) & "', idsujeto=" & rstFactura.Rows(0).Item("idcliente") & ", documento='" & rstFactura.Rows(0).Item("numero") & rstFactura.Rows(0).Item("serie") & "', idactividad=" & rstFactura.Rows(0).Item("idactividad") & " WHERE id=" & idasiento & "", bdEmpresaServer)
+                execSql("UPDATE cont_asientos SET fecha='" & formatoFechaDb(rstFactura.Rows(0).Item("fecha")) & "', idsujeto=" & rstFactura.Rows(0).Item("idcliente") & ", documento=@p0, idactividad=" & rstFactura.Rows(0).Item("idactividad") & " WHERE id=" & idasiento & "", bdEmpresaServer, rstFactura.Rows(0).Item("numero") & rstFactura.Rows(0).Item("serie"))
                 execSql("DELETE FROM cont_apuntes WHERE idasiento=" & idasiento & "", bdEmpresaServer)
             End If
 
@@ -373,7 +370,7 @@ Module modContabilidad
             concepto = "Fact. Expedida nº " & rstFactura.Rows(0).Item("numero") & " " & rstFactura.Rows(0).Item("cliente")
             importe = formatoDecimalDb(rstFactura.Rows(0).Item("total"))
             subcuenta = idSubcuentaPorIdOrigen("430", rstFactura.Rows(0).Item("idcliente"), rstFactura.Rows(0).Item("cliente"))
-            execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & tipoOperacion & ", false, '" & formatoDecimalDb(basecalculo) & "', '" & formatoDecimalDb(iva) & "', '" & formatoDecimalDb(retencion) & "', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer)
+            execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', " & tipoOperacion & ", false, '" & formatoDecimalDb(basecalculo) & "', '" & formatoDecimalDb(iva) & "', '" & formatoDecimalDb(retencion) & "', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer, concepto)
             execSql("UPDATE cont_subcuentas SET revisado=False WHERE id=" & subcuenta & "", bdEmpresaServer)
 
             linea += 1
@@ -402,16 +399,16 @@ Module modContabilidad
                         tipoOperacion = 4
                     End If
                 End If
-                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & tipoOperacion & ", true, '" & basecalculo & "', '" & formatoDecimalDb(iva) & "', '" & retencion & "', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer)
+                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', " & tipoOperacion & ", true, '" & basecalculo & "', '" & formatoDecimalDb(iva) & "', '" & retencion & "', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer, concepto)
                 If rstFactura.Rows(i).Item("SumaDecuotaiva") <> 0 Then
                     '========================Cuenta Iva=====================
                     subcuenta = idSubcuentaPorIdOrigen("477", 0, "")
                     '------------------inserto registro-----------------
                     importe = formatoDecimalDb(-rstFactura.Rows(i).Item("SumaDecuotaiva"))
-                    execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & tipoOperacion & ", false, '" & basecalculo & "', '0', '0', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer)
+                    execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', " & tipoOperacion & ", false, '" & basecalculo & "', '0', '0', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer, concepto)
                     If rstFactura.Rows(i).Item("recargo") <> 0 Then
                         importe = formatoDecimalDb(-((rstFactura.Rows(i).Item("base_imp") * iva) / 100))
-                        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & tipoOperacion & ", false,  '0', '" & formatoDecimalDb(iva) & "', '0', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer)
+                        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', " & tipoOperacion & ", false,  '0', '" & formatoDecimalDb(iva) & "', '0', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer, concepto)
                     End If
 
                 End If
@@ -421,7 +418,7 @@ Module modContabilidad
                     '------------------inserto registro-----------------
                     importe = formatoDecimalDb(-rstFactura.Rows(i).Item("SumaDecuotaRetencion"))
                     modelos = ""
-                    execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & tipoOperacion & ", false,  '0',  '0', '" & retencion & "', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer)
+                    execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', " & tipoOperacion & ", false,  '0',  '0', '" & retencion & "', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer, concepto)
                 End If
                 linea += 1
             Next
@@ -470,8 +467,7 @@ Module modContabilidad
         Dim concepto As String = ""
         '===========================Cabecera==================================
         If idasiento = 0 Then
-            execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, documento, idactividad) VALUES ('" & fecha & "', 'Cobro recibo', " & idcobro & ", '', " & rstFactura.Rows(0).Item("idactividad") & ") ", bdEmpresaServer)
-            idasiento = consultar("SELECT Max(Id) AS MaxDeId FROM cont_asientos", bdEmpresaServer).Rows(0).Item("MaxDeId")
+            idasiento = consultar("INSERT INTO cont_asientos (fecha, origen, idorigen, documento, idactividad) VALUES ('" & fecha & "', 'Cobro recibo', " & idcobro & ", '', " & rstFactura.Rows(0).Item("idactividad") & "); SELECT LAST_INSERT_ID() AS MaxDeId", bdEmpresaServer).Rows(0).Item("MaxDeId")
         Else
             execSql("UPDATE cont_asientos SET fecha='" & formatoFechaDb(rstFactura.Rows(0).Item("fecha")) & "', documento='', idactividad=" & rstFactura.Rows(0).Item("idactividad") & " WHERE id=" & idasiento & "", bdEmpresaServer)
             execSql("DELETE FROM cont_apuntes WHERE idasiento=" & idasiento & "", bdEmpresaServer)
@@ -485,7 +481,7 @@ Module modContabilidad
         concepto = "COBRO N/FACTURA " & rstFactura.Rows(0).Item("numerofactura") & " " & rstFactura.Rows(0).Item("cliente")
         importe = formatoDecimalDb(-rstFactura.Rows(0).Item("importe"))
         subcuenta = idSubcuentaPorIdOrigen("430", rstFactura.Rows(0).Item("idcliente"), rstFactura.Rows(0).Item("cliente"))
-        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & linea & ") ", bdEmpresaServer)
+        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', " & linea & ") ", bdEmpresaServer, concepto)
 
         '============================================CAJA/BANCO==========================
 
@@ -497,7 +493,7 @@ Module modContabilidad
             subcuenta = idIban(rstFactura.Rows(0).Item("fuente"))
         End If
         importe = formatoDecimalDb(rstFactura.Rows(0).Item("importe"))
-        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & linea & ") ", bdEmpresaServer)
+        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', " & linea & ") ", bdEmpresaServer, concepto)
 
     End Sub
     Friend Sub facturaGastos(idFactura As Integer)
@@ -521,11 +517,10 @@ Module modContabilidad
             '===========================Cabecera==================================
             If idasiento = 0 Then
 
-                execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, idsujeto, documento, idactividad) VALUES ('" & fecha & "', 'Fact. Recibida', " & idFactura & ", " & rstFactura.Rows(0).Item("idproveedor") & ", '" & rstFactura.Rows(0).Item("numero") & "', " & rstFactura.Rows(0).Item("idactividad") & ") ", bdEmpresaServer)
-                idasiento = consultar("SELECT Max(Id) AS MaxDeId FROM cont_asientos", bdEmpresaServer).Rows(0).Item("MaxDeId")
+                idasiento = consultar("INSERT INTO cont_asientos (fecha, origen, idorigen, idsujeto, documento, idactividad) VALUES ('" & fecha & "', 'Fact. Recibida', " & idFactura & ", " & rstFactura.Rows(0).Item("idproveedor") & ", @p0, " & rstFactura.Rows(0).Item("idactividad") & "); SELECT LAST_INSERT_ID() AS MaxDeId", bdEmpresaServer, rstFactura.Rows(0).Item("numero").ToString).Rows(0).Item("MaxDeId")
 
             Else
-                execSql("UPDATE cont_asientos SET fecha='" & formatoFechaDb(rstFactura.Rows(0).Item("fecha")) & "', idsujeto=" & rstFactura.Rows(0).Item("idproveedor") & ", documento='" & rstFactura.Rows(0).Item("numero") & "', idactividad=" & rstFactura.Rows(0).Item("idactividad") & " WHERE id=" & idasiento & "", bdEmpresaServer)
+                execSql("UPDATE cont_asientos SET fecha='" & formatoFechaDb(rstFactura.Rows(0).Item("fecha")) & "', idsujeto=" & rstFactura.Rows(0).Item("idproveedor") & ", documento=@p0, idactividad=" & rstFactura.Rows(0).Item("idactividad") & " WHERE id=" & idasiento & "", bdEmpresaServer, rstFactura.Rows(0).Item("numero").ToString)
                 execSql("DELETE FROM cont_apuntes WHERE idasiento=" & idasiento & "", bdEmpresaServer)
             End If
 
@@ -549,7 +544,7 @@ Module modContabilidad
                     subcuenta = idSubcuentaPorIdOrigen("410", rstFactura.Rows(0).Item("idproveedor"), rstFactura.Rows(0).Item("proveedor"))
             End Select
 
-            execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', '" & tipoOperacion & "', false, '" & basecalculo & "', '" & iva & "', '" & retencion & "', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer)
+            execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', '" & tipoOperacion & "', false, '" & basecalculo & "', '" & iva & "', '" & retencion & "', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer, concepto)
             linea += 1
             For i As Integer = 0 To rstFactura.Rows.Count - 1
                 '========================Cuenta gastos=====================
@@ -567,18 +562,18 @@ Module modContabilidad
                     modelos = ""
                     tipoOperacion = 14
                 End If
-                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', '" & tipoOperacion & "', true, '" & basecalculo & "', '" & iva & "', '" & retencion & "', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer)
+                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', '" & tipoOperacion & "', true, '" & basecalculo & "', '" & iva & "', '" & retencion & "', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer, concepto)
 
                 '========================Cuenta Iva=====================
                 If rstFactura.Rows(i).Item("tipoiva") <> 0 Then
                     subcuenta = idSubcuentaPorIdOrigen("472", 0, "")
                     '------------------inserto registro-----------------
                     importe = formatoDecimalDb((rstFactura.Rows(i).Item("base") * rstFactura.Rows(i).Item("tipoiva")) / 100)
-                    execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', '" & tipoOperacion & "', false, '" & basecalculo & "', '0', '0', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer)
+                    execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', '" & tipoOperacion & "', false, '" & basecalculo & "', '0', '0', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer, concepto)
                     If rstFactura.Rows(i).Item("tipore") <> 0 Then
                         Dim recargo As Double = rstFactura.Rows(i).Item("tipore")
                         importe = formatoDecimalDb((rstFactura.Rows(i).Item("base") * recargo) / 100)
-                        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', '" & tipoOperacion & "', false, '0', '" & iva & "', '0', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer)
+                        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', '" & tipoOperacion & "', false, '0', '" & iva & "', '0', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer, concepto)
                     End If
                 End If
                 If rstFactura.Rows(i).Item("tiporet") <> 0 Then
@@ -587,7 +582,7 @@ Module modContabilidad
                     subcuenta = idSubcuentaPorIdOrigen("4751", 0, "")
                     '------------------inserto registro-----------------
                     importe = formatoDecimalDb(-((rstFactura.Rows(i).Item("base") * rstFactura.Rows(i).Item("tiporet")) / 100))
-                    execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', '" & tipoOperacion & "', false, '0',  '0', '" & retencion & "', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer)
+                    execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, idtipooperacion, basecalculo, iva, re, ret, modelos, linea, idinmobilizado) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', '" & tipoOperacion & "', false, '0',  '0', '" & retencion & "', '" & modelos & "', " & linea & ", 0) ", bdEmpresaServer, concepto)
                 End If
                 linea += 1
             Next
@@ -613,8 +608,7 @@ Module modContabilidad
         Dim concepto As String = ""
         '===========================Cabecera==================================
         If idasiento = 0 Then
-            execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, documento, idactividad) VALUES ('" & fecha & "', 'Pago recibo', " & idpago & ", '', " & rstFactura.Rows(0).Item("idactividad") & ") ", bdEmpresaServer)
-            idasiento = consultar("SELECT Max(Id) AS MaxDeId FROM cont_asientos", bdEmpresaServer).Rows(0).Item("MaxDeId")
+            idasiento = consultar("INSERT INTO cont_asientos (fecha, origen, idorigen, documento, idactividad) VALUES ('" & fecha & "', 'Pago recibo', " & idpago & ", '', " & rstFactura.Rows(0).Item("idactividad") & "); SELECT LAST_INSERT_ID() AS MaxDeId", bdEmpresaServer).Rows(0).Item("MaxDeId")
         Else
             execSql("UPDATE cont_asientos SET fecha='" & formatoFechaDb(rstFactura.Rows(0).Item("fecha")) & "', documento='', idactividad=" & rstFactura.Rows(0).Item("idactividad") & " WHERE id=" & idasiento & "", bdEmpresaServer)
             execSql("DELETE FROM cont_apuntes WHERE idasiento=" & idasiento & "", bdEmpresaServer)
@@ -634,7 +628,7 @@ Module modContabilidad
             Case 620 To 629
                 subcuenta = idSubcuentaPorIdOrigen("410", rstFactura.Rows(0).Item("idproveedor"), rstFactura.Rows(0).Item("proveedor"))
         End Select
-        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & linea & ") ", bdEmpresaServer)
+        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', " & linea & ") ", bdEmpresaServer, concepto)
 
 
         '============================================CAJA/BANCO==========================
@@ -647,7 +641,7 @@ Module modContabilidad
             subcuenta = idIban(rstFactura.Rows(0).Item("fuente"))
         End If
         importe = formatoDecimalDb(-rstFactura.Rows(0).Item("importe"))
-        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & linea & ") ", bdEmpresaServer)
+        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', " & linea & ") ", bdEmpresaServer, concepto)
 
     End Sub
     Friend Function buscarSubcuentaNeo(subcuent As String) As SubCuenta
@@ -699,8 +693,7 @@ Module modContabilidad
         Dim concepto As String = ""
         '===========================Cabecera==================================
         If idasiento = 0 Then
-            execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, documento, idactividad) VALUES ('" & fecha & "', 'Pago nomina', " & idpago & ", '', " & rstFactura.Rows(0).Item("idactividad") & ") ", bdEmpresaServer)
-            idasiento = consultar("SELECT Max(Id) AS MaxDeId FROM cont_asientos", bdEmpresaServer).Rows(0).Item("MaxDeId")
+            idasiento = consultar("INSERT INTO cont_asientos (fecha, origen, idorigen, documento, idactividad) VALUES ('" & fecha & "', 'Pago nomina', " & idpago & ", '', " & rstFactura.Rows(0).Item("idactividad") & "); SELECT LAST_INSERT_ID() AS MaxDeId", bdEmpresaServer).Rows(0).Item("MaxDeId")
         Else
             execSql("UPDATE cont_asientos SET fecha='" & formatoFechaDb(rstFactura.Rows(0).Item("fecha")) & "', documento='', idactividad=" & rstFactura.Rows(0).Item("idactividad") & " WHERE id=" & idasiento & "", bdEmpresaServer)
             execSql("DELETE FROM cont_apuntes WHERE idasiento=" & idasiento & "", bdEmpresaServer)
@@ -714,7 +707,7 @@ Module modContabilidad
         concepto = "PAGO NOMINA " & rstFactura.Rows(0).Item("personal")
         importe = formatoDecimalDb(rstFactura.Rows(0).Item("importe"))
         subcuenta = idSubcuentaPorIdOrigen("465", rstFactura.Rows(0).Item("idobrero"), rstFactura.Rows(0).Item("personal"))
-        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & linea & ") ", bdEmpresaServer)
+        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', " & linea & ") ", bdEmpresaServer, concepto)
 
 
         '============================================CAJA/BANCO==========================
@@ -727,7 +720,7 @@ Module modContabilidad
             subcuenta = idIban(rstFactura.Rows(0).Item("fuente"))
         End If
         importe = formatoDecimalDb(-rstFactura.Rows(0).Item("importe"))
-        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & linea & ") ", bdEmpresaServer)
+        execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', " & linea & ") ", bdEmpresaServer, concepto)
 
     End Sub
     Friend Sub nomina(idNomina As Integer)
@@ -748,8 +741,7 @@ Module modContabilidad
             '===========================Cabecera==================================
             If idasiento = 0 Then
 
-                execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, idsujeto, documento, idactividad) VALUES ('" & fecha & "', 'Nomina', " & idNomina & ", " & rstFactura.Rows(0).Item("idobrero") & " , '', " & rstFactura.Rows(0).Item("idactividad") & ") ", bdEmpresaServer)
-                idasiento = consultar("SELECT Max(Id) AS MaxDeId FROM cont_asientos", bdEmpresaServer).Rows(0).Item("MaxDeId")
+                idasiento = consultar("INSERT INTO cont_asientos (fecha, origen, idorigen, idsujeto, documento, idactividad) VALUES ('" & fecha & "', 'Nomina', " & idNomina & ", " & rstFactura.Rows(0).Item("idobrero") & " , '', " & rstFactura.Rows(0).Item("idactividad") & "); SELECT LAST_INSERT_ID() AS MaxDeId", bdEmpresaServer).Rows(0).Item("MaxDeId")
 
             Else
                 execSql("UPDATE cont_asientos SET fecha='" & formatoFechaDb(rstFactura.Rows(0).Item("fecha")) & "', idsujeto=" & rstFactura.Rows(0).Item("idobrero") & ", documento='', idactividad=" & rstFactura.Rows(0).Item("idactividad") & " WHERE id=" & idasiento & "", bdEmpresaServer)
@@ -765,7 +757,7 @@ Module modContabilidad
                 concepto = "LIQUIDO/" & rstFactura.Rows(0).Item("personal")
                 importe = formatoDecimalDb(-rstFactura.Rows(0).Item("liquidoPercibir"))
                 subcuenta = idSubcuentaPorIdOrigen("465", rstFactura.Rows(0).Item("idobrero"), rstFactura.Rows(0).Item("personal"))
-                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, modelos, linea) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', '', " & linea & ") ", bdEmpresaServer)
+                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, modelos, linea) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', '', " & linea & ") ", bdEmpresaServer, concepto)
             End If
 
             '============================================Hacienda neto==========================
@@ -773,7 +765,7 @@ Module modContabilidad
                 concepto = "IRPF/" & rstFactura.Rows(0).Item("personal")
                 importe = formatoDecimalDb(-rstFactura.Rows(0).Item("tributacionIrpf"))
                 subcuenta = idSubcuentaPorIdOrigen("4751", 0, "")
-                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, modelos, linea) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', '111,190', " & linea & ") ", bdEmpresaServer)
+                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, modelos, linea) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', '111,190', " & linea & ") ", bdEmpresaServer, concepto)
             End If
 
 
@@ -782,21 +774,21 @@ Module modContabilidad
                 concepto = "TC1/" & rstFactura.Rows(0).Item("personal")
                 importe = formatoDecimalDb(-rstFactura.Rows(0).Item("totalTc1"))
                 subcuenta = idSubcuentaPorIdOrigen("476", 0, "")
-                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, modelos, linea) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', '', " & linea & ") ", bdEmpresaServer)
+                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, modelos, linea) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', '', " & linea & ") ", bdEmpresaServer, concepto)
 
             End If
 
             concepto = "DEVENGADO/" & rstFactura.Rows(0).Item("personal")
             importe = formatoDecimalDb(rstFactura.Rows(0).Item("totalDevengado"))
             subcuenta = idSubcuentaPorIdOrigen("640", rstFactura.Rows(0).Item("idobrero"), rstFactura.Rows(0).Item("personal"))
-            execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, modelos, linea) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', '111,190', " & linea & ") ", bdEmpresaServer)
+            execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, modelos, linea) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', '111,190', " & linea & ") ", bdEmpresaServer, concepto)
 
 
             If rstFactura.Rows(0).Item("seguridadSocialEmpresa") Then
                 concepto = "SEG. SOC. EMPRESA/" & rstFactura.Rows(0).Item("personal")
                 importe = formatoDecimalDb(rstFactura.Rows(0).Item("seguridadSocialEmpresa"))
                 subcuenta = idSubcuentaPorIdOrigen("642", 0, "")
-                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", '" & concepto & "', '" & importe & "', " & linea & ") ", bdEmpresaServer)
+                execSql("INSERT INTO cont_apuntes (idasiento, idsubcuenta, concepto, importe, linea) VALUES (" & idasiento & ", " & subcuenta & ", @p0, '" & importe & "', " & linea & ") ", bdEmpresaServer, concepto)
             End If
         End If
     End Sub
@@ -912,8 +904,7 @@ Module modContabilidad
                 Case "400"
                     origen = "proveedor"
             End Select
-            execSql("INSERT INTO cont_subcuentas (idcuenta, subcuenta, concepto, origen, idorigen) VALUES (" & idcuenta & ", '" & subCuenta1 & "', '" & textoSql(concepto) & "', '" & origen & "', " & idOrigen & ")", bdEmpresaServer)
-            Return consultar("SELECT Max(Id) AS MaxDeId FROM cont_subcuentas", bdEmpresaServer).Rows(0).Item("MaxDeId")
+            Return consultar("INSERT INTO cont_subcuentas (idcuenta, subcuenta, concepto, origen, idorigen) VALUES (" & idcuenta & ", '" & subCuenta1 & "', '" & textoSql(concepto) & "', '" & origen & "', " & idOrigen & "); SELECT LAST_INSERT_ID() AS MaxDeId", bdEmpresaServer).Rows(0).Item("MaxDeId")
         End If
     End Function
     Private Function textoSql(valor As String) As String
@@ -946,8 +937,7 @@ Module modContabilidad
                 idcuentaBanco = codigo1.Rows(0).Item("id")
             End If
 
-            execSql("INSERT INTO cont_subcuentas (idcuenta, subcuenta, concepto, origen, idorigen) VALUES (" & idcuenta & ", '" & codigoSubcuenta & "', '" & fuente & "', 'cuenta corriente', " & idcuentaBanco & ")", bdEmpresaServer)
-            iddevolver = consultar("SELECT Max(id) AS MaxDeid FROM cont_subcuentas", bdEmpresaServer).Rows(0).Item(0)
+            iddevolver = consultar("INSERT INTO cont_subcuentas (idcuenta, subcuenta, concepto, origen, idorigen) VALUES (" & idcuenta & ", '" & codigoSubcuenta & "', '" & fuente & "', 'cuenta corriente', " & idcuentaBanco & "); SELECT LAST_INSERT_ID() AS MaxDeid", bdEmpresaServer).Rows(0).Item(0)
         End If
         Return iddevolver
     End Function
@@ -1006,7 +996,7 @@ Module modContabilidad
         Dim retornar As Integer = 0
         Dim desde = formatoFechaDb(fecha.AddMonths(-9))
         Dim hasta = formatoFechaDb(fecha)
-        Dim tbl As DataTable = consultar("SELECT * FROM cont_asientos WHERE origen='" & tipoDocumento & "' and idsujeto=" & idsujeto & " and documento='" & numero & "' And fecha BETWEEN '" & desde & "' AND '" & hasta & "'", bdEmpresaServer)
+        Dim tbl As DataTable = consultar("SELECT * FROM cont_asientos WHERE origen=@p0 and idsujeto=" & idsujeto & " and documento=@p1 And fecha BETWEEN '" & desde & "' AND '" & hasta & "'", bdEmpresaServer, tipoDocumento, numero)
         If tbl.Rows.Count > 0 Then
             MsgBox("Ya existe un movimiento el " & tbl.Rows(0).Item("fecha") & " con el numero " & numero, vbInformation, "Aviso")
             retornar = tbl.Rows(0).Item("id")
@@ -1078,16 +1068,14 @@ Module modContabilidad
             Case "Fact. Recibida"
                 Dim tbl As DataTable = consultar("SELECT * FROM gast_proveedores WHERE cif='" & textoSql(cif) & "'", bdEmpresaServer)
                 If tbl.Rows.Count = 0 Then
-                    execSql("INSERT INTO gast_proveedores (nombrecomercial, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, Provincia, Pais, cif, telefono, telefono2, fax, email, recargo, formapago, numpagos, pago1, pago2, pago3, pago4, iban)VALUES ('" & textoSql(nombrecomercial) & "','" & textoSql(nombre) & "', '" & textoSql(apellido1) & "', '" & textoSql(apellido2) & "',  '" & textoSql(via) & "', '" & textoSql(direccion) & "', '" & textoSql(numero) & "', '" & textoSql(escalera) & "', '" & textoSql(piso) & "', '" & textoSql(puerta) & "', '" & textoSql(codigopostal) & "', '" & textoSql(poblacion) & "', '" & textoSql(Provincia) & "', '" & textoSql(Pais) & "', '" & textoSql(cif) & "', '" & textoSql(telefono) & "', '" & textoSql(telefono2) & "', '" & textoSql(fax) & "','" & textoSql(email) & "', " & recargo & ", '" & textoSql(formapago) & "','" & numpagos & "', '" & textoSql(pago1) & "', '" & textoSql(pago2) & "', '" & textoSql(pago3) & "', '" & textoSql(pago4) & "', '" & textoSql(iban) & "')", bdEmpresaServer)
-                    idSujeto = consultar("SELECT Max(gast_proveedores.id) AS MaxDeid FROM gast_proveedores", bdEmpresaServer).Rows(0).Item("MaxDeid")
+                    idSujeto = consultar("INSERT INTO gast_proveedores (nombrecomercial, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, Provincia, Pais, cif, telefono, telefono2, fax, email, recargo, formapago, numpagos, pago1, pago2, pago3, pago4, iban)VALUES ('" & textoSql(nombrecomercial) & "','" & textoSql(nombre) & "', '" & textoSql(apellido1) & "', '" & textoSql(apellido2) & "',  '" & textoSql(via) & "', '" & textoSql(direccion) & "', '" & textoSql(numero) & "', '" & textoSql(escalera) & "', '" & textoSql(piso) & "', '" & textoSql(puerta) & "', '" & textoSql(codigopostal) & "', '" & textoSql(poblacion) & "', '" & textoSql(Provincia) & "', '" & textoSql(Pais) & "', '" & textoSql(cif) & "', '" & textoSql(telefono) & "', '" & textoSql(telefono2) & "', '" & textoSql(fax) & "','" & textoSql(email) & "', " & recargo & ", '" & textoSql(formapago) & "','" & numpagos & "', '" & textoSql(pago1) & "', '" & textoSql(pago2) & "', '" & textoSql(pago3) & "', '" & textoSql(pago4) & "', '" & textoSql(iban) & "'); SELECT LAST_INSERT_ID() AS MaxDeid", bdEmpresaServer).Rows(0).Item("MaxDeid")
                 Else
                     idSujeto = tbl.Rows(0).Item("id")
                 End If
             Case "Fact. Expedida"
                 Dim tbl As DataTable = consultar("SELECT * FROM ing_clientes WHERE cif='" & textoSql(cif) & "'", bdEmpresaServer)
                 If tbl.Rows.Count = 0 Then
-                    execSql("INSERT INTO ing_clientes (nombrecomercial, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, Provincia, Pais, cif, telefono, telefono2, fax, email, recargo, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa)VALUES ('" & textoSql(nombrecomercial) & "', '" & textoSql(nombre) & "', '" & textoSql(apellido1) & "',  '" & textoSql(apellido2) & "', '" & textoSql(via) & "', '" & textoSql(direccion) & "', '" & textoSql(numero) & "', '" & textoSql(escalera) & "', '" & textoSql(piso) & "', '" & textoSql(puerta) & "', '" & textoSql(codigopostal) & "', '" & textoSql(poblacion) & "', '" & textoSql(Provincia) & "', '" & textoSql(Pais) & "', '" & textoSql(cif) & "', '" & textoSql(telefono) & "', '" & textoSql(telefono2) & "', '" & textoSql(fax) & "','" & textoSql(email) & "', " & recargo & ", '" & textoSql(formapago) & "','" & numpagos & "', '" & textoSql(pago1) & "', '" & textoSql(pago2) & "', '" & textoSql(pago3) & "', '" & textoSql(pago4) & "', '" & textoSql(iban) & "', " & imprimircuentaempresa & ")", bdEmpresaServer)
-                    idSujeto = consultar("SELECT Max(ing_clientes.id) AS MaxDeid FROM ing_clientes", bdEmpresaServer).Rows(0).Item("MaxDeid")
+                    idSujeto = consultar("INSERT INTO ing_clientes (nombrecomercial, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, Provincia, Pais, cif, telefono, telefono2, fax, email, recargo, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa)VALUES ('" & textoSql(nombrecomercial) & "', '" & textoSql(nombre) & "', '" & textoSql(apellido1) & "',  '" & textoSql(apellido2) & "', '" & textoSql(via) & "', '" & textoSql(direccion) & "', '" & textoSql(numero) & "', '" & textoSql(escalera) & "', '" & textoSql(piso) & "', '" & textoSql(puerta) & "', '" & textoSql(codigopostal) & "', '" & textoSql(poblacion) & "', '" & textoSql(Provincia) & "', '" & textoSql(Pais) & "', '" & textoSql(cif) & "', '" & textoSql(telefono) & "', '" & textoSql(telefono2) & "', '" & textoSql(fax) & "','" & textoSql(email) & "', " & recargo & ", '" & textoSql(formapago) & "','" & numpagos & "', '" & textoSql(pago1) & "', '" & textoSql(pago2) & "', '" & textoSql(pago3) & "', '" & textoSql(pago4) & "', '" & textoSql(iban) & "', " & imprimircuentaempresa & "); SELECT LAST_INSERT_ID() AS MaxDeid", bdEmpresaServer).Rows(0).Item("MaxDeid")
                     execSql("INSERT INTO ing_clientes_locales (idcliente, nombrecomercial, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, Provincia, Pais, telefono, telefono2, fax, email)VALUES (" & idSujeto & ", '" & textoSql(nombrecomercial) & "', '" & textoSql(via) & "', '" & textoSql(direccion) & "', '" & textoSql(numero) & "', '" & textoSql(escalera) & "', '" & textoSql(piso) & "', '" & textoSql(puerta) & "', '" & textoSql(codigopostal) & "', '" & textoSql(poblacion) & "', '" & textoSql(Provincia) & "', '" & textoSql(Pais) & "', '" & textoSql(telefono) & "', '" & textoSql(telefono2) & "', '" & textoSql(fax) & "','" & textoSql(email) & "')", bdEmpresaServer)
                 Else
                     idSujeto = tbl.Rows(0).Item("id")
@@ -1106,8 +1094,7 @@ Module modContabilidad
 
         Dim tbl As DataTable = consultar("SELECT * FROM cont_subcuentas WHERE subcuenta='" & subcuenta & "'", bdEmpresaServer)
         If tbl.Rows.Count = 0 Then
-            execSql("INSERT INTO cont_subcuentas (idcuenta, subcuenta, concepto, origen, idorigen, contrapartida, idtipooperacion, tipoiva, recargo, tiporetencion, modelos) VALUES (" & idcuenta & ", '" & subcuenta & "', '" & concepto & "', '" & origen & "', " & idorigen & ", '" & contrapartida & "', " & idtipooperacion & ", '" & ivaLetra & "', " & recargo & ", '" & retencionLetra & "', '" & modelos & "')", bdEmpresaServer)
-            idsubcuenta = consultar("SELECT Max(cont_subcuentas.id) AS MaxDeid FROM cont_subcuentas", bdEmpresaServer).Rows(0).Item("MaxDeid")
+            idsubcuenta = consultar("INSERT INTO cont_subcuentas (idcuenta, subcuenta, concepto, origen, idorigen, contrapartida, idtipooperacion, tipoiva, recargo, tiporetencion, modelos) VALUES (" & idcuenta & ", '" & subcuenta & "', @p0, '" & origen & "', " & idorigen & ", '" & contrapartida & "', " & idtipooperacion & ", '" & ivaLetra & "', " & recargo & ", '" & retencionLetra & "', '" & modelos & "'); SELECT LAST_INSERT_ID() AS MaxDeid", bdEmpresaServer, concepto).Rows(0).Item("MaxDeid")
         Else
             idsubcuenta = tbl.Rows(0).Item("id")
         End If
@@ -1342,15 +1329,14 @@ Module modContabilidad
 
         '=======================================Asiento=================================
         Dim idasiento As Integer
-        execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, registro) VALUES ( '" & fecha & "', '', 0, " & idActividad & ", '" & formatoFechaHoraDb(Date.Now) & "') ", bdEmpresaServer)
-        idasiento = consultar("SELECT Max(cont_asientos.id) AS MaxDeid FROM cont_asientos", bdEmpresaServer).Rows(0).Item("MaxDeid")
+        idasiento = consultar("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, registro) VALUES ( '" & fecha & "', '', 0, " & idActividad & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS MaxDeid", bdEmpresaServer).Rows(0).Item("MaxDeid")
         '=======================================Apunte subcuenta=================================
 
-        execSql("INSERT INTO cont_apuntes ( idasiento, idsubcuenta,  concepto, importe, idcontejo) VALUES (" & idasiento & ", " & idsubcuenta & ",  '" & concepto & "', '" & formatoDecimalDb(-importe) & "', " & idapunte & ") ", bdEmpresaServer)
+        execSql("INSERT INTO cont_apuntes ( idasiento, idsubcuenta,  concepto, importe, idcontejo) VALUES (" & idasiento & ", " & idsubcuenta & ",  @p0, '" & formatoDecimalDb(-importe) & "', " & idapunte & ") ", bdEmpresaServer, concepto)
 
         '=======================================Apunte cuenta banco=================================
 
-        execSql("INSERT INTO cont_apuntes ( idasiento, idsubcuenta,  concepto, importe) VALUES (" & idasiento & ", " & idsubcuentaBanco & ",  '" & concepto & "', '" & formatoDecimalDb(importe) & "') ", bdEmpresaServer)
+        execSql("INSERT INTO cont_apuntes ( idasiento, idsubcuenta,  concepto, importe) VALUES (" & idasiento & ", " & idsubcuentaBanco & ",  @p0, '" & formatoDecimalDb(importe) & "') ", bdEmpresaServer, concepto)
         execSql("UPDATE cont_apuntes SET idcontejo=" & idapunte & ", incidencia='' WHERE id=" & idapunte & "", bdEmpresaServer)
     End Sub
     Friend Sub importarXmlRemesa(lvAsiento As ListView, ruta As String)

@@ -263,6 +263,8 @@ Public Class ContabilidadTests
                                                                Llamar(a, "txtCuenta_LostFocus", Nothing, EventArgs.Empty)
                                                                Miembro(a, "txtTotal").Text = factura(2)
                                                                Llamar(a, "txtTotal_LostFocus", Nothing, EventArgs.Empty)
+                                                               Miembro(a, "txtNumero").Text = "R'1"
+                                                               Llamar(a, "txtNumero_LostFocus", Nothing, EventArgs.Empty)
                                                                ' Mono deshabilita el formulario incrustado al abrirse el diálogo: Aceptar por su manejador.
                                                                Llamar(a, "btnAceptar_Click", Nothing, EventArgs.Empty)
                                                            End Sub, fallos)
@@ -790,5 +792,49 @@ Public Class ContabilidadTests
                   End Using
               End Sub)
         Assert.Equal(1, filas)
+    End Sub
+
+    ' Contabilizar facturas emitidas: la factura 7A de «Cal d'Anna» se contabiliza con sus tres
+    ' apuntes, que cuadran y llevan su nombre en el concepto.
+    <Fact>
+    Public Sub FacturaEmitidaDeUnClienteConApostrofoSeContabiliza()
+        Preparar("contabilizar", 1860, "UPDATE ing_clientes SET nombre='Cal d''Anna' WHERE id=2",
+                 "INSERT INTO ing_facturas (id, fecha, numero, serie, idcliente, idactividad, total) VALUES (1, '2026-03-02', 7, 'A', 2, 1860, 121)",
+                 "INSERT INTO ing_facturaspartidas (idfactura, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, 100, 21, 21, 0, 0)")
+        EnSta(Sub()
+                  Dim frm = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmContabilizarFactura")), Form)
+                  frm.Show()
+                  Llamar(frm, "cargarListado")
+                  DirectCast(Miembro(frm, "lvListado"), ListView).Items(0).Checked = True
+                  Dim hecho = False
+                  AddHandler DirectCast(Miembro(frm, "bgwContabilizar"), System.ComponentModel.BackgroundWorker).RunWorkerCompleted, Sub() hecho = True
+                  SinAvisos(Sub()
+                                DirectCast(Miembro(frm, "btnContabilizar"), Button).PerformClick()
+                                While Not hecho
+                                    Application.DoEvents()
+                                End While
+                            End Sub)
+                  If Not frm.IsDisposed Then frm.Dispose()
+              End Sub)
+        Dim apuntes = Consulta("SELECT a.documento, COUNT(*) n, SUM(p.importe) saldo, GROUP_CONCAT(DISTINCT TRIM(p.concepto)) concepto FROM cont_asientos a JOIN cont_apuntes p ON p.idasiento=a.id GROUP BY a.id").Rows.Cast(Of DataRow)
+        Assert.Equal({"7A|3|0|Fact. Expedida nº 7 Cal d'Anna"}, apuntes.Select(Function(r) r("documento") & "|" & r("n") & "|" & CDec(r("saldo")).ToString("0") & "|" & r("concepto")))
+    End Sub
+
+    ' Editor de asientos: el concepto de un apunte («Comida en Cal d'Anna») queda entre los
+    ' conceptos recordados de su subcuenta.
+    <Fact>
+    Public Sub ApunteRecuerdaElConceptoDeSuSubcuenta()
+        Preparar("conceptos", 1861, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '62900000', 'Otros servicios')")
+        EnSta(Sub()
+                  Using a = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmAsientosApuntes")), Form)
+                      Llamar(a, "btnAñadirPartida_Click", Nothing, EventArgs.Empty)
+                      Miembro(a, "txtSubcuenta").Text = "629"
+                      Llamar(a, "cargarSubCuenta")
+                      Miembro(a, "txtConcepto").Text = "Comida en Cal d'Anna"
+                      Miembro(a, "txtDebe").Text = "50"
+                      SinAvisos(Sub() Llamar(a, "btnAceptarPartida_Click", Nothing, EventArgs.Empty))
+                  End Using
+              End Sub)
+        Assert.Equal({"1|Comida en Cal d'Anna"}, Consulta("SELECT idsubcuenta, concepto FROM cont_subcuentas_conceptos").Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & r(1)))
     End Sub
 End Class
