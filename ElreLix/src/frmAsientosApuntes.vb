@@ -1001,8 +1001,8 @@ Comenzar:
 
 #Region "IMPORTACIONES"
     ''' <summary>
-    ''' Reports ticks 1 to tiempoEsperaImportacion and checks for cancellation on each one. A wait
-    ''' of 0 completes at once.
+    ''' Reports ticks 1 to tiempoEsperaImportacion, checks for cancellation on each one and then
+    ''' sleeps tiempoDormirImportacion ms. A wait of 0 completes at once.
     ''' </summary>
     Private Sub bwImportacion_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles bwImportacion.DoWork
         If tiempoEsperaImportacion <> 0 Then
@@ -1012,6 +1012,7 @@ Comenzar:
                     e.Cancel = True
                     Exit Sub
                 End If
+                System.Threading.Thread.Sleep(tiempoDormirImportacion)
             Next
         End If
     End Sub

@@ -837,4 +837,35 @@ Public Class ContabilidadTests
               End Sub)
         Assert.Equal({"1|Comida en Cal d'Anna"}, Consulta("SELECT idsubcuenta, concepto FROM cont_subcuentas_conceptos").Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & r(1)))
     End Sub
+
+    ' Cierre del ejercicio desde el editor de asientos: la regularización de 2026 espera su cuenta
+    ' atrás y, pausada en ella, no se guarda; sus dos líneas quedan en pantalla para editarlas.
+    <Fact>
+    Public Sub RegularizacionPausadaEnSuCuentaAtrasNoSeGuarda()
+        Preparar("regularizacion", 1862, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57000000', 'Caja'), (2, '70000000', 'Ventas')",
+                 "INSERT INTO cont_asientos (id, fecha, origen) VALUES (1, '2026-03-01', 'Apunte')",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Venta', 100, 1), (1, 1, 'Venta', -100, 2)")
+        Dim lineas = -1
+        EnSta(Sub()
+                  Miembro(Forms("frmPrincipal"), "lbId").Text = "1862"
+                  Dim editor = DirectCast(Forms("frmEditarAsiento"), Form)
+                  editor.GetType().GetField("ejercicio", TODO).SetValue(editor, 2026)
+                  editor.Show()
+                  Llamar(editor, "cargarActividades", 1862)
+                  Llamar(editor, "CierreEjercicioToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                  Dim a = DirectCast(Miembro(editor, "PnAsiento"), Panel).Controls(0)
+                  Dim reloj = Diagnostics.Stopwatch.StartNew()
+                  While reloj.ElapsedMilliseconds < 300
+                      Application.DoEvents()
+                  End While
+                  Llamar(a, "btnPausarImportacion_Click", Nothing, EventArgs.Empty)
+                  While DirectCast(Miembro(a, "bwImportacion"), System.ComponentModel.BackgroundWorker).IsBusy
+                      Application.DoEvents()
+                  End While
+                  Application.DoEvents()
+                  lineas = DirectCast(Miembro(a, "lvAsiento"), ListView).Items.Count
+                  editor.Close()
+              End Sub)
+        Assert.Equal({2, 1}, {lineas, CInt(Consulta("SELECT COUNT(*) FROM cont_asientos").Rows(0)(0))})
+    End Sub
 End Class
