@@ -263,6 +263,8 @@ Public Class ContabilidadTests
                                                                Llamar(a, "txtCuenta_LostFocus", Nothing, EventArgs.Empty)
                                                                Miembro(a, "txtTotal").Text = factura(2)
                                                                Llamar(a, "txtTotal_LostFocus", Nothing, EventArgs.Empty)
+                                                               Miembro(a, "txtNumero").Text = "R'1"
+                                                               Llamar(a, "txtNumero_LostFocus", Nothing, EventArgs.Empty)
                                                                ' Mono deshabilita el formulario incrustado al abrirse el diálogo: Aceptar por su manejador.
                                                                Llamar(a, "btnAceptar_Click", Nothing, EventArgs.Empty)
                                                            End Sub, fallos)
@@ -790,5 +792,80 @@ Public Class ContabilidadTests
                   End Using
               End Sub)
         Assert.Equal(1, filas)
+    End Sub
+
+    ' Contabilizar facturas emitidas: la factura 7A de «Cal d'Anna» se contabiliza con sus tres
+    ' apuntes, que cuadran y llevan su nombre en el concepto.
+    <Fact>
+    Public Sub FacturaEmitidaDeUnClienteConApostrofoSeContabiliza()
+        Preparar("contabilizar", 1860, "UPDATE ing_clientes SET nombre='Cal d''Anna' WHERE id=2",
+                 "INSERT INTO ing_facturas (id, fecha, numero, serie, idcliente, idactividad, total) VALUES (1, '2026-03-02', 7, 'A', 2, 1860, 121)",
+                 "INSERT INTO ing_facturaspartidas (idfactura, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, 100, 21, 21, 0, 0)")
+        EnSta(Sub()
+                  Dim frm = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmContabilizarFactura")), Form)
+                  frm.Show()
+                  Llamar(frm, "cargarListado")
+                  DirectCast(Miembro(frm, "lvListado"), ListView).Items(0).Checked = True
+                  Dim hecho = False
+                  AddHandler DirectCast(Miembro(frm, "bgwContabilizar"), System.ComponentModel.BackgroundWorker).RunWorkerCompleted, Sub() hecho = True
+                  SinAvisos(Sub()
+                                DirectCast(Miembro(frm, "btnContabilizar"), Button).PerformClick()
+                                While Not hecho
+                                    Application.DoEvents()
+                                End While
+                            End Sub)
+                  If Not frm.IsDisposed Then frm.Dispose()
+              End Sub)
+        Dim apuntes = Consulta("SELECT a.documento, COUNT(*) n, SUM(p.importe) saldo, GROUP_CONCAT(DISTINCT TRIM(p.concepto)) concepto FROM cont_asientos a JOIN cont_apuntes p ON p.idasiento=a.id GROUP BY a.id").Rows.Cast(Of DataRow)
+        Assert.Equal({"7A|3|0|Fact. Expedida nº 7 Cal d'Anna"}, apuntes.Select(Function(r) r("documento") & "|" & r("n") & "|" & CDec(r("saldo")).ToString("0") & "|" & r("concepto")))
+    End Sub
+
+    ' Editor de asientos: el concepto de un apunte («Comida en Cal d'Anna») queda entre los
+    ' conceptos recordados de su subcuenta.
+    <Fact>
+    Public Sub ApunteRecuerdaElConceptoDeSuSubcuenta()
+        Preparar("conceptos", 1861, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '62900000', 'Otros servicios')")
+        EnSta(Sub()
+                  Using a = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmAsientosApuntes")), Form)
+                      Llamar(a, "btnAñadirPartida_Click", Nothing, EventArgs.Empty)
+                      Miembro(a, "txtSubcuenta").Text = "629"
+                      Llamar(a, "cargarSubCuenta")
+                      Miembro(a, "txtConcepto").Text = "Comida en Cal d'Anna"
+                      Miembro(a, "txtDebe").Text = "50"
+                      SinAvisos(Sub() Llamar(a, "btnAceptarPartida_Click", Nothing, EventArgs.Empty))
+                  End Using
+              End Sub)
+        Assert.Equal({"1|Comida en Cal d'Anna"}, Consulta("SELECT idsubcuenta, concepto FROM cont_subcuentas_conceptos").Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & r(1)))
+    End Sub
+
+    ' Cierre del ejercicio desde el editor de asientos: la regularización de 2026 espera su cuenta
+    ' atrás y, pausada en ella, no se guarda; sus dos líneas quedan en pantalla para editarlas.
+    <Fact>
+    Public Sub RegularizacionPausadaEnSuCuentaAtrasNoSeGuarda()
+        Preparar("regularizacion", 1862, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57000000', 'Caja'), (2, '70000000', 'Ventas')",
+                 "INSERT INTO cont_asientos (id, fecha, origen) VALUES (1, '2026-03-01', 'Apunte')",
+                 "INSERT INTO cont_apuntes (idasiento, linea, concepto, importe, idsubcuenta) VALUES (1, 0, 'Venta', 100, 1), (1, 1, 'Venta', -100, 2)")
+        Dim lineas = -1
+        EnSta(Sub()
+                  Miembro(Forms("frmPrincipal"), "lbId").Text = "1862"
+                  Dim editor = DirectCast(Forms("frmEditarAsiento"), Form)
+                  editor.GetType().GetField("ejercicio", TODO).SetValue(editor, 2026)
+                  editor.Show()
+                  Llamar(editor, "cargarActividades", 1862)
+                  Llamar(editor, "CierreEjercicioToolStripMenuItem_Click", Nothing, EventArgs.Empty)
+                  Dim a = DirectCast(Miembro(editor, "PnAsiento"), Panel).Controls(0)
+                  Dim reloj = Diagnostics.Stopwatch.StartNew()
+                  While reloj.ElapsedMilliseconds < 300
+                      Application.DoEvents()
+                  End While
+                  Llamar(a, "btnPausarImportacion_Click", Nothing, EventArgs.Empty)
+                  While DirectCast(Miembro(a, "bwImportacion"), System.ComponentModel.BackgroundWorker).IsBusy
+                      Application.DoEvents()
+                  End While
+                  Application.DoEvents()
+                  lineas = DirectCast(Miembro(a, "lvAsiento"), ListView).Items.Count
+                  editor.Close()
+              End Sub)
+        Assert.Equal({2, 1}, {lineas, CInt(Consulta("SELECT COUNT(*) FROM cont_asientos").Rows(0)(0))})
     End Sub
 End Class
