@@ -28,9 +28,8 @@ Partial Public Class frmEditarFacturaExt
         txtSerie.Items.Clear()
 
         For i = 0 To dtSerie.Rows.Count - 1
-            ' Underscores are removed from the text shown, so an item may differ from the stored
-            ' series.
-            txtSerie.Items.Add(dtSerie.Rows(i).Item("serie").ToString.Replace("_", ""))
+            ' Each item is the series as stored, so numeroFactura matches it.
+            txtSerie.Items.Add(dtSerie.Rows(i).Item("serie").ToString)
         Next
     End Sub
 

@@ -622,11 +622,14 @@ Public Class VentasTests
     End Sub
 
     ' A new invoice in the extended editor, opened as the pro forma conversion opens it, for a
-    ' client in L'Hospitalet, with a work, a line and specifications typed with an apostrophe:
-    ' printed (saved), then closed (saved again), it keeps the texts, its line and its receipt.
+    ' client in L'Hospitalet, with a work, a line and specifications typed with an apostrophe, in
+    ' the series "R_" picked from the list (invoice 5 already in it): numbered 6, printed (saved),
+    ' then closed (saved again), it keeps the texts, its line and its receipt.
     <Fact>
     Public Sub FacturaExtConApostrofosGuardadaDosVeces()
-        Dim vistos = Usar({"UPDATE ing_clientes SET poblacion='L''Hospitalet' WHERE id=2"},
+        Dim vistos = Usar({"UPDATE ing_clientes SET poblacion='L''Hospitalet' WHERE id=2",
+                           "INSERT INTO ing_facturas (fecha, numero, serie, idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idExencionIva, idactividad, papelera) " &
+                           "SELECT CURDATE(), '5', 'R_', 3, 'B22222222', 'Beta', '', 'CONTADO', 0, '', '', '', '', '', 0, 0, id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"},
                           "frmPrincipal", Sub(p)
                                               Dim fe = CType(Instancia("frmEditarFacturaExt"), Form)
                                               CType(Ctl(fe, "lbejercicio"), Control).Text = "/" & Date.Today.Year
@@ -637,6 +640,8 @@ Public Class VentasTests
                                               fe.ShowDialog()
                                           End Sub,
                           "frmEditarFacturaExt", Sub(f)
+                                                     CType(Ctl(f, "txtSerie"), ComboBox).SelectedIndex = 0
+                                                     Llamar(f, "numeroFactura")
                                                      Escribir(f, "txtCif", "B11111111")
                                                      Llamar(f, "cargarCliente")
                                                      Escribir(f, "txtObra", "Obra de O'Brien")
@@ -655,7 +660,7 @@ Public Class VentasTests
                                                      f.Close()
                                                  End Sub)
         Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
-        Assert.Equal("Obra de O'Brien|Tornillos d'acero|L'Hospitalet", Dato("SELECT GROUP_CONCAT(CONCAT_WS('|', f.obra, p.concepto, r.localidad)) FROM ing_facturas f JOIN ing_facturaspartidas p ON p.idfactura=f.id JOIN ing_recibos r ON r.idfactura=f.id"))
+        Assert.Equal("R_6|Obra de O'Brien|Tornillos d'acero|L'Hospitalet", Dato("SELECT GROUP_CONCAT(CONCAT_WS('|', CONCAT(f.serie, f.numero), f.obra, p.concepto, r.localidad)) FROM ing_facturas f JOIN ing_facturaspartidas p ON p.idfactura=f.id JOIN ing_recibos r ON r.idfactura=f.id"))
         Assert.Equal("Portes d'envío incluidos", Dato("SELECT escificacionfactura FROM " & Usuario & "_god_comun.empresas WHERE id=38"))
     End Sub
 
