@@ -51,11 +51,9 @@ Partial Public Class frmEditarProforma
             "'" & txtCif.Text.Replace("'", "''") & "', '" & txtNombreCliente.Text.Replace("'", "''") & "', '" & txtObra.Text.Replace("'", "''") & "', '" & txtFormaPago.Text.Replace("'", "''") &
             "', " & txtPlazos.Value & ", '" & txtPlazo1.Text.Replace("'", "''") & "', '" & txtPlazo2.Text.Replace("'", "''") & "', '" & txtPlazo3.Text.Replace("'", "''") &
             "', '" & txtPlazo4.Text.Replace("'", "''") & "', '" & (txtCcc1.Text + txtCcc2.Text + txtCcc3.Text + txtCcc4.Text + txtCcc5.Text + txtCcc6.Text).Replace("'", "''") &
-            "', " & chImprIbam.Checked & ", 0, " & lbIdMencion.Text & ", '" & lbIdMencion.Text.Replace("'", "''") & "', " & txtActividad.SelectedValue &
+            "', " & chImprIbam.Checked & ", 0, " & lbIdMencion.Text & ", @p0, " & txtActividad.SelectedValue &
             ", " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "')"
-        execSql(sql, bdEmpresaServer)
-
-        Dim id As Integer = consultar("SELECT Max(ing_facturas.id) AS MaxDeid FROM ing_facturas WHERE idusuario=" & RWUSUARIOACTIVO("id") & "", bdEmpresaServer).Rows(0).Item("MaxDeid")
+        Dim id As Integer = consultar(sql & "; SELECT LAST_INSERT_ID() AS MaxDeid", bdEmpresaServer, lbMencion.Text).Rows(0).Item("MaxDeid")
 
         Dim dt2 As DataTable
         sql = "SELECT * FROM ing_proformapartidas WHERE idproforma=" & lbidProforma.Text & " ORDER BY orden"

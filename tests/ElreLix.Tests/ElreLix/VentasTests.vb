@@ -289,6 +289,25 @@ Public Class VentasTests
         Assert.Equal("Arena 20.00|Nota 0.00", Dato("SELECT GROUP_CONCAT(CONCAT(concepto, ' ', ROUND(cantidad * precio, 2)) ORDER BY concepto SEPARATOR '|') FROM ing_proformapartidas"))
     End Sub
 
+    ' A pro forma of two lines with a VAT exemption mention, opened from its listing and made into
+    ' an invoice: the invoice carries the mention's text and the two lines.
+    <Fact>
+    Public Sub ProformaExentaConvertidaEnFactura()
+        Dim vistos = Usar({"INSERT INTO ing_proformas (id, fecha, numero, serie, idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idExencionIva, exencionIva, idactividad, papelera) " &
+                           "SELECT 1, CURDATE(), '1', '', 2, 'B11111111', 'Alfa', '', 'CONTADO', 0, '', '', '', '', '', 0, 3, 'Exenta por el artículo 20', id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
+                           "INSERT INTO ing_proformapartidas (idproforma, orden, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES " &
+                           "(1, 0, '', 'Curso', 1, 100, 100, 0, 100, 0, 0, 0, 0), (1, 1, '', 'Libro', 2, 10, 20, 0, 20, 0, 0, 0, 0)"},
+                          "frmPrincipal", Boton(6), "frmListadoProformas", Sub(f)
+                                                                              CType(Ctl(f, "lvListado"), ListView).Items(0).Selected = True
+                                                                              Clic(f, "btnModificar")
+                                                                          End Sub,
+                          "frmEditarProforma", Sub(f) Clic(f, "btnConvertirFactura"),
+                          "frmEditarFactura", Sub(f) f.Close(),
+                          "frmListadoProformas", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("3|Exenta por el artículo 20|2", Dato("SELECT CONCAT_WS('|', f.idExencionIva, f.exencionIva, COUNT(p.id)) FROM ing_facturas f JOIN ing_facturaspartidas p ON p.idfactura=f.id GROUP BY f.id"))
+    End Sub
+
     ' A box typed in, or a rate chosen from the list of the rates in force.
     Private Shared Sub Escribir(f As Object, nombre As String, valor As String)
         Dim c = Ctl(f, nombre)
