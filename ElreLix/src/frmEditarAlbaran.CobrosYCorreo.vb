@@ -127,7 +127,7 @@ Partial Public Class frmEditarAlbaran
             End If
             For i = 0 To dtLineas.Rows.Count - 1
                 execSql("INSERT INTO ing_albaranespartidas (idalbaran,  concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion)" &
-                    "VALUES(" & lbidAlbaran.Text & ", '" & Convert.ToString(dtLineas.Rows(i)("concepto")).Replace("'", "''") & "', '" & dtLineas.Rows(i)("cantidad") & "', '" & dtLineas.Rows(i)("precio") & "', '" & dtLineas.Rows(i)("subtotal") & "', '" & dtLineas.Rows(i)("dto") & "', '" & dtLineas.Rows(i)("total") & "', '" & dtLineas.Rows(i)("iva") & "', '" & dtLineas.Rows(i)("cuotaiva") & "', '" & dtLineas.Rows(i)("retencion") & "', '" & dtLineas.Rows(i)("cuotaretencion") & "')", bdEmpresaServer)
+                    "VALUES(" & lbidAlbaran.Text & ", '" & Convert.ToString(dtLineas.Rows(i)("concepto")).Replace("'", "''") & "', '" & formatoDecimalDb(dtLineas.Rows(i)("cantidad")) & "', '" & formatoDecimalDb(dtLineas.Rows(i)("precio")) & "', '" & formatoDecimalDb(dtLineas.Rows(i)("subtotal")) & "', '" & formatoDecimalDb(dtLineas.Rows(i)("dto")) & "', '" & formatoDecimalDb(dtLineas.Rows(i)("total")) & "', '" & formatoDecimalDb(dtLineas.Rows(i)("iva")) & "', '" & formatoDecimalDb(dtLineas.Rows(i)("cuotaiva")) & "', '" & formatoDecimalDb(dtLineas.Rows(i)("retencion")) & "', '" & formatoDecimalDb(dtLineas.Rows(i)("cuotaretencion")) & "')", bdEmpresaServer)
             Next
             cargarListaPartidas()
             gravarAlbaran()

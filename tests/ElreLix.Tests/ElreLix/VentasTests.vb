@@ -308,6 +308,29 @@ Public Class VentasTests
         Assert.Equal("3|Exenta por el artículo 20|2", Dato("SELECT CONCAT_WS('|', f.idExencionIva, f.exencionIva, COUNT(p.id)) FROM ing_facturas f JOIN ing_facturaspartidas p ON p.idfactura=f.id GROUP BY f.id"))
     End Sub
 
+    ' A new delivery note, in the plain editor, for client 2 takes a budget's line of 1,5 × 12,34
+    ' through "importar presupuesto": the note keeps the quantity, the price and the total.
+    <Fact>
+    Public Sub AlbaranConPresupuestoImportadoConDecimales()
+        Dim vistos = Usar({"UPDATE " & Usuario & "_god_comun.empresas SET modIngAlbaranExt=0 WHERE id=38",
+                           "INSERT INTO ing_presupuestos (id, fecha, numero, serie, idcliente, cliente, idactividad, papelera) SELECT 1, CURDATE(), '1', '', 2, 'Alfa', id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
+                           "INSERT INTO ing_presupuestospartidas (idpresupuesto, orden, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, 0, '', 'Arena', 1.5, 12.34, 18.51, 0, 18.51, 21, 3.89, 0, 0)"},
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarAlbaran", Sub(f)
+                                                  Escribir(f, "txtCif", "B11111111")
+                                                  Llamar(f, "cargarCliente")
+                                                  Clic(f, "btnImportarPresupuesto")
+                                              End Sub,
+                          "frmListadoPresupuestos", Sub(f)
+                                                        CType(Ctl(f, "lvListado"), ListView).Items(0).Selected = True
+                                                        Clic(f, "btnModificar")
+                                                    End Sub,
+                          "frmEditarAlbaran", Sub(f) f.Close(),
+                          "frmListadoAlbaranes", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("1.5000|12.3400|18.51|3.89", Dato("SELECT CONCAT_WS('|', cantidad, precio, total, cuotaiva) FROM ing_albaranespartidas WHERE concepto='Arena'"))
+    End Sub
+
     ' A box typed in, or a rate chosen from the list of the rates in force.
     Private Shared Sub Escribir(f As Object, nombre As String, valor As String)
         Dim c = Ctl(f, nombre)
