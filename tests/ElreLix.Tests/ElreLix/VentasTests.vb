@@ -289,6 +289,48 @@ Public Class VentasTests
         Assert.Equal("Arena 20.00|Nota 0.00", Dato("SELECT GROUP_CONCAT(CONCAT(concepto, ' ', ROUND(cantidad * precio, 2)) ORDER BY concepto SEPARATOR '|') FROM ing_proformapartidas"))
     End Sub
 
+    ' A pro forma of two lines with a VAT exemption mention, opened from its listing and made into
+    ' an invoice: the invoice carries the mention's text and the two lines.
+    <Fact>
+    Public Sub ProformaExentaConvertidaEnFactura()
+        Dim vistos = Usar({"INSERT INTO ing_proformas (id, fecha, numero, serie, idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idExencionIva, exencionIva, idactividad, papelera) " &
+                           "SELECT 1, CURDATE(), '1', '', 2, 'B11111111', 'Alfa', '', 'CONTADO', 0, '', '', '', '', '', 0, 3, 'Exenta por el artículo 20', id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
+                           "INSERT INTO ing_proformapartidas (idproforma, orden, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES " &
+                           "(1, 0, '', 'Curso', 1, 100, 100, 0, 100, 0, 0, 0, 0), (1, 1, '', 'Libro', 2, 10, 20, 0, 20, 0, 0, 0, 0)"},
+                          "frmPrincipal", Boton(6), "frmListadoProformas", Sub(f)
+                                                                              CType(Ctl(f, "lvListado"), ListView).Items(0).Selected = True
+                                                                              Clic(f, "btnModificar")
+                                                                          End Sub,
+                          "frmEditarProforma", Sub(f) Clic(f, "btnConvertirFactura"),
+                          "frmEditarFactura", Sub(f) f.Close(),
+                          "frmListadoProformas", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("3|Exenta por el artículo 20|2", Dato("SELECT CONCAT_WS('|', f.idExencionIva, f.exencionIva, COUNT(p.id)) FROM ing_facturas f JOIN ing_facturaspartidas p ON p.idfactura=f.id GROUP BY f.id"))
+    End Sub
+
+    ' A new delivery note, in the plain editor, for client 2 takes a budget's line of 1,5 × 12,34
+    ' through "importar presupuesto": the note keeps the quantity, the price and the total.
+    <Fact>
+    Public Sub AlbaranConPresupuestoImportadoConDecimales()
+        Dim vistos = Usar({"UPDATE " & Usuario & "_god_comun.empresas SET modIngAlbaranExt=0 WHERE id=38",
+                           "INSERT INTO ing_presupuestos (id, fecha, numero, serie, idcliente, cliente, idactividad, papelera) SELECT 1, CURDATE(), '1', '', 2, 'Alfa', id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38",
+                           "INSERT INTO ing_presupuestospartidas (idpresupuesto, orden, referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion) VALUES (1, 0, '', 'Arena', 1.5, 12.34, 18.51, 0, 18.51, 21, 3.89, 0, 0)"},
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarAlbaran", Sub(f)
+                                                  Escribir(f, "txtCif", "B11111111")
+                                                  Llamar(f, "cargarCliente")
+                                                  Clic(f, "btnImportarPresupuesto")
+                                              End Sub,
+                          "frmListadoPresupuestos", Sub(f)
+                                                        CType(Ctl(f, "lvListado"), ListView).Items(0).Selected = True
+                                                        Clic(f, "btnModificar")
+                                                    End Sub,
+                          "frmEditarAlbaran", Sub(f) f.Close(),
+                          "frmListadoAlbaranes", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("1.5000|12.3400|18.51|3.89", Dato("SELECT CONCAT_WS('|', cantidad, precio, total, cuotaiva) FROM ing_albaranespartidas WHERE concepto='Arena'"))
+    End Sub
+
     ' A box typed in, or a rate chosen from the list of the rates in force.
     Private Shared Sub Escribir(f As Object, nombre As String, valor As String)
         Dim c = Ctl(f, nombre)
@@ -622,11 +664,14 @@ Public Class VentasTests
     End Sub
 
     ' A new invoice in the extended editor, opened as the pro forma conversion opens it, for a
-    ' client in L'Hospitalet, with a work, a line and specifications typed with an apostrophe:
-    ' printed (saved), then closed (saved again), it keeps the texts, its line and its receipt.
+    ' client in L'Hospitalet, with a work, a line and specifications typed with an apostrophe, in
+    ' the series "R_" picked from the list (invoice 5 already in it): numbered 6, printed (saved),
+    ' then closed (saved again), it keeps the texts, its line and its receipt.
     <Fact>
     Public Sub FacturaExtConApostrofosGuardadaDosVeces()
-        Dim vistos = Usar({"UPDATE ing_clientes SET poblacion='L''Hospitalet' WHERE id=2"},
+        Dim vistos = Usar({"UPDATE ing_clientes SET poblacion='L''Hospitalet' WHERE id=2",
+                           "INSERT INTO ing_facturas (fecha, numero, serie, idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idExencionIva, idactividad, papelera) " &
+                           "SELECT CURDATE(), '5', 'R_', 3, 'B22222222', 'Beta', '', 'CONTADO', 0, '', '', '', '', '', 0, 0, id, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"},
                           "frmPrincipal", Sub(p)
                                               Dim fe = CType(Instancia("frmEditarFacturaExt"), Form)
                                               CType(Ctl(fe, "lbejercicio"), Control).Text = "/" & Date.Today.Year
@@ -637,6 +682,8 @@ Public Class VentasTests
                                               fe.ShowDialog()
                                           End Sub,
                           "frmEditarFacturaExt", Sub(f)
+                                                     CType(Ctl(f, "txtSerie"), ComboBox).SelectedIndex = 0
+                                                     Llamar(f, "numeroFactura")
                                                      Escribir(f, "txtCif", "B11111111")
                                                      Llamar(f, "cargarCliente")
                                                      Escribir(f, "txtObra", "Obra de O'Brien")
@@ -655,7 +702,7 @@ Public Class VentasTests
                                                      f.Close()
                                                  End Sub)
         Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
-        Assert.Equal("Obra de O'Brien|Tornillos d'acero|L'Hospitalet", Dato("SELECT GROUP_CONCAT(CONCAT_WS('|', f.obra, p.concepto, r.localidad)) FROM ing_facturas f JOIN ing_facturaspartidas p ON p.idfactura=f.id JOIN ing_recibos r ON r.idfactura=f.id"))
+        Assert.Equal("R_6|Obra de O'Brien|Tornillos d'acero|L'Hospitalet", Dato("SELECT GROUP_CONCAT(CONCAT_WS('|', CONCAT(f.serie, f.numero), f.obra, p.concepto, r.localidad)) FROM ing_facturas f JOIN ing_facturaspartidas p ON p.idfactura=f.id JOIN ing_recibos r ON r.idfactura=f.id"))
         Assert.Equal("Portes d'envío incluidos", Dato("SELECT escificacionfactura FROM " & Usuario & "_god_comun.empresas WHERE id=38"))
     End Sub
 
