@@ -166,7 +166,7 @@ Partial Public Class frmEditarAlbaranMecanica
     End Sub
 
     Private Sub chFacturado_Click(sender As Object, e As EventArgs) Handles chFacturado.Click
-        cambiarFacturado()
+        execSql("UPDATE ing_albaranes SET estado='" & If(chFacturado.Checked, "FACTURADO", "PTE DE FACTURAR") & "', sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbid.Text & "", bdEmpresaServer)
     End Sub
 
     Private Sub txtKms_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtKms.KeyPress

@@ -286,7 +286,7 @@ Partial Public Class frmEditarAlbaranMecanica
     Private Sub calcularPartida()
         Dim cantidad As Double
         Dim precio As Double
-        ' A non-numeric quantity or price leaves the previous subtotal and total untouched.
+        ' A non-numeric quantity, price or discount leaves the previous subtotal and total untouched.
         Try
             If txtCantidadPartida.Text <> "" Then
                 cantidad = txtCantidadPartida.Text
@@ -298,9 +298,13 @@ Partial Public Class frmEditarAlbaranMecanica
             Exit Sub
         End Try
         Dim dto As Double
-        If txtDtoPartida.Text <> "" Then
-            dto = txtDtoPartida.Text
-        End If
+        Try
+            If txtDtoPartida.Text <> "" Then
+                dto = txtDtoPartida.Text
+            End If
+        Catch ex As Exception
+            Exit Sub
+        End Try
         ' The discount is a percentage of the subtotal: quantity 2, price 10 and discount 15 give
         ' subtotal 20 and total 17. Zero results are shown as blank fields.
         Dim subTotal As Double = cantidad * precio

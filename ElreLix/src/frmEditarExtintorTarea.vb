@@ -132,14 +132,13 @@ Public Class frmEditarExtintorTarea
     Public Sub gravarTarea()
         If lbidcliente.Text = "" Then Exit Sub
         If lbid.Text = "" Then
-            modConexionServer.execSql("INSERT INTO extintor_tareas(fecha, numero, serie, idclientelocal, notas, idactividad, sincronizado)" &
+            Me.lbid.Text = modConexionServer.consultar("INSERT INTO extintor_tareas(fecha, numero, serie, idclientelocal, notas, idactividad, sincronizado)" &
                 "VALUES ('" & modFunciones_comunes.formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', '" & MySqlHelper.EscapeString(txtNumero.Text) & "', '" & MySqlHelper.EscapeString(txtSerie.Text) &
                 "',  " & Me.txtNombreComercial.SelectedValue & ", " &
-                "'" & MySqlHelper.EscapeString(txtNotas.Text) & "', " & txtActividad.SelectedValue & ", '" & modFunciones_comunes.formatoFechaHoraDb(Date.Now) & "')", modConexionServer.bdEmpresaServer)
-            ' The new id is read back as the highest id in extintor_tareas and kept in lbid, so
+                "'" & MySqlHelper.EscapeString(txtNotas.Text) & "', " & txtActividad.SelectedValue & ", '" & modFunciones_comunes.formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS maxid", modConexionServer.bdEmpresaServer).Rows(0).Item("maxid")
+            ' The new id is the one this same connection has just inserted, kept in lbid, so
             ' later saves update this row and the linked documents can refer to it through
             ' idTarea.
-            Me.lbid.Text = modConexionServer.consultar("SELECT MAX(id) maxid FROM extintor_tareas", modConexionServer.bdEmpresaServer).Rows(0).Item("maxid")
         Else
             modConexionServer.execSql("UPDATE extintor_tareas SET fecha='" & modFunciones_comunes.formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', numero= '" & MySqlHelper.EscapeString(txtNumero.Text) & "', serie='" & MySqlHelper.EscapeString(txtSerie.Text) & "', idclientelocal= " & Me.txtNombreComercial.SelectedValue &
             ", notas='" & MySqlHelper.EscapeString(txtNotas.Text) & "', idactividad=" & txtActividad.SelectedValue & ", sincronizado='" & modFunciones_comunes.formatoFechaHoraDb(Date.Now) & "' WHERE id=" & Me.lbid.Text & "", modConexionServer.bdEmpresaServer)

@@ -358,10 +358,9 @@ Public Class frmExtintoresEditarCertificadoOperaciones
 
     Public Sub gravarRegistro()
         If lbid.Text = "" Then
-            execSql("INSERT INTO extintor_certificadoOperaciones(fecha, numero, serie, idclientelocal, idtecnico, idactividad, idTarea, sincronizado)" _
+            lbid.Text = consultar("INSERT INTO extintor_certificadoOperaciones(fecha, numero, serie, idclientelocal, idtecnico, idactividad, idTarea, sincronizado)" _
                                     & "VALUES ('" & formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', '" & textoSql(txtNumero.Text) & "', '" & textoSql(txtSerie.Text) & "',  " _
-                                    & txtNombreComercial.SelectedValue & ", " & lbIdTecnico.Text & ", " & txtActividad.SelectedValue & ", " & lbIdTarea.Text & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
-            lbid.Text = consultar("SELECT MAX(id) maxid FROM extintor_certificadoOperaciones", bdEmpresaServer).Rows(0)("maxid")
+                                    & txtNombreComercial.SelectedValue & ", " & lbIdTecnico.Text & ", " & txtActividad.SelectedValue & ", " & lbIdTarea.Text & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS maxid", bdEmpresaServer).Rows(0)("maxid")
         Else
             execSql("UPDATE extintor_certificadoOperaciones SET" _
                                 & " fecha='" & formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "'" _

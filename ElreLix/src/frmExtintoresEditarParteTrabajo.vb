@@ -134,8 +134,7 @@ Public Class frmExtintoresEditarParteTrabajo
         If lbid.Text = "" Then
             ' idclientelocal, idactividad and idTarea go in unquoted, so they must be numeric.
             ' lbIdTarea starts as "0".
-            execSql("INSERT INTO extintor_partestrabajo(fecha, numero, serie, idclientelocal, observaciones, idactividad, idTarea, sincronizado)VALUES ('" & formatoFechaDb(CDate(txtFecha.Text + lbejercicio.Text)) & "', '" & textoSql(txtNumero.Text) & "', '" & textoSql(txtSerie.Text) & "', " & txtNombreComercial.SelectedValue & ", '" & textoSql(txtObservaciones.Text) & "', " & txtActividad.SelectedValue & ", " & lbIdTarea.Text & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
-            lbid.Text = consultar("SELECT MAX(id) maxid FROM extintor_partestrabajo", bdEmpresaServer).Rows(0)("maxid")
+            lbid.Text = consultar("INSERT INTO extintor_partestrabajo(fecha, numero, serie, idclientelocal, observaciones, idactividad, idTarea, sincronizado)VALUES ('" & formatoFechaDb(CDate(txtFecha.Text + lbejercicio.Text)) & "', '" & textoSql(txtNumero.Text) & "', '" & textoSql(txtSerie.Text) & "', " & txtNombreComercial.SelectedValue & ", '" & textoSql(txtObservaciones.Text) & "', " & txtActividad.SelectedValue & ", " & lbIdTarea.Text & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS maxid", bdEmpresaServer).Rows(0)("maxid")
         Else
             execSql("UPDATE extintor_partestrabajo SET fecha='" & formatoFechaDb(CDate(txtFecha.Text + lbejercicio.Text)) & "', numero= '" & textoSql(txtNumero.Text) & "', serie='" & textoSql(txtSerie.Text) & "', idclientelocal= " & txtNombreComercial.SelectedValue & ", observaciones='" & textoSql(txtObservaciones.Text) & "', idactividad=" & txtActividad.SelectedValue & ", idTarea=" & lbIdTarea.Text & ", sincronizado='" & formatoFechaHoraDb(Date.Now) & "' WHERE id=" & lbid.Text & "", bdEmpresaServer)
         End If

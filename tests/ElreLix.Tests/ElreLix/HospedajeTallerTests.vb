@@ -480,6 +480,33 @@ Public Class HospedajeTallerTests
         Assert.Equal({"1|1"}, Filas("SELECT completado+0, (SELECT COUNT(*) FROM ing_albaranes) FROM ing_ordenestrabajo"))
     End Sub
 
+    ' Un albarán de taller guardado, abierto desde su listado: un «-» en el descuento de una línea
+    ' no rompe su cálculo, y marcar «facturado» y desmarcarlo lo deja pendiente de facturar.
+    <Fact>
+    Public Sub AlbaranDeTallerDesmarcadoQuedaPendiente()
+        empresa("mec_facturado")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO ing_albaranes (fecha, numero, serie, idcliente, idclientelocal, idVehiculo, kms, estado, destino, idactividad, papelera) SELECT CURDATE(), '1', '', 7, MAX(id), 0, '', 'PTE DE FACTURAR', 'mecanica', 19, 0 FROM ing_clientes_locales")
+        Dim total = ""
+        EnSta(Sub() Dialogo("frmListadoAlbaranesMecanica", Sub(l)
+                                                               C(Of ListView)(l, "lvListado").Items(0).Selected = True
+                                                               Dialogo("frmEditarAlbaranMecanica", Sub(a)
+                                                                                                       C(Of TextBox)(a, "txtCantidadPartida").Text = "2"
+                                                                                                       C(Of TextBox)(a, "txtPrecioPartida").Text = "10"
+                                                                                                       C(Of TextBox)(a, "txtDtoPartida").Text = "-"
+                                                                                                       Llamar(a, "txtDtoPartida_KeyUp", Nothing, Nothing)
+                                                                                                       total = C(Of TextBox)(a, "txtTotalPartida").Text
+                                                                                                       Dim marcar = GetType(CheckBox).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                                                                                       marcar.Invoke(Miembro(a, "chFacturado"), {EventArgs.Empty})
+                                                                                                       marcar.Invoke(Miembro(a, "chFacturado"), {EventArgs.Empty})
+                                                                                                       a.Close()
+                                                                                                   End Sub, Sub() Llamar(l, "modificar"))
+                                                               l.Close()
+                                                           End Sub, Sub() Llamar(Principal(), "clicbtnMecanicaAlbaranes", Nothing, EventArgs.Empty)))
+        Assert.Equal("", total)
+        Assert.Equal({"PTE DE FACTURAR"}, Filas("SELECT estado FROM ing_albaranes"))
+    End Sub
+
     ' Del estudio de un proyecto con una tarea de 83 de coste, su presupuesto con el 50 % de margen:
     ' 124,50 de base más el 21 % de IVA.
     <Fact>
