@@ -180,9 +180,8 @@ WHERE rrhh_pagos.idremesa=" & lbId.Text, bdEmpresaServer)
 )
         frmProgreso.Show()
         ' CREAMOS LA REMESA EN LA TABLA rrhh_remesas
-        execSql("INSERT INTO rrhh_remesas (fecha, sufijo, cuenta, total, situacion) " &
-                "VALUES('" & fechaRemesa.Replace("'", "''") & "', '" & sufijo.Replace("'", "''") & "', '" & ibanEmpresa.Replace("'", "''") & "', '" & totalRemesa.Replace("'", "''") & "', 'Generada')", bdEmpresaServer)
-        Dim idRemesa As Integer = consultar("SELECT Max(id) AS MaxDeid FROM rrhh_remesas", bdEmpresaServer).Rows(0).Item("MaxDeid")
+        Dim idRemesa As Integer = consultar("INSERT INTO rrhh_remesas (fecha, sufijo, cuenta, total, situacion) " &
+                "VALUES('" & fechaRemesa.Replace("'", "''") & "', '" & sufijo.Replace("'", "''") & "', '" & ibanEmpresa.Replace("'", "''") & "', '" & totalRemesa.Replace("'", "''") & "', 'Generada'); SELECT LAST_INSERT_ID() AS MaxDeid", bdEmpresaServer).Rows(0).Item("MaxDeid")
         Dim usarNamespace As Boolean = True
 
         Dim rutaCompleta As String = rutaFichero & "\" & nombrefichero & ".xml"
