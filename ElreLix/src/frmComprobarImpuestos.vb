@@ -514,8 +514,8 @@ ORDER BY empresas.nombre, empresas.apellido1, empresas.apellido2
             Dim urlTexto As String = ""
             Dim linea As String = ""
 
-            ' Columnas ya separadas
-            If numColumnas >= 8 Then
+            ' Columnas ya separadas; una fila sin modelo en D y con punto y coma en A va entera en A
+            If numColumnas >= 8 AndAlso (datos(x, 4) IsNot Nothing OrElse Not Convert.ToString(datos(x, 1)).Contains(";")) Then
 
                 If datos(x, 1) Is Nothing Then
                     Continue For

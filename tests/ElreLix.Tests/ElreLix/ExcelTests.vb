@@ -220,4 +220,25 @@ Public Class ExcelTests
             Assert.Null(hoja.Cells("A6").Value)
         End Using
     End Sub
+
+    ' Comprobar impuestos presentados (frmComprobarImpuestos) con el fichero de la AEAT guardado con
+    ' cada fila en la columna A separada por punto y coma: la empresa sale con su 303 presentado.
+    <Fact>
+    Public Sub ImpuestosPresentadosDeUnFicheroSeparadoPorPuntoYComa()
+        Dim comun = Usuario & "_god_comun"
+        Empresa("UPDATE " & comun & ".empresa_actividades SET idempresa=9101, alta='2025-01-01' WHERE id=9101",
+                "REPLACE INTO " & comun & ".empresa_obligaciones (id, idempresa, mod_303) VALUES (9101, 9101, 'T')")
+        Dim ruta = Path.Combine(Path.GetTempPath(), "impuestos_" & Usuario & ".xlsx")
+        Using libro As New ExcelPackage()
+            Dim hoja = libro.Workbook.Worksheets.Add("Hoja1")
+            hoja.Cells("A1").Value = "Titular;Presentador;Fecha;Modelo;Ejercicio;Periodo;Estado;Justificante"
+            hoja.Cells("A2").Value = "B12345678 TALLERES ÑANDU SL;;20/04/2025;303;2025;1T;Aceptada;https://www2.agenciatributaria.gob.es/wlpl/inwinvoc/es.aeat.dit.adu.eeca.catalogo.vis.Visualiza?COMPLETA=SI&ORIGEN=J&CSV=ABCD1234"
+            libro.SaveAs(New FileInfo(ruta))
+        End Using
+        Dim frm = Formulario("frmComprobarImpuestos", "udEjercicio", 2025D, "txtRuta", ruta)
+        Miembro(frm, "txtPeriodo").Text = "1T"
+        SinAvisos(Sub() Llamar(frm, "iniciarComprobacion"))
+        Dim fila = CType(Miembro(frm, "lvListado"), Windows.Forms.ListView).Items.Cast(Of Windows.Forms.ListViewItem)().Single(Function(i) i.Text = "9101")
+        Assert.Equal("303||ABCD1234", String.Join("|", From i In {2, 3, 4} Select fila.SubItems(i).Text))
+    End Sub
 End Class
