@@ -1044,13 +1044,13 @@ ORDER BY empresas.nombre, empresas.apellido1, empresas.apellido2
 
 
         ' Each company has its own database. For example, idEmpresa 42 connects to
-        ' asesoria_god_emp42. A new connection is opened and closed for every model saved.
+        ' {server user}_god_emp42. A new connection is opened and closed for every model saved.
         Dim csbComunGOD As New MySqlConnectionStringBuilder With {
         .Server = SERVIDORSERVIDOR,
         .UserID = USUARIOSERVIDOR,
         .Password = CONTRASEÑASERVIDOR,
         .Port = UInt32.Parse(PUERTODB),
-        .Database = "asesoria_god_emp" & idEmpresa.ToString(),
+        .Database = USUARIOSERVIDOR & "_god_emp" & idEmpresa.ToString(),
         .CharacterSet = "utf8mb4",
         .ConnectionTimeout = 120
         }
