@@ -514,8 +514,8 @@ ORDER BY empresas.nombre, empresas.apellido1, empresas.apellido2
             Dim urlTexto As String = ""
             Dim linea As String = ""
 
-            ' Columnas ya separadas
-            If numColumnas >= 8 Then
+            ' Columnas ya separadas; una fila sin modelo en D y con punto y coma en A va entera en A
+            If numColumnas >= 8 AndAlso (datos(x, 4) IsNot Nothing OrElse Not Convert.ToString(datos(x, 1)).Contains(";")) Then
 
                 If datos(x, 1) Is Nothing Then
                     Continue For
@@ -1044,13 +1044,13 @@ ORDER BY empresas.nombre, empresas.apellido1, empresas.apellido2
 
 
         ' Each company has its own database. For example, idEmpresa 42 connects to
-        ' asesoria_god_emp42. A new connection is opened and closed for every model saved.
+        ' {server user}_god_emp42. A new connection is opened and closed for every model saved.
         Dim csbComunGOD As New MySqlConnectionStringBuilder With {
         .Server = SERVIDORSERVIDOR,
         .UserID = USUARIOSERVIDOR,
         .Password = CONTRASEÑASERVIDOR,
         .Port = UInt32.Parse(PUERTODB),
-        .Database = "asesoria_god_emp" & idEmpresa.ToString(),
+        .Database = USUARIOSERVIDOR & "_god_emp" & idEmpresa.ToString(),
         .CharacterSet = "utf8mb4",
         .ConnectionTimeout = 120
         }

@@ -220,4 +220,30 @@ Public Class ExcelTests
             Assert.Null(hoja.Cells("A6").Value)
         End Using
     End Sub
+
+    ' Comprobar impuestos presentados (frmComprobarImpuestos) con el fichero de la AEAT guardado con
+    ' cada fila en la columna A separada por punto y coma: la empresa sale con su 303 presentado.
+    <Fact>
+    Public Sub ImpuestosPresentadosDeUnFicheroSeparadoPorPuntoYComa()
+        Dim comun = Usuario & "_god_comun"
+        Empresa("UPDATE " & comun & ".empresa_actividades SET idempresa=9101, alta='2025-01-01' WHERE id=9101",
+                "REPLACE INTO " & comun & ".empresa_obligaciones (id, idempresa, mod_303) VALUES (9101, 9101, 'T')")
+        Dim ruta = Path.Combine(Path.GetTempPath(), "impuestos_" & Usuario & ".xlsx")
+        Using libro As New ExcelPackage()
+            Dim hoja = libro.Workbook.Worksheets.Add("Hoja1")
+            hoja.Cells("A1").Value = "Titular;Presentador;Fecha;Modelo;Ejercicio;Periodo;Estado;Justificante"
+            hoja.Cells("A2").Value = "B12345678 TALLERES ÑANDU SL;;20/04/2025;303;2025;1T;Aceptada;https://www2.agenciatributaria.gob.es/wlpl/inwinvoc/es.aeat.dit.adu.eeca.catalogo.vis.Visualiza?COMPLETA=SI&ORIGEN=J&CSV=ABCD1234"
+            libro.SaveAs(New FileInfo(ruta))
+        End Using
+        Dim frm = Formulario("frmComprobarImpuestos", "udEjercicio", 2025D, "txtRuta", ruta)
+        Miembro(frm, "txtPeriodo").Text = "1T"
+        SinAvisos(Sub() Llamar(frm, "iniciarComprobacion"))
+        Dim fila = CType(Miembro(frm, "lvListado"), Windows.Forms.ListView).Items.Cast(Of Windows.Forms.ListViewItem)().Single(Function(i) i.Text = "9101")
+        Assert.Equal("303||ABCD1234", String.Join("|", From i In {2, 3, 4} Select fila.SubItems(i).Text))
+        ' Al guardarlo, el código va a la base de la empresa con el nombre que le da el programa.
+        PruebasBd.Sql("CREATE DATABASE IF NOT EXISTS " & Usuario & "_god_emp9101")
+        PruebasBd.Sql("CREATE OR REPLACE TABLE " & Usuario & "_god_emp9101.modelo303 (ejercicio INT, periodo VARCHAR(150), csv VARCHAR(150))")
+        PruebasBd.Sql("INSERT INTO " & Usuario & "_god_emp9101.modelo303 VALUES (2025, '1T', '')")
+        Assert.Equal(1, Llamar(frm, "GuardarCsvModelo", 9101, 303, 2025, "1T", "ABCD1234"))
+    End Sub
 End Class
