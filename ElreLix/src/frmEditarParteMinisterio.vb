@@ -7,7 +7,13 @@ Public Class frmEditarParteMinisterio
         Dim total As Integer = lvListado.Items.Count
         ' Maximum counts every listed row, checked or not.
         frmProgreso.pbProceso.Maximum = total
-        bgwMinisterio.RunWorkerAsync()
+        ' The worker must not touch the controls: it gets their values, and a copy of the rows with
+        ' their check marks, read here on the UI thread.
+        Dim listado As New ListView
+        For Each item As ListViewItem In lvListado.Items
+            listado.Items.Add(item.Clone())
+        Next
+        bgwMinisterio.RunWorkerAsync({lbComunicacion.Text, lbOperacion.Text, txtLocal.SelectedValue, listado})
 
     End Sub
 
@@ -146,8 +152,9 @@ Public Class frmEditarParteMinisterio
 
         Dim res As String = ""
         Dim tipoComunicacion As String = Nothing
+        Dim comunicacion As String = e.Argument(0), operacion As String = e.Argument(1), listado As ListView = e.Argument(3)
 
-        Select Case lbComunicacion.Text
+        Select Case comunicacion
             Case "Parte de viajeros"
                 tipoComunicacion = "PV"
             Case "Reserva de hospedaje"
@@ -155,19 +162,19 @@ Public Class frmEditarParteMinisterio
 
         End Select
 
-        Select Case lbOperacion.Text
+        Select Case operacion
             Case "Alta"
                 Dim codigoEstablecimiento As String = ""
                 ' Rows(0) assumes the selected establishment exists. A null code is sent as an
                 ' empty string.
-                Dim rwLocal As DataRow = consultar("SELECT * FROM empresa_locales WHERE id=" & txtLocal.SelectedValue & "", bdComunServer).Rows(0)
+                Dim rwLocal As DataRow = consultar("SELECT * FROM empresa_locales WHERE id=" & e.Argument(2) & "", bdComunServer).Rows(0)
                 If Not IsDBNull(rwLocal("hpd_codigoestablecimiento")) Then
                     codigoEstablecimiento = rwLocal("hpd_codigoestablecimiento")
                 End If
-                res = comunicarAltas(lvListado, tipoComunicacion, codigoEstablecimiento, bgwMinisterio)
+                res = comunicarAltas(listado, tipoComunicacion, codigoEstablecimiento, bgwMinisterio)
             Case "Anulación"
                 Dim cont As Integer = 1
-                For Each reserva As ListViewItem In lvListado.Items
+                For Each reserva As ListViewItem In listado.Items
                     If reserva.Checked Then
                         Dim idReserva As Integer = reserva.Text
                         ' Sub-item 9 is the lote column, which is filled only when listing
@@ -176,7 +183,7 @@ Public Class frmEditarParteMinisterio
                         ' Success is recognised only by this leading mark. Other replies leave the
                         ' row unflagged, so it stays in the list.
                         If respuesta.StartsWith("✅") Then
-                            Select Case lbComunicacion.Text
+                            Select Case comunicacion
                                 Case "Parte de viajeros"
                                     execSql("UPDATE hpd_reservas SET loteParteViajerosAnulado=1 WHERE id=" & idReserva & "", bdEmpresaServer)
                                 Case "Reserva de hospedaje"

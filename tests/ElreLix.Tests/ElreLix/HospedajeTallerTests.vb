@@ -282,6 +282,7 @@ Public Class HospedajeTallerTests
         PruebasBd.Sql("INSERT INTO hpd_habitaciones (id, nombre, idtipo, adultos, idLocal) SELECT 1, '101', 1, 2, MAX(id) FROM " & PruebasBd.Usuario & "_god_comun.empresa_locales WHERE idempresa=19")
         PruebasBd.Sql("INSERT INTO hpd_reservas (id, fecha, numero, entrada, salida, idhabitacion, cliente, idcliente, checkin, checkout, papelera, idVinculo, loteComunicacionReserva, loteComunicacionParteViajeros) VALUES (1, CURDATE(), 1, CURDATE(), CURDATE() + INTERVAL 2 DAY, 1, 'Ana Gil', 1, NOW(), '0001-01-01 00:00:00', 0, 0, '', '')")
         PruebasBd.Sql("INSERT INTO hpd_huespedes (idreserva, idcliente, nombre) VALUES (1, 1, 'Ana')")
+        Fijar("modComunes", "IDEMPRESAACTIVA", 19)
         Dim vistos As New List(Of String)
         EnSta(Sub()
                   Dim ventana = Principal()
@@ -298,13 +299,17 @@ Public Class HospedajeTallerTests
                       For Each i As ListViewItem In lv.Items
                           i.Selected = i.Text = p(0)
                       Next
+                      ' El parte enviado (sin certificado de la empresa, con su aviso) lleva al listado de partes.
                       Dialogo(p(1), Sub(f)
                                         vistos.Add(If(p(0) = "hpdGuardiacivil", "", C(Of ComboBox)(f, "txtLocal").Text & " ") & C(Of ListView)(f, "lvListado").Items.Count)
-                                        f.Close()
-                                    End Sub, Sub() Llamar(ventana, "lvNotificaciones_DoubleClick", lv, EventArgs.Empty))
+                                        If p(0) = "hpdGuardiacivil" Then f.Close() Else Pulsar(f, "btnEnviar")
+                                    End Sub, Sub() Dialogo("frmListadoPartesViajeros", Sub(l)
+                                                                                           vistos.Add(C(Of ComboBox)(l, "txtTipoComunicacion").Text)
+                                                                                           l.Close()
+                                                                                       End Sub, Sub() SinAvisos(Sub() Llamar(ventana, "lvNotificaciones_DoubleClick", lv, EventArgs.Empty))))
                   Next
               End Sub)
-        Assert.Equal({"Playa 1", "1"}, vistos.ToArray())
+        Assert.Equal({"Playa 1", "Parte de viajeros", "1"}, vistos.ToArray())
     End Sub
 
     ' Un certificado de operaciones nuevo desde su listado, guardado e impreso con su técnico.
