@@ -171,21 +171,27 @@ Public Class frmEnviarAutochekin
         ' ContentLength is the UTF-8 byte count, not the character count; "ñ" takes two bytes.
         request.ContentLength = byteArray.Length
 
-        Using dataStream As IO.Stream = request.GetRequestStream()
-            dataStream.Write(byteArray, 0, byteArray.Length)
-        End Using
-
         ' Leer respuesta con manejo de error (500, 400, etc.)
         Dim respuesta As String = ""
         ' An HTTP error status raises WebException; its body is read and returned like a normal
         ' reply.
         Try
+            Using dataStream As IO.Stream = request.GetRequestStream()
+                dataStream.Write(byteArray, 0, byteArray.Length)
+            End Using
+
             Using response As System.Net.HttpWebResponse = request.GetResponse()
                 Using reader As IO.StreamReader = New IO.StreamReader(response.GetResponseStream())
                     respuesta = reader.ReadToEnd()
                 End Using
             End Using
         Catch weex As System.Net.WebException ' Ex: 500 Internal Server Error
+            ' With no reply at all (no connection, a timeout) there is no body: the error's own
+            ' message is shown and returned instead.
+            If weex.Response Is Nothing Then
+                MsgBox(weex.Message, vbInformation, "Aviso")
+                Return weex.Message
+            End If
             Using errorReader As IO.StreamReader = New IO.StreamReader(weex.Response.GetResponseStream())
                 respuesta = errorReader.ReadToEnd()
             End Using

@@ -312,6 +312,36 @@ Public Class HospedajeTallerTests
         Assert.Equal({"Playa 1", "Parte de viajeros", "1"}, vistos.ToArray())
     End Sub
 
+    ' El autocheck-in de una reserva enviado por WhatsApp cuando nadie atiende en la dirección del
+    ' servicio web avisa del fallo y acaba el envío, sin romperse.
+    <Fact>
+    Public Sub AutocheckinSinRespuestaDelServicioAvisa()
+        empresa("hpd_autocheckin")
+        PruebasBd.Sql("INSERT INTO hpd_reservas (id, fecha, numero, entrada, salida, cliente, telefono, email) VALUES (1, CURDATE(), 1, CURDATE(), CURDATE() + INTERVAL 2 DAY, 'Ana Gil', '612 345 678', '')")
+        CType(Miembro("modComunes", "RWEMPRESA"), DataRow)("idWhatsapp") = "1"
+        Dim libre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0), control As New DataTable, previo = Miembro("modComunes", "RWCONTROL"), aviso = ""
+        libre.Start()
+        control.Columns.Add("webservice")
+        Fijar("modComunes", "RWCONTROL", control.Rows.Add("http://127.0.0.1:" & CType(libre.LocalEndpoint, Net.IPEndPoint).Port))
+        libre.Stop()
+        Try
+            EnSta(Sub()
+                      Dim f As New ElreLix.frmEnviarAutochekin
+                      C(Of Label)(f, "lbIdReserva").Text = "1"
+                      Llamar(f, "cargaDatos")
+                      f.Show()
+                      Dialogo("MessageBoxForm", Sub(m)
+                                                    aviso = String.Join(" ", m.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(m)))
+                                                    m.Close()
+                                                End Sub, Sub() Pulsar(f, "btnEnviar"))
+                      Assert.True(f.IsDisposed)
+                  End Sub)
+        Finally
+            Fijar("modComunes", "RWCONTROL", previo)
+        End Try
+        Assert.Contains("refused", aviso)
+    End Sub
+
     ' Un certificado de operaciones nuevo desde su listado, guardado e impreso con su técnico.
     <Fact>
     Public Sub CertificadoDeOperacionesConSuTecnico()
