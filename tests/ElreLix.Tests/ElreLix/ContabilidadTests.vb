@@ -810,9 +810,7 @@ Public Class ContabilidadTests
                   AddHandler DirectCast(Miembro(frm, "bgwContabilizar"), System.ComponentModel.BackgroundWorker).RunWorkerCompleted, Sub() hecho = True
                   SinAvisos(Sub()
                                 DirectCast(Miembro(frm, "btnContabilizar"), Button).PerformClick()
-                                While Not hecho
-                                    Application.DoEvents()
-                                End While
+                                Esperar(Function() hecho)
                             End Sub)
                   If Not frm.IsDisposed Then frm.Dispose()
               End Sub)
@@ -855,13 +853,9 @@ Public Class ContabilidadTests
                   Llamar(editor, "CierreEjercicioToolStripMenuItem_Click", Nothing, EventArgs.Empty)
                   Dim a = DirectCast(Miembro(editor, "PnAsiento"), Panel).Controls(0)
                   Dim reloj = Diagnostics.Stopwatch.StartNew()
-                  While reloj.ElapsedMilliseconds < 300
-                      Application.DoEvents()
-                  End While
+                  Esperar(Function() reloj.ElapsedMilliseconds >= 300)
                   Llamar(a, "btnPausarImportacion_Click", Nothing, EventArgs.Empty)
-                  While DirectCast(Miembro(a, "bwImportacion"), System.ComponentModel.BackgroundWorker).IsBusy
-                      Application.DoEvents()
-                  End While
+                  Esperar(Function() Not DirectCast(Miembro(a, "bwImportacion"), System.ComponentModel.BackgroundWorker).IsBusy)
                   Application.DoEvents()
                   lineas = DirectCast(Miembro(a, "lvAsiento"), ListView).Items.Count
                   editor.Close()

@@ -51,6 +51,15 @@ Friend Module PruebasBd
         Programa.GetType("ElreLix.modConexionServer").GetField("bdEmpresaServer").SetValue(Nothing, bd)
     End Sub
 
+    ' Atiende la ventana hasta que se cumple la condición, o 20 segundos.
+    Friend Sub Esperar(condicion As Func(Of Boolean))
+        Dim limite = Date.Now.AddSeconds(20)
+        Do Until condicion() OrElse Date.Now > limite
+            Windows.Forms.Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+    End Sub
+
     Friend Sub Sql(texto As String)
         Using cn As New MySqlConnection("Server=127.0.0.1;Port=3306;Uid=" & Usuario & ";Pwd=" & Clave & ";Charset=utf8mb4" & If(bd = "", "", ";Database=" & bd))
             cn.Open()

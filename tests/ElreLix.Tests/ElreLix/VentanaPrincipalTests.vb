@@ -83,14 +83,6 @@ Public Class VentanaPrincipalTests
               End Sub)
     End Sub
 
-    Private Shared Sub Esperar(condicion As Func(Of Boolean))
-        Dim limite = Date.Now.AddSeconds(20)
-        Do Until condicion() OrElse Date.Now > limite
-            Application.DoEvents()
-            Thread.Sleep(20)
-        Loop
-    End Sub
-
     ' Cada paso espera a que se vea su formulario, ya sin otro diálogo encima, y actúa sobre él en un tick nuevo de un
     ' temporizador, como un clic de una persona.
     Private Shared Sub Pasos(ParamArray pasos() As (formulario As String, accion As Action(Of Form)))
