@@ -127,16 +127,21 @@ Public Class frmComprobarImpuestos
 
         End If
 
-        ' Only 0A and 1T to 4T map to a date; any other period makes obtenerFechaPeriodo throw.
-        ' For example, 2T of 2024 uses 30 June 2024 as the cut-off date for active activities.
-        Dim fechaDbPeriodo As String =
-        formatoFechaDb(obtenerFechaPeriodo())
+        Dim dtEmpresas As DataTable
 
-        ' Cargar las empresas activas a la fecha del periodo.
-        ' No se filtra por modelo, porque cada empresa tiene un conjunto distinto de modelos.
+        Try
 
-        Dim dtEmpresas As DataTable =
-        consultar("
+            ' Only 0A and 1T to 4T map to a date; any other period makes obtenerFechaPeriodo throw,
+            ' and the error is shown below as the file's errors are.
+            ' For example, 2T of 2024 uses 30 June 2024 as the cut-off date for active activities.
+            Dim fechaDbPeriodo As String =
+            formatoFechaDb(obtenerFechaPeriodo())
+
+            ' Cargar las empresas activas a la fecha del periodo.
+            ' No se filtra por modelo, porque cada empresa tiene un conjunto distinto de modelos.
+
+            dtEmpresas =
+            consultar("
 SELECT 
     empresas.id, 
     empresas.cif, 
@@ -155,6 +160,19 @@ AND EXISTS (
 )
 ORDER BY empresas.nombre, empresas.apellido1, empresas.apellido2
 ", bdComunServer)
+
+        Catch ex As Exception
+
+            MessageBox.Show(
+                "Error al cargar el fichero: " & ex.Message,
+                "Importación",
+                MessageBoxButtons.OK,
+                MessageBoxIcon.Error
+            )
+
+            Return
+
+        End Try
 
         Dim ruta As String =
         txtRuta.Text.Trim()

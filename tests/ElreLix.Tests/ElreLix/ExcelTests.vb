@@ -240,6 +240,9 @@ Public Class ExcelTests
         SinAvisos(Sub() Llamar(frm, "iniciarComprobacion"))
         Dim fila = CType(Miembro(frm, "lvListado"), Windows.Forms.ListView).Items.Cast(Of Windows.Forms.ListViewItem)().Single(Function(i) i.Text = "9101")
         Assert.Equal("303||ABCD1234", String.Join("|", From i In {2, 3, 4} Select fila.SubItems(i).Text))
+        ' Un mes de la lista de periodos no tiene fecha de corte: se avisa, sin que el error se escape.
+        Miembro(frm, "txtPeriodo").Text = "5"
+        SinAvisos(Sub() Llamar(frm, "iniciarComprobacion"))
         ' Al guardarlo, el código va a la base de la empresa con el nombre que le da el programa.
         PruebasBd.Sql("CREATE DATABASE IF NOT EXISTS " & Usuario & "_god_emp9101")
         PruebasBd.Sql("CREATE OR REPLACE TABLE " & Usuario & "_god_emp9101.modelo303 (ejercicio INT, periodo VARCHAR(150), csv VARCHAR(150))")
