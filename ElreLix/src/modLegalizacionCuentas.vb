@@ -177,14 +177,14 @@ Module modLegalizacionCuentas
             ' The ids declared here are what the unitRef attributes refer to, matched character
             ' for character. Renaming an id means changing every unitRef that uses it.
             .WriteStartElement("xbrli:unit")
-            .WriteAttributeString("id", "shares")
+            .WriteAttributeString("id", "euro")
             .WriteStartElement("xbrli:measure")
             .WriteString("iso4217:EUR")
             .WriteEndElement()
             .WriteEndElement()
 
             .WriteStartElement("xbrli:unit")
-            .WriteAttributeString("id", "euro")
+            .WriteAttributeString("id", "shares")
             .WriteStartElement("xbrli:measure")
             .WriteString("xbrli:shares")
             .WriteEndElement()

@@ -174,6 +174,21 @@ Public Class ExcelTests
         End Using
     End Sub
 
+    ' Depósito de cuentas (modLegalizacionCuentas): los importes van en la unidad «euro», que mide euros.
+    <Fact>
+    Public Sub DepositoDeCuentasConLosImportesEnEuros()
+        Empresa("UPDATE " & Usuario & "_god_comun.empresas SET via='', direccion='', numero='', escalera='', piso='', puerta='', poblacion='', codigopostal='', telefono='', email='' WHERE id=9101",
+                "CREATE TABLE cont_cuentas (cuenta VARCHAR(10))", "INSERT INTO cont_cuentas VALUES ('200')", "INSERT INTO cont_subcuentas VALUES (1, '2000001', 'Gastos de I+D')",
+                "INSERT INTO cont_asientos VALUES (1, '2025-03-04', 1, '', 0, 9101, 'Manual', '', 0)", "INSERT INTO cont_apuntes (idasiento, importe, idsubcuenta) VALUES (1, 500, 1)")
+        Fijar("modComunes", "IDEMPRESAACTIVA", 9101)
+        Dim ruta = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "deposito_" & Usuario)).FullName
+        Llamar("modLegalizacionCuentas", "generar", 2025, ruta, "30/06/2026", New ComponentModel.BackgroundWorker())
+        Dim xbrl = XDocument.Load(Path.Combine(ruta, "DEPOSITO.xbrl"))
+        Dim hecho = xbrl.Descendants().Single(Function(e) e.Name.LocalName = "ActivoNoCorrienteInmovilizadoIntangible")
+        Dim unidad = xbrl.Descendants().Single(Function(e) e.Name.LocalName = "unit" AndAlso e.Attribute("id").Value = hecho.Attribute("unitRef").Value)
+        Assert.Equal("iso4217:EUR", unidad.Value)
+    End Sub
+
     ' Registro de jornada de un trabajador (frmRegistroJornadaObrero): empresa y trabajador con sus
     ' dos apellidos.
     <Fact>
