@@ -140,7 +140,7 @@ Partial Public Class frmEditarAlbaranMecanica
 
             Dim cuotaIva2 As Decimal
             cuotaIva2 = (total2 * iva2) / 100
-            Dim tipoIva2 As String = Replace(lvPartidas.Items.Item(a).SubItems.Item(7).Text, "'", "''")
+            Dim tipoIva2 As String = Replace(lvPartidas.Items.Item(a).SubItems.Item(9).Text, "'", "''")
             execSql("INSERT INTO ing_albaranespartidas (idalbaran, idproducto,  referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, tipoiva)
             VALUES (" & lbid.Text & ", " & idproducto & ", '" & referencia & "', '" & concepto & "',  '" & formatoDecimalDb(cantidad) & "', '" & formatoDecimalDb(precio) & "', '" & formatoDecimalDb(subtotal2) & "', '" & formatoDecimalDb(dto) & "', '" & formatoDecimalDb(total2) & "', '" & formatoDecimalDb(iva2) & "', '" & formatoDecimalDb(cuotaIva2) & "', '" & tipoIva2 & "')", bdEmpresaServer)
         Next

@@ -482,7 +482,7 @@ Public Class HospedajeTallerTests
     End Sub
 
     ' El albarán generado de una orden y cerrado sin guardarse (sin líneas) no completa la orden;
-    ' generado otra vez y guardado, sí.
+    ' generado otra vez y guardado, sí, y su línea de mano de obra guarda su tipo de IVA.
     <Fact>
     Public Sub OrdenDeTrabajoCompletadaSoloConSuAlbaranGuardado()
         empresa("mec_completado")
@@ -513,6 +513,7 @@ Public Class HospedajeTallerTests
               End Sub)
         Assert.Equal("0", tras)
         Assert.Equal({"1|1"}, Filas("SELECT completado+0, (SELECT COUNT(*) FROM ing_albaranes) FROM ing_ordenestrabajo"))
+        Assert.Equal({"EXENTO"}, Filas("SELECT tipoiva FROM ing_albaranespartidas WHERE concepto='>> MANO DE OBRA'"))
     End Sub
 
     ' Un albarán de taller guardado, abierto desde su listado: un «-» en el descuento de una línea
