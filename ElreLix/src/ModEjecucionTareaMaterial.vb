@@ -100,7 +100,7 @@ Module modEjecucionTareaMaterial
             If .lbFilaMaterial.Text = "" Then
 
                 Dim fila As Integer = .lvMaterial.Items.Count
-                ' Column 0 takes lbIdMaterial as it stands. The reference lookup never sets it.
+                ' Column 0 takes lbIdMaterial as it stands, as the search list or the reference lookup set it.
                 .lvMaterial.Items.Add(.lbIdMaterial.Text)
                 .lvMaterial.Items(fila).SubItems.Add(.txtReferenciaMaterial.Text)
                 .lvMaterial.Items(fila).SubItems.Add(.txtConceptoMaterial.Text)
@@ -174,6 +174,7 @@ Module modEjecucionTareaMaterial
         ' If several products match, only the first row is used.
         If consulta.Rows.Count > 0 Then
             With frmEjecucionProyectoEditarTarea
+                .lbIdMaterial.Text = consulta.Rows(0).Item("id")
                 .txtConceptoMaterial.Text = consulta.Rows(0).Item("concepto")
                 .txtPrecioMaterial.Text = FormatNumber(consulta.Rows(0).Item("precio"))
             End With

@@ -829,11 +829,12 @@ Public Class HospedajeTallerTests
     End Sub
 
     ' Un externo de 1,5 horas a 10 en una tarea de una ejecución: la línea lleva las 1,5 unidades que
-    ' dan su total de 15.
+    ' dan su total de 15. Un material buscado por su referencia lleva el id de su producto.
     <Fact>
     Public Sub ExternoConUnidadesDecimalesLlevaLasQueDanSuTotal()
         empresa("pyt_ejecucion")
-        Dim linea = ""
+        PruebasBd.Sql("INSERT INTO alm_productos (id, referencia, concepto, precio) VALUES (4, 'LAD-1', 'Ladrillo', 2)")
+        Dim linea = "", material = ""
         EnSta(Sub()
                   Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
                   Dim t = CType(formularios.GetType().GetProperty("frmEjecucionProyectoEditarTarea").GetValue(formularios), Form)
@@ -844,9 +845,16 @@ Public Class HospedajeTallerTests
                   Llamar("modEjecucionTareaExternos", "txtUdPrecioExterno_KeyUp")
                   Llamar("modEjecucionTareaExternos", "btnAceptarExterno_Click")
                   linea = String.Join(" ", C(Of ListView)(t, "lvExterno").Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Skip(3).Select(Function(x) x.Text))
+                  C(Of TextBox)(t, "txtReferenciaMaterial").Text = "LAD"
+                  Llamar("modEjecucionTareaMaterial", "tm_Tick")
+                  C(Of TextBox)(t, "txtUdsMaterial").Text = FormatNumber(3)
+                  Llamar("modEjecucionTareaMaterial", "txtUdsPrecioMaterial_KeyUp")
+                  Llamar("modEjecucionTareaMaterial", "btnAceptarMaterial_Click")
+                  material = C(Of ListView)(t, "lvMaterial").Items(0).Text
                   t.Dispose()
               End Sub)
         Assert.Equal(FormatNumber(1.5) & " " & FormatNumber(10) & " " & FormatNumber(15), linea)
+        Assert.Equal("4", material)
     End Sub
 
     ' En una tarea de un estudio, del 1 al 3 de marzo escrito a mano, pasar luego por la fecha de
