@@ -70,9 +70,8 @@ Public Class frmPresupuestoEjecucionProyecto
             Dim idCliente As Integer = lbIdCliente.Text
             Dim nombreProyecto As String = rwProyecto("nombre")
             Dim idPresupuesto As Integer = lbIdPresupuesto.Text
-            execSql("INSERT INTO pyt_ejecucion_proyectos (fecha, numero, inicio, fin, idCliente, nombre, idPresupuesto, idactividad, sincronizado) VALUES ('" & formatoFechaDb(fechaHoy.ToShortDateString) & "', " & numero & ", '" & inicio & "', '" & fin & "', " & idCliente & ", '" & textoSql(nombreProyecto) & "', " & idPresupuesto & ", " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
-            ' The new record's id is taken as the highest id in the table after the insert.
-            Dim idEjecucion As Integer = consultar("SELECT Max(id) AS Maxid FROM pyt_ejecucion_proyectos", bdEmpresaServer).Rows(0)("Maxid")
+            ' The new record's id is the one this insert gave, not the highest id in the table.
+            Dim idEjecucion As Integer = consultar("INSERT INTO pyt_ejecucion_proyectos (fecha, numero, inicio, fin, idCliente, nombre, idPresupuesto, idactividad, sincronizado) VALUES ('" & formatoFechaDb(fechaHoy.ToShortDateString) & "', " & numero & ", '" & inicio & "', '" & fin & "', " & idCliente & ", '" & textoSql(nombreProyecto) & "', " & idPresupuesto & ", " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS Maxid", bdEmpresaServer).Rows(0)("Maxid")
             For i As Integer = 0 To dtTareas.Rows.Count - 1
                 generarTarea(dtTareas.Rows(i), idEjecucion)
             Next

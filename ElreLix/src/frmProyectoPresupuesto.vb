@@ -59,15 +59,14 @@ Public Class frmProyectoPresupuesto
         'Creamos el registro
         Dim Obra As String = rwProyecto("Nombre")
         ' New quotes start with cash payment and no instalments.
-        execSql("INSERT INTO ing_presupuestos(fecha, numero, serie, idclientelocal, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, idactividad, sincronizado)VALUES ('" & formatoFechaDb(fechaHoy.ToShortDateString) & "', " & numpresupuesto & ", '" & serieSinGuiones & "',  " & idCliente & ", '" & cliente.Replace("'", "''") & "', '" & Obra.Replace("'", "''") & "', '" & "EFECTIVO" & "', 0, '', '', '', '', " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
-        Dim maxIdPresupuesto As Integer = consultar("SELECT Max(id) AS Maxid FROM ing_presupuestos", bdEmpresaServer).Rows(0)("Maxid")
+        Dim maxIdPresupuesto As Integer = consultar("INSERT INTO ing_presupuestos(fecha, numero, serie, idclientelocal, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, idactividad, sincronizado)VALUES ('" & formatoFechaDb(fechaHoy.ToShortDateString) & "', " & numpresupuesto & ", '" & serieSinGuiones & "',  " & idCliente & ", '" & cliente.Replace("'", "''") & "', '" & Obra.Replace("'", "''") & "', '" & "EFECTIVO" & "', 0, '', '', '', '', " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS Maxid", bdEmpresaServer).Rows(0)("Maxid")
 
         'añadimos las bases imponibles
         Dim IVAGENERAL As Decimal = ivaValor("GENERAL", formatoFechaDb(fechaHoy.ToShortDateString))
 
         'proceso de gastos indirectos
         Dim gastosIndirectos As Decimal = 0
-        If IsDBNull(rwGastosIndirectos("GastosIndirectos")) = False Then
+        If IsDBNull(rwGastosIndirectos("GastosIndirectos")) = False AndAlso dtHitos.Rows.Count > 0 Then
             ' Indirect costs are split evenly across the tasks. For example, 300 of overhead over
             ' 3 tasks adds 100 to each task's price.
             gastosIndirectos = rwGastosIndirectos("GastosIndirectos") / dtHitos.Rows.Count

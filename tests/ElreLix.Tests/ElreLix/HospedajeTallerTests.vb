@@ -570,6 +570,26 @@ Public Class HospedajeTallerTests
         Assert.Equal({"124.50|21.00|150.65"}, Filas("SELECT CAST(CAST(base AS DECIMAL(15,2)) AS CHAR), CAST(CAST(iva AS DECIMAL(5,2)) AS CHAR), CAST(CAST(total AS DECIMAL(15,2)) AS CHAR) FROM ing_presupuestos"))
     End Sub
 
+    ' El presupuesto de un estudio con gastos indirectos y aún sin tareas se hace, sin líneas, sin
+    ' repartir esos gastos entre cero tareas.
+    <Fact>
+    Public Sub PresupuestoDeProyectoSinTareasConGastosIndirectos()
+        empresa("pyt_presupuesto_sin_tareas")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO pyt_proyectos (id, fecha, numero, nombre, inicio, fin, idactividad, idPresupuesto, papelera) VALUES (1, CURDATE(), 1, 'Reforma', CURDATE(), CURDATE(), 19, 0, 0)")
+        PruebasBd.Sql("INSERT INTO pyt_proyectos_GastosIndirectos (idProyecto, tipo, concepto, coste) VALUES (1, 'Alquiler', 'Nave', 50)")
+        EnSta(Sub()
+                  Dim f As New ElreLix.frmProyectoPresupuesto
+                  Llamar(f, "cargarActividades", 19)
+                  C(Of Label)(f, "lbIdProyecto").Text = "1"
+                  C(Of Label)(f, "lbIdClienteLocal").Text = Tabla("SELECT MAX(id) FROM ing_clientes_locales").Rows(0)(0).ToString()
+                  C(Of TextBox)(f, "txtNombreCliente").Text = "Naves Ñandú SL"
+                  Llamar(f, "bgwPresupuesto_DoWork", Miembro(f, "bgwPresupuesto"), New System.ComponentModel.DoWorkEventArgs(Nothing))
+                  f.Dispose()
+              End Sub)
+        Assert.Equal({"Reforma|0"}, Filas("SELECT p.obra, COUNT(l.id) FROM ing_presupuestos p LEFT JOIN ing_presupuestospartidas l ON l.idpresupuesto=p.id GROUP BY p.id"))
+    End Sub
+
     ' En un estudio nuevo, aún sin tareas ni fecha de inicio, cambiar sus días no lo rompe: la fecha
     ' de fin espera a que haya inicio.
     <Fact>
