@@ -16,9 +16,10 @@ Module modInventario
                         where = "AND pyt_ejecucion_proyectos.sincronizado>'" & formatoFechaHoraDb(CDate(dat.Rows(0).Item("sincronizado"))) & "'"
                     End If
                     ' The subquery only picks which materials changed since the mark; the outer
-                    ' SUM covers all of each material's rows. So the result is a full total that
+                    ' SUM covers all of each material's rows. ventas holds every output, so the
+                    ' material's delivery-note units are added, and the result is a full total that
                     ' replaces the stored value rather than adding to it.
-                    dat1 = consultar("SELECT pyt_ejecucion_proyectos_tareas_Materiales.idMaterial, SUM(pyt_ejecucion_proyectos_tareas_Materiales.uds) salidas " &
+                    dat1 = consultar("SELECT pyt_ejecucion_proyectos_tareas_Materiales.idMaterial, SUM(pyt_ejecucion_proyectos_tareas_Materiales.uds) + (SELECT COALESCE(SUM(ing_albaranespartidas.cantidad), 0) FROM ing_albaranespartidas WHERE ing_albaranespartidas.idproducto=pyt_ejecucion_proyectos_tareas_Materiales.idMaterial) salidas " &
                                      "FROM pyt_ejecucion_proyectos_tareas_Materiales " &
                                      "WHERE pyt_ejecucion_proyectos_tareas_Materiales.idMaterial IN ( " &
                                      "SELECT DISTINCT pyt_ejecucion_proyectos_tareas_Materiales.idMaterial FROM pyt_ejecucion_proyectos_tareas_Materiales " &
@@ -26,13 +27,13 @@ Module modInventario
                                      "JOIN pyt_ejecucion_proyectos ON pyt_ejecucion_proyectos_tareas.idproyectoejecucion = pyt_ejecucion_proyectos.id " &
                                      "WHERE pyt_ejecucion_proyectos_tareas_Materiales.idMaterial<>0 " & where & ") GROUP BY pyt_ejecucion_proyectos_tareas_Materiales.idMaterial", bdEmpresaServer)
                     ' Each row holds one material id and its total units, for example 12 with 3 +
-                    ' 5 = 8.
+                    ' 5 = 8 used in projects and 2 sold gives 10.
                     For x As Integer = 0 To dat1.Rows.Count - 1
                         Dim idprod As Integer = dat1.Rows(x).Item("idMaterial")
                         Dim salidas As String = formatoDecimalDb(dat1.Rows(x).Item("salidas"))
                         If consultar("SELECT * FROM alm_inventario WHERE idproducto=" & idprod & "", bdEmpresaServer).Rows.Count = 0 Then
                             Try
-                                execSql("INSERT INTO alm_inventario (idproducto, ventas, sincronizadoVentas) VALUES (" & idprod & ", '" & salidas & "', '" & d & "')", bdEmpresaServer)
+                                execSql("INSERT INTO alm_inventario (idproducto, ventas, sincronizadoProyectos) VALUES (" & idprod & ", '" & salidas & "', '" & d & "')", bdEmpresaServer)
                             Catch ex As Exception
                             End Try
 
@@ -81,8 +82,9 @@ Module modInventario
                         where = "AND ing_albaranes.sincronizado>'" & formatoFechaHoraDb(CDate(dat.Rows(0).Item("sincronizado"))) & "'"
                     End If
                     ' As in the project case, the subquery only chooses which products to
-                    ' recompute, and the SUM is over all their delivery-note lines.
-                    dat1 = consultar("SELECT ing_albaranespartidas.idproducto, SUM(ing_albaranespartidas.cantidad) ventas " &
+                    ' recompute, and the SUM is over all their delivery-note lines, plus the units
+                    ' used in projects.
+                    dat1 = consultar("SELECT ing_albaranespartidas.idproducto, SUM(ing_albaranespartidas.cantidad) + (SELECT COALESCE(SUM(pyt_ejecucion_proyectos_tareas_Materiales.uds), 0) FROM pyt_ejecucion_proyectos_tareas_Materiales WHERE pyt_ejecucion_proyectos_tareas_Materiales.idMaterial=ing_albaranespartidas.idproducto) ventas " &
                                      "FROM ing_albaranespartidas WHERE ing_albaranespartidas.idproducto IN ( " &
                                      "SELECT DISTINCT ing_albaranespartidas.idproducto FROM ing_albaranespartidas JOIN ing_albaranes ON ing_albaranespartidas.idalbaran = ing_albaranes.id " &
                                      "WHERE ing_albaranespartidas.idproducto<>0 " & where & " ) GROUP BY ing_albaranespartidas.idproducto", bdEmpresaServer)

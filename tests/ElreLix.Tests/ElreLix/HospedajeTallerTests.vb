@@ -894,4 +894,25 @@ Public Class HospedajeTallerTests
               End Sub)
         Assert.Equal(New Date(Date.Today.Year, 3, 3).ToShortDateString() & " 2", fechas)
     End Sub
+
+    ' Un material con 5 unidades vendidas en un albarán y 3 gastadas en una ejecución: el inventario
+    ' guarda sus 8 salidas, lo sincronice el proyecto o la venta.
+    <Fact>
+    Public Sub InventarioGuardaLasSalidasDeProyectosYVentas()
+        empresa("alm_inventario")
+        CType(Miembro("modLicencia", "RWUSUARIOACTIVO"), DataRow)("permisoAlmacen") = True
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos (id, fecha, numero, sincronizado) VALUES (1, CURDATE(), 1, NOW())")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas (id, idproyectoejecucion, nombre) VALUES (1, 1, 'Tabiques')")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas_Materiales (idproyectoejecucionTarea, idMaterial, uds) VALUES (1, 4, 3)")
+        PruebasBd.Sql("INSERT INTO ing_albaranes (id, fecha, numero, sincronizado) VALUES (1, CURDATE(), '1', NOW())")
+        PruebasBd.Sql("INSERT INTO ing_albaranespartidas (idalbaran, idproducto, cantidad) VALUES (1, 4, 5)")
+        PruebasBd.Sql("INSERT INTO alm_inventario (idproducto, compras, ventas) VALUES (4, 10, 5)")
+        Dim salidas As New List(Of String)
+        For Each tipo In {"proyecto", "Venta"}
+            Llamar("modInventario", "inventario", tipo)
+            salidas.AddRange(Filas("SELECT CAST(ventas AS CHAR) FROM alm_inventario"))
+        Next
+        Assert.Equal({"8.00", "8.00"}, salidas.ToArray())
+    End Sub
+
 End Class
