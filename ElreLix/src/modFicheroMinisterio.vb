@@ -101,7 +101,7 @@ Module modFicheroMinisterio
         With (xmlDoc)
             .WriteStartDocument(True)
             .WriteStartElement("ns2:peticion")
-            .WriteAttributeString("xmlns:ns2", "http://www.neg.hospedajes.mir.es/altaReservaHospedaje")
+            .WriteAttributeString("xmlns:ns2", "http://www.neg.hospedajes.mir.es/altaParteHospedaje")
             .WriteStartElement("solicitud")
             .WriteElementString("codigoEstablecimiento", codigoEstablecimiento)
             For index As Integer = 0 To lvListado.Items.Count - 1

@@ -915,4 +915,12 @@ Public Class HospedajeTallerTests
         Assert.Equal({"8.00", "8.00"}, salidas.ToArray())
     End Sub
 
+    ' El fichero del parte de viajeros al ministerio se declara como alta de parte, no de reserva.
+    <Fact>
+    Public Sub FicheroDelParteDeViajerosEsUnAltaDeParte()
+        empresa("hpd_fichero")
+        Fijar("modComunes", "IDEMPRESAACTIVA", 19)
+        Dim ruta = CStr(Llamar("modFicheroMinisterio", "generarFicheroParteViajeros", New ListView))
+        Assert.Contains("/altaParteHospedaje""", File.ReadAllText(ruta))
+    End Sub
 End Class
