@@ -482,7 +482,7 @@ Public Class HospedajeTallerTests
     End Sub
 
     ' El albarán generado de una orden y cerrado sin guardarse (sin líneas) no completa la orden;
-    ' generado otra vez y guardado, sí.
+    ' generado otra vez y guardado, sí, y su línea de mano de obra guarda su tipo de IVA.
     <Fact>
     Public Sub OrdenDeTrabajoCompletadaSoloConSuAlbaranGuardado()
         empresa("mec_completado")
@@ -513,6 +513,7 @@ Public Class HospedajeTallerTests
               End Sub)
         Assert.Equal("0", tras)
         Assert.Equal({"1|1"}, Filas("SELECT completado+0, (SELECT COUNT(*) FROM ing_albaranes) FROM ing_ordenestrabajo"))
+        Assert.Equal({"EXENTO"}, Filas("SELECT tipoiva FROM ing_albaranespartidas WHERE concepto='>> MANO DE OBRA'"))
     End Sub
 
     ' Un albarán de taller guardado, abierto desde su listado: un «-» en el descuento de una línea
@@ -567,6 +568,26 @@ Public Class HospedajeTallerTests
                                                         l.Close()
                                                     End Sub, Sub() Llamar(Principal(), "clicbtnProyectosProyectos", Nothing, EventArgs.Empty)))
         Assert.Equal({"124.50|21.00|150.65"}, Filas("SELECT CAST(CAST(base AS DECIMAL(15,2)) AS CHAR), CAST(CAST(iva AS DECIMAL(5,2)) AS CHAR), CAST(CAST(total AS DECIMAL(15,2)) AS CHAR) FROM ing_presupuestos"))
+    End Sub
+
+    ' El presupuesto de un estudio con gastos indirectos y aún sin tareas se hace, sin líneas, sin
+    ' repartir esos gastos entre cero tareas.
+    <Fact>
+    Public Sub PresupuestoDeProyectoSinTareasConGastosIndirectos()
+        empresa("pyt_presupuesto_sin_tareas")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO pyt_proyectos (id, fecha, numero, nombre, inicio, fin, idactividad, idPresupuesto, papelera) VALUES (1, CURDATE(), 1, 'Reforma', CURDATE(), CURDATE(), 19, 0, 0)")
+        PruebasBd.Sql("INSERT INTO pyt_proyectos_GastosIndirectos (idProyecto, tipo, concepto, coste) VALUES (1, 'Alquiler', 'Nave', 50)")
+        EnSta(Sub()
+                  Dim f As New ElreLix.frmProyectoPresupuesto
+                  Llamar(f, "cargarActividades", 19)
+                  C(Of Label)(f, "lbIdProyecto").Text = "1"
+                  C(Of Label)(f, "lbIdClienteLocal").Text = Tabla("SELECT MAX(id) FROM ing_clientes_locales").Rows(0)(0).ToString()
+                  C(Of TextBox)(f, "txtNombreCliente").Text = "Naves Ñandú SL"
+                  Llamar(f, "bgwPresupuesto_DoWork", Miembro(f, "bgwPresupuesto"), New System.ComponentModel.DoWorkEventArgs(Nothing))
+                  f.Dispose()
+              End Sub)
+        Assert.Equal({"Reforma|0"}, Filas("SELECT p.obra, COUNT(l.id) FROM ing_presupuestos p LEFT JOIN ing_presupuestospartidas l ON l.idpresupuesto=p.id GROUP BY p.id"))
     End Sub
 
     ' En un estudio nuevo, aún sin tareas ni fecha de inicio, cambiar sus días no lo rompe: la fecha
@@ -828,11 +849,12 @@ Public Class HospedajeTallerTests
     End Sub
 
     ' Un externo de 1,5 horas a 10 en una tarea de una ejecución: la línea lleva las 1,5 unidades que
-    ' dan su total de 15.
+    ' dan su total de 15. Un material buscado por su referencia lleva el id de su producto.
     <Fact>
     Public Sub ExternoConUnidadesDecimalesLlevaLasQueDanSuTotal()
         empresa("pyt_ejecucion")
-        Dim linea = ""
+        PruebasBd.Sql("INSERT INTO alm_productos (id, referencia, concepto, precio) VALUES (4, 'LAD-1', 'Ladrillo', 2)")
+        Dim linea = "", material = ""
         EnSta(Sub()
                   Dim formularios = Programa.GetType("ElreLix.My.MyProject").GetProperty("Forms", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
                   Dim t = CType(formularios.GetType().GetProperty("frmEjecucionProyectoEditarTarea").GetValue(formularios), Form)
@@ -843,9 +865,16 @@ Public Class HospedajeTallerTests
                   Llamar("modEjecucionTareaExternos", "txtUdPrecioExterno_KeyUp")
                   Llamar("modEjecucionTareaExternos", "btnAceptarExterno_Click")
                   linea = String.Join(" ", C(Of ListView)(t, "lvExterno").Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Skip(3).Select(Function(x) x.Text))
+                  C(Of TextBox)(t, "txtReferenciaMaterial").Text = "LAD"
+                  Llamar("modEjecucionTareaMaterial", "tm_Tick")
+                  C(Of TextBox)(t, "txtUdsMaterial").Text = FormatNumber(3)
+                  Llamar("modEjecucionTareaMaterial", "txtUdsPrecioMaterial_KeyUp")
+                  Llamar("modEjecucionTareaMaterial", "btnAceptarMaterial_Click")
+                  material = C(Of ListView)(t, "lvMaterial").Items(0).Text
                   t.Dispose()
               End Sub)
         Assert.Equal(FormatNumber(1.5) & " " & FormatNumber(10) & " " & FormatNumber(15), linea)
+        Assert.Equal("4", material)
     End Sub
 
     ' En una tarea de un estudio, del 1 al 3 de marzo escrito a mano, pasar luego por la fecha de
@@ -864,5 +893,34 @@ Public Class HospedajeTallerTests
                   t.Dispose()
               End Sub)
         Assert.Equal(New Date(Date.Today.Year, 3, 3).ToShortDateString() & " 2", fechas)
+    End Sub
+
+    ' Un material con 5 unidades vendidas en un albarán y 3 gastadas en una ejecución: el inventario
+    ' guarda sus 8 salidas, lo sincronice el proyecto o la venta.
+    <Fact>
+    Public Sub InventarioGuardaLasSalidasDeProyectosYVentas()
+        empresa("alm_inventario")
+        CType(Miembro("modLicencia", "RWUSUARIOACTIVO"), DataRow)("permisoAlmacen") = True
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos (id, fecha, numero, sincronizado) VALUES (1, CURDATE(), 1, NOW())")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas (id, idproyectoejecucion, nombre) VALUES (1, 1, 'Tabiques')")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas_Materiales (idproyectoejecucionTarea, idMaterial, uds) VALUES (1, 4, 3)")
+        PruebasBd.Sql("INSERT INTO ing_albaranes (id, fecha, numero, sincronizado) VALUES (1, CURDATE(), '1', NOW())")
+        PruebasBd.Sql("INSERT INTO ing_albaranespartidas (idalbaran, idproducto, cantidad) VALUES (1, 4, 5)")
+        PruebasBd.Sql("INSERT INTO alm_inventario (idproducto, compras, ventas) VALUES (4, 10, 5)")
+        Dim salidas As New List(Of String)
+        For Each tipo In {"proyecto", "Venta"}
+            Llamar("modInventario", "inventario", tipo)
+            salidas.AddRange(Filas("SELECT CAST(ventas AS CHAR) FROM alm_inventario"))
+        Next
+        Assert.Equal({"8.00", "8.00"}, salidas.ToArray())
+    End Sub
+
+    ' El fichero del parte de viajeros al ministerio se declara como alta de parte, no de reserva.
+    <Fact>
+    Public Sub FicheroDelParteDeViajerosEsUnAltaDeParte()
+        empresa("hpd_fichero")
+        Fijar("modComunes", "IDEMPRESAACTIVA", 19)
+        Dim ruta = CStr(Llamar("modFicheroMinisterio", "generarFicheroParteViajeros", New ListView))
+        Assert.Contains("/altaParteHospedaje""", File.ReadAllText(ruta))
     End Sub
 End Class
