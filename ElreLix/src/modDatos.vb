@@ -90,8 +90,8 @@ Module modDatos
             cif = cif.Replace("-", "")
             cif = cif.Replace("CIF:", "")
             cif = cif.Replace(".", "")
-            If Not IsNothing(Hoja_trabajo.Range("G" & iRow).Value) Then
-                telefono = Hoja_trabajo.Range("G" & iRow).Value.ToString().ToUpper().Trim()
+            If Not IsNothing(Hoja_trabajo.Range("I" & iRow).Value) Then
+                telefono = Hoja_trabajo.Range("I" & iRow).Value.ToString().ToUpper().Trim()
             Else
                 telefono = ""
             End If
@@ -105,10 +105,7 @@ Module modDatos
                 iRow = iRow + 1
             Else
                 ' Insertamos en la tabla maestra ing_clientes
-                execSql("INSERT INTO ing_clientes (nombrecomercial, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, Provincia, Pais, cif, telefono, telefono2, fax, email, nombreAdministrador, telefonoAdministrador, emailAdministrador,  recargo, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, ruta, agruparpartidas, sincronizado)VALUES (" & "'" & textoSql(nombreComercial) & "', '" & textoSql(nombre) & "', '" & apellido1 & "',  '" & apellido2 & "', '" & via & "', " & "'" & textoSql(direccion) & "', '" & numero & "', '" & escalera & "', '" & piso & "', '" & puerta & "', " & "'" & textoSql(codigoPostal) & "', '" & textoSql(poblacion) & "', '" & textoSql(provincia) & "', '" & pais & "', '" & textoSql(cif) & "', " & "'" & textoSql(telefono) & "', '" & telefono2 & "', '" & fax & "','" & email & "', '', '', '', FALSE, 'EFECTIVO', 0, '', '', '', '', '', FALSE, '', 0, '" & formatoFechaHoraDb(Date.Now()) & "')", bdEmpresaServer)
-                ' The premises row is linked to the highest id in ing_clientes, taken as the
-                ' client inserted just above.
-                Dim idProveedor As Integer = consultar("SELECT Max(id) AS MaxDeid FROM ing_clientes", bdEmpresaServer).Rows(0)("MaxDeid")
+                Dim idProveedor As Integer = consultar("INSERT INTO ing_clientes (nombrecomercial, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, Provincia, Pais, cif, telefono, telefono2, fax, email, nombreAdministrador, telefonoAdministrador, emailAdministrador,  recargo, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, ruta, agruparpartidas, sincronizado)VALUES (" & "'" & textoSql(nombreComercial) & "', '" & textoSql(nombre) & "', '" & apellido1 & "',  '" & apellido2 & "', '" & via & "', " & "'" & textoSql(direccion) & "', '" & numero & "', '" & escalera & "', '" & piso & "', '" & puerta & "', " & "'" & textoSql(codigoPostal) & "', '" & textoSql(poblacion) & "', '" & textoSql(provincia) & "', '" & pais & "', '" & textoSql(cif) & "', " & "'" & textoSql(telefono) & "', '" & telefono2 & "', '" & fax & "','" & email & "', '', '', '', FALSE, 'EFECTIVO', 0, '', '', '', '', '', FALSE, '', 0, '" & formatoFechaHoraDb(Date.Now()) & "'); SELECT LAST_INSERT_ID() AS MaxDeid", bdEmpresaServer).Rows(0)("MaxDeid")
                 ' Each imported client gets exactly one premises row with the same name, address
                 ' and phone.
                 execSql("INSERT INTO ing_clientes_locales (idcliente, nombrecomercial, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, Provincia, Pais, telefono, telefono2, fax, email) VALUES (" & idProveedor & ", '" & textoSql(nombreComercial) & "', '" & via & "', '" & textoSql(direccion) & "', '" & numero & "', '" & escalera & "','" & piso & "', '" & puerta & "', '" & textoSql(codigoPostal) & "', '" & textoSql(poblacion) & "', '" & textoSql(provincia) & "','" & pais & "', '" & textoSql(telefono) & "', '" & telefono2 & "', '" & fax & "', '" & email & "')", bdEmpresaServer)

@@ -161,9 +161,13 @@ Public Class DocumentosTests
         EmpresaDelPrograma()
         Dim ruta = Libro("B3", New Object() {"Bar Sol", "", "Feria 1", "41700", "Dos Hermanas", "Sevilla", "B11111111", "955000111"},
                          New Object() {"Taller Luz", "", "Mar 2", "46001", "Valencia", "Valencia", "22222222J", "963000222"})
-        Assert.True(Llamar("modClientes", "importarExcel", ruta))
-        Dim filas = Consultar("SELECT cif, poblacion, provincia, telefono FROM ing_clientes WHERE cif IN ('B11111111', '22222222J') ORDER BY cif")
-        Assert.Equal({"22222222J|VALENCIA|VALENCIA|963000222", "B11111111|DOS HERMANAS|SEVILLA|955000111"}, filas.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+        ' modDatos.importarExcel lee el mismo libro.
+        For Each modulo In {"modClientes", "modDatos"}
+            PruebasBd.Sql("DELETE FROM ing_clientes WHERE cif IN ('B11111111', '22222222J')")
+            Assert.True(Llamar(modulo, "importarExcel", ruta))
+            Dim filas = Consultar("SELECT cif, poblacion, provincia, telefono FROM ing_clientes WHERE cif IN ('B11111111', '22222222J') ORDER BY cif")
+            Assert.Equal({"22222222J|VALENCIA|VALENCIA|963000222", "B11111111|DOS HERMANAS|SEVILLA|955000111"}, filas.Rows.Cast(Of DataRow).Select(Function(r) String.Join("|", r.ItemArray)))
+        Next
     End Sub
 
     ' Importar de Excel en el listado de datos comunes (frmImportarDatos), y el listado que los busca.
