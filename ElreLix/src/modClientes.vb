@@ -215,11 +215,9 @@ Module modClientes
                     Continue While
                 End If
 
-                execSql("INSERT INTO ing_clientes (nombrecomercial, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, Provincia, Pais, cif, telefono, telefono2, fax, email, nombreAdministrador, telefonoAdministrador, emailAdministrador,  recargo, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, ruta, agruparpartidas, sincronizado)VALUES ('" & nombrecomercial & "', '" & nombre & "', '" & apellido1 & "',  '" & apellido2 & "', '" & via & "', '" & direccion & "', '" & numero & "', '" & escalera & "', '" & piso & "', '" & puerta & "', '" & codigopostal & "', '" & poblacion & "', '" & provincia & "', '" & pais & "', '" & cif & "', '" & telefono & "', '" & telefono2 & "', '" & fax & "','" & email & "', '', '', '', FALSE, 'EFECTIVO', 0, '', '', '', '', '', FALSE, '', 0, '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
-
-                ' The new client's id is taken as the highest id in ing_clientes. The premises row
-                ' links correctly only if no other insert lands between these two statements.
-                Dim max As Integer = consultar("SELECT Max(id) AS MaxDeid FROM ing_clientes", bdEmpresaServer).Rows(0).Item("MaxDeid")
+                ' The new client's id is read back on the same connection as its insert, so the
+                ' premises row links to this client even if another insert lands meanwhile.
+                Dim max As Integer = consultar("INSERT INTO ing_clientes (nombrecomercial, nombre, apellido1, apellido2, via, direccion, numero, escalera, piso, puerta, codigopostal, poblacion, Provincia, Pais, cif, telefono, telefono2, fax, email, nombreAdministrador, telefonoAdministrador, emailAdministrador,  recargo, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, ruta, agruparpartidas, sincronizado)VALUES ('" & nombrecomercial & "', '" & nombre & "', '" & apellido1 & "',  '" & apellido2 & "', '" & via & "', '" & direccion & "', '" & numero & "', '" & escalera & "', '" & piso & "', '" & puerta & "', '" & codigopostal & "', '" & poblacion & "', '" & provincia & "', '" & pais & "', '" & cif & "', '" & telefono & "', '" & telefono2 & "', '" & fax & "','" & email & "', '', '', '', FALSE, 'EFECTIVO', 0, '', '', '', '', '', FALSE, '', 0, '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS MaxDeid", bdEmpresaServer).Rows(0).Item("MaxDeid")
 
                 ' Each imported client gets exactly one premises row, copying the address and
                 ' contact values just inserted.
