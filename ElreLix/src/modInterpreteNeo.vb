@@ -141,10 +141,10 @@ Module modInterpreteNeo
             .btnAñadirDocumento.Top = .lvBuzon.Top + 2
         End With
     End Sub
-    Friend Sub cargarRwActividad(rwActividad As DataRow, ByVal idActividad As Integer)
+    Friend Sub cargarRwActividad(ByRef rwActividad As DataRow, ByVal idActividad As Integer)
         rwActividad = consultar("SELECT * FROM empresa_actividades WHERE id=" & idActividad, bdComunServer).Rows(0)
     End Sub
-    Friend Sub cargarImagen(fila As Int32, lvInterprete As ListView, txtActividad As ComboBox, rwActividad As DataRow)
+    Friend Sub cargarImagen(fila As Int32, lvInterprete As ListView, txtActividad As ComboBox, ByRef rwActividad As DataRow)
         If fila < lvInterprete.Items.Count Then
             Dim archivo = lvInterprete.Items(fila).SubItems(2).Text
             ' Intentar recuperar el idactividad del nombre según el formato del scanner Neo
