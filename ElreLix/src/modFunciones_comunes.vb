@@ -923,6 +923,8 @@ Module modFunciones_comunes
                     merger.Merge(pdfActual, 1, pdfActual.GetNumberOfPages())
                 Catch ex As Exception
                     ' si no se puede mezclar, lo mantiene separado
+                    pdfActual.Close()
+                    Continue For
                 End Try
 
                 pdfActual.Close()

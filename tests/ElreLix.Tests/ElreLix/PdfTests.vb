@@ -44,12 +44,17 @@ Public Class PdfTests
     Public Sub AgruparPdfUneLosArchivosEnOrdenYBorraLosOriginales()
         Resumen("parte1.pdf", "UNO", 1)
         Resumen("parte2.pdf", "DOS", 60)
+        ' A page whose rotation is written as a real number cannot be merged: that file stays apart.
+        Using d = PdfSharpCore.Pdf.IO.PdfReader.Open(Resumen("parte3.pdf", "TRES", 1))
+            d.Pages(0).Elements("/Rotate") = New PdfSharpCore.Pdf.PdfLiteral("90.0")
+            d.Save(Path.Combine(_dir, "parte3.pdf"))
+        End Using
         Llamar("modFunciones_comunes", "agruparPdf", _dir, "parte", "junto.pdf")
         Dim paginas = Textos(Path.Combine(_dir, "junto.pdf"))
         Assert.True(paginas.Count >= 3)
         Assert.Contains("UNO 1", paginas(0))
         Assert.Contains("DOS 1", paginas(1))
-        Assert.Empty(Directory.GetFiles(_dir, "parte*"))
+        Assert.Equal({"parte3.pdf"}, Directory.GetFiles(_dir, "parte*").Select(AddressOf Path.GetFileName))
     End Sub
 
     <Fact>
