@@ -63,9 +63,13 @@ Module modEmail
                             message.To.Add(New MailboxAddress("", d.Trim()))
                         Next
                         message.Subject = asunto
-                        message.Body = New TextPart("plain") With {
-                            .Text = textoMensaje
+                        Dim cuerpo As New BodyBuilder With {
+                            .HtmlBody = textoMensaje
                         }
+                        For Each ruta In listaAdjuntos
+                            cuerpo.Attachments.Add(ruta)
+                        Next
+                        message.Body = cuerpo.ToMessageBody()
                         Dim sentFolder As IMailFolder = Nothing
                         Try
                             sentFolder = client.GetFolder(SpecialFolder.Sent)
