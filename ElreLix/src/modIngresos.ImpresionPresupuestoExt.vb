@@ -25,6 +25,7 @@ Partial Module modIngresos
         informe.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         ' Uncollated copies; start and end page 0 print every page.
         informe.PrintToPrinter(copias, False, 0, 0)
+        informe.Close()
     End Sub
     Friend Sub presupuestoExPdf(ByVal idPresupuesto As Integer, ByVal ruta As String, ByVal accion As String)
 
