@@ -17,6 +17,7 @@ Partial Module modIngresos
         rptDocumento.PrintOptions.PrinterName = impresorapredeterminada.PrinterName
         ' Not collated; start and end page 0 print the whole report.
         rptDocumento.PrintToPrinter(copias, False, 0, 0)
+        rptDocumento.Close()
     End Sub
 
     Friend Sub presupuestoPdf(idPresupuesto As Integer, ruta As String, accion As String)
