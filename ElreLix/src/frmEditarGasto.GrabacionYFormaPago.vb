@@ -19,13 +19,11 @@ Partial Public Class frmEditarGasto
         If lbId.Text = "" Then
 
 
-            execSql("INSERT INTO gast_gastos (idtipogasto, fecha, numero, idproveedor, total, formapago, numpagos, idactividad)" & _
-                                "VALUES(" & txtTipoCompra.SelectedValue & ", '" & formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', '" & MySqlHelper.EscapeString(txtNumero.Text) & "', '" & _
-                                MySqlHelper.EscapeString(lbIdProveedor.Text) & "', '" & formatoDecimalDb(txtTotal.Text) & "', '" & MySqlHelper.EscapeString(txtFormaPago.Text) & "', '" & txtPlazos.Value & "', " & txtActividad.SelectedValue & ")", bdEmpresaServer)
-
             ' The new id must be in lbId before the detail and receipt inserts below, because they
             ' use lbId.Text as idgasto.
-            lbId.Text = consultar("SELECT Max(gast_gastos.id) AS MaxDeId FROM gast_gastos", bdEmpresaServer).Rows(0)("MaxDeId")
+            lbId.Text = consultar("INSERT INTO gast_gastos (idtipogasto, fecha, numero, idproveedor, total, formapago, numpagos, idactividad)" & _
+                                "VALUES(" & txtTipoCompra.SelectedValue & ", '" & formatoFechaDb(CDate(txtFecha.Text & lbejercicio.Text)) & "', '" & MySqlHelper.EscapeString(txtNumero.Text) & "', '" & _
+                                MySqlHelper.EscapeString(lbIdProveedor.Text) & "', '" & formatoDecimalDb(txtTotal.Text) & "', '" & MySqlHelper.EscapeString(txtFormaPago.Text) & "', '" & txtPlazos.Value & "', " & txtActividad.SelectedValue & "); SELECT LAST_INSERT_ID() AS MaxDeId", bdEmpresaServer).Rows(0)("MaxDeId")
         Else
 
 

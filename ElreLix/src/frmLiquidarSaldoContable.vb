@@ -100,10 +100,8 @@ Public Class frmLiquidarSaldoContable
             concepto = txtConcepto.Text.Replace("'", "''")
             importe = CDbl(txtImporte.Text)
 
-            execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, registro) VALUES ( '" & fechaDb & "', '', 0, " & idActividad & ", '" & formatoFechaHoraDb(Date.Now) & "') ", bdEmpresaServer)
-            ' The highest id in cont_asientos is taken as the id of the entry inserted just above,
-            ' and both lines below are attached to it.
-            idasiento = consultar("SELECT Max(cont_asientos.id) AS MaxDeid FROM cont_asientos", bdEmpresaServer).Rows(0)("MaxDeid")
+            ' The entry's own id comes back with its insert, and both lines below are attached to it.
+            idasiento = consultar("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, registro) VALUES ( '" & fechaDb & "', '', 0, " & idActividad & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS MaxDeid", bdEmpresaServer).Rows(0)("MaxDeid")
             ' The two lines carry opposite signs, so the entry sums to zero. For an amount of 100,
             ' this account gets -100 and the counterpart gets +100.
             execSql("INSERT INTO cont_apuntes ( idasiento, idsubcuenta,  concepto, importe, idcontejo) VALUES (" & idasiento & ", " & cuentaPri & ",  '" & concepto & "', '" & formatoDecimalDb(-importe) & "', 0) ", bdEmpresaServer)
