@@ -239,6 +239,7 @@ Public Class frmEditarFacturaComercial
         CargarComboRetenciones(txtRetPartida, CDate(fecha))
     End Sub
     Private Sub limpiarPartida()
+        lbFilaPartida.Text = ""
         txtConceptoPartida.Text = ""
         txtCantidadPartida.Text = ""
         txtPrecioPartida.Text = ""

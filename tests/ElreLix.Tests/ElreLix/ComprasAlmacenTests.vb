@@ -346,7 +346,8 @@ Public Class ComprasAlmacenTests
         Assert.Equal("C1 C2", Tabla("SELECT GROUP_CONCAT(CONCAT(serie, numero) ORDER BY id SEPARATOR ' ') FROM rrhh_Comercialesfacturas").Rows(0)(0))
     End Sub
     ' Una factura guardada de un comercial en la serie B, que no es la suya por defecto (C), abierta
-    ' desde el listado de facturas de comerciales, desbloqueada y cerrada, se guarda con su serie.
+    ' desde el listado de facturas de comerciales, desbloqueada y cerrada, se guarda con su serie;
+    ' una línea añadida tras modificar la suya se guarda aparte.
     <Fact>
     Public Sub FacturaDeComercialEnOtraSerieLaConservaAlGuardarse()
         PruebasBd.Sql("INSERT INTO rrhh_comerciales (id, cif, nombre, serie) VALUES (5, '44444444A', 'Eva', 'C')")
@@ -361,11 +362,18 @@ Public Class ComprasAlmacenTests
                   EnDialogo(Of ElreLix.frmEditarFacturaComercial)(Sub() Llamar(listado, "modificar"),
                       Sub(f)
                           Control(Of CheckBox)(f, "chBloqueo").Checked = False
+                          Control(Of ListView)(f, "lvPartidas").Items(0).Selected = True
+                          Llamar(f, "modificarPartida")
+                          Llamar(f, "gravarPartida")
+                          Llamar(f, "btnAñadirPartida_Click", Nothing, EventArgs.Empty)
+                          Control(Of Control)(f, "txtConceptoPartida").Text = "Bono"
+                          Llamar(f, "gravarPartida")
                           f.Close()
                       End Sub)
                   listado.Dispose()
               End Sub)
         Assert.Equal("B1", Tabla("SELECT CONCAT(serie, numero) FROM rrhh_Comercialesfacturas").Rows(0)(0))
+        Assert.Equal("Comisión,Bono", Tabla("SELECT GROUP_CONCAT(concepto ORDER BY orden) FROM rrhh_Comercialesfacturaspartidas").Rows(0)(0))
     End Sub
     ' Una compra nueva desde las compras de la pestaña Gastos (frmEditarCompraProductos) con una factura
     ' escaneada en el buzón del servicio web: el OCR halla al proveedor por su CIF, y la compra de dos
