@@ -450,10 +450,8 @@ Public Class frmAsientosApuntes
 
 
         If lbidAsiento.Text = "" Then ' NUEVO ASIENTO
-            execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, orden, idusuario, registro) VALUES ( '" & fecha & "', '', 0, " & frmEditarAsiento.txtActividad.SelectedValue & ", " & orden & ", " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "') ", bdEmpresaServer)
-            ' The same max-id lookup as the automatic save, with the same reliance on no other
-            ' insert by this user in between.
-            lbidAsiento.Text = consultar("SELECT Max(cont_asientos.id) AS MaxDeid FROM cont_asientos WHERE idusuario=" & RWUSUARIOACTIVO("id") & "", bdEmpresaServer).Rows(0)("MaxDeid")
+            ' The new entry's id comes back with its insert, as in the automatic save.
+            lbidAsiento.Text = consultar("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, orden, idusuario, registro) VALUES ( '" & fecha & "', '', 0, " & frmEditarAsiento.txtActividad.SelectedValue & ", " & orden & ", " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS MaxDeid", bdEmpresaServer).Rows(0)("MaxDeid")
             For i = 0 To lvAsiento.Items.Count - 1
                 Dim idSubcuenta As Integer = lvAsiento.Items(i).SubItems(1).Text
                 Dim cuenta As String = lvAsiento.Items(i).SubItems(2).Text
@@ -737,6 +735,13 @@ Public Class frmAsientosApuntes
 
             'BUSCAR CONTRAPARTIDA
             Dim rwSubcuentaContrapartida As DataRow = buscarContrapartidaImportacionBanco(idSubCuenta, conceptoDiario)
+            ' A missing counterpart that the user declines to create skips the row, as Saltar does.
+            If rwSubcuentaContrapartida Is Nothing Then
+                lvAsiento.Items.Clear()
+                filaRegistro = filaRegistro + 1
+                importarBancosExcel()
+                Exit Sub
+            End If
             idSubCuenta = rwSubcuentaContrapartida("id")
             subcuenta = rwSubcuentaContrapartida("subcuenta")
             concepto = rwSubcuentaContrapartida("concepto")
@@ -855,9 +860,8 @@ Comenzar:
                 idsubcuenta = dtSubcuentas.Rows(0)("id")
                 descripcionCuenta = dtSubcuentas.Rows(0)("concepto")
             Else
-                execSql("INSERT INTO cont_subcuentas (idcuenta, subcuenta, concepto, origen, idorigen, contrapartida, idtipooperacion, tipoiva, tiporetencion, modelos) VALUES (" & idcuenta & ", '" & textoSql(subCuenta) & "', '" & textoSql(descripcionCuenta) & "', '" & textoSql(subconcepto) & "', 0, '', 0, '', '', '')", bdEmpresaServer)
-                ' The new subaccount's id is read back as the highest id in the table.
-                Dim regSubcuenta As DataRow = consultar("SELECT * FROM cont_subcuentas ORDER BY id DESC LIMIT 1", bdEmpresaServer).Rows(0)
+                ' The new subaccount is read back by the id of its own insert.
+                Dim regSubcuenta As DataRow = consultar("INSERT INTO cont_subcuentas (idcuenta, subcuenta, concepto, origen, idorigen, contrapartida, idtipooperacion, tipoiva, tiporetencion, modelos) VALUES (" & idcuenta & ", '" & textoSql(subCuenta) & "', '" & textoSql(descripcionCuenta) & "', '" & textoSql(subconcepto) & "', 0, '', 0, '', '', ''); SELECT * FROM cont_subcuentas WHERE id=LAST_INSERT_ID()", bdEmpresaServer).Rows(0)
                 idsubcuenta = regSubcuenta("id")
                 descripcionCuenta = regSubcuenta("concepto")
             End If
@@ -1048,11 +1052,8 @@ Comenzar:
                             orden = 99999
                     End Select
 
-                    execSql("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, orden, idusuario, registro) VALUES ( '" & fecha & "', '" & proceso & "', " & lbIdOrigen.Text & ", " & frmEditarAsiento.txtActividad.SelectedValue & ", " & orden & ", " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "') ", bdEmpresaServer)
-
-                    ' The new entry's id is taken as this user's highest cont_asientos id. That
-                    ' holds only if the same user inserts no other entry in between.
-                    lbidAsiento.Text = consultar("SELECT Max(cont_asientos.id) AS MaxDeid FROM cont_asientos WHERE idusuario=" & RWUSUARIOACTIVO("id") & "", bdEmpresaServer).Rows(0)("MaxDeid")
+                    ' The new entry's id comes back with its insert.
+                    lbidAsiento.Text = consultar("INSERT INTO cont_asientos (fecha, origen, idorigen, idactividad, orden, idusuario, registro) VALUES ( '" & fecha & "', '" & proceso & "', " & lbIdOrigen.Text & ", " & frmEditarAsiento.txtActividad.SelectedValue & ", " & orden & ", " & RWUSUARIOACTIVO("id") & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS MaxDeid", bdEmpresaServer).Rows(0)("MaxDeid")
                     For i = 0 To lvAsiento.Items.Count - 1
                         Dim idSubcuenta As Integer = lvAsiento.Items(i).SubItems(1).Text
                         Dim concepto As String = lvAsiento.Items(i).SubItems(3).Text

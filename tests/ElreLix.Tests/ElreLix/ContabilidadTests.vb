@@ -862,4 +862,26 @@ Public Class ContabilidadTests
               End Sub)
         Assert.Equal({2, 1}, {lineas, CInt(Consulta("SELECT COUNT(*) FROM cont_asientos").Rows(0)(0))})
     End Sub
+    ' Extracto del banco importado en el editor de asientos: la fila cuya contrapartida (555) no existe
+    ' y no se crea se salta.
+    <Fact>
+    Public Sub ExtractoDelBancoSinCrearLaContrapartidaSaltaLaFila()
+        Preparar("bancos", 1863, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco')",
+                 "INSERT INTO cont_importar_bancos (idsubcuenta, fila, fecha, concepto, importe) VALUES (1, '2', 'A', 'B', 'C')")
+        Dim archivo = Path.Combine(Path.GetTempPath(), "Extracto1863.xlsx")
+        File.Delete(archivo)
+        Using libro As New ExcelPackage(New FileInfo(archivo))
+            Dim hoja = libro.Workbook.Worksheets.Add("Hoja1")
+            hoja.Cells("A2").Value = "02/03/2026" : hoja.Cells("B2").Value = "Recibo luz" : hoja.Cells("C2").Value = -50
+            libro.Save()
+        End Using
+        Dim lineas = -1
+        EnSta(Sub()
+                  Using a = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmAsientosApuntes")), Form)
+                      SinAvisos(Sub() Llamar(a, "iniciarImportacionExcel", archivo, "", 1), DialogResult.No)
+                      lineas = DirectCast(Miembro(a, "lvAsiento"), ListView).Items.Count
+                  End Using
+              End Sub)
+        Assert.Equal(0, lineas)
+    End Sub
 End Class
