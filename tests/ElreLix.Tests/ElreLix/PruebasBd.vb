@@ -40,7 +40,10 @@ Friend Module PruebasBd
     End Sub
 
     ' Crea de nuevo la base «usuario_god_emp_pruebas_nombre» y la deja como la de la empresa activa.
+    ' Las conexiones libres de las bases de pruebas anteriores se cierran: el pool las guarda unos
+    ' minutos, y una tras otra pasan del máximo de conexiones del servidor.
     Friend Sub Empresa(nombre As String)
+        MySqlConnection.ClearAllPools()
         ConectarBaseApp()
         bd = ""
         Sql("CREATE DATABASE IF NOT EXISTS " & Usuario & "_god_comun")
