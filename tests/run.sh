@@ -17,9 +17,15 @@ runner=tests/ElreLix.Tests/out/xunit.console.exe
 envolver=""
 [ -n "${DISPLAY:-}" ] || envolver="xvfb-run -a"
 # -verbose names each test as it starts and ends, so a run cut short by the timeout names the one it
-# was in.
+# was in. The runner is the timeout's own child, so that a runner hung past it is killed, with the
+# programs it started (ElreLix.Informes.exe), which would otherwise keep the log's pipe open.
+# Mono 6.8 with libgdiplus 6.1 now and then aborts the whole runner in native code (a double free
+# under GdipDeleteFont, seen once in a whole run); a run that ends with no summary is made once more.
 # The program is Spanish: dates and amounts are read and written in the es-ES culture.
-LANG=es_ES.UTF-8 timeout 2400 $envolver mono "$runner" tests/ElreLix.Tests/out/ElreLix.Tests.dll -noshadow -noappdomain -parallel none -verbose 2>&1 | tee "$registro"
+for intento in 1 2; do
+    LANG=es_ES.UTF-8 $envolver timeout -k 30 2000 mono "$runner" tests/ElreLix.Tests/out/ElreLix.Tests.dll -noshadow -noappdomain -parallel none -verbose 2>&1 | tee "$registro"
+    grep -qE "Total: [0-9]+" "$registro" && break
+done
 total=$(grep -oE "Total: [0-9]+" "$registro" | tail -1 | grep -oE "[0-9]+")
 fallidos=$(( $(grep -oE "Failed: [0-9]+" "$registro" | tail -1 | grep -oE "[0-9]+" || echo 1) + $(grep -oE "Errors: [0-9]+" "$registro" | tail -1 | grep -oE "[0-9]+" || echo 0) ))
 [ -n "$total" ] || { total=0; fallidos=1; }
