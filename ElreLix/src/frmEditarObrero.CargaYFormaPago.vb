@@ -301,7 +301,7 @@ Partial Public Class frmEditarObrero
         If Len(txtCcc5.Text) = 4 Then txtCcc6.Focus()
     End Sub
 
-    Private Sub txtCif_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtCif.KeyPress
+    Private Sub txtCif_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtCif.KeyPress, txtNacimiento.KeyPress, txtFechaInicioContrato.KeyPress, txtFechaFinContrato.KeyPress
         ' Enter saves, and Handled keeps the key from reaching the box.
         If e.KeyChar = Chr(13) Then
             gravarObrero()
@@ -453,8 +453,7 @@ Partial Public Class frmEditarObrero
     ''' Enter is checked before the character filter below, because the filter would turn Chr(13)
     ''' into Chr(0).
     ''' </summary>
-    Private Sub txtPrecioServicio_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtNacimiento.KeyPress, _
-         txtFechaInicioContrato.KeyPress, txtFechaFinContrato.KeyPress
+    Private Sub txtPrecioServicio_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtPrecioServicio.KeyPress
         If e.KeyChar = Chr(13) Then
             gravarObrero()
             e.Handled = True

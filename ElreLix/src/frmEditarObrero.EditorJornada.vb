@@ -1,7 +1,7 @@
 Partial Public Class frmEditarObrero
     Inherits System.Windows.Forms.Form
 
-    Private Sub txtCosteMensualPrecioServicioCosteServicio_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtCosteServicio.KeyPress, txtPrecioServicio.KeyPress, txtCosteMensual.KeyPress
+    Private Sub txtCosteMensualPrecioServicioCosteServicio_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtCosteServicio.KeyPress, txtCosteMensual.KeyPress
         ' Enter in any of these cost fields saves the worker.
         If e.KeyChar = ChrW(Keys.Enter) Then
             gravarObrero()

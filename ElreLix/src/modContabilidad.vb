@@ -903,6 +903,8 @@ Module modContabilidad
                     origen = "cliente"
                 Case "400"
                     origen = "proveedor"
+                Case "465"
+                    origen = "personal"
             End Select
             Return consultar("INSERT INTO cont_subcuentas (idcuenta, subcuenta, concepto, origen, idorigen) VALUES (" & idcuenta & ", '" & subCuenta1 & "', '" & textoSql(concepto) & "', '" & origen & "', " & idOrigen & "); SELECT LAST_INSERT_ID() AS MaxDeId", bdEmpresaServer).Rows(0).Item("MaxDeId")
         End If

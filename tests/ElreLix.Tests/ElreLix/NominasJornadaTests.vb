@@ -55,6 +55,23 @@ Public Class NominasJornadaTests
               End Sub)
     End Sub
 
+    ' En la ficha del trabajador, la barra tecleada en la fecha de nacimiento queda en la casilla, y
+    ' una letra tecleada en el precio del servicio no.
+    <Fact>
+    Public Sub FechaDeLaFichaAdmiteLaBarraYElPrecioNoLasLetras()
+        EnSta(Sub()
+                  Dim frm = CType(Activator.CreateInstance(Programa.GetType("ElreLix.frmEditarObrero")), Form)
+                  Dim pulsar = Function(caja As String, tecla As Char)
+                                   Dim e As New KeyPressEventArgs(tecla)
+                                   GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Miembro(frm, caja), {e})
+                                   Return e.KeyChar
+                               End Function
+                  Assert.Equal("/"c, pulsar("txtNacimiento", "/"c))
+                  Assert.Equal(ChrW(0), pulsar("txtPrecioServicio", "a"c))
+                  frm.Dispose()
+              End Sub)
+    End Sub
+
     ' Guardadas como guardarTodas, el recibo pone salario y paga en devengos y la cotización del
     ' trabajador y el IRPF en sus deducciones; el resumen cobra las cuotas de los dos y la empresa.
     <Fact>

@@ -166,6 +166,43 @@ Public Class NominasTests
         Assert.Equal({"4650 -1535.77", "4751 -311.40", "4760 -896.00", "6400 2000.00", "6420 743.17"}, t.Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString()).ToArray())
     End Sub
 
+    ' El pago de esa nómina importado de su remesa en el editor de asientos (importarPagoNominas): la
+    ' línea del banco se cambia por la de la 465 de la trabajadora, creada por el asiento de la nómina.
+    <Fact>
+    Public Sub PagoDeLaRemesaDeNominasImportadoAlAsiento()
+        empresaConNominas()
+        PruebasBd.Sql("INSERT INTO rrhh_nominas (id, idobrero, fecha, liquidoPercibir, totalDevengado, tributacionIrpf, totalTc1, seguridadSocialEmpresa, idactividad) VALUES (1, 1, '2026-03-31', 1535.77, 2000, 311.4, 896, 743.17, 0)")
+        Llamar("modContabilidad", "nomina", 1)
+        PruebasBd.Sql("INSERT INTO rrhh_recibos (id, idnomina, importe) VALUES (1, 1, 1535.77)")
+        PruebasBd.Sql("INSERT INTO rrhh_remesas (id, fecha, total) VALUES (1, '2026-04-05', 1535.77)")
+        PruebasBd.Sql("INSERT INTO rrhh_pagos (idremesa, idrecibo, importe) VALUES (1, 1, 1535.77)")
+        Dim filas As String() = Nothing
+        Fijar("modContabilidad", "idPagoNominasImportacion", 1)
+        Try
+            PruebasBd.EnSta(Sub()
+                                Dim lv As New Windows.Forms.ListView
+                                Dim h = lv.Handle
+                                lv.Items.Add("").SubItems.AddRange({"1", "(57200001) Banco", "Remesa", "1.535,77"})
+                                lv.Items(0).Selected = True
+                                ' La remesa elegida ya es la 1: el listado de remesas se cierra al abrirse.
+                                Using t As New Windows.Forms.Timer With {.Interval = 100}
+                                    AddHandler t.Tick, Sub()
+                                                           For Each f In Windows.Forms.Application.OpenForms.Cast(Of Windows.Forms.Form).Where(Function(x) x.GetType().Name = "frmListadoRemesasNominas" AndAlso x.Visible).ToArray()
+                                                               f.Close()
+                                                           Next
+                                                       End Sub
+                                    t.Start()
+                                    Llamar("modContabilidad", "importarPagoNominas", lv)
+                                End Using
+                                filas = lv.Items.Cast(Of Windows.Forms.ListViewItem).Select(Function(i) i.SubItems(2).Text & " " & i.SubItems(4).Text).ToArray()
+                            End Sub)
+        Finally
+            Fijar("modContabilidad", "idPagoNominasImportacion", 0)
+        End Try
+        Assert.Single(filas)
+        Assert.Matches("^\(465\d*\) Ana Gil Sanz 1\.535,77$", filas(0))
+    End Sub
+
     ' En el listado de nóminas, tras un clic en la primera, la segunda elegida con las flechas y
     ' borrada con «Sí»: se borra la segunda, no la pulsada antes.
     <Fact>
