@@ -312,8 +312,8 @@ Public Class frmEditarMaterial
         Dim xprecio As Double
         Dim xdto As Double
 
-        If txtPrecio.Text <> "" Then xprecio = CDbl(txtPrecio.Text)
-        If txtDto.Text <> "" Then xdto = CDbl(txtDto.Text)
+        If IsNumeric(txtPrecio.Text) Then xprecio = CDbl(txtPrecio.Text)
+        If IsNumeric(txtDto.Text) Then xdto = CDbl(txtDto.Text)
 
         Dim xbase = xprecio * xcantidad
         Dim xBaseCondto As Double = xbase - ((xbase * xdto) / 100)

@@ -155,10 +155,7 @@ Public Class frmEjecucionProyectoFactura
         Dim obra_ As String = txtObra.Text
 
         Dim bIgic As Boolean = chIgic.Checked
-        execSql("INSERT INTO ing_facturas(fecha, numero, serie, " & "idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, " & "iban, imprimircuentaempresa, contabilizado, idExencionIva, exencionIva, " & "idactividad, ejec, igic, sincronizado)" & "VALUES ('" & fechaFactura_ & "', '" & numFacturaInt & "', '" & textoSql(serieFactura_) & "', " & "'" & idCliente_ & "', '" & textoSql(cif_) & "', '" & textoSql(cliente_) & "', '" & textoSql(obra_) & "', '" & textoSql(formaPago_) & "', " & numpagos_ & ", '" & textoSql(pago1_) & "', '" & textoSql(pago2_) & "', '" & textoSql(pago3_) & "', '" & textoSql(pago4_) & "', " & "'" & textoSql(iban_) & "', " & imprimircuenta_ & ", 0, 0, '', " & "" & idActividad_ & ", 1, " & bIgic & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
-
-        Dim maxIngFactura As DataTable = consultar("Select Max(id) As Maxid FROM ing_facturas", bdEmpresaServer)
-        Dim maxid As Integer = maxIngFactura.Rows(0).Item("Maxid")
+        Dim maxid As Integer = consultar("INSERT INTO ing_facturas(fecha, numero, serie, " & "idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, " & "iban, imprimircuentaempresa, contabilizado, idExencionIva, exencionIva, " & "idactividad, ejec, igic, sincronizado)" & "VALUES ('" & fechaFactura_ & "', '" & numFacturaInt & "', '" & textoSql(serieFactura_) & "', " & "'" & idCliente_ & "', '" & textoSql(cif_) & "', '" & textoSql(cliente_) & "', '" & textoSql(obra_) & "', '" & textoSql(formaPago_) & "', " & numpagos_ & ", '" & textoSql(pago1_) & "', '" & textoSql(pago2_) & "', '" & textoSql(pago3_) & "', '" & textoSql(pago4_) & "', " & "'" & textoSql(iban_) & "', " & imprimircuenta_ & ", 0, 0, '', " & "" & idActividad_ & ", 1, " & bIgic & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS Maxid", bdEmpresaServer).Rows(0)("Maxid")
 
         'Partidas editor
         execSql("DELETE FROM ing_facturaspartidas WHERE idfactura=" & maxid & " ", bdEmpresaServer)

@@ -112,16 +112,16 @@ ORDER BY
         ' a task with no estimate. Tasks with the same name are summed together.
         tbTareas = consultar("SELECT 
     COALESCE(pt.nombre, et.nombre) AS nombre_tarea,
-    SUM(pt.costeManoObra + pt.costeExternos + pt.costeMateriales) AS costeEstudio,
-    SUM(et.costeManoObra + et.costeExternos + et.costeMateriales) AS costeEjecucion
+    SUM(pt.coste) AS costeEstudio,
+    SUM(et.coste) AS costeEjecucion
 FROM pyt_ejecucion_proyectos p
-LEFT JOIN pyt_ejecucion_proyectos_tareas et 
+JOIN (SELECT idproyectoejecucion, nombre, MIN(inicio) AS inicio, SUM(costeManoObra + costeExternos + costeMateriales) AS coste FROM pyt_ejecucion_proyectos_tareas GROUP BY idproyectoejecucion, nombre) et 
     ON et.idproyectoejecucion = p.id
 LEFT JOIN ing_presupuestos pr 
     ON p.idPresupuesto = pr.id
 LEFT JOIN pyt_proyectos py 
     ON pr.id = py.idPresupuesto
-LEFT JOIN pyt_proyectos_tareas pt 
+LEFT JOIN (SELECT idProyecto, nombre, SUM(costeManoObra + costeExternos + costeMateriales) AS coste FROM pyt_proyectos_tareas GROUP BY idProyecto, nombre) pt 
     ON pt.idProyecto = py.id
     AND pt.nombre = et.nombre  
 WHERE p.id = " & CInt(lbId.Text) & "

@@ -454,6 +454,22 @@ Public Class ComprasAlmacenTests
         Assert.Equal("Tornillo M6\M8,Bisagra izq.\dcha.", Tabla("SELECT GROUP_CONCAT(concepto ORDER BY id) FROM alm_productos WHERE referencia IN ('T1', 'B1')").Rows(0)(0))
     End Sub
 
+    ' En un material, un precio que se empieza por el signo menos y un descuento por la coma se
+    ' escriben sin error: el subtotal sale al completar el precio.
+    <Fact>
+    Public Sub MaterialConPrecioEmpezadoPorElSignoMenos()
+        Dim subtotal = ""
+        EnSta(Sub()
+                  Dim f As New ElreLix.frmEditarMaterial
+                  Control(Of Control)(f, "txtDto").Text = ","
+                  Control(Of Control)(f, "txtPrecio").Text = "-"
+                  Control(Of Control)(f, "txtPrecio").Text = "-5"
+                  subtotal = Control(Of Control)(f, "txtSubTotalPartida").Text
+                  f.Dispose()
+              End Sub)
+        Assert.Equal(FormatNumber(-5, -1), subtotal)
+    End Sub
+
     ' Un cliente nuevo desde el listado de clientes (frmEditarCliente), con apóstrofos en el nombre y
     ' la dirección, se guarda con su primer local; al modificarlo desde el listado se guarda también.
     <Fact>

@@ -636,6 +636,31 @@ Public Class HospedajeTallerTests
         Assert.Equal("(1) Hostal", actividad)
     End Sub
 
+    ' En el informe de una ejecución con dos tareas «Tabiques» (160 y 50) y una estimada de 200, la
+    ' comparativa la lleva una vez: 200 de estudio, 210 ejecutados, -10 de desfase. El de otra
+    ' ejecución aún sin tareas se abre con la comparativa vacía.
+    <Fact>
+    Public Sub InformeDeEjecucionConDosTareasDelMismoNombre()
+        empresa("pyt_informe")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO pyt_proyectos (id, fecha, numero, nombre, idactividad, idPresupuesto) VALUES (1, CURDATE(), 1, 'Reforma', 19, 1)")
+        PruebasBd.Sql("INSERT INTO pyt_proyectos_tareas (idProyecto, nombre, costeManoObra, costeMateriales, costeExternos) VALUES (1, 'Tabiques', 150, 50, 0)")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos (id, fecha, numero, nombre, idCliente, idactividad, idFactura, idPresupuesto) VALUES (1, CURDATE(), 1, 'Reforma', 7, 19, 0, 1), (2, CURDATE(), 2, 'Cocina', 7, 19, 0, 0)")
+        PruebasBd.Sql("INSERT INTO pyt_ejecucion_proyectos_tareas (idproyectoejecucion, nombre, inicio, costeManoObra, costeMateriales, costeExternos) VALUES (1, 'Tabiques', CURDATE(), 120, 40, 0), (1, 'Tabiques', CURDATE(), 0, 0, 50)")
+        PruebasBd.Sql("INSERT INTO ing_presupuestos (id, fecha, numero) VALUES (1, CURDATE(), 1)")
+        Dim filas As New List(Of String)
+        EnSta(Sub()
+                  For Each id In {"1", "2"}
+                      Dim f As New ElreLix.frmInformeProyecto
+                      C(Of Label)(f, "lbId").Text = id
+                      Llamar(f, "cargarDatos")
+                      filas.AddRange(C(Of ListView)(f, "lvComparativa").Items.Cast(Of ListViewItem)().Select(Function(x) String.Join(" ", x.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Skip(1).Select(Function(y) y.Text))))
+                      f.Dispose()
+                  Next
+              End Sub)
+        Assert.Equal({"Tabiques " & FormatNumber(200) & " " & FormatNumber(210) & " " & FormatNumber(-10)}, filas)
+    End Sub
+
     ' En la mano de obra de una tarea en ejecución, «modificar» con una línea elegida la cambia al
     ' aceptar, sin añadir otra.
     <Fact>
