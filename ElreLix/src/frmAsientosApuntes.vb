@@ -471,6 +471,11 @@ Public Class frmAsientosApuntes
                 ' subaccount used here is marked not reviewed.
                 If CDbl(cuenta.Substring(1, 1)) = 4 Then execSql("UPDATE cont_subcuentas SET revisado=False WHERE id=" & idSubcuenta & "", bdEmpresaServer)
             Next
+            ' An imported remittance or payroll payment is marked as posted here too, as after an edit.
+            If idRemesaImportacion <> 0 Then execSql("UPDATE  ing_remesas SET contabilizado=True WHERE id=" & idRemesaImportacion & "", bdEmpresaServer)
+            If idPagoNominasImportacion <> 0 Then execSql("UPDATE rrhh_remesas SET contabilizado=True WHERE id=" & idPagoNominasImportacion & "", bdEmpresaServer)
+            idRemesaImportacion = Nothing
+            idPagoNominasImportacion = Nothing
             ' "0" is a normal save, which clears the screen. Any other value keeps the lines and
             ' moves the date on for the next monthly copy.
             If lbRecurrenteMensual.Text = 0 Then
@@ -531,6 +536,7 @@ Public Class frmAsientosApuntes
         End If
 
         idRemesaImportacion = Nothing
+        idPagoNominasImportacion = Nothing
 
         ' Closing the parent editor ends this edit.
         frmEditarAsiento.Dispose()

@@ -137,8 +137,7 @@ Public Class frmEditarRemesa
         End If
         Select Case txtEsquema.Text
             Case "B2B"
-                execSql("INSERT INTO ing_remesas (fecha,  sufijo, cuenta, total, situacion) VALUES('" & formatoFechaDb(txtFecha.Text) & "', '" & txtSufijo.Text.Replace("\", "\\").Replace("'", "''") & "', '" & txtCuentas.Text.Replace("\", "\\").Replace("'", "''") & "', '" & formatoDecimalDb(txtTotalRemesa.Text) & "', 'Generada')", bdEmpresaServer)
-                Dim maxId As Integer = consultar("SELECT Max(ing_remesas.id) AS MaxDeid FROM ing_remesas", bdEmpresaServer).Rows(0)("MaxDeid")
+                Dim maxId As Integer = consultar("INSERT INTO ing_remesas (fecha,  sufijo, cuenta, total, situacion) VALUES('" & formatoFechaDb(txtFecha.Text) & "', '" & txtSufijo.Text.Replace("\", "\\").Replace("'", "''") & "', '" & txtCuentas.Text.Replace("\", "\\").Replace("'", "''") & "', '" & formatoDecimalDb(txtTotalRemesa.Text) & "', 'Generada'); SELECT LAST_INSERT_ID() AS Maxid", bdEmpresaServer).Rows(0)("Maxid")
 
                 Dim empresa As DataRow = consultar("SELECT * FROM empresas WHERE id=" & frmPrincipal.lbId.Text & "", bdComunServer).Rows(0)
 
@@ -202,8 +201,7 @@ Public Class frmEditarRemesa
                 Next
                 b2b(txtFecha.Text, txtRutaFichero.Text, txtNombreFichero.Text, txtSufijo.Text, txtCuentas.Text, empresa, adeudos, txtTotalRemesa.Text, "OOFF")      'creamos el fichero XML
             Case "CORE"
-                execSql("INSERT INTO ing_remesas (fecha,  sufijo, cuenta, total, situacion) VALUES('" & formatoFechaDb(txtFecha.Text) & "', '" & txtSufijo.Text.Replace("\", "\\").Replace("'", "''") & "', '" & txtCuentas.Text.Replace("\", "\\").Replace("'", "''") & "', '" & formatoDecimalDb(txtTotalRemesa.Text) & "', 'Generada')", bdEmpresaServer)
-                Dim maxId As Integer = consultar("SELECT Max(ing_remesas.id) AS MaxDeid FROM ing_remesas", bdEmpresaServer).Rows(0)("MaxDeid")
+                Dim maxId As Integer = consultar("INSERT INTO ing_remesas (fecha,  sufijo, cuenta, total, situacion) VALUES('" & formatoFechaDb(txtFecha.Text) & "', '" & txtSufijo.Text.Replace("\", "\\").Replace("'", "''") & "', '" & txtCuentas.Text.Replace("\", "\\").Replace("'", "''") & "', '" & formatoDecimalDb(txtTotalRemesa.Text) & "', 'Generada'); SELECT LAST_INSERT_ID() AS Maxid", bdEmpresaServer).Rows(0)("Maxid")
 
                 Dim empresa As DataRow = consultar("SELECT * FROM empresas WHERE id=" & frmPrincipal.lbId.Text & "", bdComunServer).Rows(0)
 

@@ -216,8 +216,9 @@ Partial Public Class frmPrincipal
                     .txtSufijo.Text = RS.Rows(0)("sufijo")
                     ' The bank code is the four characters starting at position 5 of the account
                     ' number. Quotes are doubled before the code goes into the SQL literal, and
-                    ' the first matching row gives the bank name.
-                    .txtNombreBanco.Text = modConexionServer.consultar("SELECT * FROM bancos WHERE codigo='" & Replace(Mid(RS.Rows(0)("cuentabanco"), 5, 4), "'", "''") & "'", modConexionServer.bdComunServer).Rows(0)("banco")
+                    ' the first matching row gives the bank name; with no row the name stays empty.
+                    Dim bancos As DataTable = modConexionServer.consultar("SELECT * FROM bancos WHERE codigo='" & Replace(Mid(RS.Rows(0)("cuentabanco"), 5, 4), "'", "''") & "'", modConexionServer.bdComunServer)
+                    If bancos.Rows.Count > 0 Then .txtNombreBanco.Text = bancos.Rows(0)("banco")
                     .txtFecha.Text = lvNotificaciones.Items(lvNotificaciones.SelectedIndices(0)).SubItems(4).Text
                     .nuevaRemesa()
                     .ShowDialog()

@@ -1775,10 +1775,10 @@ Module modLegalizacionCuentas
             If i > 0 Then
                 condCuentas += " OR "
             End If
-            ' Each code is a prefix, so "57" matches every cuenta beginning with 57. The match is
-            ' made against cont_cuentas.cuenta, which the join ties to the first three characters
-            ' of the subcuenta.
-            condCuentas += "cont_cuentas.cuenta Like '" & arrCuentas(i) & "%'"
+            ' Each code is a prefix, so "57" matches every subcuenta beginning with 57. The match
+            ' is made against the subcuenta, so a four-digit code such as "5303" also finds its
+            ' accounts.
+            condCuentas += "cont_subcuentas.subcuenta Like '" & arrCuentas(i) & "%'"
         Next
         c += condCuentas & ") ORDER BY cont_cuentas.cuenta"
         dt = modConexionServer.consultar(c, modConexionServer.bdEmpresaServer)

@@ -836,6 +836,29 @@ Public Class ContabilidadTests
         Assert.Equal({"1|Comida en Cal d'Anna"}, Consulta("SELECT idsubcuenta, concepto FROM cont_subcuentas_conceptos").Rows.Cast(Of DataRow).Select(Function(r) r(0) & "|" & r(1)))
     End Sub
 
+    ' Editor de asientos: al guardar un asiento nuevo con los cobros de una remesa importada (1),
+    ' la remesa queda contabilizada.
+    <Fact>
+    Public Sub AsientoNuevoDeUnaRemesaImportadaLaContabiliza()
+        Preparar("remesa", 1864, "INSERT INTO cont_subcuentas (id, subcuenta, concepto) VALUES (1, '57200000', 'Banco'), (2, '43000002', 'Vins de Loire')",
+                 "INSERT INTO ing_remesas (id, fecha, total, situacion) VALUES (1, '2026-03-02', 100, 'Generada')")
+        EnSta(Sub()
+                  Miembro(Forms("frmPrincipal"), "lbId").Text = "1864"
+                  Dim editor = DirectCast(Forms("frmEditarAsiento"), Form)
+                  editor.Show()
+                  Llamar(editor, "cargarActividades", 1864)
+                  Using a = DirectCast(Activator.CreateInstance(Programa.GetType("ElreLix.frmAsientosApuntes")), Form)
+                      Miembro(a, "txtFecha").Text = "02/03"
+                      Miembro(a, "lbejercicio").Text = "/2026"
+                      DirectCast(Miembro(a, "lvAsiento"), ListView).Items.AddRange({New ListViewItem({"", "1", "(57200000) Banco", "Remesa", "100,00", ""}), New ListViewItem({"", "2", "(43000002) Vins de Loire", "Cobro", "", "100,00"})})
+                      globales.Poner("modContabilidad", "idRemesaImportacion", 1)
+                      Llamar(a, "btnAceptar_Click", Nothing, EventArgs.Empty)
+                  End Using
+                  editor.Close()
+              End Sub)
+        Assert.Equal({True, True}, {CInt(Consulta("SELECT COUNT(*) FROM cont_asientos").Rows(0)(0)) = 1, CBool(Consulta("SELECT contabilizado FROM ing_remesas WHERE id=1").Rows(0)(0))})
+    End Sub
+
     ' Cierre del ejercicio desde el editor de asientos: la regularización de 2026 espera su cuenta
     ' atrás y, pausada en ella, no se guarda; sus dos líneas quedan en pantalla para editarlas.
     <Fact>

@@ -189,6 +189,20 @@ Public Class ExcelTests
         Assert.Equal("iso4217:EUR", unidad.Value)
     End Sub
 
+    ' Depósito de cuentas (modLegalizacionCuentas): una participación a largo plazo en una empresa
+    ' del grupo (2403) entra en su línea del activo.
+    <Fact>
+    Public Sub DepositoDeCuentasLlevaLasCuentasDeCuatroCifras()
+        Empresa("UPDATE " & Usuario & "_god_comun.empresas SET via='', direccion='', numero='', escalera='', piso='', puerta='', poblacion='', codigopostal='', telefono='', email='' WHERE id=9101",
+                "CREATE TABLE cont_cuentas (cuenta VARCHAR(10))", "INSERT INTO cont_cuentas VALUES ('240')", "INSERT INTO cont_subcuentas VALUES (1, '24030001', 'Participaciones')",
+                "INSERT INTO cont_asientos VALUES (1, '2025-03-04', 1, '', 0, 9101, 'Manual', '', 0)", "INSERT INTO cont_apuntes (idasiento, importe, idsubcuenta) VALUES (1, 1000, 1)")
+        Fijar("modComunes", "IDEMPRESAACTIVA", 9101)
+        Dim ruta = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "deposito4_" & Usuario)).FullName
+        Llamar("modLegalizacionCuentas", "generar", 2025, ruta, "30/06/2026", New ComponentModel.BackgroundWorker())
+        Dim hechos = XDocument.Load(Path.Combine(ruta, "DEPOSITO.xbrl")).Descendants().Where(Function(e) e.Name.LocalName = "ActivoNoCorrienteInversionesEmpresasGrupoEmpresasAsociadasLargoPlazo")
+        Assert.Equal({"1000.00"}, hechos.Select(Function(e) e.Value))
+    End Sub
+
     ' Registro de jornada de un trabajador (frmRegistroJornadaObrero): empresa y trabajador con sus
     ' dos apellidos.
     <Fact>

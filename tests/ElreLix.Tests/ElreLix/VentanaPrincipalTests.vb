@@ -303,6 +303,27 @@ Public Class VentanaPrincipalTests
         Assert.Equal("Hace 2 dias", dias)
     End Sub
 
+    ' La notificación de domiciliaciones abre la remesa con la cuenta por defecto de la empresa,
+    ' aunque su banco (9999) no esté en la tabla de bancos.
+    <Fact>
+    Public Sub RemesaDeDomiciliacionConUnBancoQueNoEstaEnLaTabla()
+        Dim cuenta As String = Nothing
+        EnVentana(Sub(principal)
+                      Dim cuentas = Usuario & "_god_comun.cuentasbancarias"
+                      Ejecutar("DELETE FROM " & cuentas & " WHERE idempresa=@p0", EMPRESA)
+                      Ejecutar("INSERT INTO " & cuentas & " (idempresa, cuentabanco, sufijo, pordefecto) VALUES (@p0, 'ES7699990001000000000001', '000', '1')", EMPRESA)
+                      Dim lv = CType(principal.Controls.Find("lvNotificaciones", True)(0), ListView)
+                      lv.Items.Clear()
+                      lv.Items.Add(New ListViewItem({"domiciliacioncliente", "", "", "", Date.Today.ToString("dd/MM/yyyy")})).Selected = True
+                      Pasos(("frmEditarRemesa", Sub(f)
+                                                   cuenta = f.Controls.Find("txtCuentas", True)(0).Text
+                                                   f.Close()
+                                               End Sub))
+                      Llamar(principal, "lvNotificaciones_DoubleClick", Nothing, EventArgs.Empty)
+                  End Sub, contabilidad:=False)
+        Assert.Equal("ES7699990001000000000001", cuenta)
+    End Sub
+
     ' Al guardar, la empresa pide al servicio web, que aquí no hay, que quite su certificado: el
     ' programa avisa de que no conecta y sigue.
     <Fact>
