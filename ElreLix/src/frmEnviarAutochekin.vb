@@ -109,10 +109,8 @@ Public Class frmEnviarAutochekin
                 txtWhatsapp.Select()
                 Exit Sub
             Else
-                enviarWhatsapp()
-                ' Reaching this line marks WhatsApp as sent; the response text returned is not
-                ' inspected.
-                enviadoWhatsapp = True
+                ' enviarWhatsapp returns Nothing when the request failed or was answered with an error.
+                enviadoWhatsapp = enviarWhatsapp() IsNot Nothing
             End If
         Else
 
@@ -173,8 +171,8 @@ Public Class frmEnviarAutochekin
 
         ' Leer respuesta con manejo de error (500, 400, etc.)
         Dim respuesta As String = ""
-        ' An HTTP error status raises WebException; its body is read and returned like a normal
-        ' reply.
+        ' An HTTP error status raises WebException; its body is shown as a failure and Nothing is
+        ' returned.
         Try
             Using dataStream As IO.Stream = request.GetRequestStream()
                 dataStream.Write(byteArray, 0, byteArray.Length)
@@ -187,14 +185,16 @@ Public Class frmEnviarAutochekin
             End Using
         Catch weex As System.Net.WebException ' Ex: 500 Internal Server Error
             ' With no reply at all (no connection, a timeout) there is no body: the error's own
-            ' message is shown and returned instead.
+            ' message is shown instead.
             If weex.Response Is Nothing Then
                 MsgBox(weex.Message, vbInformation, "Aviso")
-                Return weex.Message
+                Return Nothing
             End If
             Using errorReader As IO.StreamReader = New IO.StreamReader(weex.Response.GetResponseStream())
                 respuesta = errorReader.ReadToEnd()
             End Using
+            MsgBox(weex.Message & " " & respuesta, vbInformation, "Aviso")
+            Return Nothing
         End Try
 
         Return respuesta

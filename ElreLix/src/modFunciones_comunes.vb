@@ -1015,9 +1015,7 @@ Module modFunciones_comunes
                 If IDEMPRESAACTIVA <> 0 Then
                     Dim servidor As String = RWCONTROL.Item("servidor")
                     Dim rutaQRImagenEmpresa As String = "\\" & servidor & RWEMPRESA.Item("rutaLocal") & "\archivo\emp_" & IDEMPRESAACTIVA & "\QRimg"
-                    If My.Computer.FileSystem.FileExists(rutaQRImagenEmpresa) Then
-                        rutaQr = rutaQRImagenEmpresa
-                    End If
+                    rutaQr = rutaQRImagenEmpresa
                 End If
 
             Case PERMISO_CONEXION_REMOTA

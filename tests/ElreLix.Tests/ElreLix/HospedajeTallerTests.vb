@@ -312,34 +312,76 @@ Public Class HospedajeTallerTests
         Assert.Equal({"Playa 1", "Parte de viajeros", "1"}, vistos.ToArray())
     End Sub
 
-    ' El autocheck-in de una reserva enviado por WhatsApp cuando nadie atiende en la dirección del
-    ' servicio web avisa del fallo y acaba el envío, sin romperse.
-    <Fact>
-    Public Sub AutocheckinSinRespuestaDelServicioAvisa()
+    ' El autocheck-in de una reserva enviado por WhatsApp al servicio web de «webservice»: los
+    ' avisos que salen (cerrados) y que el envío acaba, sin romperse.
+    Private Shared Function EnviarAutocheckin(webservice As String) As List(Of String)
         empresa("hpd_autocheckin")
         PruebasBd.Sql("INSERT INTO hpd_reservas (id, fecha, numero, entrada, salida, cliente, telefono, email) VALUES (1, CURDATE(), 1, CURDATE(), CURDATE() + INTERVAL 2 DAY, 'Ana Gil', '612 345 678', '')")
         CType(Miembro("modComunes", "RWEMPRESA"), DataRow)("idWhatsapp") = "1"
-        Dim libre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0), control As New DataTable, previo = Miembro("modComunes", "RWCONTROL"), aviso = ""
-        libre.Start()
+        Dim control As New DataTable, previo = Miembro("modComunes", "RWCONTROL"), avisos As New List(Of String)
         control.Columns.Add("webservice")
-        Fijar("modComunes", "RWCONTROL", control.Rows.Add("http://127.0.0.1:" & CType(libre.LocalEndpoint, Net.IPEndPoint).Port))
-        libre.Stop()
+        Fijar("modComunes", "RWCONTROL", control.Rows.Add(webservice))
         Try
             EnSta(Sub()
                       Dim f As New ElreLix.frmEnviarAutochekin
                       C(Of Label)(f, "lbIdReserva").Text = "1"
                       Llamar(f, "cargaDatos")
                       f.Show()
-                      Dialogo("MessageBoxForm", Sub(m)
-                                                    aviso = String.Join(" ", m.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(m)))
-                                                    m.Close()
-                                                End Sub, Sub() Pulsar(f, "btnEnviar"))
+                      Dim reloj As New Windows.Forms.Timer With {.Interval = 50}
+                      AddHandler reloj.Tick, Sub()
+                                                 For Each m In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible).ToArray()
+                                                     avisos.Add(String.Join(" ", m.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).Where(Function(c) c.FieldType Is GetType(String)).Select(Function(c) c.GetValue(m))))
+                                                     m.Close()
+                                                 Next
+                                             End Sub
+                      reloj.Start()
+                      Pulsar(f, "btnEnviar")
+                      reloj.Stop()
                       Assert.True(f.IsDisposed)
                   End Sub)
         Finally
             Fijar("modComunes", "RWCONTROL", previo)
         End Try
-        Assert.Contains("refused", aviso)
+        Return avisos
+    End Function
+
+    ' Cuando nadie atiende en la dirección del servicio web, avisa del fallo y la reserva sigue
+    ' pendiente de precheck-in.
+    <Fact>
+    Public Sub AutocheckinSinRespuestaDelServicioAvisa()
+        Dim libre As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        libre.Start()
+        Dim puerto = CType(libre.LocalEndpoint, Net.IPEndPoint).Port
+        libre.Stop()
+        Assert.Contains("refused", EnviarAutocheckin("http://127.0.0.1:" & puerto)(0))
+        Assert.Equal({"1"}, Filas("SELECT fechaPrechekin IS NULL FROM hpd_reservas"))
+    End Sub
+
+    ' Cuando el servicio web responde con un error 500, avisa del fallo con lo que responde y la
+    ' reserva sigue pendiente de precheck-in.
+    <Fact>
+    Public Sub AutocheckinConErrorDelServicioAvisa()
+        Dim servidor As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        servidor.Start()
+        Tasks.Task.Run(Sub()
+                                         Using cliente = servidor.AcceptTcpClient(), flujo = cliente.GetStream()
+                                             Dim leido = "", bloque(4095) As Byte
+                                             Do
+                                                 Dim n = flujo.Read(bloque, 0, bloque.Length)
+                                                 If n = 0 Then Exit Do
+                                                 leido &= Text.Encoding.UTF8.GetString(bloque, 0, n)
+                                                 Dim fin = leido.IndexOf(vbCrLf & vbCrLf)
+                                                 Dim largo = Text.RegularExpressions.Regex.Match(leido, "Content-Length: *(\d+)", Text.RegularExpressions.RegexOptions.IgnoreCase)
+                                                 If fin >= 0 AndAlso largo.Success AndAlso Text.Encoding.UTF8.GetByteCount(leido.Substring(fin + 4)) >= CInt(largo.Groups(1).Value) Then Exit Do
+                                             Loop
+                                             Dim respuesta = Text.Encoding.UTF8.GetBytes("HTTP/1.1 500 Internal Server Error" & vbCrLf & "Content-Type: text/plain" & vbCrLf & "Content-Length: 14" & vbCrLf & "Connection: close" & vbCrLf & vbCrLf & "token caducado")
+                                             flujo.Write(respuesta, 0, respuesta.Length)
+                                         End Using
+                                     End Sub)
+        Dim avisos = EnviarAutocheckin("http://127.0.0.1:" & CType(servidor.LocalEndpoint, Net.IPEndPoint).Port)
+        servidor.Stop()
+        Assert.Contains("token caducado", String.Join(" | ", avisos))
+        Assert.Equal({"1"}, Filas("SELECT fechaPrechekin IS NULL FROM hpd_reservas"))
     End Sub
 
     ' Un certificado de operaciones nuevo desde su listado, guardado e impreso con su técnico.
@@ -401,6 +443,27 @@ Public Class HospedajeTallerTests
                          Filas("SELECT l.nombrecomercial, (SELECT COUNT(*) FROM extintor_inspeccion" & p(2) & "partidas) FROM extintor_inspeccion" & p(2) & " x JOIN ing_clientes_locales l ON l.id=x.idclientelocal"))
             Assert.Contains(p(3), Impreso("rptInspeccion" & p(1)))
         Next
+    End Sub
+
+    ' Una inspección de señalización del segundo local de un cliente, abierta desde su listado,
+    ' muestra ese local y, desbloqueada y cerrada, lo guarda sin cambiarlo.
+    <Fact>
+    Public Sub InspeccionDeSeñalizacionConSuLocal()
+        empresa("ext_senal_local")
+        ClienteYTecnico()
+        PruebasBd.Sql("INSERT INTO ing_clientes_locales (idcliente, nombrecomercial) VALUES (7, 'Nave Sur')")
+        PruebasBd.Sql("INSERT INTO extintor_inspeccionsenalizacion (idclientelocal, fecharevision, observaciones, idtarea, idactividad) SELECT MAX(id), CURDATE(), '', 0, 19 FROM ing_clientes_locales")
+        Dim local = ""
+        EnSta(Sub() Dialogo("frmListadoInspeccionSeñalizacion", Sub(l)
+                                                                     Dialogo("frmEditarInspeccionSeñalizacion", Sub(f)
+                                                                                                                    local = C(Of ComboBox)(f, "txtNombreComercial").Text
+                                                                                                                    C(Of CheckBox)(f, "chBloqueo").Checked = False
+                                                                                                                    f.Close()
+                                                                                                                End Sub, Sub() Llamar(l, "modificar"))
+                                                                     l.Close()
+                                                                 End Sub, Sub() Llamar(Principal(), "clicbtnInspeccionSeñalizacion", Nothing, EventArgs.Empty)))
+        Assert.Equal("Nave Sur", local)
+        Assert.Equal({"Nave Sur"}, Filas("SELECT l.nombrecomercial FROM extintor_inspeccionsenalizacion x JOIN ing_clientes_locales l ON l.id=x.idclientelocal"))
     End Sub
 
     ' El PDF de una inspección de alarmas sale, como su impresión, con la plantilla de alarmas.
