@@ -48,15 +48,17 @@ Public Class frmDividirFacturas
         frmProgreso.Show()
         Dim total As Integer = tbPartidas.Rows.Count
         frmProgreso.pbProceso.Maximum = total
-        bgwGenerar.RunWorkerAsync()
+        ' The worker gets the form's values here, on the form's thread.
+        bgwGenerar.RunWorkerAsync(New Object() {txtImporte.Text, txtFecha.Text & lbejercicio.Text, txtSerie.Text, lbidcliente.Text, txtCif.Text, txtNombreCliente.Text})
     End Sub
 
     Private Sub bgwGenerar_DoWork(sender As Object, e As DoWorkEventArgs) Handles bgwGenerar.DoWork
-        Dim idFactura As Integer = generarFactura()
+        Dim argumentos As Object() = e.Argument
+        Dim idFactura As Integer = generarFactura(argumentos)
         Dim totalBase As Double = 0, totalSubtotal As Double = 0, TotalCuotaIva As Double = 0, TotalCuotaRet As Double = 0
         ' The text is converted with the current culture; the default "1000,00" and the KeyPress
         ' handler both assume a comma decimal separator.
-        Dim importeLimite As Double = txtImporte.Text
+        Dim importeLimite As Double = argumentos(0)
 
         For x As Integer = 0 To tbPartidas.Rows.Count - 1
             Dim referencia As String = tbPartidas.Rows(x)("referencia")
@@ -88,7 +90,7 @@ Public Class frmDividirFacturas
                         " sincronizado='" & formatoFechaHoraDb(Date.Now) & "' " &
                         "WHERE id=" & idFactura & "", bdEmpresaServer)
                 'Nueva factura y añadimos aquí la partida
-                idFactura = generarFactura()
+                idFactura = generarFactura(argumentos)
                 totalBase = 0
                 totalSubtotal = 0
                 TotalCuotaIva = 0
@@ -130,20 +132,20 @@ Public Class frmDividirFacturas
     ''' Numbers the new invoice as the highest number for that year, activity and series among
     ''' non-deleted invoices plus one: max 41 gives 42, none gives 1.
     ''' </summary>
-    Private Function generarFactura() As Integer
-        ' txtFecha holds day and month; lbejercicio supplies the year part.
-        Dim fecha As String = txtFecha.Text & lbejercicio.Text
+    Private Function generarFactura(argumentos As Object()) As Integer
+        ' txtFecha (day and month) plus lbejercicio (the year part), as taken on the form's thread.
+        Dim fecha As String = argumentos(1)
         Dim numero As Integer = 1
-        Dim serie As String = txtSerie.Text
+        Dim serie As String = argumentos(2)
 
         Dim rwMaxSerie As DataRow = consultar("SELECT Max(numero) AS MaxDenumero FROM ing_facturas  WHERE fecha Between '" & Format(CDate(fecha), "yyyy") & "-01-1' AND '" & Format(CDate(fecha), "yyyy") & "-12-31' And idactividad=" & idActividad & " And serie='" & textoSql(serie) & "' AND papelera=0", bdEmpresaServer).Rows(0)
         If Not IsDBNull(rwMaxSerie("MaxDenumero")) Then
             numero = CInt(Val(rwMaxSerie("MaxDenumero")) + 1)
         End If
 
-        Dim idCliente As Integer = lbidcliente.Text
-        Dim cif As String = txtCif.Text
-        Dim nombreCliente As String = txtNombreCliente.Text
+        Dim idCliente As Integer = argumentos(3)
+        Dim cif As String = argumentos(4)
+        Dim nombreCliente As String = argumentos(5)
 
         Dim formaPago As String = rwFactura("formapago")
         Dim numPagos As Integer = rwFactura("numpagos")
@@ -157,7 +159,8 @@ Public Class frmDividirFacturas
         If Not IsDBNull(rwFactura("obra")) Then obra = rwFactura("obra")
         Dim idExencionIva As Integer = rwFactura("idExencionIva")
         Dim idUsu As Integer = RWUSUARIOACTIVO("id")
-        execSql("INSERT INTO ing_facturas(fecha, numero, serie, " &
+        ' The new id is read back on the same connection as the insert.
+        Return CInt(consultar("INSERT INTO ing_facturas(fecha, numero, serie, " &
                 "idcliente, cif, cliente,  " &
                 "obra, formapago, numpagos, " &
                 "pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, " &
@@ -166,11 +169,7 @@ Public Class frmDividirFacturas
                 "'" & idCliente & "', '" & textoSql(cif) & "', '" & textoSql(nombreCliente) & "', '" & textoSql(obra) & "', '" & textoSql(formaPago) & "', " & numPagos & ", " &
                 "'" & textoSql(pago1) & "', '" & textoSql(pago2) & "', '" & textoSql(pago3) & "', '" & textoSql(pago4) & "', '" & textoSql(iban) & "', " & imprimirCuentaEmpresa & ", " &
                 " " & idActividad & ", " &
-                " " & idUsu & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
-
-        ' Takes the new id as this user's highest id, so it assumes the insert above is that
-        ' user's latest row.
-        Return CInt(consultar("Select Max(id) As Maxid FROM ing_facturas WHERE idusuario=" & idUsu & " ", bdEmpresaServer).Rows(0)("Maxid"))
+                " " & idUsu & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS Maxid", bdEmpresaServer).Rows(0)("Maxid"))
     End Function
 
     Private Function textoSql(valor As String) As String

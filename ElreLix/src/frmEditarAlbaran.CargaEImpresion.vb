@@ -177,6 +177,7 @@ Partial Public Class frmEditarAlbaran
                 If Not IsDate(txtFecha.Text & lbejercicio.Text) Then
                     MsgBox("La fecha introducida no es valida", MsgBoxStyle.Information, "Aviso")
                     txtFecha.Text = ""
+                    Exit Sub
                 End If
             End If
             'si cambia la fecha hay que averiguar el tipogo de iva aplicable y recalcular la partida

@@ -288,12 +288,10 @@ Partial Public Class frmEditarAlbaran
         If lbidpartida.Text = "" Then
             ' The VAT amount is total × iva / 100, and the withholding amount is stored negative.
             ' For example, total 200, iva 21 and ret 15 give cuotaiva 42 and cuotaretencion -30.
-            execSql("INSERT INTO ing_albaranespartidas (idalbaran, idproducto,  referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion)" &
-                    "VALUES(" & lbidAlbaran.Text & ", " & IdProducto & ", '" & Replace(referencia, "'", "''") & "', '" & Replace(concepto, "'", "''") & "', '" & formatoDecimalDb(cantidad) & "', '" & formatoDecimalDb(precio) & "', '" & formatoDecimalDb(subtotal) & "', '" & formatoDecimalDb(dto) & "', '" & formatoDecimalDb(total) & "', '" & formatoDecimalDb(iva) & "', '" & formatoDecimalDb(total * iva / 100) & "', '" & formatoDecimalDb(ret) & "', '" & formatoDecimalDb(-(total * ret / 100)) & "')", bdEmpresaServer)
-
-            ' Takes the highest id in the whole table as the id of the line just inserted, so
-            ' later saves update it instead of inserting again.
-            lbidpartida.Text = consultar("SELECT Max(ing_albaranespartidas.Id) AS MaxDeId FROM ing_albaranespartidas", bdEmpresaServer).Rows(0)("MaxDeId")
+            ' The new line's id is read back on the same connection as the insert, so later saves
+            ' update it instead of inserting again.
+            lbidpartida.Text = consultar("INSERT INTO ing_albaranespartidas (idalbaran, idproducto,  referencia, concepto, cantidad, precio, subtotal, dto, total, iva, cuotaiva, retencion, cuotaretencion)" &
+                    "VALUES(" & lbidAlbaran.Text & ", " & IdProducto & ", '" & Replace(referencia, "'", "''") & "', '" & Replace(concepto, "'", "''") & "', '" & formatoDecimalDb(cantidad) & "', '" & formatoDecimalDb(precio) & "', '" & formatoDecimalDb(subtotal) & "', '" & formatoDecimalDb(dto) & "', '" & formatoDecimalDb(total) & "', '" & formatoDecimalDb(iva) & "', '" & formatoDecimalDb(total * iva / 100) & "', '" & formatoDecimalDb(ret) & "', '" & formatoDecimalDb(-(total * ret / 100)) & "'); SELECT LAST_INSERT_ID() AS MaxDeId", bdEmpresaServer).Rows(0)("MaxDeId")
             'guardar Producto
             modAlmacen.guardarProducto(referencia, concepto, "", formatoDecimalDb(precio), lbtipoIvaPartida.Text, lbTipoRetencionPartida.Text, CDate(txtFecha.Text & lbejercicio.Text), "Servicio", "Uds.")
         Else

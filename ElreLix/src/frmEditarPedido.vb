@@ -799,22 +799,20 @@ Public Class frmEditarPedido
 
         If lbidPedido.Text = "" Then
 
-            execSql("INSERT INTO ing_pedidos(fecha, numero, serie, idcliente, " &
+            ' The new order's id is read back on the same connection as the insert. Every later
+            ' statement on this form relies on it.
+            lbidPedido.Text = consultar("INSERT INTO ing_pedidos(fecha, numero, serie, idcliente, " &
                     " idclientelocal, estado, idactividad, sincronizado)" &
                     "VALUES ('" & formatoFechaDb(txtFecha.Text & lbejercicio.Text) & "', " & pnumero & ", '" & Replace(txtSerie.Text, "'", "''") & "', " &
-                    "" & lbidcliente.Text & ", " & txtNombreComercial.SelectedValue & ", " &
-                    "'" & pestado & "', " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "')", bdEmpresaServer)
-
-            ' The new order's id is read back as the highest Id in ing_pedidos. Every later
-            ' statement on this form relies on it.
-            lbidPedido.Text = consultar("SELECT Max(ing_pedidos.Id) AS MaxDeId FROM ing_pedidos", bdEmpresaServer).Rows(0)("MaxDeId")
+                    "" & lbidcliente.Text & ", " & CInt(txtNombreComercial.SelectedValue) & ", " &
+                    "'" & pestado & "', " & txtActividad.SelectedValue & ", '" & formatoFechaHoraDb(Date.Now) & "'); SELECT LAST_INSERT_ID() AS MaxDeId", bdEmpresaServer).Rows(0)("MaxDeId")
 
         Else
 
 
             execSql("UPDATE ing_pedidos SET fecha='" & formatoFechaDb(txtFecha.Text & lbejercicio.Text) & "', " &
                     " numero=" & pnumero & ", serie='" & Replace(txtSerie.Text, "'", "''") & "', " &
-                    "idcliente=" & lbidcliente.Text & ", idclientelocal=" & txtNombreComercial.SelectedValue & ", estado='" & pestado & "', " &
+                    "idcliente=" & lbidcliente.Text & ", idclientelocal=" & CInt(txtNombreComercial.SelectedValue) & ", estado='" & pestado & "', " &
                     "idactividad=" & txtActividad.SelectedValue & ", " &
                     " sincronizado= '" & formatoFechaHoraDb(Date.Now) & "' " &
                     " WHERE id=" & lbidPedido.Text & "", bdEmpresaServer)
@@ -1005,6 +1003,7 @@ Public Class frmEditarPedido
                 If Not IsDate(txtFecha.Text & lbejercicio.Text) Then
                     MsgBox("La fecha introducida no es valida", vbInformation, "Aviso")
                     txtFecha.Text = ""
+                    Exit Sub
                 End If
 
             End If

@@ -290,9 +290,9 @@ Partial Public Class frmEditarProformaExt
 
             .ShowDialog()
 
-            ' The proforma is marked facturado only after the invoice dialog closes; Val turns an
-            ' empty lbId into 0.
-            execSql("UPDATE ing_proformas SET facturado=True WHERE id=" & Val(lbId.Text) & "", bdEmpresaServer)
+            ' The proforma is marked facturado only once the invoice dialog has saved the invoice
+            ' (the dialog's lbId then holds its id); Val turns an empty proforma lbId into 0.
+            If .lbId.Text <> "" Then execSql("UPDATE ing_proformas SET facturado=True WHERE id=" & Val(lbId.Text) & "", bdEmpresaServer)
 
             ' This form is disposed once the conversion has run.
             Me.Dispose()

@@ -236,6 +236,69 @@ Public Class VentasTests
         Assert.Equal("Portes|1", Dato("SELECT CONCAT(p.concepto, '|', o.numero) FROM ing_pedidospartidas p JOIN ing_pedidos o ON o.id=p.idpedido"))
     End Sub
 
+    ' A new order for a client with no local: a date that is no date typed and left (the box is
+    ' cleared with a notice), then a valid date and a line: the order is saved for that client,
+    ' with no local.
+    <Fact>
+    Public Sub PedidoConFechaNoValidaYClienteSinLocal()
+        Dim vistos = Usar({"INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2, formapago) VALUES (4, 'B44444444', 'Gamma', '', '', 'CONTADO')"},
+                          "frmPrincipal", Boton(2), "frmListadoPedidos", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarPedido", Sub(f)
+                                                 Dim fecha = CType(Ctl(f, "txtFecha"), Control).Text
+                                                 Escribir(f, "txtCif", "B44444444")
+                                                 Llamar(f, "cargarCliente")
+                                                 Escribir(f, "txtFecha", "99/99")
+                                                 Llamar(f, "txtFecha_LostFocus", f, EventArgs.Empty)
+                                                 Escribir(f, "txtFecha", fecha)
+                                                 Escribir(f, "txtConceptoPartida", "Portes")
+                                                 Escribir(f, "txtCantidadPartida", "1")
+                                                 Escribir(f, "txtPrecioPartida", "12")
+                                                 Llamar(f, "gravarPartida")
+                                                 f.Close()
+                                             End Sub,
+                          "frmListadoPedidos", Sub(f) f.Close())
+        Assert.True(vistos.Count = 1 AndAlso vistos(0).Contains("La fecha introducida no es valida"), String.Join(vbLf, vistos))
+        Assert.Equal("4|0|Portes", Dato("SELECT CONCAT_WS('|', o.idcliente, o.idclientelocal, p.concepto) FROM ing_pedidos o JOIN ing_pedidospartidas p ON p.idpedido=o.id"))
+    End Sub
+
+    ' A new maintenance contract, from its listing, for a client with no local: saved on closing,
+    ' with no local.
+    <Fact>
+    Public Sub ContratoDeMantenimientoDeClienteSinLocal()
+        Dim vistos = Usar({"INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2, formapago) VALUES (4, 'B44444444', 'Gamma', '', '', 'CONTADO')"},
+                          "frmPrincipal", Sub(p) CType(Instancia("frmListadoContratosMantenimiento"), Form).ShowDialog(),
+                          "frmListadoContratosMantenimiento", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarContratoMantenimiento", Sub(f)
+                                                                Escribir(f, "txtCif", "B44444444")
+                                                                Llamar(f, "cargarCliente")
+                                                                f.Close()
+                                                            End Sub,
+                          "frmListadoContratosMantenimiento", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("4|0", Dato("SELECT CONCAT_WS('|', idcliente, idclientelocal) FROM extintor_contratomantenimiento"))
+    End Sub
+
+    ' A pro forma with no lines opened in the extended editor and made into an invoice: the invoice
+    ' dialog closed with nothing to save leaves no invoice, and the pro forma not invoiced.
+    <Fact>
+    Public Sub ProformaExtConvertidaSinGuardarLaFacturaNoQuedaFacturada()
+        Dim vistos = Usar({"INSERT INTO ing_proformas (id, fecha, numero, serie, idcliente, cif, cliente, obra, formapago, numpagos, pago1, pago2, pago3, pago4, iban, imprimircuentaempresa, idExencionIva, idactividad, facturado, papelera) " &
+                           "SELECT 1, CURDATE(), '1', '', 2, 'B11111111', 'Alfa', '', 'CONTADO', 0, '', '', '', '', '', 0, 0, id, 0, 0 FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38"},
+                          "frmPrincipal", Sub(p)
+                                              Dim fp = CType(Instancia("frmEditarProformaExt"), Form)
+                                              CType(Ctl(fp, "lbId"), Control).Text = "1"
+                                              Llamar(fp, "cargarActividades", CInt(Dato("SELECT id FROM " & Usuario & "_god_comun.empresa_actividades WHERE idempresa=38")))
+                                              Llamar(fp, "cargarSeries")
+                                              Llamar(fp, "cargarproforma")
+                                              CType(Ctl(fp, "chBloqueo"), CheckBox).Checked = False
+                                              fp.ShowDialog()
+                                          End Sub,
+                          "frmEditarProformaExt", Sub(f) Clic(f, "btnConvertirFactura"),
+                          "frmEditarFacturaExt", Sub(f) f.Close())
+        Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
+        Assert.Equal("0|0", Dato("SELECT CONCAT_WS('|', (SELECT COUNT(*) FROM ing_facturas), facturado) FROM ing_proformas WHERE id=1"))
+    End Sub
+
     ' A budget opened from its listing and printed, for a company with an address and, as
     ' frmEditarEmpresa leaves it, no budget legend: the address prints with its parts apart.
     <Fact>
@@ -329,6 +392,31 @@ Public Class VentasTests
                           "frmListadoAlbaranes", Sub(f) f.Close())
         Assert.True(vistos.Count = 0, String.Join(vbLf, vistos))
         Assert.Equal("1.5000|12.3400|18.51|3.89", Dato("SELECT CONCAT_WS('|', cantidad, precio, total, cuotaiva) FROM ing_albaranespartidas WHERE concepto='Arena'"))
+    End Sub
+
+    ' A new delivery note, in the plain editor, for a client with no local: a date that is no date
+    ' typed and left (cleared with a notice), then a valid date and a line: saved with no local.
+    <Fact>
+    Public Sub AlbaranConFechaNoValidaYClienteSinLocal()
+        Dim vistos = Usar({"UPDATE " & Usuario & "_god_comun.empresas SET modIngAlbaranExt=0 WHERE id=38",
+                           "INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2, formapago) VALUES (4, 'B44444444', 'Gamma', '', '', 'CONTADO')"},
+                          "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f) Clic(f, "btnAñadir"),
+                          "frmEditarAlbaran", Sub(f)
+                                                  Dim fecha = CType(Ctl(f, "txtFecha"), Control).Text
+                                                  Escribir(f, "txtCif", "B44444444")
+                                                  Llamar(f, "cargarCliente")
+                                                  Escribir(f, "txtFecha", "99/99")
+                                                  Llamar(f, "txtFecha_LostFocus", f, EventArgs.Empty)
+                                                  Escribir(f, "txtFecha", fecha)
+                                                  Escribir(f, "txtConceptoPartida", "Portes")
+                                                  Escribir(f, "txtCantidadPartida", "1")
+                                                  Escribir(f, "txtPrecioPartida", "12")
+                                                  Llamar(f, "gravarPartida")
+                                                  f.Close()
+                                              End Sub,
+                          "frmListadoAlbaranes", Sub(f) f.Close())
+        Assert.True(vistos.Count = 1 AndAlso vistos(0).Contains("La fecha introducida no es valida"), String.Join(vbLf, vistos))
+        Assert.Equal("4|0|Portes", Dato("SELECT CONCAT_WS('|', a.idcliente, a.idclientelocal, p.concepto) FROM ing_albaranes a JOIN ing_albaranespartidas p ON p.idalbaran=a.id"))
     End Sub
 
     ' A box typed in, or a rate chosen from the list of the rates in force.
