@@ -174,16 +174,22 @@ Public Class ExcelTests
         End Using
     End Sub
 
-    ' Depósito de cuentas (modLegalizacionCuentas): los importes van en la unidad «euro», que mide euros.
-    <Fact>
-    Public Sub DepositoDeCuentasConLosImportesEnEuros()
+    ' El depósito de cuentas de 2025 (modLegalizacionCuentas.generar) de una empresa cuyo único
+    ' asiento lleva «importe» a la subcuenta «subcuenta» de la cuenta «cuenta».
+    Private Shared Function Deposito(cuenta As String, subcuenta As String, concepto As String, importe As Integer) As XDocument
         Empresa("UPDATE " & Usuario & "_god_comun.empresas SET via='', direccion='', numero='', escalera='', piso='', puerta='', poblacion='', codigopostal='', telefono='', email='' WHERE id=9101",
-                "CREATE TABLE cont_cuentas (cuenta VARCHAR(10))", "INSERT INTO cont_cuentas VALUES ('200')", "INSERT INTO cont_subcuentas VALUES (1, '2000001', 'Gastos de I+D')",
-                "INSERT INTO cont_asientos VALUES (1, '2025-03-04', 1, '', 0, 9101, 'Manual', '', 0)", "INSERT INTO cont_apuntes (idasiento, importe, idsubcuenta) VALUES (1, 500, 1)")
+                "CREATE TABLE cont_cuentas (cuenta VARCHAR(10))", "INSERT INTO cont_cuentas VALUES ('" & cuenta & "')", "INSERT INTO cont_subcuentas VALUES (1, '" & subcuenta & "', '" & concepto & "')",
+                "INSERT INTO cont_asientos VALUES (1, '2025-03-04', 1, '', 0, 9101, 'Manual', '', 0)", "INSERT INTO cont_apuntes (idasiento, importe, idsubcuenta) VALUES (1, " & importe & ", 1)")
         Fijar("modComunes", "IDEMPRESAACTIVA", 9101)
         Dim ruta = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "deposito_" & Usuario)).FullName
         Llamar("modLegalizacionCuentas", "generar", 2025, ruta, "30/06/2026", New ComponentModel.BackgroundWorker())
-        Dim xbrl = XDocument.Load(Path.Combine(ruta, "DEPOSITO.xbrl"))
+        Return XDocument.Load(Path.Combine(ruta, "DEPOSITO.xbrl"))
+    End Function
+
+    ' Depósito de cuentas (modLegalizacionCuentas): los importes van en la unidad «euro», que mide euros.
+    <Fact>
+    Public Sub DepositoDeCuentasConLosImportesEnEuros()
+        Dim xbrl = Deposito("200", "2000001", "Gastos de I+D", 500)
         Dim hecho = xbrl.Descendants().Single(Function(e) e.Name.LocalName = "ActivoNoCorrienteInmovilizadoIntangible")
         Dim unidad = xbrl.Descendants().Single(Function(e) e.Name.LocalName = "unit" AndAlso e.Attribute("id").Value = hecho.Attribute("unitRef").Value)
         Assert.Equal("iso4217:EUR", unidad.Value)
@@ -193,13 +199,7 @@ Public Class ExcelTests
     ' del grupo (2403) entra en su línea del activo.
     <Fact>
     Public Sub DepositoDeCuentasLlevaLasCuentasDeCuatroCifras()
-        Empresa("UPDATE " & Usuario & "_god_comun.empresas SET via='', direccion='', numero='', escalera='', piso='', puerta='', poblacion='', codigopostal='', telefono='', email='' WHERE id=9101",
-                "CREATE TABLE cont_cuentas (cuenta VARCHAR(10))", "INSERT INTO cont_cuentas VALUES ('240')", "INSERT INTO cont_subcuentas VALUES (1, '24030001', 'Participaciones')",
-                "INSERT INTO cont_asientos VALUES (1, '2025-03-04', 1, '', 0, 9101, 'Manual', '', 0)", "INSERT INTO cont_apuntes (idasiento, importe, idsubcuenta) VALUES (1, 1000, 1)")
-        Fijar("modComunes", "IDEMPRESAACTIVA", 9101)
-        Dim ruta = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "deposito4_" & Usuario)).FullName
-        Llamar("modLegalizacionCuentas", "generar", 2025, ruta, "30/06/2026", New ComponentModel.BackgroundWorker())
-        Dim hechos = XDocument.Load(Path.Combine(ruta, "DEPOSITO.xbrl")).Descendants().Where(Function(e) e.Name.LocalName = "ActivoNoCorrienteInversionesEmpresasGrupoEmpresasAsociadasLargoPlazo")
+        Dim hechos = Deposito("240", "24030001", "Participaciones", 1000).Descendants().Where(Function(e) e.Name.LocalName = "ActivoNoCorrienteInversionesEmpresasGrupoEmpresasAsociadasLargoPlazo")
         Assert.Equal({"1000.00"}, hechos.Select(Function(e) e.Value))
     End Sub
 

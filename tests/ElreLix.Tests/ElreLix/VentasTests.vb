@@ -172,6 +172,24 @@ Public Class VentasTests
                End Sub
     End Function
 
+    ' In a new order or delivery note: client 4 by its CIF, a date that is no date typed and left,
+    ' then the date back and a line "Portes" of 1 × 12 saved; the editor closed.
+    Private Shared Function FechaNoValidaYPortes() As Action(Of Object)
+        Return Sub(f)
+                   Dim fecha = CType(Ctl(f, "txtFecha"), Control).Text
+                   Escribir(f, "txtCif", "B44444444")
+                   Llamar(f, "cargarCliente")
+                   Escribir(f, "txtFecha", "99/99")
+                   Llamar(f, "txtFecha_LostFocus", f, EventArgs.Empty)
+                   Escribir(f, "txtFecha", fecha)
+                   Escribir(f, "txtConceptoPartida", "Portes")
+                   Escribir(f, "txtCantidadPartida", "1")
+                   Escribir(f, "txtPrecioPartida", "12")
+                   Llamar(f, "gravarPartida")
+                   f.Close()
+               End Sub
+    End Function
+
     ' Two delivery notes (ids 1 and 2, numbers 7 and 8) of client 2, with no lines.
     Private Shared Function DosAlbaranes() As String
         Return "INSERT INTO ing_albaranes (id, fecha, numero, serie, cif, cliente, idcliente, idclientelocal, obra, estado, idactividad, papelera) SELECT n.id, CURDATE(), n.id + 6, '', 'B11111111', 'Alfa', 2, 2, '', '', a.id, 0 FROM (SELECT 1 id UNION SELECT 2) n, " & Usuario & "_god_comun.empresa_actividades a WHERE a.idempresa=38"
@@ -243,19 +261,7 @@ Public Class VentasTests
     Public Sub PedidoConFechaNoValidaYClienteSinLocal()
         Dim vistos = Usar({"INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2, formapago) VALUES (4, 'B44444444', 'Gamma', '', '', 'CONTADO')"},
                           "frmPrincipal", Boton(2), "frmListadoPedidos", Sub(f) Clic(f, "btnAñadir"),
-                          "frmEditarPedido", Sub(f)
-                                                 Dim fecha = CType(Ctl(f, "txtFecha"), Control).Text
-                                                 Escribir(f, "txtCif", "B44444444")
-                                                 Llamar(f, "cargarCliente")
-                                                 Escribir(f, "txtFecha", "99/99")
-                                                 Llamar(f, "txtFecha_LostFocus", f, EventArgs.Empty)
-                                                 Escribir(f, "txtFecha", fecha)
-                                                 Escribir(f, "txtConceptoPartida", "Portes")
-                                                 Escribir(f, "txtCantidadPartida", "1")
-                                                 Escribir(f, "txtPrecioPartida", "12")
-                                                 Llamar(f, "gravarPartida")
-                                                 f.Close()
-                                             End Sub,
+                          "frmEditarPedido", FechaNoValidaYPortes(),
                           "frmListadoPedidos", Sub(f) f.Close())
         Assert.True(vistos.Count = 1 AndAlso vistos(0).Contains("La fecha introducida no es valida"), String.Join(vbLf, vistos))
         Assert.Equal("4|0|Portes", Dato("SELECT CONCAT_WS('|', o.idcliente, o.idclientelocal, p.concepto) FROM ing_pedidos o JOIN ing_pedidospartidas p ON p.idpedido=o.id"))
@@ -401,19 +407,7 @@ Public Class VentasTests
         Dim vistos = Usar({"UPDATE " & Usuario & "_god_comun.empresas SET modIngAlbaranExt=0 WHERE id=38",
                            "INSERT INTO ing_clientes (id, cif, nombre, apellido1, apellido2, formapago) VALUES (4, 'B44444444', 'Gamma', '', '', 'CONTADO')"},
                           "frmPrincipal", Boton(5), "frmListadoAlbaranes", Sub(f) Clic(f, "btnAñadir"),
-                          "frmEditarAlbaran", Sub(f)
-                                                  Dim fecha = CType(Ctl(f, "txtFecha"), Control).Text
-                                                  Escribir(f, "txtCif", "B44444444")
-                                                  Llamar(f, "cargarCliente")
-                                                  Escribir(f, "txtFecha", "99/99")
-                                                  Llamar(f, "txtFecha_LostFocus", f, EventArgs.Empty)
-                                                  Escribir(f, "txtFecha", fecha)
-                                                  Escribir(f, "txtConceptoPartida", "Portes")
-                                                  Escribir(f, "txtCantidadPartida", "1")
-                                                  Escribir(f, "txtPrecioPartida", "12")
-                                                  Llamar(f, "gravarPartida")
-                                                  f.Close()
-                                              End Sub,
+                          "frmEditarAlbaran", FechaNoValidaYPortes(),
                           "frmListadoAlbaranes", Sub(f) f.Close())
         Assert.True(vistos.Count = 1 AndAlso vistos(0).Contains("La fecha introducida no es valida"), String.Join(vbLf, vistos))
         Assert.Equal("4|0|Portes", Dato("SELECT CONCAT_WS('|', a.idcliente, a.idclientelocal, p.concepto) FROM ing_albaranes a JOIN ing_albaranespartidas p ON p.idalbaran=a.id"))
